@@ -1,0 +1,73 @@
+Namespace WinForms
+Partial Class ReportWizard2
+    Inherits briteZo.briteZoForms.cslPopup
+
+    Friend WithEvents tab1 As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents btnNext As briteZo.cslButton
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CslLabel10 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents CslLabel11 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents btnBack As briteZo.cslButton
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tlpProduction As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CslLabel7 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents UltraLabel5 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpEffective As briteZo.cslUserControls.cslDatePicker
+    Friend WithEvents dtpTo As briteZo.cslUserControls.cslDatePicker
+    Friend WithEvents dtpFrom As briteZo.cslUserControls.cslDatePicker
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblDataOutput As briteZo.cslUserControls.cslLabel
+    Friend WithEvents lblFinalColumn As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents chkTotalColumn1 As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents chkTotalColumn2 As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents chkTotalColumn3 As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents ckhTotalFinalColumn As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents ddlDataOutput1 As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents ddlDataOutput2 As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents ddlDataOutput3 As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents nipDataOutput1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nipDataOutput3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nipDataOutput2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ddlDataOutput4 As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents chkTotalColumn4 As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents nipDataOutput4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkPositions As briteZo.cslUserControls.cslCheckBox
+    Friend WithEvents tlpData As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CslLabel8 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents ddlDataViews As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents tplColumns As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tplFilter As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpEnd As briteZo.cslUserControls.cslDatePicker
+    Friend WithEvents lblStart As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpStart As briteZo.cslUserControls.cslDatePicker
+    Friend WithEvents lblEnd As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblData As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tplGroupings As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblReportingColumns As briteZo.cslUserControls.cslLabel
+    Friend WithEvents lblGroupedColumns As briteZo.cslUserControls.cslLabel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnRight As briteZo.cslButton
+    Friend WithEvents btnLeft As briteZo.cslButton
+    Friend WithEvents btnUp As briteZo.cslButton
+    Friend WithEvents btnDown As briteZo.cslButton
+    Friend WithEvents CslLabel5 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents rblDataType As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents tlpCosts1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpCosts2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblCosts11 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents lblCosts12 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents ddlCurrency As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents ddlEscalationRate As briteZo.cslUserControls.cslDropDownList
+    Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CslLabel16 As briteZo.cslUserControls.cslLabel
+    Friend WithEvents CslLabel17 As briteZo.cslUserControls.cslLabel
+End Class
+End Namespace

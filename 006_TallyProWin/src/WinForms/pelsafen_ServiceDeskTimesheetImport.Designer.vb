@@ -1,0 +1,210 @@
+Namespace WinForms
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class pelsafen_ServiceDeskTimesheetImport
+    Inherits briteZo.briteZoForms.cslCustomForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Me.btnSelectFile = New System.Windows.Forms.Button()
+        Me.txtFileName = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblPrompt = New System.Windows.Forms.Label()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.hplProceed = New Infragistics.Win.FormattedLinkLabel.UltraFormattedLinkLabel()
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.tbMessages = New System.Windows.Forms.TextBox()
+        CType(Me.grpMainContent, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpMainContent.SuspendLayout()
+        CType(Me.grpFormAssistant, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.spltMain.Panel1.SuspendLayout()
+        Me.spltMain.Panel2.SuspendLayout()
+        Me.spltMain.SuspendLayout()
+        Me.pnlOuter.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel1.SuspendLayout()
+        Me.Panel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'grpMainContent
+        '
+        Me.grpMainContent.ContentPadding.Top = 2
+        Me.grpMainContent.Controls.Add(Me.Panel2)
+        Me.grpMainContent.Controls.Add(Me.Panel1)
+        Me.grpMainContent.Size = New System.Drawing.Size(607, 429)
+        '
+        'grpFormAssistant
+        '
+        Me.grpFormAssistant.ContentPadding.Top = 2
+        Me.grpFormAssistant.Size = New System.Drawing.Size(266, 429)
+        '
+        'spltMain
+        '
+        Me.spltMain.Size = New System.Drawing.Size(877, 429)
+        Me.spltMain.SplitterDistance = 607
+        '
+        'pnlOuter
+        '
+        Me.pnlOuter.Size = New System.Drawing.Size(877, 429)
+        '
+        'btnSelectFile
+        '
+        Me.btnSelectFile.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.btnSelectFile.FlatAppearance.BorderColor = System.Drawing.Color.Black
+        Me.btnSelectFile.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btnSelectFile.Location = New System.Drawing.Point(471, 143)
+        Me.btnSelectFile.Name = "btnSelectFile"
+        Me.btnSelectFile.Size = New System.Drawing.Size(29, 21)
+        Me.btnSelectFile.TabIndex = 2
+        Me.btnSelectFile.Text = "..."
+        Me.btnSelectFile.UseVisualStyleBackColor = True
+        '
+        'txtFileName
+        '
+        Me.txtFileName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txtFileName.Location = New System.Drawing.Point(17, 143)
+        Me.txtFileName.Name = "txtFileName"
+        Me.txtFileName.ReadOnly = True
+        Me.txtFileName.Size = New System.Drawing.Size(453, 21)
+        Me.txtFileName.TabIndex = 1
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(14, 125)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(129, 16)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Select file to import..."
+        '
+        'lblPrompt
+        '
+        Me.lblPrompt.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblPrompt.ForeColor = System.Drawing.Color.Black
+        Me.lblPrompt.Location = New System.Drawing.Point(12, 19)
+        Me.lblPrompt.Name = "lblPrompt"
+        Me.lblPrompt.Size = New System.Drawing.Size(385, 66)
+        Me.lblPrompt.TabIndex = 32
+        Me.lblPrompt.Text = "Service Desk - Timesheet Import"
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Image = My.Resources.Images.large_GARRADEX
+        Me.PictureBox1.Location = New System.Drawing.Point(403, 3)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(111, 82)
+        Me.PictureBox1.TabIndex = 31
+        Me.PictureBox1.TabStop = False
+        '
+        'hplProceed
+        '
+        Appearance1.TextVAlignAsString = "Middle"
+        Me.hplProceed.Appearance = Appearance1
+        Me.hplProceed.Location = New System.Drawing.Point(15, 182)
+        Me.hplProceed.Name = "hplProceed"
+        Me.hplProceed.Size = New System.Drawing.Size(132, 14)
+        Me.hplProceed.TabIndex = 33
+        Me.hplProceed.TabStop = True
+        Me.hplProceed.TreatValueAs = CType(2, Infragistics.Win.FormattedLinkLabel.TreatValueAs)
+        Me.hplProceed.UnderlineLinks = CType(3, Infragistics.Win.FormattedLinkLabel.UnderlineLink)
+        Me.hplProceed.Value = "Proceed"
+        '
+        'OpenFileDialog1
+        '
+        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        Me.OpenFileDialog1.Filter = "Microsoft Excel Documents (*.xls;*.xlsx;*.csv)|*.xls;*.xlsx;*.csv"
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.White
+        Me.Panel1.Controls.Add(Me.PictureBox1)
+        Me.Panel1.Controls.Add(Me.hplProceed)
+        Me.Panel1.Controls.Add(Me.Label1)
+        Me.Panel1.Controls.Add(Me.btnSelectFile)
+        Me.Panel1.Controls.Add(Me.lblPrompt)
+        Me.Panel1.Controls.Add(Me.txtFileName)
+        Me.Panel1.Location = New System.Drawing.Point(18, 15)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(538, 208)
+        Me.Panel1.TabIndex = 34
+        '
+        'Panel2
+        '
+        Me.Panel2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.Panel2.Controls.Add(Me.tbMessages)
+        Me.Panel2.Location = New System.Drawing.Point(18, 229)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(584, 190)
+        Me.Panel2.TabIndex = 35
+        '
+        'tbMessages
+        '
+        Me.tbMessages.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.tbMessages.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.tbMessages.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tbMessages.Location = New System.Drawing.Point(17, 15)
+        Me.tbMessages.Multiline = True
+        Me.tbMessages.Name = "tbMessages"
+        Me.tbMessages.Size = New System.Drawing.Size(551, 153)
+        Me.tbMessages.TabIndex = 0
+        '
+        'pelsafen_ServiceDeskTimesheetImport
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(881, 457)
+        Me.Location = New System.Drawing.Point(0, 0)
+        Me.Name = "pelsafen_ServiceDeskTimesheetImport"
+        Me.Text = "ServiceDeskTimesheetImport"
+        CType(Me.grpMainContent, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpMainContent.ResumeLayout(False)
+        CType(Me.grpFormAssistant, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.spltMain.Panel1.ResumeLayout(False)
+        Me.spltMain.Panel2.ResumeLayout(False)
+        Me.spltMain.ResumeLayout(False)
+        Me.pnlOuter.ResumeLayout(False)
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        Me.Panel2.ResumeLayout(False)
+        Me.Panel2.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents btnSelectFile As System.Windows.Forms.Button
+    Friend WithEvents txtFileName As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblPrompt As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents hplProceed As Infragistics.Win.FormattedLinkLabel.UltraFormattedLinkLabel
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents tbMessages As System.Windows.Forms.TextBox
+End Class
+End Namespace
