@@ -1,0 +1,1350 @@
+-- TallyPro database schema (T-SQL): the tables, views, procedures and functions the code names, with the
+-- columns its SQL reads or writes. Created by SqlServer.SqlServerFactory.CreateDatabase; batches end at GO.
+
+CREATE TABLE [dbo].[Actions] (
+    [csl_Company] smallint NOT NULL,
+    [ToDo] bit,
+    [UserNumber] int,
+    [Number] int,
+    [AppObject] nvarchar(255),
+    [ActionDateTime] datetime,
+    [Description] nvarchar(max),
+    [ObjectCode] nvarchar(255),
+    [Priority] int,
+    [Type] nvarchar(255),
+    [CustomQueryData] nvarchar(max),
+    [Employee] int
+)
+GO
+CREATE TABLE [dbo].[ActionTypes] (
+    [csl_Company] smallint NOT NULL,
+    [Description] nvarchar(max),
+    [Source] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[ApportionmentActivity] (
+    [csl_Company] smallint NOT NULL,
+    [ApportionmentId] int,
+    [Apportionment] nvarchar(255),
+    [TransactionId] int
+)
+GO
+CREATE TABLE [dbo].[ApportionmentLinks] (
+    [csl_Company] smallint NOT NULL,
+    [AcceptRoundingHit] bit,
+    [MainCode] nvarchar(255),
+    [Apportionment] nvarchar(255),
+    [ID] int
+)
+GO
+CREATE TABLE [dbo].[Apportionments] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Description] nvarchar(max),
+    [Status] int
+)
+GO
+CREATE TABLE [dbo].[Assignments] (
+    [csl_Company] smallint NOT NULL,
+    [_AssignmentKey] nvarchar(255),
+    [AssignmentKey] nvarchar(255),
+    [_csl_Company] nvarchar(255),
+    [Baseline] nvarchar(255),
+    [_Baseline] nvarchar(255),
+    [Position] int,
+    [_PositionKey] nvarchar(255),
+    [StartDate] datetime,
+    [EndDate] datetime
+)
+GO
+CREATE TABLE [dbo].[CashLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Balance] decimal(18, 2),
+    [Title] nvarchar(255),
+    [BalanceBF] decimal(18, 2),
+    [NominalCode] nvarchar(255),
+    [SortCode] nvarchar(255),
+    [AccountNumber] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[Categories] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Description] nvarchar(max),
+    [AppObject] nvarchar(255),
+    [Category] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[ChargeRates] (
+    [csl_Company] smallint NOT NULL,
+    [CostCode] nvarchar(255),
+    [EmployeeNo] int,
+    [Rate] decimal(18, 2)
+)
+GO
+CREATE TABLE [dbo].[ClientContacts] (
+    [csl_Company] smallint NOT NULL,
+    [SalesCode] nvarchar(255),
+    [FirstName] nvarchar(255),
+    [LastName] nvarchar(255),
+    [Number] int,
+    [Salutation] nvarchar(255),
+    [Position] int,
+    [Email] nvarchar(255),
+    [Telephone] nvarchar(255),
+    [Initials] nvarchar(255),
+    [Bool2] bit,
+    [Bool1] bit,
+    [Name] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[CostCentres] (
+    [csl_Company] smallint NOT NULL,
+    [Status] int,
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[CostDefaultMappings] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [MappedToAppObject] nvarchar(255),
+    [MappedToCode] nvarchar(255),
+    [CostingType] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[CostDefaults] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Description] nvarchar(max),
+    [Band] int,
+    [Chargeable] bit,
+    [Status] int,
+    [Restricted] bit,
+    [Department] nvarchar(255),
+    [WorkType] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[CostLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [SalesCode] nvarchar(255),
+    [Status] int,
+    [Title] nvarchar(255),
+    [Text4] nvarchar(255),
+    [Department] nvarchar(255),
+    [CodeNum] nvarchar(255),
+    [Balance] decimal(18, 2),
+    [HoursBudget] decimal(18, 2),
+    [CostBudget] decimal(18, 2),
+    [BillingBudget] decimal(18, 2),
+    [Partner] nvarchar(255),
+    [Manager] nvarchar(255),
+    [Category] nvarchar(255),
+    [BalanceBF] decimal(18, 2),
+    [Text1] nvarchar(255),
+    [Text5] nvarchar(255),
+    [WorkType] nvarchar(255),
+    [DateBegan] datetime,
+    [DateCompleted] datetime,
+    [PreventNonChargeableTime] bit,
+    [PreventChargeableTime] bit,
+    [Apportionment] nvarchar(255),
+    [InScope] bit,
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[CostSpecifics] (
+    [csl_Company] smallint NOT NULL,
+    [MainCode] nvarchar(255),
+    [Code] nvarchar(255),
+    [ID] int,
+    [Description] nvarchar(max),
+    [WorkType] nvarchar(255),
+    [Notes] nvarchar(max),
+    [Department] nvarchar(255),
+    [Restricted] bit,
+    [Status] int
+)
+GO
+CREATE TABLE [dbo].[csl_Companies] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [Code] nvarchar(255),
+    [Email] nvarchar(255),
+    [Configured] bit
+)
+GO
+CREATE TABLE [dbo].[csl_Config] (
+    [csl_Company] smallint NOT NULL,
+    [Data] nvarchar(max),
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_DataFilters] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [ID] int
+)
+GO
+CREATE TABLE [dbo].[csl_Overrides] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Text] nvarchar(max),
+    [Text_P] nvarchar(max),
+    [Text_A] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[csl_Reports] (
+    [csl_Company] smallint NOT NULL,
+    [ReportKey] int,
+    [ReportXML] nvarchar(max),
+    [ReportName] nvarchar(255),
+    [ReportType] nvarchar(10),
+    [ReportUser] int,
+    [ReportAccesslevel] int,
+    [ReportDataFilterID] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_ReportsGenericAccessOverrides] (
+    [csl_Company] smallint NOT NULL,
+    [ReportKey] int,
+    [ReportAccessLevel] int
+)
+GO
+CREATE TABLE [dbo].[csl_UserAccessLevels] (
+    [csl_Company] smallint NOT NULL,
+    [AccessLevel] int,
+    [Name] nvarchar(255),
+    [Roles] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_Users] (
+    [csl_Company] smallint NOT NULL,
+    [Number] int,
+    [FirstName] nvarchar(255),
+    [LastName] nvarchar(255),
+    [LogCode] nvarchar(255),
+    [Email] nvarchar(255),
+    [LineManager] bit,
+    [Password] nvarchar(255),
+    [AccessLevel] int,
+    [DataFilterID] int,
+    [PasswordHashed] bit,
+    [PrevLogin1] nvarchar(255),
+    [PrevLogin2] nvarchar(255),
+    [Mobile] nvarchar(255),
+    [Name] nvarchar(255),
+    [ExpensesPostingManager] int,
+    [LockedOut] bit,
+    [FailedLogins] int,
+    [LastLogin] nvarchar(255),
+    [Roles] nvarchar(255),
+    [DesktopAccess] bit,
+    PRIMARY KEY ([csl_Company], [Number])
+)
+GO
+CREATE TABLE [dbo].[csl_ErrorLog] (
+    [CompanyCode] nvarchar(255),
+    [UserCode] nvarchar(255),
+    [ExceptionMsg] nvarchar(max),
+    [AdditionalInfo] nvarchar(max),
+    [ErrorDate] datetime,
+    [CommandText] nvarchar(max),
+    [Number] int
+)
+GO
+CREATE TABLE [dbo].[csl_EventLog] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [UserNumber] int,
+    [Description] nvarchar(max),
+    [Timestamp] datetime,
+    [StartingPoint] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_ChangeLog] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [ChangeTimestamp] datetime,
+    [ChangeType] int,
+    [UserID] int,
+    [AppObject] nvarchar(255),
+    [AppObjectCode] nvarchar(255),
+    [Description] nvarchar(max),
+    [RecordID] int
+)
+GO
+CREATE TABLE [dbo].[csl_ChangeLogDetail] (
+    [ChangeLogID] int,
+    [ID] int,
+    [Field] nvarchar(255),
+    [LabelText] nvarchar(255),
+    [OldValue] decimal(18, 2),
+    [OldDisplay] nvarchar(max),
+    [NewValue] decimal(18, 2),
+    [NewDisplay] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[csl_AdvancedSearch] (
+    [csl_Company] smallint NOT NULL,
+    [GridDefinition] nvarchar(max),
+    [UserNumber] int,
+    [DataViewID] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_Tagged] (
+    [csl_Company] smallint NOT NULL,
+    [UserNumber] int,
+    [DataViewID] nvarchar(255),
+    [ItemID] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_DataExports] (
+    [csl_Company] smallint NOT NULL,
+    [Status] int,
+    [ID] int,
+    [UserNumber] int,
+    [Title] nvarchar(255),
+    [DateTime] datetime
+)
+GO
+CREATE TABLE [dbo].[csl_DataExportDefinitions] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [View] nvarchar(255),
+    [Name] nvarchar(255),
+    [AccessLevel] int,
+    [Roles] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_DataExportDefinitionConfigFilters] (
+    [ConfigCode] nvarchar(255),
+    [ConfigData] nvarchar(255),
+    [DataExportDefinition] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[csl_ReportViews] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [Description] nvarchar(max),
+    [Landscape] bit,
+    [CommandText] nvarchar(max),
+    [ParamDataFormID] nvarchar(255),
+    [ID] int
+)
+GO
+CREATE TABLE [dbo].[DepartmentFilterMappings] (
+    [csl_Company] smallint NOT NULL,
+    [AppObject] nvarchar(255),
+    [MainCode] nvarchar(255),
+    [DepartmentCode] nvarchar(255),
+    [DepMapping] nvarchar(255),
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[Departments] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [Code] nvarchar(255),
+    [DepStatus] int,
+    [Department] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[Documents] (
+    [csl_Company] smallint NOT NULL,
+    [ObjectCode] nvarchar(255),
+    [ID] int,
+    [DocumentType] nvarchar(255),
+    [DocumentContent] varbinary(max),
+    [Code] nvarchar(255),
+    [Author] nvarchar(255),
+    [FileName] nvarchar(255),
+    [Title] nvarchar(255),
+    [Category] nvarchar(255),
+    [Date] datetime,
+    [Notes] nvarchar(max),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[Employees] (
+    [csl_Company] smallint NOT NULL,
+    [Number] int,
+    [FirstName] nvarchar(255),
+    [LastName] nvarchar(255),
+    [Status] int,
+    [Department] nvarchar(255),
+    [UserNumber] int,
+    [PostingAuthority] int,
+    [PostingDelegate] int,
+    [Name] nvarchar(255),
+    [ExpenseAuthority] int,
+    [Initials] nvarchar(255),
+    [EMail] nvarchar(255),
+    [MinHours] decimal(18, 2),
+    [StopwatchDate] datetime,
+    [Text1] nvarchar(255),
+    [PayrollNumber] nvarchar(255),
+    [LastTimeSheet] nvarchar(255),
+    [PostingOverride1] int,
+    [Rate1] decimal(18, 2),
+    [Rate2] decimal(18, 2),
+    [Rate3] decimal(18, 2),
+    [Rate4] decimal(18, 2),
+    [Rate5] decimal(18, 2),
+    [CostRate] decimal(18, 2),
+    [Category] nvarchar(255),
+    [HireDate] datetime,
+    [StdHours] decimal(18, 2),
+    [PostingOverride2] int,
+    [PostingOverride3] int,
+    [PostingOverride4] int,
+    [PostingManager] int,
+    [Manager] nvarchar(255),
+    [Partner] nvarchar(255),
+    [MileageRate] decimal(18, 2),
+    [DepartmentCode] nvarchar(255),
+    [tEmployee] int,
+    [Restricted] bit,
+    [LeaveDate] datetime,
+    [PostingAuthorityFurtherEmails] int,
+    [TimesheetSubmissionNotificationEmails] nvarchar(255),
+    [JobLevelDepartmentCode] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Number])
+)
+GO
+CREATE TABLE [dbo].[ExpenseTypes] (
+    [csl_Company] smallint NOT NULL,
+    [CodeNum] nvarchar(255),
+    [Expenses] nvarchar(255),
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[Favourites] (
+    [csl_Company] smallint NOT NULL,
+    [MainCode] nvarchar(255),
+    [Employee] int
+)
+GO
+CREATE TABLE [dbo].[FavouritesByAppObject] (
+    [csl_Company] smallint NOT NULL,
+    [Employee] int,
+    [Code] nvarchar(255),
+    [AppObject] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[InvoiceAllocations] (
+    [csl_Company] smallint NOT NULL,
+    [TransactionID] int,
+    [InvoiceID] int,
+    [tID] int
+)
+GO
+CREATE TABLE [dbo].[InvoiceAllocations_Draft] (
+    [csl_Company] smallint NOT NULL,
+    [TransactionID] int,
+    [InvoiceDraftID] int
+)
+GO
+CREATE TABLE [dbo].[InvoiceLines] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [Memo] nvarchar(max),
+    [Hours] decimal(18, 2),
+    [Charge] decimal(18, 2),
+    [TaxCharge] decimal(18, 2),
+    [Financial] nvarchar(255),
+    [Phase] int,
+    [TaxCode] nvarchar(255),
+    [InvoiceID] int,
+    [LineOrder] int,
+    [Accounts_Nominal] nvarchar(255),
+    [NetValue] decimal(18, 2),
+    [Tax1] decimal(18, 2),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[InvoiceLines_Draft] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [InvoiceDraftID] int,
+    [Phase] int,
+    [LineOrder] int,
+    [Accounts_Nominal] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Hours] decimal(18, 2),
+    [NetValue] decimal(18, 2),
+    [TaxCode] nvarchar(255),
+    [Tax1] decimal(18, 2)
+)
+GO
+CREATE TABLE [dbo].[InvoiceParagraphs] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Charge] decimal(18, 2),
+    [TaxCode] nvarchar(255),
+    [FinancialCode] nvarchar(255),
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[Invoices] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [Exported] bit,
+    [ExportedTimeStamp] datetime,
+    [InvoiceNumber] nvarchar(255),
+    [DocumentID] int,
+    [SalesCode] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[Invoices_Draft] (
+    [csl_Company] smallint NOT NULL,
+    [DocumentID] int,
+    [ID] int,
+    [SalesCode] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[NominalChart] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Description] nvarchar(max),
+    [Level] int,
+    [SignChange] bit,
+    [BlankLines] int
+)
+GO
+CREATE TABLE [dbo].[NominalLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Balance] decimal(18, 2),
+    [BalanceBF] decimal(18, 2),
+    [Title] nvarchar(255),
+    [Type] nvarchar(255),
+    [ChartDebit] nvarchar(255),
+    [ChartCredit] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[PaymentTerms] (
+    [csl_Company] smallint NOT NULL,
+    [Title] nvarchar(255),
+    [Code] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[Periods] (
+    [csl_Company] smallint NOT NULL,
+    [PYear] int,
+    [Period] int,
+    [ID] int,
+    [ToDate] datetime,
+    [Locked] bit,
+    [Description] nvarchar(max),
+    [FromDate] datetime,
+    [FromPeriod] nvarchar(255),
+    [ToPeriod] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[PeriodValues] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Period] int,
+    [PYear] int,
+    [AppObject] nvarchar(255),
+    [Value2] decimal(18, 2),
+    [Value1] decimal(18, 2),
+    [Value4] decimal(18, 2),
+    [Value3] decimal(18, 2),
+    [Value6] decimal(18, 2),
+    [Value5] decimal(18, 2),
+    [Value7] decimal(18, 2),
+    [Value8] decimal(18, 2),
+    [BillingBudgetTY] decimal(18, 2),
+    [BillingBudgetNY] decimal(18, 2),
+    [InitialBudget] decimal(18, 2),
+    [RevisedBudget] decimal(18, 2),
+    [NYearBudget] decimal(18, 2),
+    [Value10] decimal(18, 2),
+    [Value9] decimal(18, 2)
+)
+GO
+CREATE TABLE [dbo].[PurchaseLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Balance] decimal(18, 2),
+    [Title] nvarchar(255),
+    [ChequeNumber] nvarchar(255),
+    [Payment] int,
+    [PaymentDate] datetime,
+    [BalanceBF] decimal(18, 2),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[QUARIZO_Employee_Audit] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [Number] int,
+    [Rate] decimal(18, 2),
+    [RateId] int,
+    [EffectiveDate] datetime,
+    [JobTitle] nvarchar(255),
+    [COP] nvarchar(255),
+    [COPName] nvarchar(255),
+    [JobFamily] nvarchar(255),
+    [JobFamilyId] int,
+    [JobRole] nvarchar(255),
+    [JobRoleId] int,
+    [JobLevel] nvarchar(255),
+    [JobLevelId] int,
+    [ContractedHours] decimal(18, 2),
+    [DSPManager] nvarchar(255),
+    [DepartmentCode] nvarchar(255),
+    [EmploymentType] nvarchar(255),
+    [ResourceType] nvarchar(255),
+    [PayrollNumber] nvarchar(255),
+    [ChangeCause] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[ResourcePlan] (
+    [csl_Company] smallint NOT NULL,
+    [ScheduleInfo] nvarchar(max),
+    [Number] int,
+    [Info] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[SalesLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Title] nvarchar(255),
+    [Balance] decimal(18, 2),
+    [Status] int,
+    [BalanceBF] decimal(18, 2),
+    [Address1] nvarchar(255),
+    [Address2] nvarchar(255),
+    [Address3] nvarchar(255),
+    [PostTown] nvarchar(255),
+    [County] nvarchar(255),
+    [Country] nvarchar(255),
+    [Email] nvarchar(255),
+    [Postcode] nvarchar(255),
+    [PreventNonChargeableTime] bit,
+    [PreventChargeableTime] bit,
+    [Telephone] nvarchar(255),
+    [Fax] nvarchar(255),
+    [Reference] nvarchar(255),
+    [Accounts_SalesCode] nvarchar(255),
+    [Accounts_Nominal] nvarchar(255),
+    [ConDef] int,
+    [Client] nvarchar(255),
+    [Partner] nvarchar(255),
+    [Manager] nvarchar(255),
+    [Department] nvarchar(255),
+    [Category] nvarchar(255),
+    [Name] nvarchar(255),
+    [Text1] nvarchar(255),
+    [Text2] nvarchar(255),
+    [Text3] nvarchar(255),
+    [Text4] nvarchar(255),
+    [Text5] nvarchar(255),
+    [CostCentre] nvarchar(255),
+    [WorkType] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[Stages] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Stage] int,
+    [Description] nvarchar(max),
+    [AppObject] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[StandardDocuments] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [DocumentContent] varbinary(max),
+    [ID] int,
+    [Type] nvarchar(255),
+    [AppObject] nvarchar(255),
+    [FileName] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[Statuses] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Status] int,
+    [Description] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[Stopwatch] (
+    [csl_Company] smallint NOT NULL,
+    [Employee] int,
+    [EndTime] datetime,
+    [MainCode] nvarchar(255),
+    [ID] int,
+    [Hours] decimal(18, 2),
+    [StartTime] datetime,
+    [WorkType] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [Memo] nvarchar(max),
+    [UserPosting] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [ID])
+)
+GO
+CREATE TABLE [dbo].[TaxLedger] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Title] nvarchar(255),
+    [Rate] decimal(18, 2)
+)
+GO
+CREATE TABLE [dbo].[tp_Config] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Data] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[TransactionsArchive] (
+    [csl_Company] smallint NOT NULL,
+    [tMainCode] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsJournal] (
+    [csl_Company] smallint NOT NULL,
+    [EmployeeOrUser] int,
+    [JournalID] int,
+    [UserPosting] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsLive] (
+    [csl_Company] smallint NOT NULL,
+    [tSource] nvarchar(255),
+    [tValue1] decimal(18, 2),
+    [tPeriod] int,
+    [tYear] int,
+    [tMainCode] nvarchar(255),
+    [tID] int,
+    [tLedger] int,
+    [tBatch] int,
+    [tPost] int,
+    [tValue5] decimal(18, 2),
+    [tDate] datetime,
+    [tValue3] decimal(18, 2),
+    [tConsolidation] int,
+    [tLevel1] int,
+    [tLevel2] int,
+    [tReference] nvarchar(255),
+    [tBool] bit,
+    [tValue2] decimal(18, 2),
+    [tNomCode] nvarchar(255),
+    [DocumentID] int,
+    [aID] int,
+    [tEmployee] int,
+    [tValue4] decimal(18, 2),
+    [tMemo] nvarchar(max),
+    [tUser] int,
+    [tText3] nvarchar(255),
+    [tVAT] decimal(18, 2),
+    [EntryID] int,
+    [tText2] nvarchar(255),
+    [tText4] nvarchar(255),
+    [tBand] nvarchar(255),
+    [tCostPrice] decimal(18, 2),
+    [tCategory] nvarchar(255),
+    [JournalID] int,
+    [tSubCode] nvarchar(255),
+    [Month1_Actual] decimal(18, 2),
+    [Month2_Actual] decimal(18, 2),
+    [Month3_Actual] decimal(18, 2),
+    [Month4_Actual] decimal(18, 2),
+    [Month5_Actual] decimal(18, 2),
+    [Month6_Actual] decimal(18, 2),
+    [Month7_Actual] decimal(18, 2),
+    [Month8_Actual] decimal(18, 2),
+    [Month9_Actual] decimal(18, 2),
+    [Month10_Actual] decimal(18, 2),
+    [Month11_Actual] decimal(18, 2),
+    [Month12_Actual] decimal(18, 2),
+    [tValue6] decimal(18, 2),
+    [ParentEntryID] int,
+    PRIMARY KEY ([csl_Company], [tID])
+)
+GO
+CREATE TABLE [dbo].[TransactionsPosting] (
+    [csl_Company] smallint NOT NULL,
+    [tSource] nvarchar(255),
+    [tUser] int,
+    [CashCode] nvarchar(255),
+    [Line] int,
+    [Ledger] nvarchar(255),
+    [Code] nvarchar(255),
+    [Title] nvarchar(255),
+    [Reference] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Gross] decimal(18, 2),
+    [VAT] decimal(18, 2),
+    [Net] decimal(18, 2),
+    [NominalCode] nvarchar(255),
+    [CostCode] nvarchar(255),
+    [tID] int
+)
+GO
+CREATE TABLE [dbo].[TransactionsStatusChangeLog] (
+    [csl_Company] smallint NOT NULL,
+    [EntryID] int,
+    [StatusID] int,
+    [UserNumber] int
+)
+GO
+CREATE TABLE [dbo].[TransactionsStatuses] (
+    [csl_Company] smallint NOT NULL,
+    [ID] int,
+    [Source] nvarchar(255),
+    [Name] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsTemp] (
+    [csl_Company] smallint NOT NULL,
+    [EmployeeOrUser] int,
+    [ID] int,
+    [Source] nvarchar(255),
+    [MainCode] nvarchar(255),
+    [tDate] datetime,
+    [tValue] decimal(18, 2),
+    [WorkType] nvarchar(255),
+    [Memo] nvarchar(max),
+    [UserPosting] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [Hours] decimal(18, 2),
+    [Employee] int,
+    [Category] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsTempArchive] (
+    [csl_Company] smallint NOT NULL,
+    [EmployeeOrUser] int,
+    [ID] int,
+    [UserPosting] nvarchar(255),
+    [Source] nvarchar(255),
+    [tDate] datetime,
+    [MainCode] nvarchar(255),
+    [WorkType] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [Memo] nvarchar(max),
+    [tValue] decimal(18, 2),
+    [ErrorInfo] nvarchar(max),
+    [Hours] decimal(18, 2),
+    [tVATAmount] decimal(18, 2),
+    [tVATCode] nvarchar(255),
+    [tCostPrice] decimal(18, 2),
+    [tItemPrice] decimal(18, 2),
+    [Category] nvarchar(255),
+    [DocumentID] int,
+    [AddDocument] nvarchar(255),
+    [DeleteDocument] nvarchar(255),
+    [EntryID] int,
+    [AdditionalInfo] nvarchar(max)
+)
+GO
+CREATE TABLE [dbo].[TransactionsTime] (
+    [csl_Company] smallint NOT NULL,
+    [Employee] int,
+    [ID] int,
+    [StartDate] datetime,
+    [EndDate] datetime,
+    [UserPosting] nvarchar(255),
+    [ClientCode] nvarchar(255),
+    [MainCode] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [WorkType] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Subject] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsWeekly] (
+    [csl_Company] smallint NOT NULL,
+    [Employee] int,
+    [ID] int,
+    [MainCode] nvarchar(255),
+    [StartDate] datetime,
+    [Hours1] decimal(18, 2),
+    [Hours2] decimal(18, 2),
+    [Hours3] decimal(18, 2),
+    [Hours4] decimal(18, 2),
+    [Hours6] decimal(18, 2),
+    [Hours7] decimal(18, 2),
+    [Hours5] decimal(18, 2),
+    [UserPosting] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [Memo] nvarchar(max),
+    [WorkType] nvarchar(255),
+    [Hours1Memo] nvarchar(255),
+    [Hours2Memo] nvarchar(255),
+    [Hours3Memo] nvarchar(255),
+    [Hours4Memo] nvarchar(255),
+    [Hours5Memo] nvarchar(255),
+    [Hours6Memo] nvarchar(255),
+    [Hours7Memo] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[TransactionsELVIFEN] (
+    [csl_Company] smallint NOT NULL,
+    [Hours_quantity] decimal(18, 2),
+    [Employee_Number] int,
+    [Customer_Code] nvarchar(255),
+    [Project_Code] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Activity_Code] nvarchar(255),
+    [ImportFileRowIndex] int
+)
+GO
+CREATE TABLE [dbo].[TransactionsPELSAFEN] (
+    [csl_Company] smallint NOT NULL,
+    [Calendar_Year] int,
+    [Calendar_Month] int,
+    [Submitter] nvarchar(255),
+    [First_Name] nvarchar(255),
+    [Last_Name] nvarchar(255),
+    [Email_Address] nvarchar(255),
+    [Payroll_ID] nvarchar(255),
+    [Count_Total_Incidents] int,
+    [Count_Sev_1_3] int,
+    [Count_Sev_4_5] int,
+    [Total_Time] decimal(18, 2),
+    [Time_Sev_1_3] decimal(18, 2),
+    [Time_Sev_4_5] decimal(18, 2),
+    [Date] datetime
+)
+GO
+CREATE TABLE [dbo].[WBSAllocations] (
+    [csl_Company] smallint NOT NULL,
+    [_AllocationKey] nvarchar(255),
+    [AllocationKey] nvarchar(255),
+    [_csl_Company] nvarchar(255),
+    [Position] int,
+    [_PositionKey] nvarchar(255),
+    [WBS] nvarchar(255),
+    [_WBSKey] nvarchar(255),
+    [Baseline] nvarchar(255),
+    [_Baseline] nvarchar(255),
+    [StartDate] datetime,
+    [EndDate] datetime
+)
+GO
+CREATE TABLE [dbo].[WorkflowActuals] (
+    [csl_Company] smallint NOT NULL,
+    [ActualsKey] int,
+    [AppObject] nvarchar(255),
+    [ObjectKey] nvarchar(255),
+    [WorkflowCode] nvarchar(255),
+    [ActualUser] int,
+    [ActualDate] datetime,
+    [Comments] nvarchar(max),
+    [Phase] int,
+    [Description] nvarchar(max),
+    [DateDue] datetime,
+    [AnticipatedAction] nvarchar(255),
+    [Action] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[WorkflowPhases] (
+    [csl_Company] smallint NOT NULL,
+    [Phase] int,
+    [AppObject] nvarchar(255),
+    [WorkflowCode] nvarchar(255),
+    [Description] nvarchar(max),
+    [PeriodType] nvarchar(255),
+    [PeriodLength] int,
+    [DefaultUser] int,
+    [ActionType] nvarchar(255),
+    [PhaseOnAccept] int,
+    [PhaseOnReject] int,
+    [EmailOnAccept] nvarchar(255),
+    [EmailOnReject] nvarchar(255),
+    [ActionOnAccept] nvarchar(255),
+    [ActionOnReject] nvarchar(255),
+    [PhaseKey] int
+)
+GO
+CREATE TABLE [dbo].[Workflows] (
+    [csl_Company] smallint NOT NULL,
+    [Name] nvarchar(255),
+    [Code] nvarchar(255),
+    [AppObject] nvarchar(255)
+)
+GO
+CREATE TABLE [dbo].[WorkTypes] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [Description] nvarchar(max),
+    [Chargeable] bit,
+    [Status] int,
+    [Band] int,
+    [Type] nvarchar(255),
+    [Department] nvarchar(255),
+    [Restricted] bit,
+    [ChargeRate] decimal(18, 2),
+    [WorkType] nvarchar(255),
+    PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[Years] (
+    [csl_Company] smallint NOT NULL,
+    [PYear] int,
+    [MaxPeriods] int,
+    [Description] nvarchar(max),
+    [ToDate] datetime,
+    [FromDate] datetime,
+    [Locked] bit
+)
+GO
+
+-- Views
+CREATE VIEW [dbo].[AdvancedEmployeeRates_V] AS
+SELECT NULL AS [Value],
+    b.[Number],
+    b.[csl_Company]
+FROM [dbo].[Employees] b
+GO
+CREATE VIEW [dbo].[ApportionmentLinks_V] AS
+SELECT NULL AS [Value],
+    b.[Apportionment],
+    b.[csl_Company],
+    b.[MainCode],
+    b.[AcceptRoundingHit],
+    (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [JobTitle],
+    NULL AS [JobClientTitle],
+    NULL AS [ClientTitle]
+FROM [dbo].[ApportionmentLinks] b
+GO
+CREATE VIEW [dbo].[Clients_V] AS
+SELECT b.[Code],
+    b.[Title],
+    b.[WorkType],
+    NULL AS [CategoryDescription],
+    NULL AS [PartnerName],
+    NULL AS [ManagerName],
+    b.[PostTown],
+    b.[Text1],
+    NULL AS [CostCentreDescription],
+    NULL AS [DepartmentName],
+    b.[Reference],
+    b.[csl_Company],
+    NULL AS [SalesCode]
+FROM [dbo].[SalesLedger] b
+GO
+CREATE VIEW [dbo].[CostSpecifics_V] AS
+SELECT b.[Code],
+    b.[Description],
+    b.[WorkType],
+    b.[csl_Company],
+    b.[MainCode],
+    b.[Status],
+    NULL AS [EX_AllowPrePopulate],
+    NULL AS [EX_RateLocked],
+    NULL AS [EX_AllowVAT]
+FROM [dbo].[CostSpecifics] b
+GO
+CREATE VIEW [dbo].[csl_Users_V] AS
+SELECT b.[Number],
+    b.[FirstName] + N' ' + b.[LastName] AS [FullName],
+    b.[csl_Company],
+    b.[LineManager],
+    b.[ExpensesPostingManager]
+FROM [dbo].[csl_Users] b
+GO
+CREATE VIEW [dbo].[Departments_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[Departments] b
+GO
+CREATE VIEW [dbo].[Employees_V] AS
+SELECT b.[StdHours],
+    b.[LastTimeSheet],
+    b.[Number],
+    b.[UserNumber],
+    b.[FirstName] + N' ' + b.[LastName] AS [FullName],
+    b.[PostingDelegate],
+    NULL AS [UserCanEditTimesheet],
+    b.[PostingAuthority],
+    b.[ExpenseAuthority],
+    b.[csl_Company],
+    b.[Status],
+    b.[Initials],
+    b.[JobLevelDepartmentCode],
+    b.[Department],
+    b.[MinHours],
+    b.[HireDate],
+    b.[LeaveDate],
+    b.[Rate1],
+    b.[Rate2],
+    b.[Rate3],
+    b.[Rate4],
+    b.[Rate5],
+    NULL AS [HasStopwatchPostings],
+    b.[StopwatchDate],
+    NULL AS [Email],
+    b.[CostRate],
+    b.[PostingAuthorityFurtherEmails],
+    b.[TimesheetSubmissionNotificationEmails],
+    b.[MileageRate],
+    b.[FirstName] + N' ' + b.[LastName] + N' (' + CAST(b.[Number] AS nvarchar(10)) + N')' AS [FullNameWithUID]
+FROM [dbo].[Employees] b
+GO
+CREATE VIEW [dbo].[ExpenseTypes_V] AS
+SELECT b.[Code],
+    b.[Expenses],
+    NULL AS [Description],
+    b.[csl_Company]
+FROM [dbo].[ExpenseTypes] b
+GO
+CREATE VIEW [dbo].[Invoices_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[Invoices] b
+GO
+CREATE VIEW [dbo].[Invoices_StandardDocument_V] AS
+SELECT NULL AS [Type],
+    NULL AS [InvoiceType],
+    b.[csl_Company],
+    b.[ID]
+FROM [dbo].[Invoices] b
+GO
+CREATE VIEW [dbo].[InvoiceLines_StandardDocument_V] AS
+SELECT b.[csl_Company],
+    b.[InvoiceID],
+    b.[ID]
+FROM [dbo].[InvoiceLines] b
+GO
+CREATE VIEW [dbo].[Invoices_Export_KashFlow_SL_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[Invoices] b
+GO
+CREATE VIEW [dbo].[Jobs_V] AS
+SELECT b.[Title],
+    b.[Text4],
+    b.[DateBegan],
+    b.[DateCompleted],
+    b.[Status],
+    b.[SalesCode],
+    (SELECT s.[Title] FROM [SalesLedger] s WHERE s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SalesCode]) AS [ClientTitle],
+    b.[PreventNonChargeableTime],
+    b.[PreventChargeableTime],
+    b.[csl_Company],
+    b.[Code],
+    b.[WorkType],
+    NULL AS [CategoryDescription],
+    NULL AS [PartnerName],
+    NULL AS [ManagerName],
+    b.[InScope],
+    b.[Text1],
+    b.[Text5],
+    b.[Apportionment]
+FROM [dbo].[CostLedger] b
+GO
+CREATE VIEW [dbo].[QUARIZO_Employee_Audit_Feed_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[QUARIZO_Employee_Audit] b
+GO
+CREATE VIEW [dbo].[QUARIZO_Employee_Audit_RateFinder_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[QUARIZO_Employee_Audit] b
+GO
+CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExportData_EmployeeSummary_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[TransactionsLive] b
+GO
+CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExports_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[TransactionsLive] b
+GO
+CREATE VIEW [dbo].[QUARIZO_ValidateExpenseClaimExport_V] AS
+SELECT b.[csl_Company],
+    NULL AS [ValidationResult]
+FROM [dbo].[TransactionsLive] b
+GO
+CREATE VIEW [dbo].[SubCodeWorkTypeFilterMappings_LiveMapped_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[DepartmentFilterMappings] b
+GO
+CREATE VIEW [dbo].[TransLive_V] AS
+SELECT b.[tSource] AS [Source],
+    b.[tMainCode] AS [MainCode],
+    b.[tText2] AS [WorkType],
+    b.[tSubCode] AS [SubCode],
+    b.[tMemo] AS [Memo],
+    b.[tValue5] AS [Hours],
+    b.[tValue1] AS [Charge],
+    b.[tValue1] AS [Billing],
+    b.[tUser] AS [UserPosting],
+    b.[tConsolidation] AS [Consolidated],
+    b.[csl_Company],
+    b.[tID] AS [ID],
+    b.[tLedger] AS [Ledger],
+    b.[tValue2] AS [Cost],
+    b.[tValue3] AS [WriteOff],
+    NULL AS [SalesLedger],
+    NULL AS [JobClientTitle],
+    (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobTitle],
+    b.[tEmployee] AS [Employee],
+    NULL AS [Description],
+    NULL AS [EmployeeCategory],
+    b.[tMainCode] AS [Code]
+FROM [dbo].[TransactionsLive] b
+GO
+CREATE VIEW [dbo].[TransLiveWeekly_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[TransactionsWeekly] b
+GO
+CREATE VIEW [dbo].[TransSales_StandardDocument_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[TransactionsLive] b
+GO
+CREATE VIEW [dbo].[TransStatuses_V] AS
+SELECT b.[csl_Company]
+FROM [dbo].[TransactionsStatuses] b
+GO
+CREATE VIEW [dbo].[TransTemp_V] AS
+SELECT b.[ID],
+    b.[tDate],
+    b.[MainCode],
+    b.[WorkType],
+    b.[SubCode],
+    b.[Memo],
+    b.[tValue],
+    NULL AS [ApportionmentC],
+    NULL AS [ApportionmentS],
+    b.[Hours],
+    b.[csl_Company],
+    b.[EmployeeOrUser],
+    b.[Source],
+    NULL AS [HasDate],
+    NULL AS [HasJob],
+    NULL AS [HasValue],
+    NULL AS [ClientTitle],
+    NULL AS [Client],
+    (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [JobTitle],
+    NULL AS [Job],
+    NULL AS [Sub],
+    NULL AS [Type],
+    NULL AS [Amount]
+FROM [dbo].[TransactionsTemp] b
+GO
+CREATE VIEW [dbo].[TransWeekly_V] AS
+SELECT b.[ID],
+    b.[MainCode],
+    (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [JobTitle],
+    NULL AS [SalesCode],
+    NULL AS [ClientTitle],
+    NULL AS [ClientMainTitle],
+    b.[SubCode],
+    NULL AS [SubCodeDescription],
+    b.[WorkType],
+    NULL AS [WorkTypeDescription],
+    b.[Memo],
+    b.[Hours1],
+    b.[Hours1Memo],
+    b.[Hours2],
+    b.[Hours2Memo],
+    b.[Hours3],
+    b.[Hours3Memo],
+    b.[Hours4],
+    b.[Hours4Memo],
+    b.[Hours5],
+    b.[Hours5Memo],
+    b.[Hours6],
+    b.[Hours6Memo],
+    b.[Hours7],
+    b.[Hours7Memo],
+    b.[csl_Company],
+    b.[Employee],
+    b.[StartDate],
+    NULL AS [TTL],
+    NULL AS [HasApportionment],
+    NULL AS [HasJob],
+    NULL AS [HasHours]
+FROM [dbo].[TransactionsWeekly] b
+GO
+CREATE VIEW [dbo].[WorkTypes_V] AS
+SELECT b.[Code],
+    b.[Description],
+    b.[Band],
+    b.[Chargeable],
+    b.[Department],
+    NULL AS [DepartmentCode],
+    b.[Restricted],
+    NULL AS [TreatAsChargeable],
+    b.[Status],
+    b.[csl_Company],
+    NULL AS [CategoryDescription],
+    NULL AS [Notes]
+FROM [dbo].[WorkTypes] b
+GO
+CREATE VIEW [dbo].[WorkflowPhasesOverdue_V] AS
+SELECT b.[csl_Company],
+    b.[ActualUser]
+FROM [dbo].[WorkflowActuals] b
+GO
+
+-- Procedures and functions: plainest working form of what the code calls.
+CREATE FUNCTION [dbo].[NextTransactionEntryID] () RETURNS int AS
+BEGIN
+    RETURN (SELECT ISNULL(MAX([EntryID]), 0) + 1 FROM [dbo].[TransactionsLive])
+END
+GO
+CREATE FUNCTION [dbo].[ValidateRolesOrAccessLevel] (@UserRoles nvarchar(max), @Roles nvarchar(max), @UserAccessLevel int, @AccessLevel int) RETURNS bit AS
+BEGIN
+    RETURN (CASE WHEN ISNULL(@Roles, N'') = N'' THEN CASE WHEN @UserAccessLevel >= @AccessLevel THEN 1 ELSE 0 END
+        WHEN CHARINDEX(N',' + @Roles + N',', N',' + ISNULL(@UserRoles, N'') + N',') > 0 THEN 1 ELSE 0 END)
+END
+GO
+CREATE PROCEDURE [dbo].[IsLinkedUserValid] @Company int, @Employee int, @User int AS
+BEGIN
+    IF NOT EXISTS (SELECT * FROM [dbo].[csl_Users] WHERE [csl_Company] = @Company AND [Number] = @User)
+        SELECT N'The user does not exist.'
+    ELSE IF EXISTS (SELECT * FROM [dbo].[Employees] WHERE [csl_Company] = @Company AND [UserNumber] = @User AND [Number] <> @Employee)
+        SELECT N'The user is already linked to another employee.'
+    ELSE
+        SELECT N''
+END
+GO
+CREATE PROCEDURE [dbo].[GetClientsWithSamePostCode] @Company int, @PostCode nvarchar(50), @ClientCode nvarchar(50) AS
+BEGIN
+    SELECT [Code] + N' - ' + ISNULL([Title], N'') FROM [dbo].[SalesLedger]
+    WHERE [csl_Company] = @Company AND REPLACE([Postcode], N' ', N'') = REPLACE(@PostCode, N' ', N'') AND [Code] <> ISNULL(@ClientCode, N'')
+    ORDER BY [Code]
+END
+GO
+CREATE PROCEDURE [dbo].[GetHoursForWeek_TransactionsWeekly] @Company int, @Employee int, @WeekStarting datetime AS
+BEGIN
+    SELECT ISNULL(SUM(ISNULL([Hours1], 0) + ISNULL([Hours2], 0) + ISNULL([Hours3], 0) + ISNULL([Hours4], 0) + ISNULL([Hours5], 0) + ISNULL([Hours6], 0) + ISNULL([Hours7], 0)), 0) AS [Hours]
+    FROM [dbo].[TransactionsWeekly] WHERE [csl_Company] = @Company AND [Employee] = @Employee AND [StartDate] = @WeekStarting
+END
+GO
+CREATE PROCEDURE [dbo].[ValidatePostingBlockouts_WeeklyTimesheet] @Company int, @Employee int, @TimesheetStart datetime AS
+BEGIN
+    SELECT [ID], [PYear], [Period] FROM [dbo].[Periods]
+    WHERE [csl_Company] = @Company AND [Locked] = 1 AND [FromDate] <= DATEADD(day, 6, @TimesheetStart) AND [ToDate] >= @TimesheetStart
+END
+GO
+CREATE PROCEDURE [dbo].[ValidatePostingBlockouts_AdhocTimesheet] @Company int, @Employee int, @TimesheetStart datetime AS
+BEGIN
+    SELECT [ID], [PYear], [Period] FROM [dbo].[Periods]
+    WHERE [csl_Company] = @Company AND [Locked] = 1 AND [FromDate] <= @TimesheetStart AND [ToDate] >= @TimesheetStart
+END
+GO
+CREATE PROCEDURE [dbo].[GetTimesheetPrePopulated_PreviousPostings] @Company int, @Employee int, @FromDate datetime, @ToDate datetime AS
+BEGIN
+    SELECT DISTINCT [tMainCode] AS [MainCode], [tSubCode] AS [SubCode], [tText2] AS [WorkType] FROM [dbo].[TransactionsLive]
+    WHERE [csl_Company] = @Company AND [tEmployee] = @Employee AND [tDate] >= @FromDate AND [tDate] <= @ToDate
+END
+GO
+CREATE PROCEDURE [dbo].[ChangeExpenseClaimStatus] @Company int, @User int, @CurrentStatus int, @NewStatus int, @EntryID int AS
+BEGIN
+    UPDATE [dbo].[TransactionsLive] SET [tLevel1] = @NewStatus WHERE [csl_Company] = @Company AND [EntryID] = @EntryID AND ISNULL([tLevel1], 0) = @CurrentStatus
+    INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @EntryID, @NewStatus, @User)
+END
+GO

@@ -1,0 +1,87 @@
+using System;
+using System.Data;
+using System.IO;
+using SqlServer;
+using Xunit;
+
+namespace TallyPro.Tests
+{
+    /// <summary>The schema and seed load through the SQL Server stand-in, and the project's T-SQL forms run on it.</summary>
+    public class SqlServerStandInTests : IDisposable
+    {
+        readonly string _file = Path.Combine(Path.GetTempPath(), "tallypro-sqltest-" + Guid.NewGuid().ToString("N") + ".db");
+        readonly SqlServerConnection _cn;
+
+        public SqlServerStandInTests() : this(null) { }
+
+        SqlServerStandInTests(string dir, [System.Runtime.CompilerServices.CallerFilePath] string source = "")
+        {
+            foreach (var start in new[] { AppDomain.CurrentDomain.BaseDirectory, Path.GetDirectoryName(source) })
+                for (dir = start; dir != null && !File.Exists(Path.Combine(dir, "004_TallyProCommon", "Database", "Schema.sql")); dir = Path.GetDirectoryName(dir)) { }
+            string db = Path.Combine(dir, "004_TallyProCommon", "Database");
+            SqlServerFactory.CreateDatabase(_file, File.ReadAllText(Path.Combine(db, "Schema.sql")), File.ReadAllText(Path.Combine(db, "Seed.sql")));
+            _cn = new SqlServerConnection("Data Source=" + _file);
+            _cn.Open();
+        }
+
+        public void Dispose()
+        {
+            _cn.Dispose();
+            File.Delete(_file);
+        }
+
+        object Scalar(string sql)
+        {
+            using (var cmd = _cn.CreateCommand())
+            {
+                cmd.CommandText = sql;
+                return cmd.ExecuteScalar();
+            }
+        }
+
+        [Fact]
+        public void SeededAdministratorIsFoundThroughTheProviderFactory()
+        {
+            SqlServerFactory.Register();
+            var factory = System.Data.Common.DbProviderFactories.GetFactory(SqlServerFactory.InvariantName);
+            using (var cn = factory.CreateConnection())
+            {
+                cn.ConnectionString = _file;
+                cn.Open();
+                var cmd = cn.CreateCommand();
+                cmd.CommandText = "SELECT TOP 1 [LogCode], [AccessLevel] FROM [dbo].[csl_Users] WHERE [csl_Company] = @co AND ISNULL([LockedOut], 0) = 0 ORDER BY [Number]";
+                var p = cmd.CreateParameter();
+                p.ParameterName = "@co";
+                p.Value = 1;
+                cmd.Parameters.Add(p);
+                var table = new DataTable();
+                using (var r = cmd.ExecuteReader()) table.Load(r);
+                Assert.Single(table.Rows);
+                Assert.Equal("ADMIN", table.Rows[0]["LogCode"]);
+                Assert.Equal(9, Convert.ToInt32(table.Rows[0]["AccessLevel"]));
+            }
+        }
+
+        [Fact]
+        public void ProjectBatchFormsRunAsTSql()
+        {
+            // DECLARE/SET with ISNULL((SELECT TOP 1 ...)) then INSERT and SELECT CAST(@Id AS int), as Accounting.cs and Document.cs build them.
+            string add = "DECLARE @Id smallint SET @Id = ISNULL((SELECT TOP 1 ID FROM Periods WHERE csl_Company = 1 ORDER BY ID DESC), 0) + 1 " +
+                         "INSERT INTO Periods (csl_Company, ID, PYear, Period, Description, FromDate, ToDate, Locked) VALUES (1, @Id, 2024, 1, N'Jan 24', '01 Jan 2024', '31 Jan 2024', 0) SELECT CAST(@Id AS int)";
+            Assert.Equal(1, Scalar(add));
+            Assert.Equal(2, Scalar(add));
+            // IF EXISTS ... BEGIN UPDATE ... END ELSE BEGIN INSERT ... END, as MainCodeBase.cs builds it for PeriodValues.
+            string upsert = "IF EXISTS (SELECT TOP 1 * FROM PeriodValues WHERE csl_Company = 1 AND AppObject = 'C' AND Code = 'J1' AND PYear = 2024 AND Period = 1) " +
+                            "BEGIN UPDATE PeriodValues SET Value1 = Value1 + 10.5 WHERE csl_Company = 1 AND AppObject = 'C' AND Code = 'J1' AND PYear = 2024 AND Period = 1 END " +
+                            "ELSE BEGIN INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value1) VALUES (1, 'C', 'J1', 2024, 1, 10.5) END";
+            Scalar(upsert);
+            Scalar(upsert);
+            Assert.Equal(21m, Convert.ToDecimal(Scalar("SELECT [Value1] FROM [dbo].[PeriodValues] WHERE [csl_Company] = 1 AND [Code] = 'j1'")));
+            Assert.Equal(30L, Convert.ToInt64(Scalar("SELECT TOP 1 DATEDIFF(day, FromDate, ToDate) FROM Periods WHERE csl_Company = 1 AND Description + ' x' = 'Jan 24 x'")));
+            // EXEC of a schema procedure with inlined arguments, as Employee.cs calls it.
+            Scalar("INSERT INTO [dbo].[Employees] ([csl_Company], [Number], [FirstName], [LastName], [UserNumber]) VALUES (1, 1, N'Ann', N'Lee', 1)");
+            Assert.Equal("", Scalar("EXEC [dbo].[IsLinkedUserValid] 1, 1, 1"));
+            Assert.NotEqual("", Scalar("EXEC [dbo].[IsLinkedUserValid] 1, 2, 1"));
+        }
+    }
+}
