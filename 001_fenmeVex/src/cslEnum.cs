@@ -16,18 +16,18 @@ namespace fenmeVex
         /// Members take their default values from zero upward, so reordering or inserting members
         /// changes the stored byte values.
         /// </summary>
-        public enum VirtualDeleteStatus : byte { Ignore, LiveOnly, DeletedOnly }
+        public enum VirtualDeleteStatus : byte { Ignore, LiveOnly, DeletedOnly, Available = LiveOnly, NotDeleted = LiveOnly, Deleted = DeletedOnly, IsDeleted = DeletedOnly }
 
-        public enum CSVExportTypes : byte { CommaSeparated, TabSeparated }
+        public enum CSVExportTypes : byte { CommaSeparated, TabSeparated, EliminateCommasExtLedger, Immediate }
 
         public enum LicenceValidationMethod : byte { WebService, Assembly }
 
         /// <summary>
         /// Explicit values start at 1, so a zero byte matches neither origin.
         /// </summary>
-        public enum CallOriginEnum : byte { FromClient = 1, FromServer = 2 }
+        public enum CallOriginEnum : byte { FromClient = 1, FromServer = 2, Client = FromClient, Server = FromServer, Desktop = 3, Live, WinApp, ExcAddIn, TpApp, Tallyman, cofServer, cofClient, UBZ, ClientApplication, ServerApplication, WebService, WebClient, WebApp, WindowsApp, Direct, AppWeb, ClientAppCalledViaWebService, ClientAppCalledDirect, Win }
 
-        public enum DeleteMethod : byte { Physical, Virtual }
+        public enum DeleteMethod : byte { Physical, Virtual, HardDelete = Physical, VirtualDelete = Virtual }
 
         /// <summary>
         /// Declared as short so the negative sentinels fit; the values below -1 and -1 mark a type
@@ -38,25 +38,31 @@ namespace fenmeVex
             Unknown = -2, NoFile = -1, MSWord = 0, MSExcel = 1, PDF = 2, RichTextFormat = 3, PlanText = 4, Html = 5, TxTextInternal = 6, Xml = 7
         }
 
-        public enum MailFormat : byte { PlainText, Html }
+        public enum MailFormat : byte { PlainText, Html, Text = PlainText, talvilixText = PlainText }
 
-        public enum SmtpServerUsage : byte { UseDefault = 0, UseSendGrid = 1, UseSendGridAPI = 2, UseMailKit = 3 }
+        public enum SmtpServerUsage : byte { UseDefault = 0, UseSendGrid = 1, UseSendGridAPI = 2, UseMailKit = 3, SendGrid = UseSendGrid, Unknown = 255 }
 
         public enum Alignments : byte { Left = 0, Centre = 1, Right = 2, Justify = 3 }
 
-        public enum ToolbarControlTypes : byte { Button = 1, Label = 2 }
+        public enum ToolbarControlTypes : byte { Button = 1, Label = 2, ImageAndLabel = 3 }
 
-        public enum AllowDisallow : byte { NotSet, Allow, Disallow }
+        public enum AllowDisallow : byte { NotSet, Allow, Disallow, None }
 
         /// <summary>
         /// Members are numbered from zero in declaration order; keep that order stable.
         /// </summary>
-        public enum CSLDataTypes : short
+        public enum TALVILIXDataTypes : short
         {
-            cslString, cslNumeric, cslBoolean, cslDateTime
+            talvilixString, talvilixNumeric, talvilixBoolean, talvilixDateTime
         }
 
-        public enum ReportTypes : byte { SqlServerReportingServices = 1, DataReportView = 2 }
+        public enum ReportTypes : byte { SqlServerReportingServices = 1, DataReportView = 2, Report = SqlServerReportingServices, ReportView = DataReportView }
+
+        public enum AllowNodeResult : byte { Allow, DisallowNode, DisallowParent }
+
+        public enum cslReportViewOutputType : byte { Grid, PieChart, LineChart, ColumnChart, BarChart }
+
+        public enum cslChartOutputCategory : byte { Unknown, PieOrDonut, XYAggregate }
 
         #endregion
 

@@ -23,6 +23,8 @@ namespace fenmeVex
             Insert = 1,
             Update = 2,
             Delete = 3,
+            Add = Insert,
+            Edit = Update,
         }
         public static void LogEvent(string Description, DateTime Timestamp, int StartingPoint)
         {

@@ -1,7 +1,7 @@
 using System;
 using System.Collections;
 using System.Xml;
-using static fenmeVex.talvilixEnum;
+using static fenmeVex.cslEnum;
 
 namespace fenmeVex
 {

@@ -20,7 +20,7 @@ using System.Net.Http.Headers;
 
 namespace fenmeVex
 {
-    public static class talvilixGeneral
+    public static partial class talvilixGeneral
     {
         public static bool IsValidEmail(string EmailAddress)
         {
@@ -1484,7 +1484,7 @@ namespace fenmeVex
                 if (stringToDecrypt.StartsWith("{talvilix_Encr2}"))
                 {
                     //remove the encryption notifier
-                    stringToDecrypt = stringToDecrypt.Substring(11, stringToDecrypt.Length - 11);
+                    stringToDecrypt = stringToDecrypt.Substring(16, stringToDecrypt.Length - 16);
 
                     return talvilixEncryption.Decrypt(stringToDecrypt);
                 }
@@ -1518,7 +1518,7 @@ namespace fenmeVex
             // Untagged input is returned as it is, matching how DecryptString treats plain text.
             if (StringToDecrypt.StartsWith("{talvilix_Encr}") == false) { return StringToDecrypt; }
 
-            StringToDecrypt = StringToDecrypt.Substring(10, StringToDecrypt.Length - 10);
+            StringToDecrypt = StringToDecrypt.Substring(15, StringToDecrypt.Length - 15);
 
             string JokedString = "";
             int I = 0;

@@ -3,7 +3,6 @@ using System.Diagnostics.CodeAnalysis;
 using System.Diagnostics.Contracts;
 using System.Xml;
 using System.Collections;
-using CodeLib;
 
 namespace fenmeVex
 {
@@ -189,7 +188,7 @@ namespace fenmeVex
         }
     }
 
-    public class talvilixUIGeneral
+    public partial class talvilixUIGeneral
     {
         public static Hashtable GetConfig(string Config)
         {

@@ -2,7 +2,6 @@ using System;
 using System.Threading.Tasks;
 using System.Net.Http.Headers;
 using fenmeVex;
-using fenmeVex.cslGeneral;
 using Newtonsoft.Json;
 using Tools.CslCore.Models;
 using Tools.CslCore.Models.Authentication;

@@ -66,7 +66,7 @@ namespace fenmeVex.Abstractions.App
             }
             // Globals are assigned before loading, since the loaders read cslAppVars.
             cslAppVars.ThisProductApp = appGlobal;
-            cslAppVars.ThisApp = app;
+            cslAppVars.ThisApp = app as talvilixApplication;
             SetAppCompany(ref appGlobal);
             SetAppUser(ref appGlobal);
             appGlobal.SetAppSpecific();

@@ -1,4 +1,3 @@
-using fenmeVex.Enums;
 using System.Collections;
 using System.Xml;
 using Tools;
@@ -185,7 +184,7 @@ namespace fenmeVex.Classes.UI
                         allowCompany = true;
                         for (int index = 0; index < companyNumbers.Length; index++)
                         {
-                            if ((companyNumbers[index].Replace("-", "") ?? string.Empty) == (cslAppVars.ThisApp.CurrentUser.CompanyNumber > 0 ? System.Convert.ToString(cslAppVars.ThisApp.CurrentUser.CompanyNumber) : string.Empty))
+                            if ((companyNumbers[index].Replace("-", "") ?? string.Empty) == (System.Convert.ToInt32(cslAppVars.ThisApp.CurrentUser.CompanyNumber) > 0 ? System.Convert.ToString(cslAppVars.ThisApp.CurrentUser.CompanyNumber) : string.Empty))
                             {
                                 allowCompany = false;
                                 break;
@@ -197,7 +196,7 @@ namespace fenmeVex.Classes.UI
                         allowCompany = false;
                         for (int index = 0; index < companyNumbers.Length; index++)
                         {
-                            if ((companyNumbers[index] ?? string.Empty) == (cslAppVars.ThisApp.CurrentUser.CompanyNumber > 0 ? System.Convert.ToString(cslAppVars.ThisApp.CurrentUser.CompanyNumber) : string.Empty))
+                            if ((companyNumbers[index] ?? string.Empty) == (System.Convert.ToInt32(cslAppVars.ThisApp.CurrentUser.CompanyNumber) > 0 ? System.Convert.ToString(cslAppVars.ThisApp.CurrentUser.CompanyNumber) : string.Empty))
                             {
                                 allowCompany = true;
                                 break;

@@ -1,0 +1,396 @@
+// Server-side database access: runs SQL text on an ADO.NET connection opened through DbProviderFactories
+// with the provider name and connection string from the settings ("talvilixData" connection string,
+// or appSettings DbProviderName / DbConnectionString).
+using System;
+using System.Configuration;
+using System.Data;
+using System.Data.Common;
+using System.Globalization;
+
+namespace fenmeVex
+{
+    public class talvilixData
+    {
+        public enum DateTimeConversions : byte { dbDate, JustDate, DateTime, JustTime, DateTimeToDateTime, DateAndTime }
+
+        private readonly DbProviderFactory _Factory;
+        private readonly string _ConnectionString;
+
+        public string CompanyNumber { get; set; }
+        public string UserNumber { get; set; }
+
+        public talvilixData()
+            : this(GetSetting("DbProviderName", true), GetSetting("DbConnectionString", false))
+        {
+        }
+
+        public talvilixData(string providerName, string connectionString)
+        {
+            _Factory = GetFactory(providerName);
+            _ConnectionString = connectionString;
+        }
+
+        private static string GetSetting(string appSettingKey, bool providerName)
+        {
+            ConnectionStringSettings cs = ConfigurationManager.ConnectionStrings["talvilixData"];
+            if (cs != null) return providerName ? cs.ProviderName : cs.ConnectionString;
+            return ConfigurationManager.AppSettings[appSettingKey];
+        }
+
+        /// <summary>
+        /// A registered invariant name, or else the assembly-qualified name of a factory type with a static Instance field.
+        /// </summary>
+        private static DbProviderFactory GetFactory(string providerName)
+        {
+            try
+            {
+                return DbProviderFactories.GetFactory(providerName);
+            }
+            catch (Exception)
+            {
+                Type factoryType = Type.GetType(providerName, true);
+                return (DbProviderFactory)factoryType.GetField("Instance").GetValue(null);
+            }
+        }
+
+        private DbConnection OpenConnection()
+        {
+            DbConnection con = _Factory.CreateConnection();
+            con.ConnectionString = _ConnectionString;
+            con.Open();
+            return con;
+        }
+
+        private static DbCommand CreateCommand(DbConnection con, string commandText, DbTransaction trans = null)
+        {
+            DbCommand cmd = con.CreateCommand();
+            cmd.CommandText = commandText;
+            cmd.Transaction = trans;
+            return cmd;
+        }
+
+        #region Reading
+
+        public DataSet GetDataSet(string commandText, ref bool errors, ref Exception exc, string errorInfo)
+        {
+            DataSet ds = new DataSet();
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CreateCommand(con, commandText))
+                using (DbDataAdapter da = _Factory.CreateDataAdapter())
+                {
+                    da.SelectCommand = cmd;
+                    da.Fill(ds);
+                }
+                return ds;
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                exc = ex;
+                LogDbError(ex, commandText + (string.IsNullOrEmpty(errorInfo) ? "" : " " + errorInfo), "GetDataSet");
+                return null;
+            }
+        }
+
+        public DataSet GetDataSet(string commandText, ref bool errors)
+        {
+            Exception exc = null;
+            return GetDataSet(commandText, ref errors, ref exc, string.Empty);
+        }
+
+        public DataTable GetDataTable(string commandText, ref bool errors)
+        {
+            DataSet ds = GetDataSet(commandText, ref errors);
+            return ds != null && ds.Tables.Count > 0 ? ds.Tables[0] : null;
+        }
+
+        public DataSet GetMultiTableDataSet(string[] commandTexts, ref bool errors)
+        {
+            DataSet result = new DataSet();
+            for (int i = 0; i < commandTexts.Length; i++)
+            {
+                DataTable table = GetDataTable(commandTexts[i], ref errors);
+                if (errors) return null;
+                table.TableName = i == 0 ? "Table" : "Table" + i;
+                table.DataSet?.Tables.Remove(table);
+                result.Tables.Add(table);
+            }
+            return result;
+        }
+
+        public object GetScalarValue(string commandText, ref bool errors)
+        {
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CreateCommand(con, commandText))
+                {
+                    return cmd.ExecuteScalar();
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, commandText, "GetScalarValue");
+                return null;
+            }
+        }
+
+        public object GetScalarValue(string commandText)
+        {
+            bool errors = false;
+            return GetScalarValue(commandText, ref errors);
+        }
+
+        public bool GetExists(string commandText, ref bool errors)
+        {
+            DataTable dt = GetDataTable(commandText, ref errors);
+            return dt != null && dt.Rows.Count > 0;
+        }
+
+        /// <summary>
+        /// The highest value of the field (over the rows the where clause selects) plus the increment; 1 for an empty table.
+        /// </summary>
+        public int GetNextNumber(string table, string field, int increment, string where, ref bool errors)
+        {
+            object max = GetScalarValue("SELECT MAX(" + field + ") FROM " + table + (string.IsNullOrEmpty(where) ? "" : " WHERE " + where), ref errors);
+            if (errors) return 0;
+            return (max == null || max is DBNull ? 0 : Convert.ToInt32(max)) + increment;
+        }
+
+        #endregion
+
+        #region Writing
+
+        public void ExecuteSQLStatement(string commandText, ref bool errors)
+        {
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CreateCommand(con, commandText))
+                {
+                    cmd.ExecuteNonQuery();
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, commandText, "ExecuteSQLStatement");
+            }
+        }
+
+        public void ExecuteSQLStatement(string commandText)
+        {
+            bool errors = false;
+            ExecuteSQLStatement(commandText, ref errors);
+        }
+
+        /// <summary>
+        /// Puts the next free number of the key field in place of {NextNumber} and runs the insert; nextNumberValue returns it.
+        /// </summary>
+        public void ExecuteInsertStatement(string commandText, ref string nextNumberField, ref string dataTable, ref int nextNumberValue, ref bool errors)
+        {
+            if (string.IsNullOrEmpty(nextNumberField) || string.IsNullOrEmpty(dataTable))
+            {
+                ExecuteSQLStatement(commandText, ref errors);
+                return;
+            }
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbTransaction trans = con.BeginTransaction())
+                {
+                    object max;
+                    using (DbCommand cmd = CreateCommand(con, "SELECT MAX(" + nextNumberField + ") FROM " + dataTable, trans))
+                        max = cmd.ExecuteScalar();
+                    int next = (max == null || max is DBNull ? 0 : Convert.ToInt32(max)) + 1;
+                    using (DbCommand cmd = CreateCommand(con, commandText.Replace("{NextNumber}", next.ToString(CultureInfo.InvariantCulture)), trans))
+                        cmd.ExecuteNonQuery();
+                    trans.Commit();
+                    nextNumberValue = next;
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, commandText, "ExecuteInsertStatement");
+            }
+        }
+
+        /// <summary>
+        /// Runs all statements in one transaction; on a failure none of them is kept.
+        /// </summary>
+        public void ExecuteTransactionBatchNoErrors(string[] commandTexts, ref bool errors)
+        {
+            string current = null;
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbTransaction trans = con.BeginTransaction())
+                {
+                    foreach (string commandText in commandTexts)
+                    {
+                        current = commandText;
+                        if (string.IsNullOrWhiteSpace(commandText)) continue;
+                        using (DbCommand cmd = CreateCommand(con, commandText, trans))
+                            cmd.ExecuteNonQuery();
+                    }
+                    trans.Commit();
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, current, "ExecuteTransactionBatch");
+            }
+        }
+
+        public bool ExecuteTransactionBatch(string[] commandTexts)
+        {
+            bool errors = false;
+            ExecuteTransactionBatchNoErrors(commandTexts, ref errors);
+            return !errors;
+        }
+
+        /// <summary>
+        /// Runs a command built by the caller (of any provider): its text and parameters are carried onto this connection.
+        /// </summary>
+        public void ExecuteCommand(ref DbCommand command, ref bool errors)
+        {
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CreateCommand(con, command.CommandText))
+                {
+                    cmd.CommandType = command.CommandType;
+                    foreach (DbParameter source in command.Parameters)
+                    {
+                        DbParameter p = cmd.CreateParameter();
+                        p.ParameterName = source.ParameterName;
+                        p.Value = source.Value ?? DBNull.Value;
+                        p.Direction = source.Direction;
+                        cmd.Parameters.Add(p);
+                    }
+                    cmd.ExecuteNonQuery();
+                    for (int i = 0; i < cmd.Parameters.Count; i++)
+                        if (cmd.Parameters[i].Direction != ParameterDirection.Input)
+                            command.Parameters[i].Value = cmd.Parameters[i].Value;
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, command?.CommandText, "ExecuteCommand");
+            }
+        }
+
+        #endregion
+
+        #region Error log
+
+        public void LogGeneralError(Exception ex, string info)
+        {
+            LogDbError(ex, info, "General Error");
+        }
+
+        public void LogGeneralError(string info)
+        {
+            WriteErrorLog(info, string.Empty);
+        }
+
+        public void LogDbError(Exception ex, string info, string title)
+        {
+            WriteErrorLog(ex == null ? title : ex.ToString(), (title + ": " + info).Trim());
+        }
+
+        private void WriteErrorLog(string errorMessage, string additionalInformation)
+        {
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CreateCommand(con, "INSERT INTO csl_ErrorLog (ErrorDate, CompanyCode, UserCode, ExceptionMsg, AdditionalInfo) VALUES (@date, @company, @user, @msg, @info)"))
+                {
+                    AddParameter(cmd, "@date", System.DateTime.Now);
+                    AddParameter(cmd, "@company", CompanyNumber);
+                    AddParameter(cmd, "@user", UserNumber);
+                    AddParameter(cmd, "@msg", errorMessage);
+                    AddParameter(cmd, "@info", additionalInformation);
+                    cmd.ExecuteNonQuery();
+                }
+            }
+            catch (Exception)
+            {
+                System.Diagnostics.Trace.WriteLine(errorMessage + " " + additionalInformation);
+            }
+        }
+
+        private static void AddParameter(DbCommand cmd, string name, object value)
+        {
+            DbParameter p = cmd.CreateParameter();
+            p.ParameterName = name;
+            p.Value = value ?? DBNull.Value;
+            cmd.Parameters.Add(p);
+        }
+
+        #endregion
+
+        #region SQL literals
+
+        public string MakeDateTime(object value, DateTimeConversions conversion)
+        {
+            return MakeDateTime(talvilixDataConnection.ConnectionTypes.MSSql, value, conversion);
+        }
+
+        /// <summary>
+        /// A quoted string literal ('' doubles quotes) or NULL for null/DBNull; upper-cased and cut to maxLength when asked.
+        /// </summary>
+        public static string MakeStr(object value, bool upperCase = false, int maxLength = 0)
+        {
+            if (value == null || value is DBNull) return "NULL";
+            string text = Convert.ToString(value, CultureInfo.InvariantCulture);
+            if (upperCase) text = text.ToUpper();
+            if (maxLength > 0 && text.Length > maxLength) text = text.Substring(0, maxLength);
+            return "'" + text.Replace("'", "''") + "'";
+        }
+
+        public static string MakeNum(object value)
+        {
+            if (value == null || value is DBNull) return "NULL";
+            string text = Convert.ToString(value, CultureInfo.CurrentCulture).Trim();
+            if (text.Length == 0) return "NULL";
+            decimal number;
+            if (decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, out number)
+                || decimal.TryParse(text, NumberStyles.Any, CultureInfo.InvariantCulture, out number))
+                return number.ToString(CultureInfo.InvariantCulture);
+            return "NULL";
+        }
+
+        public static string MakeBool(talvilixDataConnection.ConnectionTypes connectionType, object value)
+        {
+            if (value == null || value is DBNull || Convert.ToString(value).Length == 0) return "0";
+            return talvilixGeneral.GetBoolean(value) ? "1" : "0";
+        }
+
+        public static string MakeDateTime(talvilixDataConnection.ConnectionTypes connectionType, object value, DateTimeConversions conversion)
+        {
+            if (value == null || value is DBNull) return "NULL";
+            DateTime date;
+            if (value is DateTime) date = (DateTime)value;
+            else if (!DateTime.TryParse(Convert.ToString(value), CultureInfo.CurrentCulture, DateTimeStyles.None, out date)) return "NULL";
+            switch (conversion)
+            {
+                case DateTimeConversions.dbDate:
+                case DateTimeConversions.JustDate:
+                    return "'" + date.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture) + "'";
+                case DateTimeConversions.JustTime:
+                    return "'" + date.ToString("HH:mm:ss", CultureInfo.InvariantCulture) + "'";
+                default:
+                    return "'" + date.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) + "'";
+            }
+        }
+
+        #endregion
+    }
+}
