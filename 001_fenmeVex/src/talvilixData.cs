@@ -53,7 +53,7 @@ namespace fenmeVex
             }
         }
 
-        private DbConnection OpenConnection()
+        internal DbConnection OpenConnection()
         {
             DbConnection con = _Factory.CreateConnection();
             con.ConnectionString = _ConnectionString;
@@ -61,7 +61,7 @@ namespace fenmeVex
             return con;
         }
 
-        private static DbCommand CreateCommand(DbConnection con, string commandText, DbTransaction trans = null)
+        internal static DbCommand CreateCommand(DbConnection con, string commandText, DbTransaction trans = null)
         {
             DbCommand cmd = con.CreateCommand();
             cmd.CommandText = commandText;

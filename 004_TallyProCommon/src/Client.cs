@@ -314,7 +314,7 @@ namespace TallyProCommon
                                                 // does not already allow unbilled time to be kept on
                                                 // dormancy. For example, under DormantOnly this move
                                                 // goes ahead without either test.
-                                                if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.None 
+                                                if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never 
                                                     || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DeletionOnly)
                                                 {
                                                     change = true;
@@ -323,7 +323,7 @@ namespace TallyProCommon
                                                 break;
 
                                             case LiveStatusEnum.Deleted:
-                                                if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.None
+                                                if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never
                                                     || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
                                                 {
                                                     change = true;
@@ -343,7 +343,7 @@ namespace TallyProCommon
                                     case LiveStatusEnum.Dormant:
                                         if (newStatus == LiveStatusEnum.Deleted)
                                         {
-                                            if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.None
+                                            if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never
                                                 || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
                                             {
                                                 change = true;

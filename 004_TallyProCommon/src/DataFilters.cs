@@ -12,7 +12,7 @@ namespace TallyProCommon
         /// <summary>Sets a sql string for the where clause based on the user's viewer by settings in tab 3 of config</summary>
         public static string SetDataFilterString()
         {
-            var filter = fenmeVex.cslAppVars.ThisApp.CurrentUser.DataFilters;
+            var filter = cslAppVars.ThisApp.CurrentUser.DataFilters;
             var str = new StringBuilder();
             if (filter != null)
             {

@@ -7,12 +7,12 @@ using System.Data.SqlClient;
 using System.IO;
 using System.Windows.Forms;
 using fenmeVex;
-using fenmeVex.cslEnum;
+using static fenmeVex.cslEnum;
 using Tools;
 using Tools.DataIO;
 using TXTextControl;
 using TallyProCommon.Classes;
-using TallyProCommon.TpWebService;
+using TallyProCommon.TpServer;
 
 #endregion
 

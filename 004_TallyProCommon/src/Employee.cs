@@ -9,7 +9,6 @@ using fenmeVex;
 using Microsoft.VisualBasic;
 using TallyProCommon.Classes;
 using TallyProCommon.Classes.BusinessLogic.QUARIZO;
-using TallyProCommon.Classes.DataLayer;
 using TallyProCommon.Services;
 using Tools;
 using Tools.CslCore;

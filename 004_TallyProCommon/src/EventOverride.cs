@@ -8,7 +8,7 @@ using Tools.CslCore;
 using Tools.DataIO;
 using TallyProCommon.Classes;
 using TallyProCommon.Models;
-using static fenmeVex.cslGeneral;
+using static fenmeVex.talvilixGeneral;
 
 namespace TallyProCommon
 {
@@ -213,7 +213,7 @@ namespace TallyProCommon
 				#endregion
 
 				#region Sub Codes
-				if (AppVars.ThisTpApp.CurrentTpCompany.SubCodeUsage == TpCompany.SubCodesUsageEnum.NoSubCodes)
+				if (AppVars.ThisTpApp.CurrentTpCompany.SubCodeUsage == TpCompany.SubCodesUsageEnum.NotUsed)
 				{
 					columnCollection["SubCode"].Visible = false;
 					if (columnCollection["SubCodeDescription"] != null)

@@ -61,7 +61,7 @@ namespace TallyProCommon
 
         public Invoice() : base() { }
 
-        public Invoice(fenmeVex.cslData dc) : base(dc) { }
+        public Invoice(cslData dc) : base(dc) { }
 
         #endregion Constructors
 
@@ -176,7 +176,7 @@ namespace TallyProCommon
                     // The costing type decides whether the job code or the client code is treated
                     // as the main code. DeleteInvoice later uses it to update the sales ledger
                     // balance.
-                    if ((byte)company.CostingType == (byte)TpCompany.CostingTypeEnum.CostingJobs)
+                    if ((byte)company.CostingType == (byte)TpCompany.CostingTypes.Commercial)
                         this.MainCode = this.JobCode;
                     else
                         this.MainCode = this.ClientCode;
@@ -334,7 +334,7 @@ namespace TallyProCommon
 
             // The job and job title fields are offered only when the company costs by job; the
             // client field is always offered.
-            if ((byte)TpCompany.CostingTypeEnum.CostingJobs == (byte)AppVars.ThisTpApp.CurrentTpCompany.CostingType)
+            if ((byte)TpCompany.CostingTypes.Commercial == (byte)AppVars.ThisTpApp.CurrentTpCompany.CostingType)
             {
                 fields.Add(new cslDocument.MergeField("Invoice", "CostCode", "Job" ));
                 fields.Add(new cslDocument.MergeField("Invoice", "SalesCode", "Client" ));

@@ -295,7 +295,7 @@ namespace TallyProCommon
 		}
 
 
-		public fenmeVex.cslErrorCollection ValidateNew(TpCompany thisCompany, ref bool errors)
+		public cslErrorCollection ValidateNew(TpCompany thisCompany, ref bool errors)
 		{
 			var valErrors = new cslErrorCollection();
 
@@ -579,7 +579,7 @@ namespace TallyProCommon
 			return ret;
 		}
 
-		private void CheckRestrictSubCodeToDepartment(CostCodeBase thisCostCode, ref fenmeVex.cslErrorCollection valErrors)
+		private void CheckRestrictSubCodeToDepartment(CostCodeBase thisCostCode, ref cslErrorCollection valErrors)
 		{
 			// Exit the method if the departments have not been sent through
 			if (EmployeePosting == null || thisCostCode.Department == null)

@@ -6,7 +6,6 @@ using System.Globalization;
 using System.Text;
 using Tools;
 using Tools.DataIO;
-using TallyProCommon.Enums;
 
 using TallyProCommon.Classes;
 
@@ -484,7 +483,7 @@ namespace TallyProCommon
             // Net balance mode posts a single line. Example: cost 1000, write-offs 100, billing
             // 600, extra writeOff 50 gives 1000 - 100 - 600 - 50 = 250. A zero balance posts
             // nothing.
-            if (thisCompany.ConsolidationBalanceType == TpCompany.ConsolidationBalanceTypeEnum.cbtNetBalance)
+            if (thisCompany.ConsolidationBalanceType == MainCodeBase.ConsolidationOptions.NetBalance)
             {
                 decimal bal = totalCost - totalWriteOffs - totalBilling - writeOff;
                 if (bal != 0)

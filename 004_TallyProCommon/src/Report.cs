@@ -1,6 +1,6 @@
 using fenmeVex;
 using System;
-using static fenmeVex.cslBoBase;
+using static fenmeVex.talvilixBoBase;
 
 namespace TallyProCommon
 {

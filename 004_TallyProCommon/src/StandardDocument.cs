@@ -7,11 +7,10 @@ using System.Globalization;
 using System.Linq;
 using fenmeVex;
 using Tools;
-using TpWs = TallyProCore.TpWsCore;
 
 namespace TallyProCommon
 {
-    public class StandardDocument : fenmeVex.cslBoBase
+    public class StandardDocument : cslBoBase
     {
 
         #region Temp stuff
@@ -255,7 +254,7 @@ namespace TallyProCommon
         {  
         }
 
-        public StandardDocument(fenmeVex.cslData dc)
+        public StandardDocument(cslData dc)
             : base(dc) 
         {   
         }

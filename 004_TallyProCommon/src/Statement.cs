@@ -5,7 +5,7 @@ using System.Linq;
 using System.Xml.Serialization;
 using fenmeVex;
 using fenmeVex.Classes.UI;
-using fenmeVex.cslDocument;
+using static fenmeVex.talvilixDocument;
 using Tools.CslCore;
 using Tools.DataIO;
 

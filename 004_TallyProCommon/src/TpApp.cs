@@ -28,7 +28,7 @@ namespace TallyProCommon
 
         public Employee CurrentUserEmployee { get; set; }
 
-        public static void SetGlobalVars(fenmeVex.cslApplication applicationInst, bool getTallyProData = true)
+        public static void SetGlobalVars(cslApplication applicationInst, bool getTallyProData = true)
         {
             cslAppVars.CalledFrom = cslEnum.CallOriginEnum.ClientApplication;
 
@@ -297,22 +297,22 @@ namespace TallyProCommon
             {
                 case "Manager":
                 case "Partner":
-                    query = "SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS [Name] FROM Employees WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Number";
+                    query = "SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS [Name] FROM Employees WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Number";
                     break;
                 case "Department":
-                    query = "SELECT Code, Name FROM Departments WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND (DepStatus = 0 or DepStatus IS NULL) ORDER BY Code";
+                    query = "SELECT Code, Name FROM Departments WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND (DepStatus = 0 or DepStatus IS NULL) ORDER BY Code";
                     break;
                 case "WorkType":
-                    query = "SELECT Code, Description FROM WorkTypes WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Code";
+                    query = "SELECT Code, Description FROM WorkTypes WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Code";
                     break;
                 case "Status":
                     query = "SELECT Code, Description FROM Statuses ORDER BY Code";
                     break;
                 case "Category":
-                    query = "SELECT Code, Description FROM Categories WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND AppObject = " + MakeAppObjectStr(appObject) + " ORDER BY Code";
+                    query = "SELECT Code, Description FROM Categories WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND AppObject = " + MakeAppObjectStr(appObject) + " ORDER BY Code";
                     break;
                 case "Stage":
-                    query = "SELECT Code, Description FROM Stages WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND AppObject = " + MakeAppObjectStr(appObject) + " ORDER BY Code";
+                    query = "SELECT Code, Description FROM Stages WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND AppObject = " + MakeAppObjectStr(appObject) + " ORDER BY Code";
                     break;
             }
 
@@ -376,7 +376,7 @@ namespace TallyProCommon
 
         private static string[,] GetActionTypes(string source, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Id, Description FROM ActionTypes WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Source = " + CslData.MakeStr(source) + " ORDER BY Description", ref errors);
+            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Id, Description FROM ActionTypes WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Source = " + CslData.MakeStr(source) + " ORDER BY Description", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -418,7 +418,7 @@ namespace TallyProCommon
 
         private static string[,] GetStandardDocuments(string source, string type, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM StandardDocuments WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " " + Convert.ToString(!string.IsNullOrEmpty(source) ? "AND AppObject = " + CslData.MakeStr(source) + " " : "") + Convert.ToString(!string.IsNullOrEmpty(type) ? "AND Type = " + CslData.MakeNum(type) + " " : "") + "ORDER BY Name", ref errors);
+            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM StandardDocuments WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " " + Convert.ToString(!string.IsNullOrEmpty(source) ? "AND AppObject = " + CslData.MakeStr(source) + " " : "") + Convert.ToString(!string.IsNullOrEmpty(type) ? "AND Type = " + CslData.MakeNum(type) + " " : "") + "ORDER BY Name", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -440,7 +440,7 @@ namespace TallyProCommon
             string[] recipent = null;
             bool errors = false;
 
-            string query = "SELECT TOP 1 s.Title, s.Email FROM SalesLedger s LEFT OUTER JOIN Invoices i on s.csl_Company = i. csl_Company and s.Code = i.SalesCode WHERE s.csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND i.ID = " + CslData.MakeNum(documentNumber) + " AND ISNULL(s.Email, '') <> ''";
+            string query = "SELECT TOP 1 s.Title, s.Email FROM SalesLedger s LEFT OUTER JOIN Invoices i on s.csl_Company = i. csl_Company and s.Code = i.SalesCode WHERE s.csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND i.ID = " + CslData.MakeNum(documentNumber) + " AND ISNULL(s.Email, '') <> ''";
 
             DataTable dtResults = cslWsHelper.GetDataTable(query, ref errors);
             if (!errors && dtResults != null && dtResults.Rows.Count == 1)
@@ -452,7 +452,7 @@ namespace TallyProCommon
 
             if (string.IsNullOrEmpty(documentSource)) return recipent;
 
-            query = "SELECT TOP 1 FirstName + ' ' + LastName AS [Name], Email FROM ClientContacts WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND SalesCode = " + CslData.MakeStr(documentNumber) + " ";
+            query = "SELECT TOP 1 FirstName + ' ' + LastName AS [Name], Email FROM ClientContacts WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND SalesCode = " + CslData.MakeStr(documentNumber) + " ";
 
             switch (documentSource)
             {
@@ -463,11 +463,11 @@ namespace TallyProCommon
                     query = query + "AND Bool2 = 'True' ";
                     break;
                 case "T":
-                    query = "SELECT TOP 1 FirstName + ' ' + LastName AS [Name], Email FROM Employees WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Number = " + CslData.MakeNum(documentNumber) + " ";
+                    query = "SELECT TOP 1 FirstName + ' ' + LastName AS [Name], Email FROM Employees WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Number = " + CslData.MakeNum(documentNumber) + " ";
                     break;
                 case "S":
                     errors = false;
-                    query = "SELECT TOP 1 Title as Name, Email FROM SalesLedger WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Code = " + CslData.MakeStr(documentNumber) + " ";
+                    query = "SELECT TOP 1 Title as Name, Email FROM SalesLedger WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Code = " + CslData.MakeStr(documentNumber) + " ";
                     break;
             }
 
@@ -489,7 +489,7 @@ namespace TallyProCommon
         {
             string[] shortDays = new string[] { "Mon", "Tue", "Wed", "Thu", "Fri", "Sat", "Sun" };
             string separator = "";
-            if (AppVars.ThisApp.ClientPlatform == fenmeVex.cslApplication.ClientApplicationTypes.WinForms)
+            if (AppVars.ThisApp.ClientPlatform == cslApplication.ClientApplicationTypes.WinForms)
             {
                 separator = Environment.NewLine;
             }
@@ -602,7 +602,7 @@ namespace TallyProCommon
 
                     if (dsPostings.Tables[0].Columns["JobTitle"] != null)
                     {
-                        if (Classes.AppVars.ThisTpApp.CurrentTpCompany.JobPostingSelection == TpCompany.JobPostingSelectionType.Compulsory)
+                        if (Classes.AppVars.ThisTpApp.CurrentTpCompany.JobPostingSelection == TpCompany.JobPostingSelectionEnum.JobsDirect)
                         {
                             for (int i = dsPostings.Tables[0].Rows.Count, j = 0; j < i; j++)
                             {
@@ -784,7 +784,7 @@ namespace TallyProCommon
                 query = query + "SUM(CASE DATEDIFF(day, @Date, tDate) WHEN " + (i - 1).ToString() + " THEN tValue5 ELSE 0 END) AS Day" + i.ToString() + ", ";
             }
 
-            query = query.Substring(0, query.Length - 2) + " FROM TransactionsLive WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tSource = 'TS'";
+            query = query.Substring(0, query.Length - 2) + " FROM TransactionsLive WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tSource = 'TS'";
 
             if (!string.IsNullOrEmpty(employeeNumber))
             {
@@ -801,7 +801,7 @@ namespace TallyProCommon
 
         public static string GetUserEmail(int userNumber, ref bool errors)
         {
-            return Convert.ToString(cslWsHelper.GetScalarValue("SELECT TOP 1 Email FROM csl_Users WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Number = " + userNumber.ToString(), ref errors));
+            return Convert.ToString(cslWsHelper.GetScalarValue("SELECT TOP 1 Email FROM csl_Users WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Number = " + userNumber.ToString(), ref errors));
         }
 
         public static string[,] GetUsers()
@@ -814,7 +814,7 @@ namespace TallyProCommon
         {
             string[,] result = null;
 
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS Name FROM csl_Users WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY FirstName", ref errors);
+            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS Name FROM csl_Users WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY FirstName", ref errors);
             if (errors) return result;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return result;
@@ -883,13 +883,13 @@ namespace TallyProCommon
 
             string query = "";
 
-            if (fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber == 788 && fenmeVex.cslAppVars.ThisApp.UISecurity.AllowRoles("9,10", 9))
+            if (cslAppVars.ThisApp.CurrentUser.CompanyNumber == 788 && cslAppVars.ThisApp.UISecurity.AllowRoles("9,10", 9))
             {
-                query = "SELECT Number, FullNameWithUID AS FullName FROM Employees_V WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Status = 0 ORDER BY FullName";
+                query = "SELECT Number, FullNameWithUID AS FullName FROM Employees_V WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Status = 0 ORDER BY FullName";
             }
             else
             {
-                query = "SELECT Number, FullName FROM Employees_V WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND (PostingDelegate = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.UserNumber + " OR PostingAuthority = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.UserNumber + " OR ExpenseAuthority = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.UserNumber + " ) AND Status = 0 ORDER BY FullName";
+                query = "SELECT Number, FullName FROM Employees_V WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND (PostingDelegate = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " OR PostingAuthority = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " OR ExpenseAuthority = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " ) AND Status = 0 ORDER BY FullName";
             }
 
             ExportedDataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
@@ -928,7 +928,7 @@ namespace TallyProCommon
             return result;
         }
 
-        public bool UpdateOverdueWorkflows(DataSet ds, ref fenmeVex.cslErrorCollection errs)
+        public bool UpdateOverdueWorkflows(DataSet ds, ref cslErrorCollection errs)
         {
             if (ds == null || ds.Tables.Count != 1)
             {
@@ -1271,7 +1271,7 @@ namespace TallyProCommon
         public static bool TransactionPosted(string code, string dbField, ref bool errors)
         {
             dbField = CslData.MakeStr(dbField).Replace("'", "");
-            return cslWsHelper.GetExists("SELECT TOP 1 * FROM TransactionsLive WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND " + dbField + " = " + CslData.MakeStr(code), ref errors);
+            return cslWsHelper.GetExists("SELECT TOP 1 * FROM TransactionsLive WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND " + dbField + " = " + CslData.MakeStr(code), ref errors);
         }
 
         public static bool UpdateWipForecast(byte year, int lastActualPeriod, string mainCode, string updateTypes, int[] vals, ref int batchNumber)
@@ -1358,7 +1358,7 @@ namespace TallyProCommon
             string firm = Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType.ToString().Substring(0, 1);
 
             string firmBaseView = "zzz" + firm + reportSource + "_0_";
-            string userBaseView = "zzz" + firm + reportSource + "_" + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + "_";
+            string userBaseView = "zzz" + firm + reportSource + "_" + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + "_";
 
             ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.Tables WHERE TABLE_TYPE = 'VIEW' AND ( ( LEFT(TABLE_NAME, 8) = " + CslData.MakeStr(firmBaseView) + " ) OR LEFT(TABLE_NAME, " + userBaseView.Length.ToString() + ") = " + CslData.MakeStr(userBaseView) + " ) ORDER BY SUBSTRING(TABLE_NAME, 9, LEN(TABLE_NAME) - 9), SUBSTRING(TABLE_NAME, 7, 1) DESC", ref errors);
             if (errors) return null;
@@ -1379,7 +1379,7 @@ namespace TallyProCommon
         public static bool CheckReportName(string reportName)
         {
             bool errors = false;
-            if (Convert.ToInt32(cslWsHelper.GetScalarValue("SELECT COUNT(*) FROM csl_Reports WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND ReportName = " + CslData.MakeStr(reportName), ref errors)) == 0 | errors)
+            if (Convert.ToInt32(cslWsHelper.GetScalarValue("SELECT COUNT(*) FROM csl_Reports WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND ReportName = " + CslData.MakeStr(reportName), ref errors)) == 0 | errors)
             {
                 return false;
             }
@@ -1389,12 +1389,12 @@ namespace TallyProCommon
 
         public static bool DeleteTransaction(int transactionId)
         {
-            return cslWsHelper.ExecuteSqlStatement("DELETE FROM TransactionsLive WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tID = " + transactionId.ToString());
+            return cslWsHelper.ExecuteSqlStatement("DELETE FROM TransactionsLive WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tID = " + transactionId.ToString());
         }
 
         public static bool DeleteReport(int reportKey)
         {
-            return cslWsHelper.ExecuteSqlStatement("DELETE FROM csl_Reports WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND ReportKey = " + reportKey.ToString());
+            return cslWsHelper.ExecuteSqlStatement("DELETE FROM csl_Reports WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND ReportKey = " + reportKey.ToString());
         }
 
         public static string[,] GetViewColumns(string viewName)
@@ -1430,7 +1430,7 @@ namespace TallyProCommon
 
         private static string[,] GetUserAccessLevels(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT AccessLevel, Name FROM csl_UserAccessLevels WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY AccessLevel", ref errors);
+            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT AccessLevel, Name FROM csl_UserAccessLevels WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY AccessLevel", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -1455,7 +1455,7 @@ namespace TallyProCommon
 
         private static string[,] GetDataFilters(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM csl_DataFilters WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Name", ref errors);
+            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM csl_DataFilters WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Name", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -1552,7 +1552,7 @@ namespace TallyProCommon
                 return false;
             }
 
-            string query = "IF EXISTS (SELECT * FROM [ChargeRates] WHERE [csl_Company] = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND [EmployeeNo] " + Convert.ToString(employeeNo == 0 ? "IS NULL" : "= " + employeeNo.ToString()) + " AND [CostCode] = " + CslData.MakeStr(costCode);
+            string query = "IF EXISTS (SELECT * FROM [ChargeRates] WHERE [csl_Company] = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND [EmployeeNo] " + Convert.ToString(employeeNo == 0 ? "IS NULL" : "= " + employeeNo.ToString()) + " AND [CostCode] = " + CslData.MakeStr(costCode);
 
             if (ignoreKey > 0)
             {
@@ -1580,21 +1580,21 @@ namespace TallyProCommon
 
         public static bool EmployeeDepartmentExists(string code, ref bool errors)
         {
-            return cslWsHelper.GetExists("SELECT TOP 1 * FROM Employees WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Department = " + CslData.MakeStr(code) + " AND Status <> 9", ref errors);
+            return cslWsHelper.GetExists("SELECT TOP 1 * FROM Employees WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Department = " + CslData.MakeStr(code) + " AND Status <> 9", ref errors);
         }
 
         public static DataTable GetYearEnds()
         {
             bool errors = false;
 
-            return cslWsHelper.GetDataTable("SELECT PYear, Description, ToDate, MaxPeriods FROM Years WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY PYear", ref errors);
+            return cslWsHelper.GetDataTable("SELECT PYear, Description, ToDate, MaxPeriods FROM Years WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY PYear", ref errors);
         }
 
         public static DataTable GetPeriodEnds(byte Year)
         {
             bool errors = false;
 
-            return cslWsHelper.GetDataTable("SELECT Period, Description, ToDate FROM Periods WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND PYear = " + Year.ToString() + " ORDER BY Period", ref errors);
+            return cslWsHelper.GetDataTable("SELECT Period, Description, ToDate FROM Periods WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND PYear = " + Year.ToString() + " ORDER BY Period", ref errors);
         }
 
         public static DataSet GetPeriodsForYear(byte YearToGet)
@@ -1606,7 +1606,7 @@ namespace TallyProCommon
         {
             bool errors = false;
 
-            string query = "SELECT * FROM Periods WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND PYear = " + YearToGet.ToString();
+            string query = "SELECT * FROM Periods WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND PYear = " + YearToGet.ToString();
 
             if (UnlockedOnly)
             {
@@ -1621,7 +1621,7 @@ namespace TallyProCommon
         public static int GetPostingID(string Ledger, string Code)
         {
             bool errors = false;
-            return Tools.ObjectExtensions.CNullInt32(cslWsHelper.GetScalarValue("SELECT TOP 1 tID FROM TransactionsLive WHERE csl_Company = " + fenmeVex.cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tLedger = " + CslData.MakeStr(Ledger) + " AND tMainCode = " + CslData.MakeStr(Code) + " ORDER BY tID DESC", ref errors));
+            return Tools.ObjectExtensions.CNullInt32(cslWsHelper.GetScalarValue("SELECT TOP 1 tID FROM TransactionsLive WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tLedger = " + CslData.MakeStr(Ledger) + " AND tMainCode = " + CslData.MakeStr(Code) + " ORDER BY tID DESC", ref errors));
         }
 
         public static bool RunQUARIZOStaffUtilisationReport(DateTime runDate, out cslErrorCollection errors)

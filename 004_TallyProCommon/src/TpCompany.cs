@@ -13,7 +13,7 @@ using TallyProCommon.Services;
 using Tools;
 using Tools.DataIO;
 using Tools.Security.Services;
-using static fenmeVex.cslAppVars;
+using static fenmeVex.talvilixAppVars;
 
 namespace TallyProCommon;
 

@@ -11,7 +11,7 @@ namespace TallyProCommon
     /// ad-hoc posting workflow. Most members branch on CalledFrom: a client call goes through TpWs
     /// with this object serialised by ToXml, a server call runs SQL against dc.
     /// </summary>
-    public class TpUser : fenmeVex.cslBoBase
+    public class TpUser : cslBoBase
     {
         public short Number { get; set; }
 
@@ -22,7 +22,7 @@ namespace TallyProCommon
         /// </summary>
         public DataSet GetUser_External(string companyCode, string userCode, ref short companyNumber, ref short userNumber, ref bool errors)
         {
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Server:
                 {
@@ -61,7 +61,7 @@ namespace TallyProCommon
 
         public short GetToDoListCount(ref bool errors)
         {
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                 {
@@ -95,7 +95,7 @@ namespace TallyProCommon
 
         public short GetWorkflowsOverdue(ref bool errors)
         {
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                 {
@@ -237,7 +237,7 @@ namespace TallyProCommon
         {
         }
 
-        public TpUser(fenmeVex.cslData dc)
+        public TpUser(cslData dc)
             : base(dc)
         {
         }
@@ -249,7 +249,7 @@ namespace TallyProCommon
         /// </summary>
         public bool SaveAdhocPostings(LiveTransaction.TransSourceEnum source, DataSet postings)
         {
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                 {
@@ -261,7 +261,7 @@ namespace TallyProCommon
                     var errors = false;
                     var strSql = "";
 
-                    var dcTrans = new fenmeVex.cslDataTransaction(dc);
+                    var dcTrans = new cslDataTransaction(dc);
                     dcTrans.Start(ref errors);
                     if (errors) return false;
 
@@ -351,9 +351,9 @@ namespace TallyProCommon
         /// row has a value, and that no valued row lacks a main code or date. Returns true with
         /// validationErrors set to null only when all checks pass.
         /// </summary>
-        public bool ValidateMoveToAdhocReview(LiveTransaction.TransSourceEnum source, ref fenmeVex.cslErrorCollection validationErrors, ref bool errors, bool journal = false)
+        public bool ValidateMoveToAdhocReview(LiveTransaction.TransSourceEnum source, ref cslErrorCollection validationErrors, ref bool errors, bool journal = false)
         {
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                 {
@@ -361,14 +361,14 @@ namespace TallyProCommon
                     var result = TpWs.ValidateUserMoveToAdhocReview(ToXml(), (byte)source, ref sResults, ref errors, journal);
                     if (!string.IsNullOrEmpty(sResults))
                     {
-                        validationErrors = new fenmeVex.cslErrorCollection(sResults);
+                        validationErrors = new cslErrorCollection(sResults);
                     }
                     return result;
                 }
 
                 case fenmeVex.cslEnum.CallOriginEnum.Server:
                 {
-                    validationErrors = new fenmeVex.cslErrorCollection();
+                    validationErrors = new cslErrorCollection();
                     var strSql = "SELECT TOP 1 * FROM " + (journal ? "TransactionsJournal" : "TransactionsTemp") + " WHERE csl_Company = " + dc.CompanyNumber + " AND Source = '" + LiveTransaction.GetSourceText(source) + "' AND EmployeeOrUser = " + Number;
 
                     var exists = dc.GetExists(strSql, ref errors);
@@ -428,9 +428,9 @@ namespace TallyProCommon
         /// are left out without an error. validationErrors holds rule failures; postingErrors holds
         /// general failures.
         /// </summary>
-        public bool SubmitAdhocPostings(LiveTransaction.TransSourceEnum source, ref fenmeVex.cslErrorCollection validationErrors, ref fenmeVex.cslErrorCollection postingErrors)
+        public bool SubmitAdhocPostings(LiveTransaction.TransSourceEnum source, ref cslErrorCollection validationErrors, ref cslErrorCollection postingErrors)
         {
-            if (fenmeVex.cslAppVars.CalledFrom == fenmeVex.cslEnum.CallOriginEnum.Client)
+            if (cslAppVars.CalledFrom == fenmeVex.cslEnum.CallOriginEnum.Client)
             {
                 var validationErrorMessages = "";
                 var postingErrorMessages = "";
@@ -438,12 +438,12 @@ namespace TallyProCommon
 
                 if (!string.IsNullOrEmpty(validationErrorMessages))
                 {
-                    validationErrors = new fenmeVex.cslErrorCollection(validationErrorMessages);
+                    validationErrors = new cslErrorCollection(validationErrorMessages);
                 }
 
                 if (!string.IsNullOrEmpty(postingErrorMessages))
                 {
-                    postingErrors = new fenmeVex.cslErrorCollection(postingErrorMessages);
+                    postingErrors = new cslErrorCollection(postingErrorMessages);
                 }
                 return result;
             }
@@ -462,13 +462,13 @@ namespace TallyProCommon
             var postingDt = dc.GetDataTable(strSql, ref errors);
             if (errors)
             {
-                postingErrors = fenmeVex.cslErrorCollection.GetGeneralErrorCollection();
+                postingErrors = cslErrorCollection.GetGeneralErrorCollection();
                 return false;
             }
 
             if (postingDt == null || postingDt.Rows.Count <= 0)
             {
-                validationErrors = new fenmeVex.cslErrorCollection();
+                validationErrors = new cslErrorCollection();
                 validationErrors.Add("{Errors_Post_NoPosts}");
                 return false;
             }
@@ -481,14 +481,14 @@ namespace TallyProCommon
             // the costing type.
             if (TpApp.HasApportionmentMainCodes(postingDt, company.CostingType, ref sCodes))
             {
-                if (company.CostingType == TpCompany.CostingTypeEnum.AmazingIt)
+                if (company.CostingType == TpCompany.CostingTypes.Commercial)
                 {
-                    validationErrors = new fenmeVex.cslErrorCollection();
+                    validationErrors = new cslErrorCollection();
                     validationErrors.Add("One or more {Job_P} have been marked for apportionment, and can only be used in weekly timesheets." + Environment.NewLine + sCodes);
                     return false;
                 }
 
-                validationErrors = new fenmeVex.cslErrorCollection();
+                validationErrors = new cslErrorCollection();
                 validationErrors.Add("One or more {Client_P} have been marked for apportionment, and can only be used in weekly timesheets." + Environment.NewLine + sCodes);
                 return false;
             }
@@ -514,7 +514,6 @@ namespace TallyProCommon
                 switch (source)
                 {
                     case LiveTransaction.TransSourceEnum.WriteOff:
-                    case LiveTransaction.TransSourceEnum.WorkBalance:
                     {
                             // Write-offs and work balances are staged as positive amounts and
                             // posted as negative charges; for example, a staged 50.00 posts as
@@ -562,7 +561,7 @@ namespace TallyProCommon
             validationErrors = ValidateAdhocPostings(company, postings, ref errors);
             if (errors)
             {
-                postingErrors = fenmeVex.cslErrorCollection.GetGeneralErrorCollection();
+                postingErrors = cslErrorCollection.GetGeneralErrorCollection();
                 return false;
             }
 
@@ -573,7 +572,7 @@ namespace TallyProCommon
 
             if (!new LiveTransaction(dc).PostLiveTransactions(company, source, postings))
             {
-                postingErrors = fenmeVex.cslErrorCollection.GetGeneralErrorCollection();
+                postingErrors = cslErrorCollection.GetGeneralErrorCollection();
                 return false;
             }
 
@@ -586,7 +585,7 @@ namespace TallyProCommon
         /// </summary>
         public bool PostWriteOff(DateTime pDate, string pCode, string pMemo, decimal pValue, ref int pBatchNumber)
         {
-            if (fenmeVex.cslAppVars.CalledFrom == fenmeVex.cslEnum.CallOriginEnum.Client)
+            if (cslAppVars.CalledFrom == fenmeVex.cslEnum.CallOriginEnum.Client)
             {
                 return TallyProCommon.Classes.AppVars.ThisTpApp.GetTpServerWs().PostUserWriteOff(ToXml(), pDate, pCode, pMemo, pValue, ref pBatchNumber);
             }
@@ -613,9 +612,9 @@ namespace TallyProCommon
         /// Merges the validation errors of all transactions. Returns null when none are found, or
         /// on a data error, which the caller must tell apart through errors.
         /// </summary>
-        private static fenmeVex.cslErrorCollection ValidateAdhocPostings(TpCompany thisCompany, IEnumerable<LiveTransaction> postings, ref bool errors)
+        private static cslErrorCollection ValidateAdhocPostings(TpCompany thisCompany, IEnumerable<LiveTransaction> postings, ref bool errors)
         {
-            fenmeVex.cslErrorCollection allErrors = null;
+            cslErrorCollection allErrors = null;
             foreach (var transaction in postings)
             {
                 var validationErrors = transaction.ValidateNew(thisCompany, ref errors);
@@ -629,7 +628,7 @@ namespace TallyProCommon
                 }
                 if (allErrors == null)
                 {
-                    allErrors = new fenmeVex.cslErrorCollection();
+                    allErrors = new cslErrorCollection();
                 }
                 allErrors.Add(validationErrors, true);
             }

@@ -7,7 +7,7 @@ namespace TallyProCommon
     /// <summary>
     /// A work type record keyed by company and Code.
     /// </summary>
-    public class WorkType : fenmeVex.cslBoBase
+    public class WorkType : cslBoBase
     {
         public bool GetData()
         {
@@ -42,7 +42,7 @@ namespace TallyProCommon
         {
             if (String.IsNullOrEmpty(Code)) return false;
 
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                     {
@@ -79,7 +79,7 @@ namespace TallyProCommon
         {
             // An empty Code is refused before any call, so no update ever runs without a key.
             if (String.IsNullOrEmpty(Code)) return false;
-            switch (fenmeVex.cslAppVars.CalledFrom)
+            switch (cslAppVars.CalledFrom)
             {
                 case fenmeVex.cslEnum.CallOriginEnum.Client:
                     {
@@ -132,7 +132,7 @@ namespace TallyProCommon
         {
         }
 
-        public WorkType(fenmeVex.cslData dc)
+        public WorkType(cslData dc)
             : base(dc)
         {
         }

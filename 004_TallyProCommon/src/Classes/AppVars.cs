@@ -1,8 +1,6 @@
 using Tools.CslCore;
 using fenmeVex;
-using fenmeVex.cslQUARIZO;
 using fenmeVex.cslLogger;
-using fenmeVex.cslLogger.cslLoggerMessage;
 
 namespace TallyProCommon.Classes
 {
@@ -11,8 +9,8 @@ namespace TallyProCommon.Classes
     /// </summary>
     public static class AppVars
     {
-        public static fenmeVex.cslApplication ThisApp;
-        public static fenmeVex.cslServer.cslAppServices TpServerWs;
+        public static cslApplication ThisApp;
+        public static TpServer.cslAppServices TpServerWs;
 
         public static TpApp ThisTpApp { get; set; }
     }

@@ -41,8 +41,8 @@ namespace TallyProCommon.Mobile
                             HoursThisWeek = employee.GetHoursForWeek(employee.TimesheetStart, LiveTransaction.TimesheetPostingTypes.Live);
                             // Earlier weeks read historical postings, while the current week reads
                             // live ones.
-                            HoursLastWeek = employee.GetHoursForWeek(employee.TimesheetStart.AddDays(-7), LiveTransaction.TimesheetPostingTypes.Historical);
-                            HoursWeekBefore = employee.GetHoursForWeek(employee.TimesheetStart.AddDays(-14), LiveTransaction.TimesheetPostingTypes.Historical);
+                            HoursLastWeek = employee.GetHoursForWeek(employee.TimesheetStart.AddDays(-7), LiveTransaction.TimesheetPostingTypes.Live);
+                            HoursWeekBefore = employee.GetHoursForWeek(employee.TimesheetStart.AddDays(-14), LiveTransaction.TimesheetPostingTypes.Live);
                         }
                         else
                         {

@@ -384,7 +384,7 @@ namespace TallyProCommon.Models {
                 return false;
             }
 
-            fenmeVex.cslDataTransaction Trans = new fenmeVex.cslDataTransaction(dc);
+            cslDataTransaction Trans = new cslDataTransaction(dc);
             Trans.Start(ref Errors);
 
             if ((Errors)) {
@@ -559,7 +559,7 @@ namespace TallyProCommon.Models {
                 bool Errors = false;
                 bool NewYear = false;
                 byte NewPeriodYear = 0, NewPeriodNumber = 0;
-                fenmeVex.cslDataTransaction Trans = new fenmeVex.cslDataTransaction(dc);
+                cslDataTransaction Trans = new cslDataTransaction(dc);
 
                 Trans.Start(ref Errors);
                 if (Errors) {
@@ -699,12 +699,12 @@ namespace TallyProCommon.Models {
         }
 
         public bool CreateNewYear_Server(int CurrentYear) {
-            fenmeVex.cslDataTransaction Trans = null;
+            cslDataTransaction Trans = null;
 
             return CreateNewYear_Server(CurrentYear, ref Trans);
         }
 
-        public bool CreateNewYear_Server(int CurrentYear, ref fenmeVex.cslDataTransaction Trans) {
+        public bool CreateNewYear_Server(int CurrentYear, ref cslDataTransaction Trans) {
             string SQL = "";
             bool Errors = false;
             bool ExternalTrans = true;
@@ -775,7 +775,7 @@ namespace TallyProCommon.Models {
             return true;
         }
 
-        public bool InsertNewYear(byte YearNumber, string Description, DateTime FromDate, DateTime ToDate, byte MaximumPeriods, bool IsLocked, fenmeVex.cslDataTransaction Trans) {
+        public bool InsertNewYear(byte YearNumber, string Description, DateTime FromDate, DateTime ToDate, byte MaximumPeriods, bool IsLocked, cslDataTransaction Trans) {
             bool Errors = false;
 
             string SQL = "INSERT INTO Years (csl_Company, PYear, Description, FromDate, ToDate, MaxPeriods, Locked)" + "VALUES (" + dc.CompanyNumber + ", " + YearNumber.ToString() + ", " + CslData.MakeStr(Description) + ", " + CslData.MakeDateTime(FromDate) + ", " + CslData.MakeDateTime(ToDate) + ", " + MaximumPeriods.ToString() + ", " + CslData.MakeBool(IsLocked) + ")";
@@ -784,7 +784,7 @@ namespace TallyProCommon.Models {
             return !Errors;
         }
 
-        public bool InsertNewPeriod(byte YearNumber, byte PeriodNumber, string Description, DateTime FromDate, DateTime ToDate, bool IsLocked, fenmeVex.cslDataTransaction Trans) {
+        public bool InsertNewPeriod(byte YearNumber, byte PeriodNumber, string Description, DateTime FromDate, DateTime ToDate, bool IsLocked, cslDataTransaction Trans) {
             bool Errors = false;
 
             // Period IDs run across the whole company, each taking the highest ID plus one, not
@@ -1744,10 +1744,10 @@ namespace TallyProCommon.Models {
         }
 
         private bool UpdateLedger(byte Year, byte Period, string Source, string Ledger, string Code, string Title, decimal Value1, decimal Value2) {
-            return UpdateLedger(Year, Period, Source, Ledger, Code, Title, Value1, Value2, (fenmeVex.cslDataTransaction)null);
+            return UpdateLedger(Year, Period, Source, Ledger, Code, Title, Value1, Value2, (cslDataTransaction)null);
         }
 
-        private bool UpdateLedger(byte Year, byte Period, string Source, string Ledger, string Code, string Title, decimal Value1, decimal Value2, fenmeVex.cslDataTransaction Trans) {
+        private bool UpdateLedger(byte Year, byte Period, string Source, string Ledger, string Code, string Title, decimal Value1, decimal Value2, cslDataTransaction Trans) {
             // Index 0 is never used. Values[1] to Values[8] map directly onto the PeriodValues
             // columns Value1 to Value8.
             decimal[] Values = new decimal[9];

@@ -15,7 +15,7 @@ namespace TallyProCommon.Services
         /// The web app asks the web service and the desktop app runs the stored procedure; any
         /// other origin gets null. dc must be supplied for the desktop path or it throws.
         /// </summary>
-        public string[] GetClientsWithSamePostCode(string clientCode, fenmeVex.cslData dc = null)
+        public string[] GetClientsWithSamePostCode(string clientCode, cslData dc = null)
         {
             if (_calledFrom == fenmeVex.cslEnum.CallOriginEnum.WebApp)
             {

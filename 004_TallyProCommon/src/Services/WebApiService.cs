@@ -7,7 +7,7 @@ using System.Text;
 using System.Threading.Tasks;
 using TallyProCore.DataObjects;
 using Tools;
-using static fenmeVex.cslApplication;
+using static fenmeVex.talvilixApplication;
 
 namespace TallyProCommon.Services
 {

@@ -9,7 +9,7 @@ namespace TallyProCommon.TpServer {
         /// for this operation.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetCompanyConfig_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetCompanyConfig_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetCompanyConfig_External(out bool errors) {
             object[] results = this.Invoke("GetCompanyConfig_External", new object[0]);
             // This operation sends no arguments, so errors is declared out rather than ref. Its
@@ -51,7 +51,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetOverrides_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetOverrides_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetOverrides_External(ref bool errors) {
             // errors is a ref parameter, so its current value goes out in the request and is then
             // replaced by the server's value at index 1. Callers should not expect the value they
@@ -85,7 +85,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetEmployee", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetEmployee", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetEmployee(short employeeNumber, ref bool errors) {
             // Arguments must follow the order of the wrapped request elements. Changing the order
             // sends values under the wrong element names.
@@ -119,7 +119,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetPostingManagers_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPostingManagers_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetPostingManagers_External(short employeeNumber, ref bool errors) {
             // The DataSet returned at index 0 may be null if the server sends none, so test it
             // before reading tables.
@@ -151,7 +151,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetPostingManagers", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPostingManagers", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetPostingManagers(string employeeInst, ref bool errors) {
             // This looks up the same kind of data as GetPostingManagers_External, but the employee
             // is identified by an instance string instead of a number.
@@ -183,7 +183,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetExpensePostingManagers", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetExpensePostingManagers", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetExpensePostingManagers(string employeeInst, ref bool errors) {
             // This is keyed by an instance string, while GetExpensePostingManagers_External takes
             // an employee number instead.
@@ -215,7 +215,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetExpensePostingManagers_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetExpensePostingManagers_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetExpensePostingManagers_External(short employeeNumber, ref bool errors) {
             object[] results = this.Invoke("GetExpensePostingManagers_External", new object[] {
                         employeeNumber,
@@ -245,7 +245,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetEmployeesUserCanImpersonate_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetEmployeesUserCanImpersonate_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetEmployeesUserCanImpersonate_External(ref bool errors) {
             // No employee is passed here. The server decides which user is meant, presumably from
             // the SOAP header.
@@ -275,7 +275,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetEmployeeMergeData", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetEmployeeMergeData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetEmployeeMergeData(string employeeInst, ref bool errors) {
             // The reply's DataSet is at index 0 and the updated errors flag is at index 1.
             object[] results = this.Invoke("GetEmployeeMergeData", new object[] {
@@ -306,7 +306,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/GetEmployeeByUserNumber", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetEmployeeByUserNumber", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetEmployeeByUserNumber(short userNumber, ref bool errors) {
             // This takes a user number, not an employee number, so the two must not be swapped
             // even though both are shorts.
@@ -338,7 +338,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/SaveWeeklyTimesheet", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveWeeklyTimesheet(string employeeInst, System.Data.DataSet postings) {
             // This reply has no output parameters, so the only element is the bool at index 0. A
             // SOAP fault surfaces as an exception from Invoke and is not returned as false, so
@@ -372,7 +372,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/SaveWeeklyTimesheet_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveWeeklyTimesheet_External(short employeeNumber, System.Data.DataTable postings) {
             // The postings are sent as a bare DataTable instead of a DataSet. Serialising a
             // DataTable requires a non-empty TableName, so an unnamed table fails before anything
@@ -404,7 +404,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/ValidateMoveToWeeklyTimesheetReview", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ValidateMoveToWeeklyTimesheetReview", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ValidateMoveToWeeklyTimesheetReview(string employeeInst, ref string validationErrors, ref bool errors) {
             // validationErrors is both sent and read back. Whatever the caller passes in goes out
             // in the request, and the reply replaces it. A null input is sent as an absent or nil
@@ -446,7 +446,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/HasWeeklyTimesheetData", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/HasWeeklyTimesheetData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool HasWeeklyTimesheetData(string employeeInst) {
             // There is a single input and a single bool reply. An exception means the check did
             // not run, which is not the same as false.
@@ -476,7 +476,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/ReviewWeeklyTimesheet", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ReviewWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable ReviewWeeklyTimesheet(string employeeInst, bool apportion, ref bool hasApportionment, ref bool errors) {
             object[] results = this.Invoke("ReviewWeeklyTimesheet", new object[] {
                         employeeInst,
@@ -516,7 +516,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tallypro.example/ReviewWeeklyTimesheet_External", RequestNamespace="http://tallypro.example/", ResponseNamespace="http://tallypro.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ReviewWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable ReviewWeeklyTimesheet_External(short employeeNo, bool apportion) {
             // Unlike ReviewWeeklyTimesheet, this form returns no errors flag or apportionment
             // flag. Failures show up only as exceptions from Invoke.

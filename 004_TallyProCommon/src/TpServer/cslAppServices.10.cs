@@ -22,7 +22,7 @@ namespace TallyProCommon.TpServer {
         /// operation.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetCompany", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetCompany", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetCompany(ref bool errors) {
             // The name string must match this method's own name, because Invoke looks up the
             // serialization mapping by it. Renaming the method without changing the string breaks
@@ -66,7 +66,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClientForJob", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClientForJob", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetClientForJob(string jobCode, ref bool errors) {
             object[] results = this.Invoke("GetClientForJob", new object[] {
                         jobCode,
@@ -102,7 +102,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetYears", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetYears", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetYears(string tpCompanyInst) {
             object[] results = this.Invoke("GetYears", new object[] {
                         tpCompanyInst});
@@ -129,7 +129,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/RunQUARIZOStaffUtilisationReport", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RunQUARIZOStaffUtilisationReport", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RunQUARIZOStaffUtilisationReport(System.DateTime runDate, ref string errorList) {
             object[] results = this.Invoke("RunQUARIZOStaffUtilisationReport", new object[] {
                         runDate,
@@ -165,7 +165,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetPeriodsForYear", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPeriodsForYear", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetPeriodsForYear(string tpCompanyInst, byte yearToGet, bool unlockedOnly) {
             object[] results = this.Invoke("GetPeriodsForYear", new object[] {
                         tpCompanyInst,
@@ -196,7 +196,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ClearPeriodsForYear", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ClearPeriodsForYear", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ClearPeriodsForYear(string tpCompanyInst, byte yearToClear) {
             object[] results = this.Invoke("ClearPeriodsForYear", new object[] {
                         tpCompanyInst,
@@ -229,7 +229,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetNextJobCode", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetNextJobCode", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetNextJobCode(string tpCompanyInst, ref bool errors) {
             object[] results = this.Invoke("GetNextJobCode", new object[] {
                         tpCompanyInst,
@@ -259,7 +259,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetTotalBalances", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetTotalBalances", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool GetTotalBalances(string tpCompanyInst, ref decimal hours, ref decimal cost, ref decimal billing, ref decimal writeOffs, System.DateTime fromDate, System.DateTime toDate) {
             object[] results = this.Invoke("GetTotalBalances", new object[] {
                         tpCompanyInst,
@@ -311,7 +311,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/MergeObjects", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/MergeObjects", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool MergeObjects(string tpCompanyInst, byte mergeType, string fromCode, string toCode) {
             object[] results = this.Invoke("MergeObjects", new object[] {
                         tpCompanyInst,
@@ -344,7 +344,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ConsolidateAllCosts", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ConsolidateAllCosts", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ConsolidateAllCosts(string tpCompanyInst, string costMemo, string billingMemo, string writeOffMemo, System.DateTime fromDate, System.DateTime toDate) {
             object[] results = this.Invoke("ConsolidateAllCosts", new object[] {
                         tpCompanyInst,
@@ -381,7 +381,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/AddUserAndEmployee", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AddUserAndEmployee", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool AddUserAndEmployee(string tpCompanyInst, string userCode, string firstName, string lastName, string initials, string password, byte accessLevel, string emailAddress, string department, string lastTimesheet, decimal minimumHours, short postingDelegate, short postingManager, decimal[] rates, bool lineManager, string employer, int dataFilterId, string category, bool useHashing, string companyCode, decimal costRate, string payrollNumber, System.DateTime startDate) {
             object[] results = this.Invoke("AddUserAndEmployee", new object[] {
                         tpCompanyInst,
@@ -457,7 +457,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClients", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClients", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetClients(string tpCompanyInst, ref bool errors, bool showDormant, bool myClients, bool withLiveJobs) {
             object[] results = this.Invoke("GetClients", new object[] {
                         tpCompanyInst,
@@ -497,7 +497,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClientsListing_External", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClientsListing_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetClientsListing_External(bool myClients, out bool errors) {
             object[] results = this.Invoke("GetClientsListing_External", new object[] {
                         myClients});
@@ -529,7 +529,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClientsListing_External_B", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClientsListing_External_B", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetClientsListing_External_B(bool myClients, int employee, out bool errors) {
             object[] results = this.Invoke("GetClientsListing_External_B", new object[] {
                         myClients,
@@ -563,7 +563,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClientsMainCodeLookup_External", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClientsMainCodeLookup_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetClientsMainCodeLookup_External(bool myClients, out bool errors) {
             object[] results = this.Invoke("GetClientsMainCodeLookup_External", new object[] {
                         myClients});
@@ -591,7 +591,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetJobsMainCodeLookup_External_B", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetJobsMainCodeLookup_External_B", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetJobsMainCodeLookup_External_B(bool myJobs, out bool errors) {
             object[] results = this.Invoke("GetJobsMainCodeLookup_External_B", new object[] {
                         myJobs});

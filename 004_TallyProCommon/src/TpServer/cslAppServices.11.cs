@@ -12,7 +12,7 @@ namespace TallyProCommon.TpServer {
         /// member must exist on this partial class, or the proxy fails when the type is first used.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetWorkTypes_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetWorkTypes_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetWorkTypes_External(short employeeNumber, ref bool errors) {
             // Invoke finds the method's SOAP metadata by this name string, so the string must
             // match the method name exactly. The order of the array must match the order of the
@@ -75,7 +75,7 @@ namespace TallyProCommon.TpServer {
         /// except GetCompanyConfig.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetDefaultCodes", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetDefaultCodes", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetDefaultCodes(string tpCompanyInst, ref bool errors) {
             // The name string and the argument order must stay in step with this method's name and
             // signature.
@@ -112,7 +112,7 @@ namespace TallyProCommon.TpServer {
         /// operation.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetDefaultCodes_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetDefaultCodes_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetDefaultCodes_External(ref bool errors) {
             // Sends a one-element array, so the server's errors flag is still the second element
             // of the results.
@@ -145,7 +145,7 @@ namespace TallyProCommon.TpServer {
         /// This operation is scoped by employee number, unlike GetDefaultCodes_External.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetDefaultCodes_External_Api", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetDefaultCodes_External_Api", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetDefaultCodes_External_Api(short employeeNumber, ref bool errors) {
             // The employee number must come before errors to match the method's parameter order.
             object[] results = this.Invoke("GetDefaultCodes_External_Api", new object[] {
@@ -180,7 +180,7 @@ namespace TallyProCommon.TpServer {
         /// sent.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetSubCodeWorkTypeFilterMappings_External_Api", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetSubCodeWorkTypeFilterMappings_External_Api", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetSubCodeWorkTypeFilterMappings_External_Api(ref bool errors) {
             // Invoke resolves the method by this name string, so renaming the method without
             // updating the string breaks the call.
@@ -213,7 +213,7 @@ namespace TallyProCommon.TpServer {
         /// Employees are requested per company instance, sent as the tpCompanyInst string.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetEmployees", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetEmployees", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetEmployees(string tpCompanyInst, ref bool errors) {
             // A null tpCompanyInst is passed to the serializer as it is. No check is made on the
             // client side.
@@ -249,7 +249,7 @@ namespace TallyProCommon.TpServer {
         /// through the second result slot.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetUsers", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetUsers", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetUsers(string tpCompanyInst, ref bool errors) {
             object[] results = this.Invoke("GetUsers", new object[] {
                         tpCompanyInst,
@@ -282,7 +282,7 @@ namespace TallyProCommon.TpServer {
         /// Invoice paragraphs are requested per company instance.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetInvoiceParagraphs", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetInvoiceParagraphs", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetInvoiceParagraphs(string tpCompanyInst, ref bool errors) {
             object[] results = this.Invoke("GetInvoiceParagraphs", new object[] {
                         tpCompanyInst,
@@ -316,7 +316,7 @@ namespace TallyProCommon.TpServer {
         /// element order must all agree.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetLiveTransactions", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetLiveTransactions", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetLiveTransactions(string tpCompanyInst, string mainCode, short employee, System.DateTime fromDate, System.DateTime toDate, byte consolidated, ref bool errors) {
             // The DateTime values are serialized as they are, so their Kind affects how the server
             // receives them. The byte consolidated goes out as a number, not as a boolean.
@@ -369,7 +369,7 @@ namespace TallyProCommon.TpServer {
         /// besides the arguments they send.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetPastPostings_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPastPostings_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetPastPostings_External(short employee, byte source, System.DateTime fromDate, System.DateTime toDate, ref bool errors) {
             // Employee, source and the date range are sent in signature order before errors.
             object[] results = this.Invoke("GetPastPostings_External", new object[] {
@@ -410,7 +410,7 @@ namespace TallyProCommon.TpServer {
         /// A single start date selects the timesheets. No end date is sent.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetPastTimesheets_Mobile", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPastTimesheets_Mobile", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetPastTimesheets_Mobile(short employee, System.DateTime timesheetStart, ref bool errors) {
             // Sends employee, timesheetStart and then errors, matching the signature order.
             object[] results = this.Invoke("GetPastTimesheets_Mobile", new object[] {
@@ -446,7 +446,7 @@ namespace TallyProCommon.TpServer {
         /// Transactions are selected by company instance and invoice number, both sent as strings.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetAllocatedTransactions", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetAllocatedTransactions", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetAllocatedTransactions(string tpCompanyInst, string invoiceNumber, ref bool errors) {
             // A null invoiceNumber is sent as it stands. No client-side check is made.
             object[] results = this.Invoke("GetAllocatedTransactions", new object[] {
@@ -483,7 +483,7 @@ namespace TallyProCommon.TpServer {
         /// no company instance.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetExpenseTypes", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetExpenseTypes", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetExpenseTypes(string tpCompanyInst, ref bool errors) {
             object[] results = this.Invoke("GetExpenseTypes", new object[] {
                         tpCompanyInst,
@@ -517,7 +517,7 @@ namespace TallyProCommon.TpServer {
         /// the server's value.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetExpenseTypes_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetExpenseTypes_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetExpenseTypes_External(out bool errors) {
             // An empty argument array matches a method with only an out parameter. Errors still
             // comes back as results[1].
@@ -553,7 +553,7 @@ namespace TallyProCommon.TpServer {
         /// This is the only operation in the class without the SoapHeaderAttribute, so
         /// "cslSoapHeaderValue" is not sent with it.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetCompanyConfig", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetCompanyConfig", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetCompanyConfig(string programCode, short companyNumber, ref bool errors) {
             // Returns a string, not a data set, so index 0 is cast to string below.
             object[] results = this.Invoke("GetCompanyConfig", new object[] {
@@ -591,7 +591,7 @@ namespace TallyProCommon.TpServer {
         /// cast to DataTable.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/GetCompanyConfigAsDataTable_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetCompanyConfigAsDataTable_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable GetCompanyConfigAsDataTable_External(out bool errors) {
             // Sends no arguments. Errors is an out parameter and is read from results[1].
             object[] results = this.Invoke("GetCompanyConfigAsDataTable_External", new object[0]);

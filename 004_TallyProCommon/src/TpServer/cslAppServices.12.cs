@@ -53,7 +53,7 @@ namespace TallyProCommon.TpServer
         /// that member before calling.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/a", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/a", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet a(string a1, ref bool a2) {
             // Send the arguments in the same order as the method's parameters. Invoke matches them
             // to the parameter list of the method that is named here.
@@ -97,7 +97,7 @@ namespace TallyProCommon.TpServer
         /// renaming b1 or b2 changes what is sent.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/b", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/b", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet b(string[] b1, ref bool b2) {
             // b1 is sent as an array element. index 0 of the result is the DataSet and index 1 is
             // the updated b2.
@@ -136,7 +136,7 @@ namespace TallyProCommon.TpServer
         /// Single string in, single flag out. results holds one element.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/c", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/c", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool c(string c1) {
             object[] results = this.Invoke("c", new object[] {
                         c1});
@@ -168,7 +168,7 @@ namespace TallyProCommon.TpServer
         /// a parameter name here changes the request.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/LogError", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/LogError", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool LogError(string ErrorDate, string CompanyCode, string UserCode, string ExceptionMsg, string AdditionalInfo) {
             // The five values go out in declared order. Only the boolean return comes back.
             object[] results = this.Invoke("LogError", new object[] {
@@ -211,7 +211,7 @@ namespace TallyProCommon.TpServer
         /// Two values come back by reference besides the return: d4 at index 1 and d5 at index 2.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/d", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/d", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool d(string d1, string d2, string d3, ref int d4, ref object d5) {
             // d4 and d5 are sent too, because they are ref rather than out. The server receives
             // their current values.
@@ -259,7 +259,7 @@ namespace TallyProCommon.TpServer
         /// Return value at index 0 is untyped object. e2 is updated from index 1.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/e", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/e", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public object e(string e1, ref bool e2) {
             object[] results = this.Invoke("e", new object[] {
                         e1,
@@ -293,7 +293,7 @@ namespace TallyProCommon.TpServer
         /// Array argument with a boolean result.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/f", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/f", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool f(string[] f1) {
             object[] results = this.Invoke("f", new object[] {
                         f1});
@@ -323,7 +323,7 @@ namespace TallyProCommon.TpServer
         /// g2 goes out and comes back. index 0 is the call's result and index 1 is the new g2.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/g", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/g", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool g(string g1, ref bool g2) {
             object[] results = this.Invoke("g", new object[] {
                         g1,
@@ -356,7 +356,7 @@ namespace TallyProCommon.TpServer
         /// h4 is out, not ref. It is left out of the request and only read back from the response.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/h", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/h", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool h(string h1, string h2, string h3, out bool h4) {
             // Only three arguments are sent, because out parameters are never serialized into the
             // request.
@@ -398,7 +398,7 @@ namespace TallyProCommon.TpServer
         /// length, or none at all.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/i", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/i", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool i(string[] i1, string i2, string i3, ref int[] i4, ref object i5) {
             object[] results = this.Invoke("i", new object[] {
                         i1,
@@ -444,7 +444,7 @@ namespace TallyProCommon.TpServer
         /// here.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/Authenticate", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/Authenticate", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string Authenticate(string CompanyCode, string UserCode, string Password, bool IsMultiCompany, int LoginSource) {
             // The argument order must match the parameter list. LoginSource is an int whose values
             // the server defines.
@@ -485,7 +485,7 @@ namespace TallyProCommon.TpServer
         /// as Authenticate.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/AuthenticateWithLogging", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AuthenticateWithLogging", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string AuthenticateWithLogging(string CompanyCode, string UserCode, string Password, bool IsMultiCompany, int LoginSource, string platform, string dotFrameworkVersion, string clientUniqueId, string clientUserProfile) {
             // Nine body elements are sent. The client detail strings pass through unchanged.
             object[] results = this.Invoke("AuthenticateWithLogging", new object[] {
@@ -532,7 +532,7 @@ namespace TallyProCommon.TpServer
         /// Same as AuthenticateWithLogging with appVersion added as the last element.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/AuthenticateWithLoggingIncludingAppVersion", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AuthenticateWithLoggingIncludingAppVersion", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string AuthenticateWithLoggingIncludingAppVersion(string CompanyCode, string UserCode, string Password, bool IsMultiCompany, int LoginSource, string platform, string dotFrameworkVersion, string clientUniqueId, string clientUserProfile, string appVersion) {
             object[] results = this.Invoke("AuthenticateWithLoggingIncludingAppVersion", new object[] {
                         CompanyCode,
@@ -581,7 +581,7 @@ namespace TallyProCommon.TpServer
         /// are the XML element names, so they must stay as the server expects.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/AuthenticateWithLogging2", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AuthenticateWithLogging2", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string AuthenticateWithLogging2(string companyCode, string userCode, string password, bool isMultiCompany, int loginSource, string platform, string dotFrameworkVersion, string clientUniqueId, string clientUserProfile, string appVersion, string webServiceUrl, bool ignoreMultipleSessionCheck) {
             // Twelve arguments in declared order. A mismatch in count or order against the
             // parameter list makes Invoke fail.
@@ -636,7 +636,7 @@ namespace TallyProCommon.TpServer
         /// Authenticate.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/CheckForExistingSession", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/CheckForExistingSession", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool CheckForExistingSession(string CompanyCode, string UserCode, string Password, bool IsMultiCompany, string MachineMacAddress, int NoOfProcessRunning) {
             object[] results = this.Invoke("CheckForExistingSession", new object[] {
                         CompanyCode,
@@ -676,7 +676,7 @@ namespace TallyProCommon.TpServer
         /// Called before sign-in. It takes no arguments, but the SOAP header is still attached.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/PreAuthenticateConfig", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PreAuthenticateConfig", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string PreAuthenticateConfig()
         {
             // An empty argument array matches the empty parameter list.
@@ -717,7 +717,7 @@ namespace TallyProCommon.TpServer
         /// serializer from the response body.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/AuthenticateAsLoginResponseObject", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AuthenticateAsLoginResponseObject", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public cslLoginResponse AuthenticateAsLoginResponseObject(string CompanyCode, string UserCode, string Password, bool IsMultiCompany, int LoginSource, string Platform, string DotNetVersion, string ClientUniqueId, string ClientUserProfile, string AppVersion, string WebServiceUrl) {
             object[] results = this.Invoke("AuthenticateAsLoginResponseObject", new object[] {
                         CompanyCode,

@@ -11,7 +11,7 @@ namespace TallyProCommon.TpServer {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4161.0")]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.ComponentModel.DesignerCategoryAttribute("code")]
-    [System.Web.Services.WebServiceBindingAttribute(Name="cslAppServicesSoap", Namespace="http://appservices.example/")]
+    [System.Web.Services.WebServiceBindingAttribute(Name="cslAppServicesSoap", Namespace="http://cysarel.co.uk/")]
     [System.Xml.Serialization.XmlIncludeAttribute(typeof(cslBoBase))]
     [System.Xml.Serialization.XmlIncludeAttribute(typeof(object[]))]
     public partial class cslAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
@@ -24,7 +24,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeDepartmentStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeDepartmentStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeDepartmentStatus(string departmentInst, byte departmentStatus) {
             object[] results = this.Invoke("ChangeDepartmentStatus", new object[] {
                         departmentInst,
@@ -53,7 +53,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ValidatePostingBlockouts_WeeklyTimesheet", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ValidatePostingBlockouts_WeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string[] ValidatePostingBlockouts_WeeklyTimesheet(short employeeNumber, ref bool errors) {
             object[] results = this.Invoke("ValidatePostingBlockouts_WeeklyTimesheet", new object[] {
                         employeeNumber,
@@ -83,7 +83,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ValidatePostingBlockouts_AdhocTimesheet", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ValidatePostingBlockouts_AdhocTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string[] ValidatePostingBlockouts_AdhocTimesheet(short employeeNumber, ref bool errors) {
             object[] results = this.Invoke("ValidatePostingBlockouts_AdhocTimesheet", new object[] {
                         employeeNumber,
@@ -113,7 +113,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeExpenseClaimStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeExpenseClaimStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeExpenseClaimStatus(byte currentStatus, byte newStatus, int entryID) {
             object[] results = this.Invoke("ChangeExpenseClaimStatus", new object[] {
                         currentStatus,
@@ -144,7 +144,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetLiveTransaction", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetLiveTransaction", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetLiveTransaction(string id, ref bool errors) {
             object[] results = this.Invoke("GetLiveTransaction", new object[] {
                         id,
@@ -174,7 +174,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/NegateTransaction", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/NegateTransaction", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool NegateTransaction(string[] transactionIDs, int employee, int period) {
             object[] results = this.Invoke("NegateTransaction", new object[] {
                         transactionIDs,
@@ -205,7 +205,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetWeeklyTimePostings", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetWeeklyTimePostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable GetWeeklyTimePostings(int employee, System.DateTime firstDateOfWeek) {
             object[] results = this.Invoke("GetWeeklyTimePostings", new object[] {
                         employee,
@@ -234,7 +234,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SaveWeeklyTimePostings", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveWeeklyTimePostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveWeeklyTimePostings(int employee, string[] transactions) {
             object[] results = this.Invoke("SaveWeeklyTimePostings", new object[] {
                         employee,
@@ -263,7 +263,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/TransferWeeklyTimePostings", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/TransferWeeklyTimePostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool TransferWeeklyTimePostings(int employee, System.DateTime startDate, string[] transactions) {
             object[] results = this.Invoke("TransferWeeklyTimePostings", new object[] {
                         employee,
@@ -294,7 +294,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/PostPreviewInvoice", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PostPreviewInvoice", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool PostPreviewInvoice(bool vatOnly, bool proforma, byte invoiceType, byte periodNumber, System.DateTime invoiceDate, string salesCode, string salesName, string address1, string address2, string address3, string postTown, string county, string postcode, string country, string costCode, string orderReference, string paymentTerms, string invoiceMemo, int documentId, string invoiceContact, decimal invoiceNet, string invoiceTaxCode, decimal invoiceTax1, decimal invoiceTax2, decimal writeOff, string defaultNominal, string invoicingMemo, string consolidatedCostMemo, string consolidatedBillingMemo, string consolidatedWriteOffMemo, System.Data.DataTable invoiceLines, string allocatedItems, ref int batchNumber, ref string invoiceNumber) {
             object[] results = this.Invoke("PostPreviewInvoice", new object[] {
                         vatOnly,
@@ -389,7 +389,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/PostInvoice2", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PostInvoice2", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool PostInvoice2(bool vatOnly, bool proforma, byte invoiceType, byte periodNumber, System.DateTime invoiceDate, string salesCode, string salesName, string address1, string address2, string address3, string postTown, string county, string postcode, string country, string costCode, string orderReference, string paymentTerms, string invoiceMemo, int documentId, string invoiceContact, decimal invoiceNet, string invoiceTaxCode, decimal invoiceTax1, decimal invoiceTax2, decimal writeOff, string defaultNominal, string invoicingMemo, string consolidatedCostMemo, string consolidatedBillingMemo, string consolidatedWriteOffMemo, System.Data.DataTable invoiceLines, string allocatedItems, ref int batchNumber, ref string invoiceNumber) {
             object[] results = this.Invoke("PostInvoice2", new object[] {
                         vatOnly,
@@ -484,7 +484,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/PostInvoice3", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PostInvoice3", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool PostInvoice3(bool vatOnly, bool proforma, byte invoiceType, byte periodNumber, System.DateTime invoiceDate, string salesCode, string salesName, string address1, string address2, string address3, string postTown, string county, string postcode, string country, string costCode, string orderReference, string paymentTerms, string invoiceMemo, int documentId, string invoiceContact, decimal invoiceNet, string invoiceTaxCode, decimal invoiceTax1, decimal invoiceTax2, decimal writeOff, string defaultNominal, string invoicingMemo, string consolidatedCostMemo, string consolidatedBillingMemo, string consolidatedWriteOffMemo, System.Data.DataTable invoiceLines, string allocatedItems, bool draft, int existingDraftId, int allocationOption, out int batchNumber, out string invoiceNumber) {
             object[] results = this.Invoke("PostInvoice3", new object[] {
                         vatOnly,

@@ -15,7 +15,7 @@ namespace TallyProCommon.TpServer {
         /// member must keep exactly this name and be set before a call for the header to go out.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/UserCodeExists", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/UserCodeExists", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string UserCodeExists(string userCode, int ignoreKey) {
             // The string must equal this method's name, because the client finds the SOAP binding
             // for the call by that name, so renaming the method alone breaks the call. The array
@@ -66,7 +66,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/MarkToDoListItemAsDone", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/MarkToDoListItemAsDone", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool MarkToDoListItemAsDone(string noteId) {
             object[] results = this.Invoke("MarkToDoListItemAsDone", new object[] {
                         noteId});
@@ -93,7 +93,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GetPostingSource", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetPostingSource", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public TallyProCommon.TpServer.TransSourceEnum GetPostingSource(string transactionId, ref bool errors) {
             // The caller's current value of errors is also written into the request, because a ref
             // parameter travels both ways.
@@ -134,7 +134,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GetTransactionSource", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetTransactionSource", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetTransactionSource(string transactionId, ref bool errors) {
             object[] results = this.Invoke("GetTransactionSource", new object[] {
                         transactionId,
@@ -170,7 +170,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GetMobileLoginExtras", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetMobileLoginExtras", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public TallyProCommon.TpServer.LoginExtras GetMobileLoginExtras() {
             // An operation without parameters still passes an empty array, and the request carries
             // only the wrapper element.
@@ -197,7 +197,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GetMobileMyDetails", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetMobileMyDetails", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public TallyProCommon.TpServer.MyDetails GetMobileMyDetails(short employeeNumber) {
             // employeeNumber is a short, so only values from -32768 to 32767 can be sent.
             object[] results = this.Invoke("GetMobileMyDetails", new object[] {
@@ -225,7 +225,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GetReport", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetReport", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetReport(string reportInst, int reportKey, ref bool errors) {
             // errors is sent with its current value as well as read back.
             object[] results = this.Invoke("GetReport", new object[] {
@@ -264,7 +264,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/SaveReport", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveReport", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveReport(string reportInst, string reportType, int reportKey, string saveType, byte reportAccessLevel, int reportDataFilter, string reportName, string reportDefinition) {
             // reportAccessLevel is a byte, so only 0 to 255 can be sent. Four string values sit in
             // this list, and reordering any of them compiles but sends each to the wrong element.
@@ -307,7 +307,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/CreateNewYear", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/CreateNewYear", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool CreateNewYear(string AccountingInst, int CurrentYear) {
             object[] results = this.Invoke("CreateNewYear", new object[] {
                         AccountingInst,
@@ -336,7 +336,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/PostAccounting", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PostAccounting", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool PostAccounting(string AccountingInst, byte Year, byte Period, string Source, short UserNumber, string SalesControl, string PurchaseControl, string TaxControl, string[] BankCodes, System.Data.DataTable dtBatch, ref string PostingErrors) {
             // Year and Period are bytes here, limited to 0 to 255, while Remittance and
             // PerformPeriodEnd take them as int. A value such as 300 fits those but not this call.
@@ -394,7 +394,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/Remittance", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/Remittance", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool Remittance(string AccountingInst, int Year, int Period, int Batch, int Post, short UserNumber, string BankControl, string PurchaseControl, string TaxControl, System.DateTime PaymentDate, string BankCode, string SupplierCode, int ChequeNumber, bool Process) {
             // The fourteen values are positional, and several share a type: Year, Period, Batch,
             // Post and ChequeNumber are all int. A swap between them compiles and is only caught,
@@ -450,7 +450,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/PerformPeriodEnd", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PerformPeriodEnd", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool PerformPeriodEnd(string AccountingInst, int Year, int Period, bool IsInLastPeriod, bool LockCurrentPeriod, string NominalPL, bool MoveBudgets) {
             // Three bool arguments are interleaved with int and string values. Swapping two of the
             // bools compiles but changes what the server is asked to do.
@@ -491,7 +491,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/GenerateExpenseClaimReport", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GenerateExpenseClaimReport", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool GenerateExpenseClaimReport(int exportID, bool sendSummaryEmails, ref string errorDetails) {
             object[] results = this.Invoke("GenerateExpenseClaimReport", new object[] {
                         exportID,
@@ -529,7 +529,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/ProcessExpenseClaims", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ProcessExpenseClaims", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ProcessExpenseClaims(ref string errorDetails) {
             object[] results = this.Invoke("ProcessExpenseClaims", new object[] {
                         errorDetails});
@@ -563,7 +563,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/ImportWelnetixData", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ImportWelnetixData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ImportWelnetixData([System.Xml.Serialization.XmlElementAttribute(DataType="base64Binary")] byte[] excelFileData) {
             object[] results = this.Invoke("ImportWelnetixData", new object[] {
                         excelFileData});
@@ -590,7 +590,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://ledgerservice.example/QUARIZOEmployeeAudit_LogSingle", RequestNamespace="http://ledgerservice.example/", ResponseNamespace="http://ledgerservice.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_LogSingle", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool QUARIZOEmployeeAudit_LogSingle(TallyProCommon.TpServer.AssociatedEmployeeData employee, string changeCause) {
             // employee is written through XmlSerializer, so only its public readable and writable
             // members reach the server.

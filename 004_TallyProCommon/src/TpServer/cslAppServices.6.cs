@@ -8,7 +8,7 @@ namespace TallyProCommon.TpServer {
     public partial class cslAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_LogMultiple", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_LogMultiple", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool QUARIZOEmployeeAudit_LogMultiple(AssociatedEmployeeData[] employees, string changeCause) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_LogMultiple", new object[] {
                         employees,
@@ -37,7 +37,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_GetEmployeeData", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeeData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData QUARIZOEmployeeAudit_GetEmployeeData(int employeeNumber) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_GetEmployeeData", new object[] {
                         employeeNumber});
@@ -64,7 +64,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_GetEmployeesForRate", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeesForRate", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForRate(int rateId) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_GetEmployeesForRate", new object[] {
                         rateId});
@@ -91,7 +91,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_GetEmployeesForJobFamily", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeesForJobFamily", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForJobFamily(int jobFamilyId) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_GetEmployeesForJobFamily", new object[] {
                         jobFamilyId});
@@ -118,7 +118,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_GetEmployeesForDepartment", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeesForDepartment", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForDepartment(string depCode) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_GetEmployeesForDepartment", new object[] {
                         depCode});
@@ -145,7 +145,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/QUARIZOEmployeeAudit_GetEmployeesForJobRole", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeesForJobRole", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForJobRole(int jobRoleId) {
             object[] results = this.Invoke("QUARIZOEmployeeAudit_GetEmployeesForJobRole", new object[] {
                         jobRoleId});
@@ -172,7 +172,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/ValidateMoveToAdhocReview", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ValidateMoveToAdhocReview", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ValidateMoveToAdhocReview(string employeeInst, byte source, ref string validationErrors, ref bool errors, bool journal) {
             object[] results = this.Invoke("ValidateMoveToAdhocReview", new object[] {
                         employeeInst,
@@ -209,7 +209,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/HasAdHocPostingsData", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/HasAdHocPostingsData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool HasAdHocPostingsData(string employeeInst, string source) {
             object[] results = this.Invoke("HasAdHocPostingsData", new object[] {
                         employeeInst,
@@ -238,7 +238,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/SubmitAdhocPostings", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitAdhocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitAdhocPostings(string employeeInst, byte source, bool referToPostingAuthority, short postingAuthority, ref string validationErrors, ref string postingErrors, bool journal, string[] entryIDs) {
             object[] results = this.Invoke("SubmitAdhocPostings", new object[] {
                         employeeInst,
@@ -281,7 +281,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/SubmitAdhocPostings_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitAdhocPostings_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitAdhocPostings_External(short employeeNumber, byte source, bool referToPostingAuthority, short postingAuthority, ref System.Data.DataTable validationErrors) {
             object[] results = this.Invoke("SubmitAdhocPostings_External", new object[] {
                         employeeNumber,
@@ -317,7 +317,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/SubmitAdhocPostings_External_B", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitAdhocPostings_External_B", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitAdhocPostings_External_B(short employeeNumber, byte source, bool referToPostingAuthority, short postingAuthority, ref string[] validationErrors, string[] entryIDs) {
             object[] results = this.Invoke("SubmitAdhocPostings_External_B", new object[] {
                         employeeNumber,
@@ -355,7 +355,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/RejectAdhocPostings", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RejectAdhocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RejectAdhocPostings(string employeeInst, byte source, string reason, string[] entryIDs) {
             object[] results = this.Invoke("RejectAdhocPostings", new object[] {
                         employeeInst,
@@ -388,7 +388,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/RejectAdHocPostings_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RejectAdHocPostings_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RejectAdHocPostings_External(short employeeNumber, byte source, string reason, string[] entryIDs) {
             object[] results = this.Invoke("RejectAdHocPostings_External", new object[] {
                         employeeNumber,
@@ -421,7 +421,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/AddFavourite_External", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AddFavourite_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool AddFavourite_External(short employeeNumber, string mainCode) {
             object[] results = this.Invoke("AddFavourite_External", new object[] {
                         employeeNumber,
@@ -450,7 +450,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://services.example/AddFavourite", RequestNamespace="http://services.example/", ResponseNamespace="http://services.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/AddFavourite", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool AddFavourite(string employeeInst, string mainCode) {
             object[] results = this.Invoke("AddFavourite", new object[] {
                         employeeInst,

@@ -50,7 +50,7 @@ namespace TallyProCommon.TpServer
 		/// operation. The member has to be set before the call if the server expects it.
 		/// </summary>
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/SetStopwatchToToday", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SetStopwatchToToday", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool SetStopwatchToToday(string employeeInst)
 		{
 			// The blocking Invoke raises the server fault as an exception. The asynchronous form
@@ -94,7 +94,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/PopulateWeeklyTimesheet", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PopulateWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool PopulateWeeklyTimesheet(string employeeInst, byte dataSource, byte numberOfWeeks, bool includeMemos, string tpCompanyInst)
 		{
 			// dataSource, numberOfWeeks and includeMemos are sent as given, with no range check on
@@ -140,7 +140,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/PopulateWeeklyTimesheet_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/PopulateWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool PopulateWeeklyTimesheet_External(short employeeNumber, byte dataSource, byte numberOfWeeks)
 		{
 			// This variant identifies the employee by a short number rather than by employeeInst.
@@ -181,7 +181,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/ChangeEmployeeStatus", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeEmployeeStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool ChangeEmployeeStatus(string employeeInst, byte newStatus)
 		{
 			// newStatus travels as a single byte. The meaning of each value is decided by the
@@ -219,7 +219,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/UpdateLastTimesheetDate", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/UpdateLastTimesheetDate", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool UpdateLastTimesheetDate(string employeeInst, System.DateTime newLastTimesheetDate, bool copyExisting)
 		{
 			// newLastTimesheetDate is serialized with its Kind as XML dateTime, so a Local or Utc
@@ -259,7 +259,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/UpdateLastTimesheetDate_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/UpdateLastTimesheetDate_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool UpdateLastTimesheetDate_External(short employeeNumber, System.DateTime newLastTimesheetDate, bool copyExisting)
 		{
 			// This is the employee-number form of UpdateLastTimesheetDate. The same date
@@ -298,7 +298,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetWeeklyTimesheet", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataSet GetWeeklyTimesheet(string employeeInst, ref bool errors)
 		{
 			// errors is sent in the request as well as read back, so the value going in is part of
@@ -346,7 +346,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetWeeklyTimesheet_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataSet GetWeeklyTimesheet_External(short employeeNumber, ref bool errors)
 		{
 			object[] results = this.Invoke("GetWeeklyTimesheet_External", new object[] {
@@ -384,7 +384,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetAdhocPostings", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetAdhocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataSet GetAdhocPostings(string employeeInst, byte source, ref bool errors)
 		{
 			// Order is employeeInst, source, errors, matching the server's parameter order.
@@ -424,7 +424,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetAdhocPostings_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetAdhocPostings_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataSet GetAdhocPostings_External(short employeeNumber, byte source, ref bool errors)
 		{
 			// The same layout as GetAdhocPostings, keyed by employee number instead of
@@ -464,7 +464,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetExpenseTypeRules_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetExpenseTypeRules_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataTable GetExpenseTypeRules_External(out bool errors)
 		{
 			// The request carries no parameters. errors is out-only, so it is filled solely from
@@ -502,7 +502,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/GetUserByCode_External", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetUserByCode_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public System.Data.DataSet GetUserByCode_External(string companyCode, string userCode, ref bool errors)
 		{
 			// companyCode and userCode are passed through as they are. Lookup rules such as case
@@ -543,7 +543,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/SaveUserAdHocPostings", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveUserAdHocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool SaveUserAdHocPostings(string userInst, byte source, System.Data.DataSet postings)
 		{
 			// The whole DataSet is serialized into the request. Large change sets make the message
@@ -584,7 +584,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/ValidateUserMoveToAdhocReview", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ValidateUserMoveToAdhocReview", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool ValidateUserMoveToAdhocReview(string userInst, byte source, ref string validationErrors, ref bool errors, bool journal)
 		{
 			// validationErrors and errors go out with the request and are overwritten from the
@@ -637,7 +637,7 @@ namespace TallyProCommon.TpServer
 		}
 
 		[System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://vendor.example/SubmitUserAdhocPostings", RequestNamespace="http://vendor.example/", ResponseNamespace="http://vendor.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitUserAdhocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
 		public bool SubmitUserAdhocPostings(string userInst, byte source, ref string validationErrors, ref string postingErrors)
 		{
 			// validationErrors and postingErrors are both sent and both replaced from the

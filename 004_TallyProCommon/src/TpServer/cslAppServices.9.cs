@@ -11,7 +11,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetIfClientHasJobs", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetIfClientHasJobs", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool GetIfClientHasJobs(string clientInst, ref bool errors) {
             // Invoke sends the values positionally, so this array must keep the wire order of the
             // service parameters. Reordering it makes the server bind clientInst and errors to the
@@ -69,7 +69,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetIfClientHasLiveJobs", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetIfClientHasLiveJobs", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool GetIfClientHasLiveJobs(string clientInst, ref bool errors) {
             object[] results = this.Invoke("GetIfClientHasLiveJobs", new object[] {
                         clientInst,
@@ -102,7 +102,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetIfClientHasLiveOrDormantJobs", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetIfClientHasLiveOrDormantJobs", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool GetIfClientHasLiveOrDormantJobs(string clientInst, ref bool errors) {
             object[] results = this.Invoke("GetIfClientHasLiveOrDormantJobs", new object[] {
                         clientInst,
@@ -135,7 +135,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeClientStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeClientStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeClientStatus(string clientInst, byte newStatus, ref string validationErrors) {
             // The wire order is clientInst, newStatus, validationErrors. newStatus is a byte, so
             // callers must map any status value into the range 0 to 255 before calling. The
@@ -178,7 +178,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetClientWorkInProgress", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetClientWorkInProgress", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public decimal GetClientWorkInProgress(string clientInst, ref bool errors) {
             // The wire order is clientInst, then errors.
             object[] results = this.Invoke("GetClientWorkInProgress", new object[] {
@@ -216,7 +216,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/DeleteAssociatedClientData", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/DeleteAssociatedClientData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool DeleteAssociatedClientData(string clientInst) {
             // This operation has no ref parameter, so the results array carries only the return
             // value at index 0.
@@ -252,7 +252,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SaveClient", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveClient", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveClient(string clientInst) {
             // This has a single argument and a single result, as with DeleteAssociatedClientData.
             object[] results = this.Invoke("SaveClient", new object[] {
@@ -284,7 +284,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetContact", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetContact", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetContact(string number, ref bool errors) {
             // This sends the contact number together with the caller's current errors value.
             object[] results = this.Invoke("GetContact", new object[] {
@@ -321,7 +321,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetContactMergeData", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetContactMergeData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetContactMergeData(string contactInst, ref bool errors) {
             // Keyed by contactInst, unlike GetContact, which is keyed by number.
             object[] results = this.Invoke("GetContactMergeData", new object[] {
@@ -358,7 +358,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/IsJobApportionmentChild", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/IsJobApportionmentChild", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool IsJobApportionmentChild(string jobInst, ref bool errors) {
             // The wire order is jobInst, then errors. The same layout is used by every job query
             // below.
@@ -395,7 +395,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/IsJobApportionmentJob", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/IsJobApportionmentJob", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool IsJobApportionmentJob(string jobInst, ref bool errors) {
             // Same layout as IsJobApportionmentChild. Only the operation name differs, and it must
             // match the SoapDocumentMethod action exactly.
@@ -430,7 +430,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/JobHasTransactions", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/JobHasTransactions", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool JobHasTransactions(string jobInst, ref bool errors) {
             // The operation name string must equal the method name in the SoapDocumentMethod
             // attribute. Invoke uses it to find that metadata.
@@ -465,7 +465,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/JobHasTransactionsWeekly", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/JobHasTransactionsWeekly", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool JobHasTransactionsWeekly(string jobInst, ref bool errors) {
             // This is a separate server operation from JobHasTransactions, with the identical
             // argument layout.
@@ -500,7 +500,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetJob", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetJob", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetJob(string code, ref bool errors) {
             // This sends the job code together with the caller's current errors value.
             object[] results = this.Invoke("GetJob", new object[] {
@@ -536,7 +536,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetJobMergeData", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetJobMergeData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataSet GetJobMergeData(string jobInst, ref bool errors) {
             // Keyed by jobInst, unlike GetJob, which is keyed by code.
             object[] results = this.Invoke("GetJobMergeData", new object[] {
@@ -571,7 +571,7 @@ namespace TallyProCommon.TpServer {
 
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeJobStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeJobStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeJobStatus(string jobInst, byte newStatus, ref string validationErrors) {
             // The layout matches ChangeClientStatus: index 0 is the success flag and index 1 is
             // the validation text.
@@ -609,7 +609,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeJobStatus_ActivateDependencies", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeJobStatus_ActivateDependencies", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeJobStatus_ActivateDependencies(string jobInst, byte newStatus, byte activateDependencies, ref string validationErrors) {
             // Four arguments go out in this fixed order: jobInst, newStatus, activateDependencies,
             // validationErrors. Swapping the two byte arguments still compiles but sends each
@@ -652,7 +652,7 @@ namespace TallyProCommon.TpServer {
         
         /// <remarks/>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetWorkInProgress", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetWorkInProgress", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public decimal GetWorkInProgress(string jobInst, ref bool errors) {
             // This is the job-level counterpart of GetClientWorkInProgress. It is keyed by jobInst
             // and returns a decimal amount, with errors at index 1.

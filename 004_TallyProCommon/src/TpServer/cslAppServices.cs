@@ -466,7 +466,7 @@ namespace TallyProCommon.TpServer {
         /// C# parameter, so renaming jobLevelId changes the XML the server receives.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/QUARIZOEmployeeAudit_GetEmployeesForJobLevel", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/QUARIZOEmployeeAudit_GetEmployeesForJobLevel", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForJobLevel(int jobLevelId) {
             // Invoke finds this proxy method by the name given to read its SOAP attributes and
             // parameter list. The string must therefore stay identical to the C# method name, and
@@ -528,7 +528,7 @@ namespace TallyProCommon.TpServer {
         /// costDefaultStatus are the element names on the wire.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeCostDefaultStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeCostDefaultStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeCostDefaultStatus(string costDefaultInst, byte costDefaultStatus) {
             // Arguments go in declaration order. costDefaultStatus is a byte, so only 0 to 255 can
             // be sent; a wider value must be narrowed by the caller first.
@@ -573,7 +573,7 @@ namespace TallyProCommon.TpServer {
         /// stands.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SaveWorkType", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveWorkType", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveWorkType(string workTypeInst) {
             // The one-element array must match the single parameter of this method.
             object[] results = this.Invoke("SaveWorkType", new object[] {
@@ -613,7 +613,7 @@ namespace TallyProCommon.TpServer {
         /// either changes the message the server sees.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ChangeWorkTypeStatus", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ChangeWorkTypeStatus", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool ChangeWorkTypeStatus(string workTypeInst, byte workTypeStatus) {
             // Arguments must stay in declaration order; the status is a byte limited to 0 to 255.
             object[] results = this.Invoke("ChangeWorkTypeStatus", new object[] {
@@ -656,7 +656,7 @@ namespace TallyProCommon.TpServer {
         /// response carries a value back. Both code and errors are element names on the wire.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("cslSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetDepartmentData", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetDepartmentData", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public string GetDepartmentData(string code, ref bool errors) {
             // errors is sent as it stands, so whatever the caller put in it reaches the server.
             object[] results = this.Invoke("GetDepartmentData", new object[] {

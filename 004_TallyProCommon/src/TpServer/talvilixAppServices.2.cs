@@ -5,7 +5,7 @@ namespace TallyProCommon.TpServer {
     using System.ComponentModel;
     
     
-    public partial class talvilixAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
+    public partial class cslAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
         
         /// <summary>
         /// Starts the call and returns at once. The result arrives only through

@@ -6,7 +6,7 @@ namespace TallyProCommon.TpServer {
     using System.Data;
     
     
-    public partial class talvilixAppServices {
+    public partial class cslAppServices {
         
         /// <summary>
         /// This header attribute makes the proxy send the object in the talvilixSoapHeaderValue
@@ -14,7 +14,7 @@ namespace TallyProCommon.TpServer {
         /// GetUiStrings and the two registration calls, send no header.
         /// </summary>
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/ReviewWeeklyTimesheet_External_B", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/ReviewWeeklyTimesheet_External_B", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable ReviewWeeklyTimesheet_External_B(short employeeNo, bool apportion, ref bool hasApportionment) {
             // The server gets the current value of hasApportionment because the array holds it.
             // Invoke returns the method's return value at index 0, followed by each ref parameter
@@ -71,7 +71,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SubmitWeeklyTimesheet", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitWeeklyTimesheet(string employeeInst, bool referToPostingAuthority, short postingAuthority, ref string validationErrors, ref string postingErrors) {
             // Both ref strings are sent to the server with their current values before the call,
             // as well as being read back after it.
@@ -118,7 +118,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SubmitWeeklyTimesheet_External", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitWeeklyTimesheet_External(short employeeNumber, bool referToPostingAuthority, short postingAuthority, ref System.Data.DataTable validationErrors) {
             // employeeNumber is a short, so only values from -32768 to 32767 can be sent.
             object[] results = this.Invoke("SubmitWeeklyTimesheet_External", new object[] {
@@ -154,7 +154,7 @@ namespace TallyProCommon.TpServer {
             }
         }
         
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetUiStrings", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetUiStrings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Data.DataTable GetUiStrings() {
             // This call takes no parameters and sends no SOAP header, so it can run before any
             // header value is set.
@@ -183,7 +183,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SubmitWeeklyTimesheet_External_B", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SubmitWeeklyTimesheet_External_B", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SubmitWeeklyTimesheet_External_B(short employeeNumber, bool referToPostingAuthority, short postingAuthority, ref string[] validationErrors) {
             // The string array is serialized as it is, and the array object passed in is replaced
             // by the one in the response.
@@ -221,7 +221,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/RejectWeeklyTimesheet", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RejectWeeklyTimesheet", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RejectWeeklyTimesheet(string employeeInst, string reason) {
             // Only the boolean at index 0 comes back. There are no ref parameters to copy out.
             object[] results = this.Invoke("RejectWeeklyTimesheet", new object[] {
@@ -251,7 +251,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/RejectWeeklyTimesheet_External", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RejectWeeklyTimesheet_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RejectWeeklyTimesheet_External(short employeeNumber, string reason) {
             object[] results = this.Invoke("RejectWeeklyTimesheet_External", new object[] {
                         employeeNumber,
@@ -280,7 +280,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SaveAdHocPostings", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveAdHocPostings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveAdHocPostings(string employeeInst, byte source, System.Data.DataSet postings, int journal) {
             // The whole DataSet, including its schema, is serialized into the request. Large sets
             // make the message correspondingly large.
@@ -315,7 +315,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SaveAdHocPostings_External", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SaveAdHocPostings_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SaveAdHocPostings_External(short employeeNumber, byte source, System.Data.DataTable postings) {
             // Unlike SaveAdHocPostings, this form sends a single DataTable keyed by employee
             // number, with no journal value.
@@ -348,7 +348,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SendEmail", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SendEmail", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SendEmail(string fromAddress, string fromDisplayName, string[] toAddress, string[] ccAddress, string[] bccAddress, string subject, string body, byte priority, object[] attachmentData, string[] attachmentNames, string smtpServer, byte format) {
             // Every array, the body and the attachment bytes go in one SOAP message. Attachment
             // data is serialized as objects, so each element must be a type the XML serializer can
@@ -402,7 +402,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/GetLatestProgramUpdate", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/GetLatestProgramUpdate", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public System.Xml.XmlNode GetLatestProgramUpdate(string calledFrom, string versionCurrent, ref bool errors) {
             // errors is sent with its current value and overwritten from index 1 of the response.
             object[] results = this.Invoke("GetLatestProgramUpdate", new object[] {
@@ -437,7 +437,7 @@ namespace TallyProCommon.TpServer {
         }
         
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/HashAllPasswords", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/HashAllPasswords", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool HashAllPasswords() {
             // The call sends no arguments, and all the work is done on the server. Only the
             // success flag comes back.
@@ -467,7 +467,7 @@ namespace TallyProCommon.TpServer {
         /// This call carries no SoapHeader attribute, so it can run without the header other calls
         /// rely on.
         /// </summary>
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/RegisterInitalCompanyDetails", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RegisterInitalCompanyDetails", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RegisterInitalCompanyDetails(string ProgramCode, string UserType, string CompanyName, string UserFirstName, string UserLastName, string UserLoginCode, string UserPassword, string Email, string TelephoneNumber, string[] ReturnData) {
             // ReturnData is not a ref parameter, so it is only sent. Nothing from the response is
             // written back into it.
@@ -514,7 +514,7 @@ namespace TallyProCommon.TpServer {
             }
         }
 
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/RegisterInitialCompanyDetails2", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/RegisterInitialCompanyDetails2", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool RegisterInitialCompanyDetails2(string ProgramCode, string UserType, string CompanyName, string UserFirstName, string UserLastName, string UserLoginCode, string UserPassword, string Email, string TelephoneNumber, ref string NewCompanyNumber, ref string NewCompanyCode, ref string NewRegistrationNumber, ref string ReturnInfo) {
             // The four ref strings are sent with their current values. They are replaced from
             // indexes 1 to 4 of the response in the order NewCompanyNumber, NewCompanyCode,
@@ -578,7 +578,7 @@ namespace TallyProCommon.TpServer {
         }
 
         [System.Web.Services.Protocols.SoapHeaderAttribute("talvilixSoapHeaderValue")]
-        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://appservices.example/SetDocumentContent", RequestNamespace="http://appservices.example/", ResponseNamespace="http://appservices.example/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
+        [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cysarel.co.uk/SetDocumentContent", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
         public bool SetDocumentContent(int docId, string entity, [System.Xml.Serialization.XmlElementAttribute(DataType="base64Binary")] byte[] content, string contentField, string fileName, string fileNameField) {
             // docId is a 32-bit integer. contentField and fileNameField are sent as plain strings
             // next to the values they name.

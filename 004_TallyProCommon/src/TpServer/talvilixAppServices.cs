@@ -6,7 +6,7 @@ namespace TallyProCommon.TpServer {
     using System.Xml.Serialization;
 
 
-    public partial class talvilixAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
+    public partial class cslAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
 
         public void GetWorkInProgressAsync(string jobInst, bool errors, object userState) {
             if ((this.GetWorkInProgressOperationCompleted == null)) {

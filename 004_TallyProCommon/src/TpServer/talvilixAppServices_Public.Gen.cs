@@ -6,15 +6,9 @@ namespace TallyProCommon.TpServer {
     using System.Xml.Serialization;
     
     
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4161.0")]
-    [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.ComponentModel.DesignerCategoryAttribute("code")]
-    [System.Web.Services.WebServiceBindingAttribute(Name="talvilixAppServicesSoap", Namespace="http://cysarel.co.uk/")]
-    [System.Xml.Serialization.XmlIncludeAttribute(typeof(talvilixBoBase))]
-    [System.Xml.Serialization.XmlIncludeAttribute(typeof(object[]))]
-    public partial class talvilixAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
+    public partial class cslAppServices : System.Web.Services.Protocols.SoapHttpClientProtocol {
         
-        private talvilixSoapHeader talvilixSoapHeaderValueField;
+        private cslSoapHeader talvilixSoapHeaderValueField;
         
         private System.Threading.SendOrPostCallback QUARIZOEmployeeAudit_GetEmployeesForJobLevelOperationCompleted;
         
@@ -568,7 +562,7 @@ namespace TallyProCommon.TpServer {
         
         private bool useDefaultCredentialsSetExplicitly;
         
-        public talvilixAppServices() {
+        public cslAppServices() {
             this.Url = "http://localhost/TallyPro/22.1/Server/talvilixAppServices.asmx";
             if ((this.IsLocalFileSystemWebService(this.Url) == true)) {
                 this.UseDefaultCredentials = true;
@@ -579,7 +573,7 @@ namespace TallyProCommon.TpServer {
             }
         }
         
-        public talvilixSoapHeader talvilixSoapHeaderValue {
+        public cslSoapHeader talvilixSoapHeaderValue {
             get {
                 return this.talvilixSoapHeaderValueField;
             }

@@ -2,9 +2,9 @@ using System;
 
 namespace TallyProCommon.Classes.BusinessLogic
 {
-    public class ExpenseClaim : fenmeVex.cslBoBase
+    public class ExpenseClaim : cslBoBase
     {
-        public ExpenseClaim(fenmeVex.cslData dc) : base(dc) { }
+        public ExpenseClaim(cslData dc) : base(dc) { }
 
         /// <summary>
         /// entryID must be non-zero; the status values are sent to the procedure as bytes.

@@ -1,0 +1,20 @@
+// Joins the names this project's files spell under the other prefix (csl/talvilix) onto fenmeVex's one definition.
+global using cslAppVars = fenmeVex.talvilixAppVars;
+global using cslApplication = fenmeVex.talvilixApplication;
+global using cslBoBase = fenmeVex.talvilixBoBase;
+global using cslCompany = fenmeVex.talvilixCompany;
+global using cslData = fenmeVex.talvilixData;
+global using cslDataForm = fenmeVex.talvilixDataForm;
+global using cslDataFormControl = fenmeVex.talvilixDataFormControl;
+global using cslDataView = fenmeVex.talvilixDataView;
+global using cslDataViewColumn = fenmeVex.talvilixDataViewColumn;
+global using cslDocument = fenmeVex.talvilixDocument;
+global using cslErrorCollection = fenmeVex.talvilixErrorCollection;
+global using cslErrorMsg = fenmeVex.talvilixErrorMsg;
+global using cslGeneral = fenmeVex.talvilixGeneral;
+global using cslServerApp = fenmeVex.talvilixServerApp;
+global using cslUser = fenmeVex.talvilixUser;
+global using cslWsHelper = fenmeVex.talvilixWsHelper;
+global using talvilixEnum = fenmeVex.cslEnum;
+global using cslLogger = fenmeVex.cslLogger;
+global using StringExtensions = Tools.StringExtensions;
