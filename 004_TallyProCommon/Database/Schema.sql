@@ -718,7 +718,25 @@ CREATE TABLE [dbo].[TransactionsJournal] (
     [csl_Company] smallint NOT NULL,
     [EmployeeOrUser] int,
     [JournalID] int,
-    [UserPosting] nvarchar(255)
+    [UserPosting] nvarchar(255),
+    [ID] int,
+    [Source] nvarchar(255),
+    [tDate] datetime,
+    [MainCode] nvarchar(255),
+    [WorkType] nvarchar(255),
+    [SubCode] nvarchar(255),
+    [Memo] nvarchar(max),
+    [tValue] decimal(18, 2),
+    [tVATAmount] decimal(18, 2),
+    [tVATCode] nvarchar(255),
+    [tItemPrice] decimal(18, 2),
+    [Hours] decimal(18, 2),
+    [Category] nvarchar(255),
+    [tCostPrice] decimal(18, 2),
+    [IsBase] bit,
+    [Charge] decimal(18, 2),
+    [tBand] int,
+    [Period] int
 )
 GO
 CREATE TABLE [dbo].[TransactionsLive] (
@@ -795,6 +813,7 @@ CREATE TABLE [dbo].[TransactionsPosting] (
 )
 GO
 CREATE TABLE [dbo].[TransactionsStatusChangeLog] (
+    [ID] int IDENTITY(1, 1),
     [csl_Company] smallint NOT NULL,
     [EntryID] int,
     [StatusID] int,
@@ -893,7 +912,7 @@ CREATE TABLE [dbo].[TransactionsWeekly] (
 )
 GO
 CREATE TABLE [dbo].[TransactionsELVIFEN] (
-    [csl_Company] smallint NOT NULL,
+    [Date] datetime,
     [Hours_quantity] decimal(18, 2),
     [Employee_Number] int,
     [Customer_Code] nvarchar(255),
@@ -904,7 +923,7 @@ CREATE TABLE [dbo].[TransactionsELVIFEN] (
 )
 GO
 CREATE TABLE [dbo].[TransactionsPELSAFEN] (
-    [csl_Company] smallint NOT NULL,
+    [Company] nvarchar(255),
     [Calendar_Year] int,
     [Calendar_Month] int,
     [Submitter] nvarchar(255),
@@ -1005,6 +1024,35 @@ CREATE TABLE [dbo].[Years] (
 GO
 
 -- Views
+-- Tables only the procedures below read or write.
+CREATE TABLE [dbo].[QUARIZO_ExpenseClaimExports] (
+    [ID] int,
+    [ReportDate] datetime,
+    [ReportVersion] int,
+    [UserNumber] int
+)
+GO
+CREATE TABLE [dbo].[QUARIZO_ExpenseClaimExportData] (
+    [ExportID] int,
+    [csl_Company] smallint NOT NULL,
+    [EntryID] int
+)
+GO
+CREATE TABLE [dbo].[ExpenseTypeRates] (
+    [csl_Company] smallint NOT NULL,
+    [Code] nvarchar(255),
+    [EffectiveDate] datetime,
+    [Rate] decimal(18, 4)
+)
+GO
+CREATE TABLE [dbo].[csl_ReportViewOutputs] (
+    [csl_Company] smallint NOT NULL,
+    [UserNumber] int,
+    [ReportViewID] int,
+    [ReportOutputTypeID] int,
+    [Sequence] int
+)
+GO
 CREATE VIEW [dbo].[AdvancedEmployeeRates_V] AS
 SELECT NULL AS [Value],
     b.[Number],
@@ -1154,17 +1202,27 @@ SELECT b.[csl_Company]
 FROM [dbo].[QUARIZO_Employee_Audit] b
 GO
 CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExportData_EmployeeSummary_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[TransactionsLive] b
+SELECT d.[ExportID], d.[csl_Company], d.[EntryID], e.[PayrollNumber], e.[FirstName], e.[EMail] AS [Email],
+    l.[tMainCode] AS [ExpenseType], l.[tSubCode] AS [ExpenseSubType], l.[tValue1] AS [ClaimAmount],
+    (SELECT SUM(l2.[tValue1]) FROM [dbo].[QUARIZO_ExpenseClaimExportData] d2 JOIN [dbo].[TransactionsLive] l2 ON l2.[csl_Company] = d2.[csl_Company] AND l2.[EntryID] = d2.[EntryID]
+        WHERE d2.[ExportID] = d.[ExportID] AND l2.[csl_Company] = l.[csl_Company] AND l2.[tEmployee] = l.[tEmployee]) AS [ExportTotal],
+    DATEADD(day, -DAY(x.[ReportDate]), x.[ReportDate]) AS [PreviousMonthEnd]
+FROM [dbo].[QUARIZO_ExpenseClaimExportData] d
+JOIN [dbo].[QUARIZO_ExpenseClaimExports] x ON x.[ID] = d.[ExportID]
+JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = d.[csl_Company] AND l.[EntryID] = d.[EntryID]
+LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number] = l.[tEmployee]
 GO
 CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExports_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[TransactionsLive] b
+SELECT [ID], [ReportDate], [ReportVersion], [UserNumber]
+FROM [dbo].[QUARIZO_ExpenseClaimExports]
 GO
 CREATE VIEW [dbo].[QUARIZO_ValidateExpenseClaimExport_V] AS
-SELECT b.[csl_Company],
-    NULL AS [ValidationResult]
-FROM [dbo].[TransactionsLive] b
+SELECT s.[csl_Company], s.[EntryID],
+    CASE WHEN ISNULL(e.[PayrollNumber], N'') = N'' THEN N'The employee has no payroll number.' ELSE N'OK' END AS [ValidationResult]
+FROM [dbo].[TransStatuses_V] s
+JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = s.[csl_Company] AND l.[EntryID] = s.[EntryID]
+LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number] = l.[tEmployee]
+WHERE s.[StatusID] = 4
 GO
 CREATE VIEW [dbo].[SubCodeWorkTypeFilterMappings_LiveMapped_V] AS
 SELECT b.[csl_Company]
@@ -1204,8 +1262,10 @@ SELECT b.[csl_Company]
 FROM [dbo].[TransactionsLive] b
 GO
 CREATE VIEW [dbo].[TransStatuses_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[TransactionsStatuses] b
+SELECT l.[csl_Company], l.[EntryID], l.[StatusID], s.[Name] AS [Status]
+FROM [dbo].[TransactionsStatusChangeLog] l
+LEFT JOIN [dbo].[TransactionsStatuses] s ON s.[csl_Company] = l.[csl_Company] AND s.[ID] = l.[StatusID]
+WHERE l.[ID] = (SELECT MAX(x.[ID]) FROM [dbo].[TransactionsStatusChangeLog] x WHERE x.[csl_Company] = l.[csl_Company] AND x.[EntryID] = l.[EntryID])
 GO
 CREATE VIEW [dbo].[TransTemp_V] AS
 SELECT b.[ID],
@@ -1303,7 +1363,9 @@ END
 GO
 CREATE PROCEDURE [dbo].[IsLinkedUserValid] @Company int, @Employee int, @User int AS
 BEGIN
-    IF NOT EXISTS (SELECT * FROM [dbo].[csl_Users] WHERE [csl_Company] = @Company AND [Number] = @User)
+    IF ISNULL(@User, 0) = 0
+        SELECT N''
+    ELSE IF NOT EXISTS (SELECT * FROM [dbo].[csl_Users] WHERE [csl_Company] = @Company AND [Number] = @User)
         SELECT N'The user does not exist.'
     ELSE IF EXISTS (SELECT * FROM [dbo].[Employees] WHERE [csl_Company] = @Company AND [UserNumber] = @User AND [Number] <> @Employee)
         SELECT N'The user is already linked to another employee.'
@@ -1344,7 +1406,169 @@ END
 GO
 CREATE PROCEDURE [dbo].[ChangeExpenseClaimStatus] @Company int, @User int, @CurrentStatus int, @NewStatus int, @EntryID int AS
 BEGIN
-    UPDATE [dbo].[TransactionsLive] SET [tLevel1] = @NewStatus WHERE [csl_Company] = @Company AND [EntryID] = @EntryID AND ISNULL([tLevel1], 0) = @CurrentStatus
-    INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @EntryID, @NewStatus, @User)
+    IF ISNULL((SELECT [StatusID] FROM [dbo].[TransStatuses_V] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID), 0) = @CurrentStatus
+        INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @EntryID, @NewStatus, @User)
+END
+GO
+-- Negates posted transactions: the posting user's unsubmitted journal is replaced by one negated base row per
+-- transaction (JournalID = its tID) for the employee and the chosen period. @TransactionIDs is "tID,tID,...".
+CREATE PROCEDURE [dbo].[NegateTransaction] @Company int, @Employee int, @TransactionIDs nvarchar(max), @User int, @Period int AS
+BEGIN
+    DELETE FROM [dbo].[TransactionsJournal] WHERE [csl_Company] = @Company AND [UserPosting] = @User
+    DECLARE @Id int
+    SET @Id = ISNULL((SELECT MAX([ID]) FROM [dbo].[TransactionsJournal] WHERE [csl_Company] = @Company AND [EmployeeOrUser] = @Employee), 0)
+    INSERT INTO [dbo].[TransactionsJournal] ([csl_Company], [EmployeeOrUser], [ID], [UserPosting], [Source], [tDate], [MainCode], [WorkType], [SubCode], [Memo], [tValue], [Hours], [Charge], [Category], [JournalID], [IsBase], [Period])
+    SELECT l.[csl_Company], @Employee, @Id + (SELECT COUNT(*) FROM [dbo].[TransactionsLive] x WHERE x.[csl_Company] = @Company AND x.[tID] <= l.[tID] AND CHARINDEX(N',' + CAST(x.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0),
+        @User, l.[tSource], l.[tDate], l.[tMainCode], l.[tText2], l.[tSubCode], l.[tMemo], -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue1], 0), l.[tCategory], l.[tID], 1, @Period
+    FROM [dbo].[TransactionsLive] l
+    WHERE l.[csl_Company] = @Company AND CHARINDEX(N',' + CAST(l.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
+END
+GO
+-- Sends every approved expense claim entry (status 4) to a new export, marks them processed (status 5) and returns the export's ID.
+CREATE PROCEDURE [dbo].[ProcessExpenseClaims] @User int AS
+BEGIN
+    DECLARE @ExportID int
+    DECLARE @Today datetime
+    SET @ExportID = ISNULL((SELECT MAX([ID]) FROM [dbo].[QUARIZO_ExpenseClaimExports]), 0) + 1
+    SET @Today = CONVERT(date, GETDATE())
+    INSERT INTO [dbo].[QUARIZO_ExpenseClaimExports] ([ID], [ReportDate], [ReportVersion], [UserNumber])
+    VALUES (@ExportID, @Today, (SELECT COUNT(*) FROM [dbo].[QUARIZO_ExpenseClaimExports] WHERE [ReportDate] = @Today) + 1, @User)
+    INSERT INTO [dbo].[QUARIZO_ExpenseClaimExportData] ([ExportID], [csl_Company], [EntryID])
+    SELECT @ExportID, s.[csl_Company], s.[EntryID] FROM [dbo].[TransStatuses_V] s
+    WHERE s.[StatusID] = 4 AND EXISTS (SELECT * FROM [dbo].[TransactionsLive] l WHERE l.[csl_Company] = s.[csl_Company] AND l.[EntryID] = s.[EntryID])
+    INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber])
+    SELECT [csl_Company], [EntryID], 5, @User FROM [dbo].[QUARIZO_ExpenseClaimExportData] WHERE [ExportID] = @ExportID
+    SELECT @ExportID
+END
+GO
+CREATE PROCEDURE [dbo].[QUARIZO_ExpenseClaim_PayrollReport] @ExportID int AS
+BEGIN
+    SELECT e.[PayrollNumber], e.[FirstName], e.[LastName], SUM(l.[tValue1]) AS [Amount]
+    FROM [dbo].[QUARIZO_ExpenseClaimExportData] d
+    JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = d.[csl_Company] AND l.[EntryID] = d.[EntryID]
+    LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number] = l.[tEmployee]
+    WHERE d.[ExportID] = @ExportID
+    GROUP BY e.[PayrollNumber], e.[FirstName], e.[LastName]
+    ORDER BY e.[PayrollNumber]
+END
+GO
+CREATE PROCEDURE [dbo].[QUARIZO_ExpenseClaim_FinanceHeaderFile] @ExportID int AS
+BEGIN
+    SELECT x.[ID] AS [ExportID], x.[ReportDate], x.[ReportVersion],
+        (SELECT COUNT(*) FROM [dbo].[QUARIZO_ExpenseClaimExportData] d WHERE d.[ExportID] = x.[ID]) AS [Entries],
+        (SELECT ISNULL(SUM(l.[tValue1]), 0) FROM [dbo].[QUARIZO_ExpenseClaimExportData] d JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = d.[csl_Company] AND l.[EntryID] = d.[EntryID] WHERE d.[ExportID] = x.[ID]) AS [Total]
+    FROM [dbo].[QUARIZO_ExpenseClaimExports] x WHERE x.[ID] = @ExportID
+END
+GO
+CREATE PROCEDURE [dbo].[QUARIZO_ExpenseClaim_FinanceDetailFile] @ExportID int AS
+BEGIN
+    SELECT d.[EntryID], e.[PayrollNumber], l.[tMainCode] AS [ExpenseType], l.[tSubCode] AS [ExpenseSubType], l.[tNomCode] AS [NominalCode],
+        l.[tValue1] - ISNULL(l.[tVAT], 0) AS [NetAmount], ISNULL(l.[tVAT], 0) AS [ND_VATVAL1], l.[tDate] AS [ND_TAXDATE1], l.[tValue1] AS [GrossAmount]
+    FROM [dbo].[QUARIZO_ExpenseClaimExportData] d
+    JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = d.[csl_Company] AND l.[EntryID] = d.[EntryID]
+    LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number] = l.[tEmployee]
+    WHERE d.[ExportID] = @ExportID
+    ORDER BY e.[PayrollNumber], d.[EntryID]
+END
+GO
+-- The rate of an expense sub code in force on a date (NULL when none).
+CREATE PROCEDURE [dbo].[GetExpenseTypeRate] @Company int, @Code nvarchar(255), @Date datetime AS
+BEGIN
+    SELECT TOP 1 [Rate] FROM [dbo].[ExpenseTypeRates]
+    WHERE [csl_Company] = @Company AND [Code] = @Code AND [EffectiveDate] <= ISNULL(@Date, GETDATE())
+    ORDER BY [EffectiveDate] DESC
+END
+GO
+-- Splits an approved entry: it keeps @Gross1/@VAT1 and a new entry (ParentEntryID = @EntryID, status 4) takes @Gross2/@VAT2.
+-- Returns the new entry's EntryID.
+CREATE PROCEDURE [dbo].[SplitExpenseEntry] @Company int, @EntryID int, @Gross1 decimal(18, 2), @Gross2 decimal(18, 2), @VAT1 decimal(18, 2), @VAT2 decimal(18, 2), @User int AS
+BEGIN
+    IF NOT EXISTS (SELECT * FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID)
+        RETURN
+    DECLARE @NewEntryID int
+    SET @NewEntryID = dbo.NextTransactionEntryID()
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Gross2, [tValue5], [tText2], @VAT2, [tCostPrice], [tCategory], @NewEntryID, @EntryID
+    FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
+    UPDATE [dbo].[TransactionsLive] SET [tValue1] = @Gross1, [tVAT] = @VAT1 WHERE [csl_Company] = @Company AND [EntryID] = @EntryID
+    INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
+    SELECT @NewEntryID
+END
+GO
+-- Reverses a processed entry with a negated entry (ParentEntryID = @EntryID, status 4). Unless @ReverseOnly, a duplicate
+-- entry (ParentEntryID = @EntryID, status 4) is added too. Returns the duplicate's EntryID, or the reversal's with @ReverseOnly.
+-- ReverseExpenseEntry's step: a copy of the entry with its amounts times @Sign as a new entry (ParentEntryID = @EntryID, status 4).
+CREATE PROCEDURE [dbo].[CopyExpenseEntry] @Company int, @User int, @EntryID int, @Sign int, @NewEntryID int OUTPUT AS
+BEGIN
+    SET @NewEntryID = dbo.NextTransactionEntryID()
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue2], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Sign * [tValue1], @Sign * [tValue2], @Sign * [tValue5], [tText2], @Sign * [tVAT], @Sign * [tCostPrice], [tCategory], @NewEntryID, @EntryID
+    FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
+    INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
+END
+GO
+CREATE PROCEDURE [dbo].[ReverseExpenseEntry] @Company int, @User int, @EntryID int, @ReverseOnly bit AS
+BEGIN
+    IF NOT EXISTS (SELECT * FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID)
+        RETURN
+    DECLARE @NewEntryID int
+    DECLARE @Sign int
+    SET @Sign = -1
+    EXEC [dbo].[CopyExpenseEntry] @Company, @User, @EntryID, @Sign, @NewEntryID OUTPUT
+    IF @ReverseOnly = 0
+    BEGIN
+        SET @Sign = 1
+        EXEC [dbo].[CopyExpenseEntry] @Company, @User, @EntryID, @Sign, @NewEntryID OUTPUT
+    END
+    SELECT @NewEntryID
+END
+GO
+-- The job's cost centre code when that cost centre is inactive (status other than 0), else nothing.
+CREATE PROCEDURE [dbo].[CostLedger_GetCostCentreIfInactive] @Company int, @CostCentre nvarchar(255) AS
+BEGIN
+    SELECT TOP 1 [Code] FROM [dbo].[CostCentres] WHERE [csl_Company] = @Company AND [Code] = @CostCentre AND ISNULL([Status], 0) <> 0
+END
+GO
+-- The audit header's record ID and description for an app object's record.
+CREATE PROCEDURE [dbo].[sp_GetAuditData] @Company int, @AppObject nvarchar(255), @Code nvarchar(255), @RecordID nvarchar(20) OUTPUT, @RecordDesc nvarchar(200) OUTPUT AS
+BEGIN
+    SET @RecordID = @Code
+    SET @RecordDesc = @AppObject + N' ' + ISNULL(@Code, N'')
+END
+GO
+-- The report view outputs (dashboard charts) set up for a user, or for every user where UserNumber is NULL.
+CREATE PROCEDURE [dbo].[GetReportViewOutputs] @Company int, @User int AS
+BEGIN
+    SELECT [ReportViewID], [ReportOutputTypeID] FROM [dbo].[csl_ReportViewOutputs]
+    WHERE [csl_Company] = @Company AND ISNULL([UserNumber], @User) = @User
+    ORDER BY [Sequence]
+END
+GO
+CREATE PROCEDURE [dbo].[GetDocumentContent] @Company int, @ID int AS
+BEGIN
+    SELECT [DocumentContent] FROM [dbo].[Documents] WHERE [csl_Company] = @Company AND [ID] = @ID
+END
+GO
+-- Service desk imports: the staged rows become the importing user's unsubmitted timesheet postings (TransactionsTemp).
+CREATE PROCEDURE [dbo].[ELVIFEN_ImportServiceDeskData] @currUserID int, @currCompanyID int AS
+BEGIN
+    INSERT INTO [dbo].[TransactionsTemp] ([csl_Company], [EmployeeOrUser], [ID], [UserPosting], [Source], [MainCode], [SubCode], [WorkType], [tDate], [tValue], [Hours], [Memo], [Employee])
+    SELECT @currCompanyID, t.[Employee_Number],
+        ISNULL((SELECT MAX(x.[ID]) FROM [dbo].[TransactionsTemp] x WHERE x.[csl_Company] = @currCompanyID AND x.[EmployeeOrUser] = t.[Employee_Number]), 0)
+            + (SELECT COUNT(*) FROM [dbo].[TransactionsELVIFEN] y WHERE y.[Employee_Number] = t.[Employee_Number] AND y.[ImportFileRowIndex] <= t.[ImportFileRowIndex]),
+        @currUserID, N'TS', (SELECT TOP 1 p.[MainCode] FROM [dbo].[CostSpecifics] p WHERE p.[csl_Company] = @currCompanyID AND p.[Code] = t.[Project_Code]), t.[Project_Code], t.[Activity_Code], t.[Date], t.[Hours_quantity], t.[Hours_quantity], t.[Memo], t.[Employee_Number]
+    FROM [dbo].[TransactionsELVIFEN] t
+END
+GO
+CREATE PROCEDURE [dbo].[PELSAFEN_ImportServiceDeskData] AS
+BEGIN
+    INSERT INTO [dbo].[TransactionsTemp] ([csl_Company], [EmployeeOrUser], [ID], [UserPosting], [Source], [tDate], [tValue], [Hours], [Memo], [Employee])
+    SELECT e.[csl_Company], e.[Number],
+        ISNULL((SELECT MAX(x.[ID]) FROM [dbo].[TransactionsTemp] x WHERE x.[csl_Company] = e.[csl_Company] AND x.[EmployeeOrUser] = e.[Number]), 0)
+            + (SELECT COUNT(*) FROM [dbo].[TransactionsPELSAFEN] y WHERE y.[Payroll_ID] = t.[Payroll_ID] AND y.[Date] <= t.[Date]),
+        e.[UserNumber], N'TS', t.[Date], t.[Total_Time], t.[Total_Time], N'Service desk: ' + CAST(t.[Count_Total_Incidents] AS nvarchar(20)) + N' incidents', e.[Number]
+    FROM [dbo].[TransactionsPELSAFEN] t
+    JOIN [dbo].[csl_Companies] c ON c.[Code] = t.[Company] OR c.[Name] = t.[Company]
+    JOIN [dbo].[Employees] e ON e.[csl_Company] = c.[csl_Company] AND e.[PayrollNumber] = t.[Payroll_ID]
 END
 GO

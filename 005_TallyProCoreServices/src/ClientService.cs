@@ -28,7 +28,7 @@ namespace TallyProCore.Services
 
 	        // The code goes through Data.MakeTalvilixCode before it is placed in the SQL text,
 	        // while the company number is inlined as an integer.
-	        var sql = $"SELECT TOP 1 * FROM [dbo].[SalesLedger] WHERE [talvilix_Company] = {companyNumber} AND [Code] = {Data.MakeTalvilixCode(code)} ";
+	        var sql = $"SELECT TOP 1 * FROM [dbo].[SalesLedger] WHERE [csl_Company] = {companyNumber} AND [Code] = {Data.MakeTalvilixCode(code)} ";
 	        // TOP 1 means at most one row comes back; if several rows share the code, which one is
 	        // returned is not fixed by any ordering.
 	        return GetRecord<ClientObject>(sql, false);
@@ -38,7 +38,7 @@ namespace TallyProCore.Services
         {
 	        // Unlike GetClient, nothing here checks the company number or the client code before
 	        // they go into the SQL text.
-	        var sql = $"SELECT TOP 1 [Code] FROM [dbo].[CostLedger] WHERE [talvilix_Company] = {companyNumber} AND [SalesCode] = {Data.MakeTalvilixCode(clientCode)}";
+	        var sql = $"SELECT TOP 1 [Code] FROM [dbo].[CostLedger] WHERE [csl_Company] = {companyNumber} AND [SalesCode] = {Data.MakeTalvilixCode(clientCode)}";
 	        // True when at least one cost ledger row links to the client; errors reports a failed
 	        // query, so false alone does not mean no jobs.
 	        return GetExists(sql, out errors);

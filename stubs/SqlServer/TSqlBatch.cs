@@ -480,6 +480,7 @@ namespace SqlServer
                 scope.Types[p[0].Text] = type;
                 scope.Values[p[0].Text] = j < p.Count && p[j].Text == "=" ? Coerce(Evaluate(p.GetRange(j + 1, p.Count - j - 1).Where(x => !x.Is("OUTPUT") && !x.Is("OUT")).ToList(), caller), type) : DBNull.Value;
             }
+            var outputs = new Dictionary<string, string>();
             for (int i = 0; i < e.Args.Count; i++)
             {
                 var a = e.Args[i].Where(x => !x.Is("OUTPUT") && !x.Is("OUT")).ToList();
@@ -493,8 +494,15 @@ namespace SqlServer
                 if (name == null) throw new SqlServerException("Procedure or function " + e.Name + " has too many arguments specified.");
                 scope.Types.TryGetValue(name, out var type);
                 scope.Values[name] = a.Count == 1 && a[0].Is("DEFAULT") ? scope.Values[name] : Coerce(Evaluate(a, caller), type);
+                if (a.Count == 1 && a[0].Kind == TokenKind.Var && e.Args[i].Any(x => x.Is("OUTPUT") || x.Is("OUT"))) outputs[name] = a[0].Text;
             }
             RunText(body, scope);
+            // OUTPUT arguments take the parameter's final value back into the caller's variable.
+            foreach (var o in outputs)
+            {
+                caller.Types.TryGetValue(o.Value, out var type);
+                caller.Values[o.Value] = Coerce(scope.Values[o.Key], type);
+            }
         }
     }
 }

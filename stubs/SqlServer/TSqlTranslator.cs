@@ -39,7 +39,12 @@ namespace SqlServer
                 Token k = t[i];
                 Token next = i + 1 < t.Count ? t[i + 1] : null;
                 Token prev = i > 0 ? t[i - 1] : null;
-                // dbo. and [dbo]. prefixes
+                // dbo. and [dbo]. prefixes, with a database name before them ([TallyPro].[dbo].)
+                if ((k.Kind == TokenKind.Word || k.Kind == TokenKind.Quoted) && next != null && next.Kind == TokenKind.Dot && i + 3 < t.Count && t[i + 2].Name.Equals("dbo", StringComparison.OrdinalIgnoreCase) && t[i + 3].Kind == TokenKind.Dot)
+                {
+                    i += 3;
+                    continue;
+                }
                 if ((k.Kind == TokenKind.Word || k.Kind == TokenKind.Quoted) && k.Name.Equals("dbo", StringComparison.OrdinalIgnoreCase) && next != null && next.Kind == TokenKind.Dot)
                 {
                     i++;
@@ -77,7 +82,9 @@ namespace SqlServer
                         Sep(sb).Append('"').Append(k.Name.Replace("\"", "\"\"")).Append('"');
                         continue;
                     case TokenKind.String:
-                        Sep(sb).Append(NormaliseDateLiteral(k.Text));
+                        // 'True' and 'False' go into bit columns (and compare with them) as 1 and 0, as SQL Server converts them.
+                        if (k.Text.Equals("'True'", StringComparison.OrdinalIgnoreCase) || k.Text.Equals("'False'", StringComparison.OrdinalIgnoreCase)) Sep(sb).Append(k.Text.Length == 6 ? "1" : "0");
+                        else Sep(sb).Append(NormaliseDateLiteral(k.Text));
                         continue;
                     case TokenKind.Op:
                         if (k.Text == "+" && ((prev != null && IsText(t, i - 1)) || (next != null && next.Kind == TokenKind.String)))
@@ -94,6 +101,7 @@ namespace SqlServer
                 // words
                 string w = k.Text.ToUpperInvariant();
                 bool call = next != null && next.Kind == TokenKind.Open && (prev == null || prev.Kind != TokenKind.Dot);
+                if (w == "TRUNCATE" && next != null && next.Is("TABLE")) { Sep(sb).Append("DELETE FROM"); i++; continue; }
                 if (w == "INFORMATION_SCHEMA" && next != null && next.Kind == TokenKind.Dot && i + 2 < t.Count)
                 {
                     Sep(sb).Append("INFORMATION_SCHEMA_").Append(t[i + 2].Name.ToUpperInvariant());

@@ -12,16 +12,21 @@ namespace TallyPro.Tests
         readonly string _file = Path.Combine(Path.GetTempPath(), "tallypro-sqltest-" + Guid.NewGuid().ToString("N") + ".db");
         readonly SqlServerConnection _cn;
 
-        public SqlServerStandInTests() : this(null) { }
-
-        SqlServerStandInTests(string dir, [System.Runtime.CompilerServices.CallerFilePath] string source = "")
+        public SqlServerStandInTests()
         {
-            foreach (var start in new[] { AppDomain.CurrentDomain.BaseDirectory, Path.GetDirectoryName(source) })
-                for (dir = start; dir != null && !File.Exists(Path.Combine(dir, "004_TallyProCommon", "Database", "Schema.sql")); dir = Path.GetDirectoryName(dir)) { }
-            string db = Path.Combine(dir, "004_TallyProCommon", "Database");
-            SqlServerFactory.CreateDatabase(_file, File.ReadAllText(Path.Combine(db, "Schema.sql")), File.ReadAllText(Path.Combine(db, "Seed.sql")));
+            CreateDatabase(_file);
             _cn = new SqlServerConnection("Data Source=" + _file);
             _cn.Open();
+        }
+
+        /// <summary>Creates a fresh database at file from 004_TallyProCommon/Database's Schema.sql and Seed.sql.</summary>
+        internal static void CreateDatabase(string file, [System.Runtime.CompilerServices.CallerFilePath] string source = "")
+        {
+            string dir = null;
+            foreach (var start in new[] { AppDomain.CurrentDomain.BaseDirectory, Path.GetDirectoryName(source) })
+                for (dir = dir ?? start; dir != null && !File.Exists(Path.Combine(dir, "004_TallyProCommon", "Database", "Schema.sql")); dir = Path.GetDirectoryName(dir)) { }
+            string db = Path.Combine(dir, "004_TallyProCommon", "Database");
+            SqlServerFactory.CreateDatabase(file, File.ReadAllText(Path.Combine(db, "Schema.sql")), File.ReadAllText(Path.Combine(db, "Seed.sql")));
         }
 
         public void Dispose()
@@ -78,6 +83,11 @@ namespace TallyPro.Tests
             Scalar(upsert);
             Assert.Equal(21m, Convert.ToDecimal(Scalar("SELECT [Value1] FROM [dbo].[PeriodValues] WHERE [csl_Company] = 1 AND [Code] = 'j1'")));
             Assert.Equal(30L, Convert.ToInt64(Scalar("SELECT TOP 1 DATEDIFF(day, FromDate, ToDate) FROM Periods WHERE csl_Company = 1 AND Description + ' x' = 'Jan 24 x'")));
+            // 'True' into and against a bit column, as TpCompany.cs reads locked periods.
+            Scalar("UPDATE Periods SET Locked = 'True' WHERE csl_Company = 1 AND ID = 1");
+            Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM Periods WHERE csl_Company = 1 AND Locked = 'True' ")));
+            // OUTPUT arguments, as the audit log calls sp_GetAuditData.
+            Assert.Equal("ACME##Clients ACME", Scalar("DECLARE @RecordID nvarchar(20) DECLARE @RecordDesc nvarchar(200) EXEC [dbo].[sp_GetAuditData] 1, 'Clients', 'ACME', @RecordID OUTPUT, @RecordDesc OUTPUT SELECT @RecordID + '##' + @RecordDesc"));
             // EXEC of a schema procedure with inlined arguments, as Employee.cs calls it.
             Scalar("INSERT INTO [dbo].[Employees] ([csl_Company], [Number], [FirstName], [LastName], [UserNumber]) VALUES (1, 1, N'Ann', N'Lee', 1)");
             Assert.Equal("", Scalar("EXEC [dbo].[IsLinkedUserValid] 1, 1, 1"));

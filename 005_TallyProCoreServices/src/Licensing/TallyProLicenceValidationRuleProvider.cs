@@ -16,15 +16,15 @@ namespace TallyProCore.Services.Licensing
         }
 
         /// <summary>
-        /// One counter per user type: "U" counts rows in talvilix_Users and "E" counts employees,
+        /// One counter per user type: "U" counts rows in csl_Users and "E" counts employees,
         /// both for the given company only.
         /// </summary>
         public override UserTypeObjectCounterCollection GetLicenceValidationObjectCountRules(int companyNumber)
         {
             var list = new List<UserTypeObjectCounter>
             {
-                new UserTypeObjectCounter("U", $@"SELECT COUNT(*) FROM [talvilix_Users] WHERE [talvilix_Company] = {companyNumber}", _connection, _errorLogger),
-                new UserTypeObjectCounter("E", $@"SELECT COUNT(*) FROM [Employees] WHERE [talvilix_Company] = {companyNumber}", _connection, _errorLogger)
+                new UserTypeObjectCounter("U", $@"SELECT COUNT(*) FROM [csl_Users] WHERE [csl_Company] = {companyNumber}", _connection, _errorLogger),
+                new UserTypeObjectCounter("E", $@"SELECT COUNT(*) FROM [Employees] WHERE [csl_Company] = {companyNumber}", _connection, _errorLogger)
             };
 
             // The collection takes an array of the counter interface, so the list is copied into
