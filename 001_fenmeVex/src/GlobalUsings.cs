@@ -1,9 +1,9 @@
 // Joins the names this project's files spell under the other prefix (csl/talvilix) onto the one definition.
-global using talvilixEnum = fenmeVex.cslEnum;
 global using cslToolbar = fenmeVex.talvilixToolbar;
 global using cslToolbarItem = fenmeVex.talvilixToolbarItem;
 global using talvilixToolbarItemCollection = fenmeVex.cslToolbarItemCollection;
 global using talvilixNavigationLinkCollection = fenmeVex.cslNavigationLinkCollection;
+global using cslNavigationLink = fenmeVex.talvilixNavigationLink;
 global using cslNavigationGroup = fenmeVex.talvilixNavigationGroup;
 global using cslDataView = fenmeVex.talvilixDataView;
 global using cslCloneableObject = fenmeVex.talvilixCloneableObject;
@@ -21,9 +21,5 @@ global using cslData = fenmeVex.talvilixData;
 global using cslErrorCollection = fenmeVex.talvilixErrorCollection;
 global using cslApplication = fenmeVex.talvilixApplication;
 global using cslMenu = fenmeVex.talvilixMenu;
-global using cslMenuItemBase = fenmeVex.talvilixMenuItemBase;
 global using CodeLib = fenmeVex;
 global using WebServices = fenmeVex;
-global using cslAppVars = fenmeVex.talvilixAppVars;
-global using cslGeneral = fenmeVex.talvilixGeneral;
-global using cslWsHelper = fenmeVex.talvilixWsHelper;

@@ -67,6 +67,12 @@ namespace fenmeVex
             Close();
         }
 
+        public void Commit()
+        {
+            bool errors = false;
+            Commit(ref errors);
+        }
+
         public void RollBack()
         {
             try

@@ -5,8 +5,10 @@ using fenmeVex.Abstractions.Services;
 
 namespace fenmeVex
 {
-    public static class talvilixAppVars
+    public class talvilixAppVars
     {
+        protected talvilixAppVars() { }
+
         public static talvilixApplication ThisApp { get; set; }
 
         public static talvilixEnum.CallOriginEnum CalledFrom { get; set; } = talvilixEnum.CallOriginEnum.FromClient;

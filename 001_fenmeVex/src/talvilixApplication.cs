@@ -529,6 +529,17 @@ namespace fenmeVex
         }
 
         /// <summary>
+        /// Lays out the password control of a user form: it must be entered on a new user unless the company sets random passwords.
+        /// </summary>
+        public static void BuildDataFormWithPassword(talvilixDataForm dataForm)
+        {
+            talvilixDataFormControl control = dataForm.GetControl("Password");
+            if (control == null) return;
+            talvilixCompany company = talvilixAppVars.ThisApp?.CurrentUser?.Company;
+            control.IsRequired = dataForm.IsAddNew && (company == null || !company.PasswordRegExRandomReset);
+        }
+
+        /// <summary>
         /// Checks the password control of a user form: required for a new user unless the company sets random passwords,
         /// and it must fit the company's password rule.
         /// </summary>

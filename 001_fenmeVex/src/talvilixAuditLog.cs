@@ -54,8 +54,8 @@ namespace fenmeVex
             // EventLogID is left unchanged.
             if (talvilixAppVars.ThisApp.CurrentUser.LogEvents)
             {
-                string SQLInsert = "INSERT INTO talvilix_EventLog " +
-                "(talvilix_Company, ID, UserNumber, Description, Timestamp, StartingPoint) VALUES (" +
+                string SQLInsert = "INSERT INTO csl_EventLog " +
+                "(csl_Company, ID, UserNumber, Description, Timestamp, StartingPoint) VALUES (" +
                 talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + ", {NextNumber}, " +
                 talvilixAppVars.ThisApp.CurrentUser.UserNumber + ", '" + EscapeSql(Description) + "', " + ts;
                 // Zero or a negative value is stored as NULL.
@@ -67,7 +67,7 @@ namespace fenmeVex
                 {
                     SQLInsert = SQLInsert + ", NULL)";
                 }
-                talvilixWsHelper.ExecuteInsertStatement(SQLInsert, "ID", "talvilix_EventLog", ref EventLogID);
+                talvilixWsHelper.ExecuteInsertStatement(SQLInsert, "ID", "csl_EventLog", ref EventLogID);
             }
         }
 
@@ -142,8 +142,8 @@ namespace fenmeVex
             }
 
             // Insert new header record
-            string sql = string.Format("INSERT INTO talvilix_ChangeLog (" +
-                                        "talvilix_Company, ID, ChangeTimestamp, ChangeType, UserID, AppObject, AppObjectCode, Description, RecordID) " +
+            string sql = string.Format("INSERT INTO csl_ChangeLog (" +
+                                        "csl_Company, ID, ChangeTimestamp, ChangeType, UserID, AppObject, AppObjectCode, Description, RecordID) " +
                                         "VALUES ({0}, {1}, {2}, {3}, {4}, '{5}', '{6}', '{7}', '{8}')",
                                         talvilixAppVars.ThisApp.CurrentUser.CompanyNumber,
                                         "{NextNumber}",
@@ -154,7 +154,7 @@ namespace fenmeVex
                                         EscapeSql(appObjectCode),
                                         EscapeSql(recordDesc),
                                         EscapeSql(recordId));
-            if (!talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "talvilix_ChangeLog", ref auditId))
+            if (!talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "csl_ChangeLog", ref auditId))
             {
                 // Whoops. Something didn't work! Bail!
                 return 0;
@@ -205,8 +205,8 @@ namespace fenmeVex
             string[] sqlCommands = new string[2];
             // Detail rows are deleted first, in one transaction, so no detail row is left pointing
             // to a missing header.
-            sqlCommands[0] = "DELETE FROM talvilix_ChangeLogDetail WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND ChangeLogID = " + AuditID;
-            sqlCommands[1] = "DELETE FROM talvilix_ChangeLog WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND ID = " + AuditID;
+            sqlCommands[0] = "DELETE FROM csl_ChangeLogDetail WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND ChangeLogID = " + AuditID;
+            sqlCommands[1] = "DELETE FROM csl_ChangeLog WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND ID = " + AuditID;
             talvilixWsHelper.ExecuteTransactionBatch(sqlCommands);
 
         }
@@ -216,8 +216,8 @@ namespace fenmeVex
             foreach (talvilixDataFormControl control in changedFields)
             {
 
-                string sql = string.Format("INSERT INTO talvilix_ChangeLogDetail (" +
-                                            "talvilix_Company, ID, ChangeLogID, Field, LabelText, OldValue, OldDisplay, NewValue, NewDisplay) " +
+                string sql = string.Format("INSERT INTO csl_ChangeLogDetail (" +
+                                            "csl_Company, ID, ChangeLogID, Field, LabelText, OldValue, OldDisplay, NewValue, NewDisplay) " +
                                             "VALUES ({0}, {1}, {2}, {3}, {4}, {5}, {6}, {7}, {8})",
                                             talvilixAppVars.ThisApp.CurrentUser.CompanyNumber,
                                             "{NextNumber}",
@@ -232,7 +232,7 @@ namespace fenmeVex
                 int loginAuditID = 0;
                 // Each detail row is its own insert, and insert failures are not checked, so a
                 // partial set of details is possible.
-                talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "talvilix_ChangeLogDetail", ref loginAuditID);
+                talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "csl_ChangeLogDetail", ref loginAuditID);
             }
         }
 
@@ -240,8 +240,8 @@ namespace fenmeVex
         {
             foreach (talvilixChangeLogDetail control in changedFields)
             {
-                string sql = string.Format("INSERT INTO talvilix_ChangeLogDetail (" +
-                                            "talvilix_Company, ID, ChangeLogID, Field, LabelText, OldValue, OldDisplay, NewValue, NewDisplay) " +
+                string sql = string.Format("INSERT INTO csl_ChangeLogDetail (" +
+                                            "csl_Company, ID, ChangeLogID, Field, LabelText, OldValue, OldDisplay, NewValue, NewDisplay) " +
                                             "VALUES ({0}, {1}, {2}, {3}, {4}, {5}, {6}, {7}, {8})",
                                             talvilixAppVars.ThisApp.CurrentUser.CompanyNumber,
                                             "{NextNumber}",
@@ -254,7 +254,7 @@ namespace fenmeVex
                                             talvilixData.MakeStr(control.NewDisplay, false, 4000));
 
                 int loginAuditID = 0;
-                talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "talvilix_ChangeLogDetail", ref loginAuditID);
+                talvilixWsHelper.ExecuteInsertStatement(sql, "ID", "csl_ChangeLogDetail", ref loginAuditID);
             }
         }
 

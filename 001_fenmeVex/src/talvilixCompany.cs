@@ -1,5 +1,6 @@
-// The signed-in user's company (csl_Company row) and its per-company settings (csl_Config rows).
+// The signed-in user's company (csl_Companies row) and its per-company settings (csl_Config rows).
 using System;
+using System.Collections;
 using System.Data;
 using System.Text.RegularExpressions;
 
@@ -7,7 +8,7 @@ namespace fenmeVex
 {
     public class talvilixCompany
     {
-        private readonly talvilixData _dc;
+        private talvilixData _dc;
 
         public string Code { get; private set; }
         public int Number { get; private set; }
@@ -46,12 +47,12 @@ namespace fenmeVex
         public bool GetData(string coNo = null)
         {
             bool errors = false;
-            string where = !string.IsNullOrEmpty(coNo) ? "Number = " + talvilixData.MakeNum(coNo)
-                : !string.IsNullOrEmpty(Code) ? "Code = " + talvilixData.MakeStr(Code) : "Number = (SELECT MIN(Number) FROM csl_Company)";
-            DataTable dt = GetTable(_dc, "SELECT * FROM csl_Company WHERE " + where, ref errors);
+            string where = !string.IsNullOrEmpty(coNo) ? "csl_Company = " + talvilixData.MakeNum(coNo)
+                : !string.IsNullOrEmpty(Code) ? "Code = " + talvilixData.MakeStr(Code) : "csl_Company = (SELECT MIN(csl_Company) FROM csl_Companies)";
+            DataTable dt = GetTable(_dc, "SELECT * FROM csl_Companies WHERE " + where, ref errors);
             if (errors || dt == null || dt.Rows.Count == 0) return false;
             DataRow row = dt.Rows[0];
-            Number = Convert.ToInt32(row["Number"]);
+            Number = Convert.ToInt32(row["csl_Company"]);
             Code = Field(row, "Code");
             Name = Field(row, "Name");
             UseGroups = talvilixGeneral.GetBoolean(Field(row, "UseGroups"));
@@ -60,14 +61,50 @@ namespace fenmeVex
             PasswordRegEx = Field(row, "PasswordRegEx");
             SmtpServer = Field(row, "SmtpServer");
             VerCheckerErrorMsg = Field(row, "VerCheckerErrorMsg");
-            IsConfigured = row.Table.Columns.Contains("IsConfigured") ? talvilixGeneral.GetBoolean(Field(row, "IsConfigured")) : true;
+            IsConfigured = row.Table.Columns.Contains("Configured") ? talvilixGeneral.GetBoolean(Field(row, "Configured")) : true;
+            return true;
+        }
+
+        /// <summary>
+        /// Reads the company (by the number this object was made with) through the given server connection.
+        /// </summary>
+        public bool GetData(talvilixData dc)
+        {
+            _dc = dc;
+            return GetData(Code);
+        }
+
+        /// <summary>
+        /// Within the caller's transaction: a newly set up company is marked as configured.
+        /// </summary>
+        public bool MarkAsConfigured(cslDataTransaction trans)
+        {
+            bool errors = false;
+            trans.ExecuteSQLStatement("UPDATE csl_Companies SET Configured = 1 WHERE csl_Company = " + talvilixData.MakeNum(Code), ref errors);
+            return !errors;
+        }
+
+        /// <summary>
+        /// Within the caller's transaction: writes each code/data pair as the company's configuration setting, replacing any it had.
+        /// </summary>
+        public bool AddNewConfigurationSettings(IDictionary settings, cslDataTransaction trans)
+        {
+            bool errors = false;
+            string company = talvilixData.MakeNum(Code);
+            foreach (DictionaryEntry setting in settings)
+            {
+                trans.ExecuteSQLStatement("DELETE FROM csl_Config WHERE csl_Company = " + company + " AND Code = " + talvilixData.MakeStr(setting.Key), ref errors);
+                if (errors) return false;
+                trans.ExecuteSQLStatement("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (" + company + ", " + talvilixData.MakeStr(setting.Key) + ", " + talvilixData.MakeStr(setting.Value) + ")", ref errors);
+                if (errors) return false;
+            }
             return true;
         }
 
         public static string GetIndividualConfig(string coCode, string code)
         {
             bool errors = false;
-            DataTable dt = GetTable(null, "SELECT c.Data FROM csl_Config c INNER JOIN csl_Company co ON co.Number = c.csl_Company WHERE co.Code = " + talvilixData.MakeStr(coCode) + " AND c.Code = " + talvilixData.MakeStr(code), ref errors);
+            DataTable dt = GetTable(null, "SELECT c.Data FROM csl_Config c INNER JOIN csl_Companies co ON co.csl_Company = c.csl_Company WHERE co.Code = " + talvilixData.MakeStr(coCode) + " AND c.Code = " + talvilixData.MakeStr(code), ref errors);
             return dt == null || dt.Rows.Count == 0 ? string.Empty : Field(dt.Rows[0], "Data");
         }
 

@@ -9,7 +9,7 @@ using System.Globalization;
 
 namespace fenmeVex
 {
-    public class talvilixData
+    public partial class talvilixData
     {
         public enum DateTimeConversions : byte { dbDate, JustDate, DateTime, JustTime, DateTimeToDateTime, DateAndTime }
 
@@ -150,6 +150,72 @@ namespace fenmeVex
             return dt != null && dt.Rows.Count > 0;
         }
 
+        public string GetStringScalarValue(string commandText, ref bool errors)
+        {
+            return Convert.ToString(GetScalarValue(commandText, ref errors));
+        }
+
+        /// <summary>
+        /// The first row as column name to value; null when there is no row.
+        /// </summary>
+        public System.Collections.Hashtable GetNameValueHashtable(string commandText, ref bool errors)
+        {
+            DataTable dt = GetDataTable(commandText, ref errors);
+            if (dt == null || dt.Rows.Count == 0) return null;
+            System.Collections.Hashtable values = new System.Collections.Hashtable();
+            foreach (DataColumn column in dt.Columns)
+                values[column.ColumnName] = dt.Rows[0][column];
+            return values;
+        }
+
+        /// <summary>
+        /// The rows as [column, row]; null when there is no row.
+        /// </summary>
+        public object[,] GetArrayOfData(string commandText, ref bool errors)
+        {
+            DataTable dt = GetDataTable(commandText, ref errors);
+            if (dt == null || dt.Rows.Count == 0) return null;
+            object[,] data = new object[dt.Columns.Count, dt.Rows.Count];
+            for (int row = 0; row < dt.Rows.Count; row++)
+                for (int col = 0; col < dt.Columns.Count; col++)
+                    data[col, row] = dt.Rows[row][col];
+            return data;
+        }
+
+        public object[,] GetArrayOfData(string commandText)
+        {
+            bool errors = false;
+            return GetArrayOfData(commandText, ref errors);
+        }
+
+        /// <summary>
+        /// The rows as [column, row] of text (DBNull as empty); null when there is no row.
+        /// </summary>
+        public string[,] GetStringArrayOfData(string commandText, ref bool errors)
+        {
+            object[,] data = GetArrayOfData(commandText, ref errors);
+            if (data == null) return null;
+            string[,] text = new string[data.GetLength(0), data.GetLength(1)];
+            for (int col = 0; col < data.GetLength(0); col++)
+                for (int row = 0; row < data.GetLength(1); row++)
+                    text[col, row] = Convert.ToString(data[col, row]);
+            return text;
+        }
+
+        /// <summary>
+        /// The first column of every row as text; null when there is no row.
+        /// </summary>
+        public string[] GetOneDimensionalStringArrayOfData(string commandText)
+        {
+            bool errors = false;
+            DataTable dt = GetDataTable(commandText, ref errors);
+            if (dt == null || dt.Rows.Count == 0) return null;
+            string[] values = new string[dt.Rows.Count];
+            for (int row = 0; row < dt.Rows.Count; row++)
+                values[row] = Convert.ToString(dt.Rows[row][0]);
+            return values;
+        }
+
         /// <summary>
         /// The highest value of the field (over the rows the where clause selects) plus the increment; 1 for an empty table.
         /// </summary>
@@ -244,6 +310,84 @@ namespace fenmeVex
             {
                 errors = true;
                 LogDbError(ex, current, "ExecuteTransactionBatch");
+            }
+        }
+
+        public void ExecuteTransactionBatch(string[] commandTexts, ref bool errors)
+        {
+            ExecuteTransactionBatchNoErrors(commandTexts, ref errors);
+        }
+
+        public void ExecuteCommandBatch(string[] commandTexts, ref bool errors)
+        {
+            ExecuteTransactionBatchNoErrors(commandTexts, ref errors);
+        }
+
+        /// <summary>
+        /// Creates a table with one column for each column of the data table (its type, text up to its MaxLength).
+        /// </summary>
+        public void CreateSQLTable(string tableName, DataTable data)
+        {
+            System.Text.StringBuilder sql = new System.Text.StringBuilder("CREATE TABLE [" + tableName.Replace("]", "]]") + "] (");
+            for (int i = 0; i < data.Columns.Count; i++)
+            {
+                DataColumn column = data.Columns[i];
+                sql.Append(i == 0 ? "" : ", ").Append("[" + column.ColumnName.Replace("]", "]]") + "] ").Append(GetSqlType(column)).Append(" NULL");
+            }
+            ExecuteSQLStatement(sql.Append(")").ToString());
+        }
+
+        private static string GetSqlType(DataColumn column)
+        {
+            switch (Type.GetTypeCode(column.DataType))
+            {
+                case TypeCode.Boolean: return "bit";
+                case TypeCode.Byte: return "tinyint";
+                case TypeCode.Int16: return "smallint";
+                case TypeCode.Int32: return "int";
+                case TypeCode.Int64: return "bigint";
+                case TypeCode.Decimal: return "decimal(18, 4)";
+                case TypeCode.Single:
+                case TypeCode.Double: return "float";
+                case TypeCode.DateTime: return "datetime";
+                default: return column.MaxLength > 0 && column.MaxLength <= 4000 ? "nvarchar(" + column.MaxLength + ")" : "nvarchar(max)";
+            }
+        }
+
+        /// <summary>
+        /// Inserts every row of the data table into the table of that name, in one transaction, values as parameters.
+        /// </summary>
+        public void SQLBulkCopyDataTable2SQL(string tableName, DataTable data)
+        {
+            System.Text.StringBuilder columns = new System.Text.StringBuilder();
+            System.Text.StringBuilder values = new System.Text.StringBuilder();
+            for (int i = 0; i < data.Columns.Count; i++)
+            {
+                columns.Append(i == 0 ? "" : ", ").Append("[" + data.Columns[i].ColumnName.Replace("]", "]]") + "]");
+                values.Append(i == 0 ? "" : ", ").Append("@p" + i);
+            }
+            string commandText = "INSERT INTO [" + tableName.Replace("]", "]]") + "] (" + columns + ") VALUES (" + values + ")";
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbTransaction trans = con.BeginTransaction())
+                {
+                    foreach (DataRow row in data.Rows)
+                    {
+                        using (DbCommand cmd = CreateCommand(con, commandText, trans))
+                        {
+                            for (int i = 0; i < data.Columns.Count; i++)
+                                AddParameter(cmd, "@p" + i, row[i]);
+                            cmd.ExecuteNonQuery();
+                        }
+                    }
+                    trans.Commit();
+                }
+            }
+            catch (Exception ex)
+            {
+                LogDbError(ex, commandText, "SQLBulkCopyDataTable2SQL");
+                throw;
             }
         }
 

@@ -68,7 +68,7 @@ namespace fenmeVex
             // A definition is listed when it is global (company NULL) or belongs to this company,
             // and when the database function accepts the user's roles or access level. A NULL
             // level counts as 0.
-            string SQL = string.Format(@"SELECT [AccessLevel], [ID], [Name], [View], [Roles] FROM [talvilix_DataExportDefinitions] WHERE ([talvilix_Company] = {0} OR [talvilix_Company] IS NULL) AND [dbo].[ValidateRolesOrAccessLevel] ({1}, [Roles], {2}, ISNULL([AccessLevel], 0)) = 1 ",
+            string SQL = string.Format(@"SELECT [AccessLevel], [ID], [Name], [View], [Roles] FROM [csl_DataExportDefinitions] WHERE ([csl_Company] = {0} OR [csl_Company] IS NULL) AND [dbo].[ValidateRolesOrAccessLevel] ({1}, [Roles], {2}, ISNULL([AccessLevel], 0)) = 1 ",
                 dc.CompanyNumber,
                 talvilixData.MakeStr(userRoles),
                 userAccessLevel);
@@ -89,7 +89,7 @@ namespace fenmeVex
             {
                 var exportDefinitionId = Convert.ToInt32(row["ID"]);
 
-                DataTable tblConfig = dc.GetDataTable("SELECT [ConfigCode], [ConfigData] FROM [talvilix_DataExportDefinitionConfigFilters] WHERE [DataExportDefinition] = " + exportDefinitionId, ref bError);
+                DataTable tblConfig = dc.GetDataTable("SELECT [ConfigCode], [ConfigData] FROM [csl_DataExportDefinitionConfigFilters] WHERE [DataExportDefinition] = " + exportDefinitionId, ref bError);
 
                 if (bError)
                 {
@@ -105,7 +105,7 @@ namespace fenmeVex
                     string code = Convert.ToString(rConfig["ConfigCode"]);
                     string value = Convert.ToString(rConfig["ConfigData"]);
 
-                    bool blHasConfig = dc.GetExists("SELECT * From [talvilix_Config] WHERE [talvilix_Company] = " + dc.CompanyNumber + " AND [Code] = " + talvilixData.MakeStr(code) + " AND [Data] = " + talvilixData.MakeStr(value), ref bError);
+                    bool blHasConfig = dc.GetExists("SELECT * From [csl_Config] WHERE [csl_Company] = " + dc.CompanyNumber + " AND [Code] = " + talvilixData.MakeStr(code) + " AND [Data] = " + talvilixData.MakeStr(value), ref bError);
 
                     if (bError)
                     {
@@ -149,7 +149,7 @@ namespace fenmeVex
 
             // The ID is written into the title before the error check, so the title changes even
             // on failure.
-            NewExportId = dc.GetNextNumber("talvilix_DataExports", "ID", 1, "", ref bError).ToString();
+            NewExportId = dc.GetNextNumber("csl_DataExports", "ID", 1, "", ref bError).ToString();
             // For ID 42 and title "Sales", the title becomes "42_Sales". That name is later used
             // for the folder and the zip.
             ExportTitle = NewExportId + "_" + ExportTitle;
@@ -157,7 +157,7 @@ namespace fenmeVex
             {
                 return false;
             }
-            var strSQL = "INSERT INTO talvilix_DataExports (talvilix_Company, [ID], DateTime, UserNumber, Title, Status) VALUES (" +
+            var strSQL = "INSERT INTO csl_DataExports (csl_Company, [ID], DateTime, UserNumber, Title, Status) VALUES (" +
                                dc.CompanyNumber + ", " + NewExportId + ", " + dc.MakeDateTime(DateTime.Now, talvilixData.DateTimeConversions.DateTime) + ", " +
                                dc.UserNumber + ", " + talvilixData.MakeStr(ExportTitle) + ", 0)";
             dc.ExecuteSQLStatement(strSQL, ref bError);
@@ -204,8 +204,8 @@ namespace fenmeVex
 
                     // Both reads share bError, so the second call decides the flag when it resets
                     // it. A missing ID gives an empty view name and display name.
-                    string aMergeView = Convert.ToString(dc.GetScalarValue("SELECT TOP 1 [View] FROM [talvilix_DataExportDefinitions] WHERE [ID] = " + tableName, ref bError));
-                    string aDisplayName = Convert.ToString(dc.GetScalarValue("SELECT TOP 1 [Name] FROM [talvilix_DataExportDefinitions] WHERE [ID] = " + tableName, ref bError));
+                    string aMergeView = Convert.ToString(dc.GetScalarValue("SELECT TOP 1 [View] FROM [csl_DataExportDefinitions] WHERE [ID] = " + tableName, ref bError));
+                    string aDisplayName = Convert.ToString(dc.GetScalarValue("SELECT TOP 1 [Name] FROM [csl_DataExportDefinitions] WHERE [ID] = " + tableName, ref bError));
 
                     if (bError)
                     {
@@ -213,7 +213,7 @@ namespace fenmeVex
                     }
                     // MakeStr quotes the view name and those quotes are then stripped, so the name
                     // goes into the FROM clause bare.
-                    string aFieldSQL = "SELECT * FROM " + talvilixData.MakeStr(aMergeView).Replace("'", "") + " WHERE [talvilix_Company] = " + dc.CompanyNumber;
+                    string aFieldSQL = "SELECT * FROM " + talvilixData.MakeStr(aMergeView).Replace("'", "") + " WHERE [csl_Company] = " + dc.CompanyNumber;
 
                     DataTable Ftable = dc.GetDataTable(aFieldSQL, ref bError);
                     if (bError)
@@ -362,8 +362,8 @@ namespace fenmeVex
             {
                 return;
             }
-            var strSql = "UPDATE talvilix_DataExports SET Status = " + byte.Parse(((byte)NewStatus).ToString()) +
-                " WHERE talvilix_Company = " + dc.CompanyNumber +
+            var strSql = "UPDATE csl_DataExports SET Status = " + byte.Parse(((byte)NewStatus).ToString()) +
+                " WHERE csl_Company = " + dc.CompanyNumber +
                 " AND [ID] = " + exportIdValue;
             dc.ExecuteSQLStatement(strSql);
         }

@@ -1,4 +1,4 @@
-// One table or view the user may export (talvilix_DataExportDefinitions row).
+// One table or view the user may export (csl_DataExportDefinitions row).
 namespace fenmeVex
 {
     public class talvilixDataExportDefinition

@@ -17,7 +17,8 @@ namespace fenmeVex
         {
             DataEntry = 0,
             ReportParameters = 1,
-            ConfigurationForm = 2
+            ConfigurationForm = 2,
+            Config = ConfigurationForm
         }
         #endregion
 
@@ -755,8 +756,8 @@ namespace fenmeVex
                     switch (_ConfigFormType)
                     {
                         case talvilixConfigForm.ConfigFormTypes.StandardCompany:
-                            if (String.IsNullOrEmpty(_DataTable)) _DataTable = "talvilix_Companies";
-                            if (String.IsNullOrEmpty(_KeyField)) _KeyField = "talvilix_Company";
+                            if (String.IsNullOrEmpty(_DataTable)) _DataTable = "csl_Companies";
+                            if (String.IsNullOrEmpty(_KeyField)) _KeyField = "csl_Company";
                             if (String.IsNullOrEmpty(_KeyFieldData)) _KeyFieldData = talvilixAppVars.ThisApp.CurrentUser.CompanyNumber;
                             CustomSQL = false;
                             break;
@@ -799,7 +800,7 @@ namespace fenmeVex
             if (!IsAddNew)
             {
                 CommandText += " " +
-                                "WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " +
+                                "WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " +
                                 "AND [" + _KeyField + "] = " + talvilixData.MakeStr(_KeyFieldData);
             }
 
@@ -819,12 +820,12 @@ namespace fenmeVex
                             CommandText.Append("DECLARE @Codes nvarchar(4000); " +
                                                "SET @Codes = ''; " +
                                                "SELECT @Codes = @Codes + '[' + CONVERT(nvarchar(10), Code, 101) + '],' " +
-                                               "FROM (SELECT DISTINCT Code FROM talvilix_Config) Codes; " +
+                                               "FROM (SELECT DISTINCT Code FROM csl_Config) Codes; " +
                                                "SET @Codes = LEFT(@Codes, LEN(@Codes) - 1); " +
                                                "EXEC( " +
-                                               "'SELECT * FROM talvilix_Config " +
+                                               "'SELECT * FROM csl_Config " +
                                                "PIVOT (MAX(Data) FOR Code IN (' + @Codes + ')) AS ConfigData " +
-                                               "WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + "'" +
+                                               "WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + "'" +
                                                ")");
                             break;
                     }
@@ -1080,7 +1081,7 @@ namespace fenmeVex
 
         private bool CodeExists(string field, string data, ref bool errors)
         {
-            return talvilixWsHelper.GetExists("SELECT TOP 1 * FROM " + _DataTable + " WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND [" + field + "] = " + talvilixData.MakeStr(data), ref errors);
+            return talvilixWsHelper.GetExists("SELECT TOP 1 * FROM " + _DataTable + " WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND [" + field + "] = " + talvilixData.MakeStr(data), ref errors);
         }
 
         private bool CodeExists(List<CodeExistsListEntry> list, ref bool errors)
@@ -1089,7 +1090,7 @@ namespace fenmeVex
             {
                 System.Text.StringBuilder sb = new System.Text.StringBuilder();
 
-                sb.Append("SELECT TOP 1 * FROM " + _DataTable + " WHERE talvilix_Company = " + talvilixData.MakeNum(talvilixAppVars.ThisApp.CurrentUser.CompanyNumber) + " ");
+                sb.Append("SELECT TOP 1 * FROM " + _DataTable + " WHERE csl_Company = " + talvilixData.MakeNum(talvilixAppVars.ThisApp.CurrentUser.CompanyNumber) + " ");
                 list.ForEach(i => sb.Append(" AND [" + i.Field + "] = " + talvilixData.MakeStr(i.Data)));
 
                 if (!IsAddNew)
@@ -1224,11 +1225,11 @@ namespace fenmeVex
 
             if (IsAddNew)
             {
-                CommandText = "INSERT INTO " + _DataTable + " (" + "talvilix_Company, ";
+                CommandText = "INSERT INTO " + _DataTable + " (" + "csl_Company, ";
 
                 if ((talvilixAppVars.ThisApp.CurrentUser.Company.UseGroups) && (!IgnoreUseGroups()))
                 {
-                    CommandText += "talvilix_Group, ";
+                    CommandText += "csl_Group, ";
                 }
 
                 if (!string.IsNullOrEmpty(_NextNumField))
@@ -1300,7 +1301,7 @@ namespace fenmeVex
                 }
 
                 CommandText = CommandText.TrimEnd(", ".ToCharArray()) + " " +
-                                "WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " +
+                                "WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " +
                                 "AND " + _KeyField + " = " + talvilixData.MakeStr(_KeyFieldData);
             }
 
@@ -1309,7 +1310,7 @@ namespace fenmeVex
 
         private bool IgnoreUseGroups()
         {
-            //Data Entry forms related to the user access module do not need the talvilix_Group column populated
+            //Data Entry forms related to the user access module do not need the csl_Group column populated
             switch (this._ID)
             {
                 case "talvilix_User":

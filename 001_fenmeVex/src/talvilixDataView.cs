@@ -522,7 +522,7 @@ namespace fenmeVex
             return Convert.ToString(talvilixWsHelper.GetScalarValue("SELECT TOP 1 "
                 + column.LinkIdField + " FROM " + dtlView.DataTable + " WHERE "
                 + column.LinkTestField + " = " + talvilixData.MakeStr(testValue)
-                + " AND [talvilix_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, ref Errors));
+                + " AND [csl_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, ref Errors));
         }
 
         #endregion
@@ -664,17 +664,17 @@ namespace fenmeVex
             switch (deleteMethod)
             {
                 case talvilixEnum.DeleteMethod.Physical:
-                    return "DELETE FROM " + BaseDataTable + " WHERE [talvilix_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
+                    return "DELETE FROM " + BaseDataTable + " WHERE [csl_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
                         + " AND " + this._KeyField + " = " + talvilixData.MakeStr(ItemKeyFieldData);
                 case talvilixEnum.DeleteMethod.Virtual:
                     if (VirtualDeleteStatus == talvilixEnum.VirtualDeleteStatus.LiveOnly)
                     {
-                        return "UPDATE " + BaseDataTable + " SET [Status] = 9 WHERE [talvilix_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
+                        return "UPDATE " + BaseDataTable + " SET [Status] = 9 WHERE [csl_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
                         + " AND " + this._KeyField + " = " + talvilixData.MakeStr(ItemKeyFieldData);
                     }
                     else if (VirtualDeleteStatus == talvilixEnum.VirtualDeleteStatus.DeletedOnly)
                     {
-                        return "UPDATE " + BaseDataTable + " SET [Status] = 0 WHERE [talvilix_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
+                        return "UPDATE " + BaseDataTable + " SET [Status] = 0 WHERE [csl_Company] = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
                         + " AND " + this._KeyField + " = " + talvilixData.MakeStr(ItemKeyFieldData);
                     }
                     break;

@@ -319,7 +319,7 @@ namespace fenmeVex
         /// </summary>
         public string GetLayout(ref bool Errors)
         {
-            return Convert.ToString(talvilixGeneral.NotNull(talvilixWsHelper.GetScalarValue(string.Format("SELECT TOP 1 GridDefinition " + "FROM talvilix_AdvancedSearch " + "WHERE talvilix_Company = {0} AND UserNumber = {1} AND DataViewID = '{2}'", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId)), ref Errors)));
+            return Convert.ToString(talvilixGeneral.NotNull(talvilixWsHelper.GetScalarValue(string.Format("SELECT TOP 1 GridDefinition " + "FROM csl_AdvancedSearch " + "WHERE csl_Company = {0} AND UserNumber = {1} AND DataViewID = '{2}'", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId)), ref Errors)));
         }
 
         /// <summary>
@@ -329,7 +329,7 @@ namespace fenmeVex
         public bool SaveLayout(string GridDefinition)
         {
             // MakeStr supplies the quoting for GridDefinition, so {3} has no quotes of its own.
-            string[] SQL = { string.Format("DELETE FROM talvilix_AdvancedSearch " + "WHERE talvilix_Company = {0} " + "AND UserNumber = {1} " + "AND DataViewID = '{2}'", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId)), string.Format("INSERT INTO talvilix_AdvancedSearch (" + "talvilix_Company, UserNumber, DataViewID, GridDefinition) VALUES (" + "{0}, {1}, '{2}', {3})", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId), talvilixData.MakeStr(GridDefinition)) };
+            string[] SQL = { string.Format("DELETE FROM csl_AdvancedSearch " + "WHERE csl_Company = {0} " + "AND UserNumber = {1} " + "AND DataViewID = '{2}'", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId)), string.Format("INSERT INTO csl_AdvancedSearch (" + "csl_Company, UserNumber, DataViewID, GridDefinition) VALUES (" + "{0}, {1}, '{2}', {3})", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(DataViewId), talvilixData.MakeStr(GridDefinition)) };
 
             return talvilixWsHelper.ExecuteTransactionBatch(SQL);
         }
@@ -348,7 +348,7 @@ namespace fenmeVex
             string[] SQL = new string[ItemIds.Length];
             foreach (string id in ItemIds)
             {
-                SQL[Array.IndexOf(ItemIds, id)] = string.Format( "IF EXISTS (" + "SELECT TOP 1 * FROM talvilix_Tagged " + "WHERE talvilix_Company = {0} AND UserNumber = {1} "  + "AND DataViewID = '{2}' AND ItemID = '{3}') "  + "DELETE FROM talvilix_Tagged " + "WHERE talvilix_Company = {0} AND UserNumber = {1} "  + "AND DataViewID = '{2}' AND ItemID = '{3}' " + "ELSE " + "INSERT INTO talvilix_Tagged " + "(talvilix_Company, UserNumber, DataViewID, ItemID) " + "VALUES ({0}, {1}, '{2}', '{3}')", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(_DataViewId), SqlEscape(id));
+                SQL[Array.IndexOf(ItemIds, id)] = string.Format( "IF EXISTS (" + "SELECT TOP 1 * FROM csl_Tagged " + "WHERE csl_Company = {0} AND UserNumber = {1} "  + "AND DataViewID = '{2}' AND ItemID = '{3}') "  + "DELETE FROM csl_Tagged " + "WHERE csl_Company = {0} AND UserNumber = {1} "  + "AND DataViewID = '{2}' AND ItemID = '{3}' " + "ELSE " + "INSERT INTO csl_Tagged " + "(csl_Company, UserNumber, DataViewID, ItemID) " + "VALUES ({0}, {1}, '{2}', '{3}')", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber, talvilixAppVars.ThisApp.CurrentUser.UserNumber, SqlEscape(_DataViewId), SqlEscape(id));
             }
 
             return talvilixWsHelper.ExecuteTransactionBatch(SQL);

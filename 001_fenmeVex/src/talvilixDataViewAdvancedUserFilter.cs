@@ -33,7 +33,7 @@ namespace fenmeVex
                 if (!string.IsNullOrEmpty(_UserDataTable))
                     return _UserDataTable;
 
-                return "talvilix_Users_V";
+                return "csl_Users_V";
             }
             set
             {
@@ -109,7 +109,7 @@ namespace fenmeVex
         /// </summary>
         public DataTable GetUserList(ref bool errors)
         {
-            DataTable dt = talvilixWsHelper.GetDataTable(string.Format("SELECT Number, FullName " + "FROM {0} " + "WHERE talvilix_Company = {1} " + "ORDER BY FullName", UserDataTable, talvilixAppVars.ThisApp.CurrentUser.CompanyNumber), ref errors);
+            DataTable dt = talvilixWsHelper.GetDataTable(string.Format("SELECT Number, FullName " + "FROM {0} " + "WHERE csl_Company = {1} " + "ORDER BY FullName", UserDataTable, talvilixAppVars.ThisApp.CurrentUser.CompanyNumber), ref errors);
 
             if (errors || dt == null)
                 return null;

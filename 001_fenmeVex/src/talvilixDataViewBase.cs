@@ -241,6 +241,11 @@ namespace fenmeVex
 			set { this._ExtendRightCol = value; }
 		}
 
+		public bool HasColumn(string dataField)
+		{
+			return Columns != null && Columns.get_Contains(dataField);
+		}
+
 		/// <summary>
 		/// Columns.
 		/// </summary>
@@ -852,11 +857,11 @@ namespace fenmeVex
 					Fields = String.Format(
 						  "{0}, "
 						+ "ISNULL((SELECT 1 WHERE EXISTS ("
-						+ "SELECT TOP 1 * FROM talvilix_Tagged "
-						+ "WHERE talvilix_Tagged.talvilix_Company = {1}.talvilix_Company "
-						+ "AND talvilix_Tagged.UserNumber = {2} "
-						+ "AND talvilix_Tagged.DataViewID = '{3}' "
-						+ "AND talvilix_Tagged.ItemID = {1}.[{4}])), 0) AS IsTagged "
+						+ "SELECT TOP 1 * FROM csl_Tagged "
+						+ "WHERE csl_Tagged.csl_Company = {1}.csl_Company "
+						+ "AND csl_Tagged.UserNumber = {2} "
+						+ "AND csl_Tagged.DataViewID = '{3}' "
+						+ "AND csl_Tagged.ItemID = {1}.[{4}])), 0) AS IsTagged "
 						, Fields, this.DataTable, talvilixAppVars.ThisApp.CurrentUser.UserNumber, this.ID, keyField);
 				}
 
@@ -879,11 +884,11 @@ namespace fenmeVex
 					Constraints = String.Format(
 						  "{0}"
 						+ "AND EXISTS ("
-						+ "SELECT TOP 1 * FROM talvilix_Tagged "
-						+ "WHERE talvilix_Tagged.talvilix_Company = {1}.talvilix_Company "
-						+ "AND talvilix_Tagged.UserNumber = {2} "
-						+ "AND talvilix_Tagged.DataViewID = '{3}' "
-						+ "AND talvilix_Tagged.ItemID = {1}.[{4}]) "
+						+ "SELECT TOP 1 * FROM csl_Tagged "
+						+ "WHERE csl_Tagged.csl_Company = {1}.csl_Company "
+						+ "AND csl_Tagged.UserNumber = {2} "
+						+ "AND csl_Tagged.DataViewID = '{3}' "
+						+ "AND csl_Tagged.ItemID = {1}.[{4}]) "
 						, Constraints, this.DataTable, talvilixAppVars.ThisApp.CurrentUser.UserNumber, this.ID, keyField);
 				}
 
@@ -891,13 +896,13 @@ namespace fenmeVex
 				{
 					case DataViewTypes.Lookup:
 					{
-						// select db-fields for lookup values like: talvilix_Country->talvilix_Countries from the correct company with correct role-/accesslevel-constraint.
+						// select db-fields for lookup values like: csl_Country->csl_Countries from the correct company with correct role-/accesslevel-constraint.
 
-						DataTableCompanyFilter = "= (SELECT TOP 1 talvilix_Company FROM "
+						DataTableCompanyFilter = "= (SELECT TOP 1 csl_Company FROM "
 							+ this._DataTable
-							+ " WHERE talvilix_Company IN (0, " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + ") "
+							+ " WHERE csl_Company IN (0, " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + ") "
 							+ Constraints
-							+ " ORDER BY talvilix_Company DESC)";
+							+ " ORDER BY csl_Company DESC)";
 						break;
 					}
 					case DataViewTypes.ReportViewList:
@@ -906,16 +911,16 @@ namespace fenmeVex
 						// under the same constraints. A company 0 row is kept only when the
 						// company has no row with that key, and company rows are always kept, so a
 						// company row hides the company 0 row with the same key.
-						Joins = " LEFT JOIN (SELECT " + keyField + ", talvilix_Company FROM "
+						Joins = " LEFT JOIN (SELECT " + keyField + ", csl_Company FROM "
 							+ this._DataTable
-							+ " WHERE (talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " + Constraints + ")) AS custom ON "
+							+ " WHERE (csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " " + Constraints + ")) AS custom ON "
 							+ this._DataTable + "." + keyField + " = custom." + keyField;
 					
 						DataTableCompanyFilter = String.Format("IN (0, {0})", talvilixAppVars.ThisApp.CurrentUser.CompanyNumber);
 
 						// Constraints is reused inside the join above before this clause is
 						// appended, so this condition applies to the outer query only.
-						Constraints = Constraints + "AND (custom." + keyField + " IS NULL OR (custom." + keyField + " IS NOT NULL AND " + this._DataTable + ".talvilix_Company > 0)) ";
+						Constraints = Constraints + "AND (custom." + keyField + " IS NULL OR (custom." + keyField + " IS NOT NULL AND " + this._DataTable + ".csl_Company > 0)) ";
 
 						break;
 					}
@@ -943,7 +948,7 @@ namespace fenmeVex
 					if (!IgnoreUseGroups())
 					{
 						// Rows with no group stay visible to every group.
-						AdditionalCompanyConstraint = String.Format(" AND ([talvilix_Group] = {0} OR [talvilix_Group] IS NULL) ", talvilixAppVars.ThisApp.CurrentUser.CurrentGroup.ID);
+						AdditionalCompanyConstraint = String.Format(" AND ([csl_Group] = {0} OR [csl_Group] IS NULL) ", talvilixAppVars.ThisApp.CurrentUser.CurrentGroup.ID);
 					}
 				}
 
@@ -1006,7 +1011,7 @@ namespace fenmeVex
                 // no rows but still yields the column schema.
                 return "SELECT " + (top0Records ? "TOP 0 " : string.Empty) + Fields + " "
 					+ "FROM " + this._DataTable + " " + Joins + " "
-					+ "WHERE " + this._DataTable + ".talvilix_Company " + DataTableCompanyFilter + " " + ExportFileConstraint + AdditionalCompanyConstraint + Constraints + Groups
+					+ "WHERE " + this._DataTable + ".csl_Company " + DataTableCompanyFilter + " " + ExportFileConstraint + AdditionalCompanyConstraint + Constraints + Groups
                     + (!string.IsNullOrEmpty(this._GroupBy) ? "GROUP BY " + this._GroupBy + " " : string.Empty)
                     + (!string.IsNullOrEmpty(this._OrderBy) ? "ORDER BY " + this._OrderBy : string.Empty);
 			}

@@ -40,6 +40,8 @@ namespace fenmeVex
         /// <summary>
         /// Returns a clone, so changes made to the result do not reach the collection.
         /// </summary>
+        public talvilixDataView GetItemCopy(string id) { return get_ItemCopy(id); }
+
         public talvilixDataView get_ItemCopy(string id)
         {
             foreach (talvilixDataView item in _DataViews)

@@ -8,6 +8,12 @@ namespace fenmeVex {
   /// </summary>
   public class talvilixDetailView : IEquatable<talvilixDetailView>, IComparable<talvilixDetailView> { 
 
+    /// <summary>
+    /// Why a detail view's data form closes; the form passes its WinForms CloseReason, whose values these keep
+    /// (the form's own Close gives DataFormClosed).
+    /// </summary>
+    public enum DataFormCloseReasons { None, WindowsShutDown, MdiFormClosing, DataFormClosed, TaskManagerClosing, FormOwnerClosing, ApplicationExitCall }
+
     private XmlNode _Xml;
     private string _ID;
     private string _Title;

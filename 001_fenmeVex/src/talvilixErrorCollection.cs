@@ -6,7 +6,7 @@ using System.Xml;
 
 namespace fenmeVex
 {
-    public class talvilixErrorCollection : IEnumerable<string>
+    public partial class talvilixErrorCollection : IEnumerable<string>
     {
         private readonly List<string> _Messages = new List<string>();
 
@@ -40,6 +40,44 @@ namespace fenmeVex
         public void Add(string message)
         {
             _Messages.Add(message);
+        }
+
+        /// <summary>
+        /// With unique set, a message the collection already holds is not added again.
+        /// </summary>
+        public void Add(string message, bool unique)
+        {
+            if (!unique || !_Messages.Contains(message)) _Messages.Add(message);
+        }
+
+        public void Add(talvilixErrorCollection errors, bool unique)
+        {
+            if (errors == null) return;
+            foreach (string message in errors._Messages) Add(message, unique);
+        }
+
+        /// <summary>
+        /// Adds the message, first making the collection when there is none.
+        /// </summary>
+        public static void AddToCollection(ref talvilixErrorCollection errors, string message)
+        {
+            if (errors == null) errors = new talvilixErrorCollection();
+            errors.Add(message);
+        }
+
+        /// <summary>
+        /// A collection holding the one message for a failure whose details went to the error log.
+        /// </summary>
+        public static talvilixErrorCollection GetGeneralErrorCollection()
+        {
+            talvilixErrorCollection errors = new talvilixErrorCollection();
+            errors.Add(talvilixErrorMsg.GeneralSystem(string.Empty));
+            return errors;
+        }
+
+        public static talvilixErrorCollection FromXml(string xml)
+        {
+            return new talvilixErrorCollection(xml);
         }
 
         public void Clear()

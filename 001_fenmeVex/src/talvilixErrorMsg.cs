@@ -12,6 +12,8 @@ namespace fenmeVex
 
         public static string Invalid(string label) { return Label(label) + " is not valid."; }
 
+        public static string Invalid(string label, string reason) { return Label(label) + " is not valid: " + Label(reason) + "."; }
+
         public static string OutOfRange(string label) { return Label(label) + " is out of range."; }
 
         public static string NotInputMask(string label, string mask) { return Label(label) + " must be in the format " + mask + "."; }

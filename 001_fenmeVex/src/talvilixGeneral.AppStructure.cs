@@ -1,7 +1,7 @@
 // The app-structure error report with the choice of also writing it to the error log file.
 namespace fenmeVex
 {
-    public static partial class talvilixGeneral
+    public partial class talvilixGeneral
     {
         public static void ShowAppStructureMissingObjectError(string objectType, string objectID, bool logError)
         {

@@ -20,7 +20,7 @@ using System.Net.Http.Headers;
 
 namespace fenmeVex
 {
-    public static partial class talvilixGeneral
+    public partial class talvilixGeneral
     {
         public static bool IsValidEmail(string EmailAddress)
         {
@@ -1077,7 +1077,7 @@ namespace fenmeVex
                         // The company and user fields have their label text removed before
                         // quoting. The whole original line is stored in AdditionalInfo, so nothing
                         // is lost if the fields split oddly.
-                        inserts.Add("\r\n" + "INSERT INTO talvilix_ErrorLog (ErrorDate, CompanyCode, UserCode, ExceptionMsg, CommandText, AdditionalInfo) \r\nVALUES (" + talvilixData.MakeDateTime(talvilixDataConnection.ConnectionTypes.MSSql, logDate, talvilixData.DateTimeConversions.dbDate) + ", " + talvilixData.MakeStr(split[1].Replace("Company Number: ", "")) + ", " + talvilixData.MakeStr(split[2].Replace("User Number: ", "")) + ", 'Dump from offline ErrorLog file.', " + "NULL, " + talvilixData.MakeStr(error) + ")");
+                        inserts.Add("\r\n" + "INSERT INTO csl_ErrorLog (ErrorDate, CompanyCode, UserCode, ExceptionMsg, CommandText, AdditionalInfo) \r\nVALUES (" + talvilixData.MakeDateTime(talvilixDataConnection.ConnectionTypes.MSSql, logDate, talvilixData.DateTimeConversions.dbDate) + ", " + talvilixData.MakeStr(split[1].Replace("Company Number: ", "")) + ", " + talvilixData.MakeStr(split[2].Replace("User Number: ", "")) + ", 'Dump from offline ErrorLog file.', " + "NULL, " + talvilixData.MakeStr(error) + ")");
                     }
                 }
             }

@@ -7,7 +7,10 @@ namespace fenmeVex
 {
     public class talvilixMenuItemBase
     {
-        public enum ItemTypes : byte { Browse, Form, Url, Toolbar, CustomFunction, KeyDataBrowse, KeyDataForm, KeyDataFunction, SubMenu, Report, ChildForm, CustomForm }
+        /// <summary>
+        /// ContentForm, ChildForm, CustomForm and Report are the names other callers give a link that opens a child form by its ID (Browse).
+        /// </summary>
+        public enum ItemTypes : byte { Browse, Form, Url, Toolbar, CustomFunction, KeyDataBrowse, KeyDataForm, KeyDataFunction, SubMenu, Report = Browse, ChildForm = Browse, CustomForm = Browse, ContentForm = Browse }
 
         private XmlNode _Xml;
 

@@ -382,7 +382,7 @@ namespace fenmeVex
 
         public static string GetDisplayText(string DataTable, string KeyField, string DisplayField, string KeyFieldValue, ref bool Errors)
         {
-            return Convert.ToString(WebServices.talvilixWsHelper.GetScalarValue("SELECT TOP 1 " + DisplayField + " FROM " + DataTable + " WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND " + KeyField + " = '" + (KeyFieldValue ?? string.Empty).Replace("'", "''") + "'", ref Errors));
+            return Convert.ToString(WebServices.talvilixWsHelper.GetScalarValue("SELECT TOP 1 " + DisplayField + " FROM " + DataTable + " WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " AND " + KeyField + " = '" + (KeyFieldValue ?? string.Empty).Replace("'", "''") + "'", ref Errors));
         }
     }
 }

@@ -77,8 +77,8 @@ namespace fenmeVex
 
       System.Data.DataSet dstData = talvilixWsHelper.GetDataSet(
         "SELECT TOP 1 Name, Description, Landscape, CommandText, ParamDataFormID " +
-        "FROM talvilix_ReportViews " +
-        "WHERE talvilix_Company IN (0, " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + ") " +
+        "FROM csl_ReportViews " +
+        "WHERE csl_Company IN (0, " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + ") " +
         "AND ID = '" + (this._Id ?? string.Empty).Replace("'", "''") + "'"
         , ref errors);
 

@@ -257,7 +257,7 @@ namespace fenmeVex
     {
       // Build a Sql clause
       string sql = "SELECT [" + this._KeyField + "], [" + this._DisplayField + "] FROM " + this._DataTable + " " +
-        "WHERE talvilix_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " ";
+        "WHERE csl_Company = " + talvilixAppVars.ThisApp.CurrentUser.CompanyNumber + " ";
 
       if (this._SqlConstraints != null)
       {

@@ -2,7 +2,7 @@ using System.Web;
 
 namespace fenmeVex
 {
-    public class talvilixServerApp : talvilixApplication
+    public partial class talvilixServerApp : talvilixApplication
     {
         protected override string GetInitialConfigurationXml(ref bool Errors)
         {

@@ -6,7 +6,7 @@ using System.Linq;
 
 namespace fenmeVex
 {
-    public partial class talvilixUser
+    public partial class talvilixUser : IUser
     {
         public talvilixData dc { get; set; }
 
@@ -28,6 +28,7 @@ namespace fenmeVex
         public string AuthenticationToken { get; set; }
         public bool LogEvents { get; private set; }
         public bool IsMultiCompany { get; set; }
+        public DateTime LastLogin { get; private set; }
 
         /// <summary>Client side: the user typed at login, found by company code and log code.</summary>
         public talvilixUser(string coCode, string logCode)
@@ -72,6 +73,7 @@ namespace fenmeVex
                 EMailSignature = talvilixCompany.Field(row, "EMailSignature");
                 AccessLevel = talvilixGeneral.GetByte(talvilixCompany.Field(row, "AccessLevel"));
                 LogEvents = talvilixGeneral.GetBoolean(talvilixCompany.Field(row, "LogEvents"));
+                LastLogin = row.Table.Columns.Contains("LastLogin") && row["LastLogin"] is DateTime ? (DateTime)row["LastLogin"] : DateTime.MinValue;
                 Roles = talvilixCompany.Field(row, "Roles").Replace(" ", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries);
 
                 DataFilters = new Dictionary<string, List<string>>();

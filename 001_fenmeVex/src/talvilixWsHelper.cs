@@ -4,8 +4,10 @@ using System.Data;
 
 namespace fenmeVex
 {
-    public static class talvilixWsHelper
+    public class talvilixWsHelper
     {
+        protected talvilixWsHelper() { }
+
         private static talvilixServer.talvilixAppServices Srv
         {
             get { return talvilixAppVars.ThisApp.GetTalvilixServerWs(); }

@@ -49,9 +49,9 @@ Public Class briteZoApp
 			If _UserFolder = "" Then
 				' Get Common Application Path
 				' e.g. FT_854
-				Dim CommonAppPath As String = "\" & My.Application.Info.CompanyName & _
-				 "\" & My.Application.Info.ProductName & _
-				 "\" & My.Application.Info.Version.ToString
+				Dim CommonAppPath As String = Path.DirectorySeparatorChar & My.Application.Info.CompanyName & _
+				 Path.DirectorySeparatorChar & My.Application.Info.ProductName & _
+				 Path.DirectorySeparatorChar & My.Application.Info.Version.ToString
 				
 				' MyComputer.FileSystem.SpecialDirectories.CurrentUserApplicationData = C:\Documents and Settings\user1\Application Data\CommonAppPath
 				' but we need just C:\Documents and Settings\user1\
@@ -60,10 +60,10 @@ Public Class briteZoApp
 					_UserFolder = _UserFolder.Substring(0, _UserFolder.Length - CommonAppPath.Length)
 				End If
 				
-				' The result always ends in a backslash, so callers append names such as User.xml
+				' The result always ends in a separator, so callers append names such as User.xml
 				' with no separator. The path is cached on first use, so a later change to
 				' ProgramName does not move it.
-				_UserFolder = _UserFolder & "\CysaRel\" & ProgramName & "\"
+				_UserFolder = Path.Combine(_UserFolder, "CysaRel", ProgramName) & Path.DirectorySeparatorChar
 			End If
 			
 			' Return the user files folder path
@@ -80,9 +80,9 @@ Public Class briteZoApp
 			If _UserFolderByProgramCode = "" Then
 				' Get Common Application Path
 				' e.g. FT_854
-				Dim CommonAppPath As String = "\" & My.Application.Info.CompanyName & _
-				 "\" & My.Application.Info.ProductName & _
-				 "\" & My.Application.Info.Version.ToString
+				Dim CommonAppPath As String = Path.DirectorySeparatorChar & My.Application.Info.CompanyName & _
+				 Path.DirectorySeparatorChar & My.Application.Info.ProductName & _
+				 Path.DirectorySeparatorChar & My.Application.Info.Version.ToString
 				
 				' MyComputer.FileSystem.SpecialDirectories.CurrentUserApplicationData = C:\Documents and Settings\user1\Application Data\CommonAppPath
 				' but we need just C:\Documents and Settings\user1\
@@ -93,7 +93,7 @@ Public Class briteZoApp
 					_UserFolderByProgramCode = _UserFolderByProgramCode.Substring(0, _UserFolderByProgramCode.Length - CommonAppPath.Length)
 				End If
 				
-				_UserFolderByProgramCode = _UserFolderByProgramCode & "\CysaRel\" & ProgramCode & "\"
+				_UserFolderByProgramCode = Path.Combine(_UserFolderByProgramCode, "CysaRel", ProgramCode) & Path.DirectorySeparatorChar
 			End If
 			
 			' Return the user files folder path
@@ -173,11 +173,9 @@ Public Class briteZoApp
 			CurrentBinFolder = StringExtensions.EndsWithReplace(CurrentBinFolder, "Debug/", "")
 			CurrentBinFolder = StringExtensions.EndsWithReplace(CurrentBinFolder, "Release/", "")
 			CurrentBinFolder = StringExtensions.EndsWithReplace(CurrentBinFolder, "bin/", "")
-			' CodeBase is a URI with forward slashes. Dropping the scheme and flipping the slashes
-			' gives a Windows path that keeps its trailing backslash, and callers rely on that
+			' CodeBase is a URI. Its local path keeps the trailing separator, and callers rely on that
 			' when they append names such as Config.xml directly.
-			CurrentBinFolder = StringExtensions.StartsWithReplace(CurrentBinFolder, "file:///", "")
-			CurrentBinFolder = CurrentBinFolder.Replace("/", "\")
+			CurrentBinFolder = New Uri(CurrentBinFolder).LocalPath
 			_ProgramFolder = CurrentBinFolder
 		End If
 		Return _ProgramFolder

@@ -149,7 +149,7 @@ namespace TallyProCommon
 				colHeaderDescVal = "{SubCode-EX} {Desc}";
 			}
 
-			fenmeVex.Classes.UI.AppStructureDataViewColumnCollection<cslDataViewColumn> columnCollection;
+			talvilixDataViewColumnCollection columnCollection;
 			if (dataViewInst.ID == "TsPast")
 			{
 				columnCollection = dataViewInst.ChildBand.Columns;

@@ -18,3 +18,4 @@ global using cslWsHelper = fenmeVex.talvilixWsHelper;
 global using talvilixEnum = fenmeVex.cslEnum;
 global using cslLogger = fenmeVex.cslLogger;
 global using StringExtensions = Tools.StringExtensions;
+global using cslDataTransaction = fenmeVex.cslDataTransaction;

@@ -284,7 +284,7 @@ namespace TallyProCommon
                 // The year is read from the sales ledger row for "INV~" plus the number. It is 0
                 // when no such row exists, which never matches a current year, so the invoice is
                 // refused.
-                int invoiceYear = invoice.GetInvoiceYear(operation.InvoiceNumber, AppVars.ThisApp.CurrentUser.CompanyNumber, ref errors);
+                int invoiceYear = invoice.GetInvoiceYear(operation.InvoiceNumber, Convert.ToInt32(AppVars.ThisApp.CurrentUser.CompanyNumber), ref errors);
                 if (invoiceYear != AppVars.ThisTpApp.CurrentTpCompany.YearNumber)
                 {
                     validationErrors.Add("This invoice is not from current year, so cannot be deleted.");

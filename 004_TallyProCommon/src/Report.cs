@@ -57,7 +57,7 @@ namespace TallyProCommon
                         Group = Convert.ToBoolean(_ro.Columns[col].Group > 0),
                         Merged = _ro.MergeCells
                     };
-                    dvTemp.Columns.Items.Add(con);
+                    dvTemp.Columns.Add(con);
 
                     if (i == 0)
                         sqlGroup = sqlGroup + Convert.ToString(String.IsNullOrEmpty(sqlGroup) ? "" : ", ") + "[" + EscapeName(con.DataField) + "]";
@@ -82,7 +82,7 @@ namespace TallyProCommon
                                 Header = "",
                                 Width = 25
                             };
-                            dvTemp.Columns.Items.Add(wid);
+                            dvTemp.Columns.Add(wid);
                         }
 
                         int calc;
@@ -105,7 +105,7 @@ namespace TallyProCommon
                                     Formula = "",
                                     Total = Convert.ToBoolean((_ro.DataRows.GetUpperBound(0) <= 0 || _ro.IsSummary))
                                 };
-                                dvTemp.Columns.Items.Add(ess);
+                                dvTemp.Columns.Add(ess);
                             }
 
                             switch (co.Type)
@@ -146,7 +146,7 @@ namespace TallyProCommon
                                 Total = Convert.ToBoolean((_ro.DataRows.GetUpperBound(0) <= 0))
                             };
 
-                            dvTemp.Columns.Items.Add(ess);
+                            dvTemp.Columns.Add(ess);
 
                             // totalCalc gathers every block total so the grand total can add them
                             // together.
@@ -166,7 +166,7 @@ namespace TallyProCommon
                             Header = "",
                             Width = 25
                         };
-                        dvTemp.Columns.Items.Add(wid);
+                        dvTemp.Columns.Add(wid);
                     }
 
                     if (i == 0)
@@ -181,7 +181,7 @@ namespace TallyProCommon
                             Formula = totalCalc,
                             Total = Convert.ToBoolean((_ro.DataRows.GetUpperBound(0) <= 0))
                         };
-                        dvTemp.Columns.Items.Add(ess);
+                        dvTemp.Columns.Add(ess);
                     }
                 }
 

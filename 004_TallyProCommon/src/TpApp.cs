@@ -883,7 +883,7 @@ namespace TallyProCommon
 
             string query = "";
 
-            if (cslAppVars.ThisApp.CurrentUser.CompanyNumber == 788 && cslAppVars.ThisApp.UISecurity.AllowRoles("9,10", 9))
+            if (cslAppVars.ThisApp.CurrentUser.CompanyNumber == "788" && cslAppVars.ThisApp.UISecurity.AllowRoles("9,10", 9))
             {
                 query = "SELECT Number, FullNameWithUID AS FullName FROM Employees_V WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Status = 0 ORDER BY FullName";
             }

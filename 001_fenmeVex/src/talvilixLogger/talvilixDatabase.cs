@@ -7,7 +7,7 @@ using System.IO;
 namespace fenmeVex.talvilixLogger
 {
     /// <summary>
-    /// Writes error records to the talvilix_ErrorLog table. With queue set, it writes them to a
+    /// Writes error records to the csl_ErrorLog table. With queue set, it writes them to a
     /// local offline file that a later successful insert uploads.
     /// </summary>
     public class talvilixDatabase
@@ -83,7 +83,7 @@ namespace fenmeVex.talvilixLogger
 					return talvilixGeneral.AppendToFile(@"C:\Temp\TALVILIX_" + programCode + "_Offline_ErrorLog.txt", DateTime.Now.ToShortDateString() + " " + DateTime.Now.ToShortTimeString() + "\tCompany Number: " + companyNumber + "\tUser Number: " + userNumber + "\t" + errorMessage.Replace("\r\n", " ").Replace("\t", "").Replace("\n", "") + "\t \tLogGeneralError: Database Connection not found." + "\r\n");
 				}
 
-				if (talvilixWsHelper.ExecuteSqlStatement(string.Format("INSERT INTO talvilix_ErrorLog ("
+				if (talvilixWsHelper.ExecuteSqlStatement(string.Format("INSERT INTO csl_ErrorLog ("
 																		  + "ErrorDate, CompanyCode, UserCode, ExceptionMsg, AdditionalInfo) "
 																		  + "VALUES ({0}, {1}, {2}, {3}, {4})",
 																		 talvilixData.MakeDateTime(talvilixAppVars.ThisApp.DatabaseType, DateTime.Now, talvilixData.DateTimeConversions.DateTimeToDateTime),

@@ -34,14 +34,7 @@ Partial Public Class talvilixDataGrid
     Private WithEvents txtCellNotes_HasNotes As UltraTextEditor
     Private WithEvents tlpCellNotes As UltraToolTipManager
 
-    Private _HasBorder As Boolean,
-            _CanViewDetails As Boolean,
-            _CanAddNew As Boolean,
-            _TaggedItemCount As Integer,
-            _DataBindAlreadySuppressed As Boolean
-
-    Private _OverrideAllowAddNew As talvilixEnum.AllowDisallow,
-        _OverrideAllowDelete As talvilixEnum.AllowDisallow
+    Private _HasBorder As Boolean
 
     Public WithEvents grdData As UltraGrid
 

@@ -1,7 +1,7 @@
 Namespace talvilixUserControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class talvilixSavedReports
-    Inherits briteZo.talvilixFormAssistant
+    Inherits briteZo.talvilixUserControls.talvilixFormAssistant
 
     'UserControl overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -40,20 +40,20 @@ Partial Class talvilixSavedReports
         Dim UltraTab3 As Infragistics.Win.UltraWinTabControl.UltraTab = New Infragistics.Win.UltraWinTabControl.UltraTab()
         Me.UltraTabPageControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.btnDelete = New briteZo.talvilixButton()
-        Me.txtSelect_Name = New briteZo.talvilixTextBox()
+        Me.txtSelect_Name = New briteZo.talvilixUserControls.talvilixTextBox()
         Me.lstSavedReports = New System.Windows.Forms.ListBox()
         Me.btnLoadSavedReport = New Infragistics.Win.Misc.UltraButton()
         Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.btnSaveNew = New briteZo.talvilixButton()
-        Me.TalvilixLabel1 = New briteZo.talvilixLabel()
-        Me.txtName_New = New briteZo.talvilixTextBox()
+        Me.TalvilixLabel1 = New briteZo.talvilixUserControls.talvilixLabel()
+        Me.txtName_New = New briteZo.talvilixUserControls.talvilixTextBox()
         Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl()
         Me.btnUpdateParams = New briteZo.talvilixButton()
-        Me.TalvilixLabel3 = New briteZo.talvilixLabel()
+        Me.TalvilixLabel3 = New briteZo.talvilixUserControls.talvilixLabel()
         Me.btnRename = New briteZo.talvilixButton()
-        Me.TalvilixLabel2 = New briteZo.talvilixLabel()
-        Me.txtName_Update = New briteZo.talvilixTextBox()
-        Me.tabMain = New briteZo.talvilixTabControl()
+        Me.TalvilixLabel2 = New briteZo.talvilixUserControls.talvilixLabel()
+        Me.txtName_Update = New briteZo.talvilixUserControls.talvilixTextBox()
+        Me.tabMain = New briteZo.talvilixUserControls.talvilixTabControl()
         Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage()
         Me.UltraTabPageControl1.SuspendLayout
         CType(Me.txtSelect_Name,System.ComponentModel.ISupportInitialize).BeginInit
@@ -353,7 +353,7 @@ Partial Class talvilixSavedReports
 
 End Sub
     Friend WithEvents lstSavedReports As System.Windows.Forms.ListBox
-    Friend WithEvents txtSelect_Name As briteZo.talvilixTextBox
+    Friend WithEvents txtSelect_Name As briteZo.talvilixUserControls.talvilixTextBox
     Friend WithEvents btnLoadSavedReport As Infragistics.Win.Misc.UltraButton
     Friend WithEvents tabMain As talvilixTabControl
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
@@ -363,10 +363,10 @@ End Sub
     Friend WithEvents btnDelete As briteZo.talvilixButton
     Friend WithEvents btnSaveNew As talvilixButton
     Friend WithEvents TalvilixLabel1 As talvilixLabel
-    Friend WithEvents txtName_New As briteZo.talvilixTextBox
+    Friend WithEvents txtName_New As briteZo.talvilixUserControls.talvilixTextBox
     Friend WithEvents btnRename As briteZo.talvilixButton
-    Friend WithEvents TalvilixLabel2 As briteZo.talvilixLabel
-    Friend WithEvents txtName_Update As briteZo.talvilixTextBox
+    Friend WithEvents TalvilixLabel2 As briteZo.talvilixUserControls.talvilixLabel
+    Friend WithEvents txtName_Update As briteZo.talvilixUserControls.talvilixTextBox
     Friend WithEvents btnUpdateParams As talvilixButton
     Friend WithEvents TalvilixLabel3 As talvilixLabel
 End Class

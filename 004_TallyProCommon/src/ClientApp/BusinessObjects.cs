@@ -46,7 +46,7 @@ namespace TallyProCommon.ClientApp
         public static TpCompany GetCurrentTpCompany(ref bool errors)
         {
             // The company number is cast to short and would wrap silently if it were above 32767.
-            var com = new TpCompany { Number = (short)cslAppVars.ThisApp.CurrentUser.CompanyNumber };
+            var com = new TpCompany { Number = (short)System.Convert.ToInt32(cslAppVars.ThisApp.CurrentUser.CompanyNumber) };
 
             if (com.GetData())
             {

@@ -47,11 +47,11 @@ Namespace My
 
                 ' These are attached only after a successful briteZoApp.Run, so exceptions raised
                 ' before this point are not reported.
-                AddHandler Application.ThreadException, AddressOf Application_ThreadException
+                AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Application_ThreadException
                 AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
 
                 'launch the default form and run
-                Application.Run(briteZo.cslAppVars.MainFormRef)
+                System.Windows.Forms.Application.Run(briteZo.talvilixAppVars.MainFormRef)
             Else
                 'do nothing - we will just exit gracefully
             End If
@@ -128,7 +128,7 @@ Namespace My
         ''' The message is shown for every ProtocolError status, not only expired sessions. Other
         ''' exceptions get no action here.
         ''' </summary>
-        Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs)
+        Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
 
             'This handles anything that hasnt been handled elsewhere
 
