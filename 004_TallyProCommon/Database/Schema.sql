@@ -173,7 +173,13 @@ CREATE TABLE [dbo].[csl_Companies] (
     [Name] nvarchar(255),
     [Code] nvarchar(255),
     [Email] nvarchar(255),
-    [Configured] bit
+    [Configured] bit,
+    [UseGroups] bit,
+    [HashPasswords] bit,
+    [PasswordRegExRandomReset] bit,
+    [PasswordRegEx] nvarchar(255),
+    [SmtpServer] nvarchar(255),
+    [VerCheckerErrorMsg] nvarchar(max)
 )
 GO
 CREATE TABLE [dbo].[csl_Config] (
@@ -185,7 +191,10 @@ GO
 CREATE TABLE [dbo].[csl_DataFilters] (
     [csl_Company] smallint NOT NULL,
     [Name] nvarchar(255),
-    [ID] int
+    [ID] int,
+    [UserNumber] int,
+    [DataField] nvarchar(255),
+    [Value] nvarchar(255)
 )
 GO
 CREATE TABLE [dbo].[csl_Overrides] (
@@ -245,6 +254,17 @@ CREATE TABLE [dbo].[csl_Users] (
     PRIMARY KEY ([csl_Company], [Number])
 )
 GO
+CREATE TABLE [dbo].[csl_AppStructure] (
+    [csl_Company] smallint NULL,
+    [Section] nvarchar(50) NOT NULL,
+    [Data] nvarchar(max) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[csl_UIStrings] (
+    [Code] nvarchar(255) NOT NULL PRIMARY KEY,
+    [Text] nvarchar(max)
+)
+GO
 CREATE TABLE [dbo].[csl_ErrorLog] (
     [CompanyCode] nvarchar(255),
     [UserCode] nvarchar(255),
@@ -277,13 +297,14 @@ CREATE TABLE [dbo].[csl_ChangeLog] (
 )
 GO
 CREATE TABLE [dbo].[csl_ChangeLogDetail] (
+    [csl_Company] smallint NOT NULL,
     [ChangeLogID] int,
     [ID] int,
     [Field] nvarchar(255),
     [LabelText] nvarchar(255),
-    [OldValue] decimal(18, 2),
+    [OldValue] nvarchar(max),
     [OldDisplay] nvarchar(max),
-    [NewValue] decimal(18, 2),
+    [NewValue] nvarchar(max),
     [NewDisplay] nvarchar(max)
 )
 GO
