@@ -349,10 +349,18 @@ namespace fenmeVex
             return v.Major + "." + v.Minor + "." + v.Build;
         }
 
-        public string GetVersionNumberRevision(bool includeRevision)
+        public string GetVersionNumberRevision(bool includeRevision = true)
         {
             Version v = talvilixGeneral.GetEntryAssembly()?.GetName().Version ?? new Version(0, 0);
             return includeRevision ? v.ToString() : GetVersionNumber();
+        }
+
+        /// <summary>The report view definition with this ID; null when none exists, and errors set when the lookup failed.</summary>
+        public talvilixReportView GetReportView(string reportId, ref bool errors)
+        {
+            talvilixReportView reportView = new talvilixReportView(reportId);
+            if (!reportView.GetData()) { errors = true; return null; }
+            return reportView.RecordFound ? reportView : null;
         }
 
         /// <summary>A new instance of the entry assembly's class with this name (relative to its root namespace, or full).</summary>

@@ -84,7 +84,9 @@ namespace fenmeVex
         /// <summary>
         /// Members are numbered from 1, so Data is 2 and System is 6. Zero is not a named member.
         /// </summary>
-        public enum FormContentTypes: byte {Grid = 1, Data, Custom, DetailView, Dashboard, System}
+        public enum FormContentTypes: byte {Grid = 1, Data, Custom, DetailView, Dashboard, System,
+            // names briteZo uses: a tab or child form showing a data form is Detail
+            GridForm = Grid, List = Grid, Detail = Data, CustomForm = Custom}
 
         #endregion
         #region Properties

@@ -11,7 +11,7 @@ namespace fenmeVex
 {
     public partial class talvilixData
     {
-        public enum DateTimeConversions : byte { dbDate, JustDate, DateTime, JustTime, DateTimeToDateTime, DateAndTime }
+        public enum DateTimeConversions : byte { dbDate, JustDate, DateTime, JustTime, DateTimeToDateTime, DateAndTime, TimeOnly = JustTime }
 
         private readonly DbProviderFactory _Factory;
         private readonly string _ConnectionString;
@@ -515,6 +515,11 @@ namespace fenmeVex
         {
             if (value == null || value is DBNull || Convert.ToString(value).Length == 0) return "0";
             return talvilixGeneral.GetBoolean(value) ? "1" : "0";
+        }
+
+        public static string MakeDateTime(talvilixDataConnection.ConnectionTypes connectionType, object value)
+        {
+            return MakeDateTime(connectionType, value, DateTimeConversions.DateTime);
         }
 
         public static string MakeDateTime(talvilixDataConnection.ConnectionTypes connectionType, object value, DateTimeConversions conversion)

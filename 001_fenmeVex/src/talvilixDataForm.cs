@@ -18,7 +18,8 @@ namespace fenmeVex
             DataEntry = 0,
             ReportParameters = 1,
             ConfigurationForm = 2,
-            Config = ConfigurationForm
+            Config = ConfigurationForm,
+            ConfigSheet = ConfigurationForm
         }
         #endregion
 

@@ -27,7 +27,11 @@ namespace fenmeVex {
       CheckedDropDownList = 10, 
       RichTextbox = 11,
       AddressPicker = 12,
-      TelerikSQLFilter = 199
+      TelerikSQLFilter = 199,
+      // names briteZo uses
+      Text = Textbox, Boolean = Checkbox, DateTime = DatePicker, DateTimeEntry = DatePicker, List = DropDownList, ListBox = DropDownList,
+      Lookup = ComboBox, Combo = ComboBox, Numeric = Numerical, Link = SearchBox, CheckedList = CheckedDropDownList,
+      MultiSelectList = CheckedDropDownList, RichText = RichTextbox, AddressInput = AddressPicker, SliderSwitch = 13
     };
 
     private XmlNode _Xml;

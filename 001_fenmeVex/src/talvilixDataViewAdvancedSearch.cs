@@ -115,14 +115,17 @@ namespace fenmeVex
             StartsWith,
             GreaterThan,
             LessThan,
-            NotEqualTo
+            NotEqualTo,
+            // names briteZo uses
+            Exact = ExactMatch, Like_Any = Contains, Like_Beginning = StartsWith, GTET = GreaterThan, LTET = LessThan, NotEqual = NotEqualTo
         }
 
         public enum ViewModes : byte
         {
             JustKeyWordSearch,
             JustDocumentSearch,
-            KeyWordAndDocumentSearch
+            KeyWordAndDocumentSearch,
+            KeyWordSearch = JustKeyWordSearch, DocumentSearch = JustDocumentSearch, Both = KeyWordAndDocumentSearch
         }
 
         #endregion

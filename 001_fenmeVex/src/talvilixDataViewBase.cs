@@ -49,7 +49,10 @@ namespace fenmeVex
 			/// <summary>
 			/// User access level list.
 			/// </summary>
-			UserAccessLevelList = 8
+			UserAccessLevelList = 8,
+			// names briteZo uses
+			DetailView = DataGrid, Report = ReportList, ReportView = ReportViewList, ConfigurationView = ConfigurationList, Config = ConfigurationList,
+			UserRoleView = UserAccessLevelList, Security_Roles = UserAccessLevelList, Detail = 9, Document = 10, Info = 11
 		}
 
 

@@ -42,7 +42,8 @@ namespace fenmeVex
 		{
 			DefaultType = 1,
 			Hyperlink = 8,
-			Email = 9
+			Email = 9,
+			Link = Hyperlink
 		}
 
 		public string Header { get { return _Header; } set { _Header = value; } }

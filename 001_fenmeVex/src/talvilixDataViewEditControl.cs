@@ -12,7 +12,8 @@ namespace fenmeVex
 			DateOnly = 2,
 			DateAndTime = 3,
 			TimeOnly = 4,
-			Url = 5
+			Url = 5,
+			Default = Auto, masked = Currency, Lookup = Url, DateTime = DateAndTime
 		}
 
 		private XmlNode _Xml;

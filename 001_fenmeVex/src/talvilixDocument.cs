@@ -123,7 +123,8 @@ namespace fenmeVex
         {
             FromData = 0,
             FromPhysicalFile = 1,
-            FromTemplate = 2
+            FromTemplate = 2,
+            Data = FromData, Physical = FromPhysicalFile, MailMerge = FromTemplate
         }
     }
 }

@@ -27,7 +27,9 @@ namespace fenmeVex
             Configuration = 4,
             ReportViewList = 5,
             DataExport = 6,
-            Help = 7
+            Help = 7,
+            // names briteZo uses
+            FormActions = DataExport, Print = ReportViewList, ReportParamForm = 8, TagGridDetail = 9, InfoToolbar = 10
         }
 
         public string ID

@@ -1870,7 +1870,7 @@ Public Class briteZoApp
 	''' UserNumber defaults to 0. Any other Reset value shows no message and goes straight to the
 	''' dialog.
 	''' </summary>
-	Public Function ChangePassword(Reset as ForcePasswordReset, optional UserNumber As Integer = Nothing) As Boolean
+	Public Function ChangePassword(Optional Reset as ForcePasswordReset = ForcePasswordReset.None, optional UserNumber As Integer = Nothing) As Boolean
 		Select Case Reset
 			Case ForcePasswordReset.FirstLogin  ' Password needs to be reset on very first login
 				talvilixMsg("You must now change your password on first login. click OK to continue", _

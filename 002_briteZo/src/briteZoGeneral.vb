@@ -60,6 +60,11 @@ Public Module briteZoGeneral
         ' Text passes through TranslateText before display; a blank Title is replaced first.
         Return MessageBox.Show(ThisApp.TranslateText(Text) & "   ", Title, Buttons, Icon, DefaultButton)
     End Function
+    ' The csl name TallyProWin uses.
+    Public Function cslMsg(Text As String, Optional Buttons As MessageBoxButtons = MessageBoxButtons.OK,
+                           Optional Icon As MessageBoxIcon = MessageBoxIcon.Information, Optional Title As String = "", Optional DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
+        Return talvilixMsg(Text, Buttons, Icon, Title, DefaultButton)
+    End Function
 #End Region
 
 #Region " ShowError "
@@ -85,7 +90,7 @@ Public Module briteZoGeneral
     End Sub
     Public Sub ShowError(Message As talvilixErrorMsg)
         Dim errors As New talvilixErrorCollection
-        errors.Add(Message)
+        errors.Add(Message.ToString())
         ShowError(errors)
     End Sub
 

@@ -320,6 +320,8 @@ namespace Infragistics.Win.UltraWinEditors
         public Appearance Appearance { get; set; } = new Appearance();
         public string MaskInput { get; set; }
         public bool UseAppStyling { get; set; } = true;
+        /// <summary>When false the editor keeps a date: setting no value leaves the current one.</summary>
+        public bool Nullable { get; set; } = true;
         public string FormatString
         {
             get => formatString;
@@ -339,6 +341,7 @@ namespace Infragistics.Win.UltraWinEditors
                 bool wasNull = isNull;
                 if (value == null || value is DBNull || (value is string s && s.Trim() == ""))
                 {
+                    if (!Nullable) return;
                     isNull = true; ApplyFormat();
                     if (!wasNull) OnValueChanged(EventArgs.Empty);
                 }
@@ -363,6 +366,7 @@ namespace Infragistics.Win.UltraWinEditors
         public Color BackColorInternal { get => BackColor; set { if (!value.IsEmpty && value.A == 255) BackColor = value; } }
         public bool UseAppStyling { get; set; } = true;
         public DefaultableBoolean UseOsThemes { get; set; }
+        public Control BulkUpdateTarget { get; set; }
         public void BeginInit() { }
         public void EndInit() { Appearance.ApplyTo(this); }
     }

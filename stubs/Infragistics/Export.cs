@@ -271,7 +271,8 @@ namespace Infragistics.Documents.Excel
     {
         internal readonly ClosedXML.Excel.XLWorkbook Book;
         public Workbook() : this(new ClosedXML.Excel.XLWorkbook()) { }
-        public Workbook(WorkbookFormat format) : this() { }
+        public Workbook(WorkbookFormat format) : this() { CurrentFormat = format; }
+        public WorkbookFormat CurrentFormat { get; private set; } = WorkbookFormat.Excel2007;
         Workbook(ClosedXML.Excel.XLWorkbook book) { Book = book; Worksheets = new WorksheetCollection(this); }
         public WorksheetCollection Worksheets { get; }
         public static Workbook Load(string fileName) => new Workbook(new ClosedXML.Excel.XLWorkbook(fileName));

@@ -112,7 +112,7 @@ namespace Infragistics.Win.UltraWinGrid
         public bool Hidden { get; set; }
         public string Prompt { get; set; }
     }
-    public class AddNewBox { public bool Hidden { get; set; } = true; public string Prompt { get; set; } }
+    public class AddNewBox { public bool Hidden { get; set; } = true; public string Prompt { get; set; } public Appearance Appearance { get; set; } = new Appearance(); public UIElementBorderStyle BorderStyle { get; set; } }
 
     public class UltraGridOverride
     {
@@ -387,6 +387,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal SummarySettingsCollection(UltraGridBand band) { this.band = band; Changed += (s, e) => band.Layout?.Grid?.LayoutChanged(); }
         public new SummarySettings this[int index] => base[index];
         public new SummarySettings this[string key] => base[key];
+        public SummarySettings GetItem(int index) => base[index];
         public SummarySettings Add(SummaryType type, UltraGridColumn column) => Add(null, type, null, column, SummaryPosition.UseSummaryPositionColumn, column);
         public SummarySettings Add(SummaryType type, UltraGridColumn column, SummaryPosition position) => Add(null, type, null, column, position, column);
         public SummarySettings Add(string key, SummaryType type, UltraGridColumn column) => Add(key, type, null, column, SummaryPosition.UseSummaryPositionColumn, column);
@@ -521,7 +522,7 @@ namespace Infragistics.Win.UltraWinGrid
         public IValueList ValueListResolved => ValueList ?? Column.ValueList;
         public Control EditorControl { get; set; }
         public bool IsInEditMode => Grid?.IsEditing(this) ?? false;
-        public bool Activated => Grid?.ActiveCell == this;
+        public bool Activated { get => Grid?.ActiveCell == this; set { if (value) Activate(); else if (Activated) Grid.ActiveCell = null; } }
         UltraGridBase Grid => Column.Band.Layout?.Grid;
 
         public EmbeddableEditorBase EditorResolved
@@ -652,6 +653,7 @@ namespace Infragistics.Win.UltraWinGrid
         public void CollapseAll() { Expanded = false; if (ChildRows != null) foreach (var r in ChildRows) r.CollapseAll(); }
         public void ExpandAll() { Expanded = true; if (ChildRows != null) foreach (var r in ChildRows) r.ExpandAll(); }
         public bool Activate() { var g = Grid; if (g == null) return false; g.ActiveRow = this; return g.ActiveRow == this; }
+        public bool Activated { get => Grid?.ActiveRow == this; set { if (value) Activate(); else if (Activated) Grid.ActiveRow = null; } }
         public bool Update() { if (DataRow != null && DataRow.HasVersion(DataRowVersion.Proposed)) DataRow.EndEdit(); Grid?.OnAfterRowUpdate(this); return true; }
         public bool Delete() => Delete(true);
         public bool Delete(bool displayPrompt) => Grid?.DeleteRows(new[] { this }, displayPrompt) ?? false;
@@ -677,6 +679,8 @@ namespace Infragistics.Win.UltraWinGrid
         public int Count => List.Count;
         public UltraGridRow this[int index] => List[index];
         public int IndexOf(UltraGridRow row) => List.IndexOf(row);
+        /// <summary>The rows as an object array.</summary>
+        public object[] All => List.ToArray<object>();
         internal void Add(UltraGridRow r) { r.ParentCollection = this; List.Add(r); }
         public void ExpandAll(bool recursive) { foreach (var r in List) if (recursive) r.ExpandAll(); else r.Expanded = true; }
         public void CollapseAll(bool recursive) { foreach (var r in List) if (recursive) r.CollapseAll(); else r.Expanded = false; }
@@ -722,6 +726,8 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridState StateRequired { get; set; }
         public SpecialKeys SpecialKeysDisallowed { get; set; }
         public SpecialKeys SpecialKeysRequired { get; set; }
+        public bool Disposed { get; private set; }
+        public void Dispose() { Disposed = true; }
     }
     public class GridKeyActionMappings : List<GridKeyActionMapping>
     {

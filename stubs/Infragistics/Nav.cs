@@ -192,7 +192,7 @@ namespace Infragistics.Win.UltraWinTree
     {
         public UltraTree() { Nodes = new TreeNodesCollection(base.Nodes); ImageList = new ImageList { ColorDepth = ColorDepth.Depth32Bit }; }
         public new TreeNodesCollection Nodes { get; }
-        public Override Override { get; } = new Override();
+        public Override Override { get; set; } = new Override();
         public Appearance Appearance { get; set; } = new Appearance();
         public new UIElementBorderStyle BorderStyle { get; set; }
         public Color ImageTransparentColor { get; set; }

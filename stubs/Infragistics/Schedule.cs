@@ -22,6 +22,31 @@ namespace Infragistics.Win.UltraWinSchedule
     public enum DayViewGroupingStyle { UnGrouped, TimeGroupPerOwner, TimeGroupPerSelectedOwners }
     public enum AllowRecurringAppointments { Default, True, False }
 
+    public enum RecurrencePatternType { Daily, Weekly, Monthly, Yearly }
+    public enum RecurrencePatternFrequency { Daily, Weekly, Monthly, Yearly }
+    public enum RecurrenceRangeLimit { NoLimit, LimitByNumberOfOccurrences, LimitByDate }
+    public enum RecurrencePatternOccurrenceOfDayInMonth { None, First, Second, Third, Fourth, Last }
+    /// <summary>Days as flags, bit n for DayOfWeek n (Sunday bit 0).</summary>
+    [Flags] public enum RecurrencePatternDaysOfWeek { None = 0, Sunday = 1, Monday = 2, Tuesday = 4, Wednesday = 8, Thursday = 16, Friday = 32, Saturday = 64 }
+
+    /// <summary>An appointment's recurrence: the pattern and range it repeats by.</summary>
+    public class AppointmentRecurrence
+    {
+        public TimeSpan OccurrenceStartTime { get; set; }
+        public TimeSpan OccurrenceDuration { get; set; }
+        public RecurrencePatternType PatternType { get; set; }
+        public RecurrencePatternFrequency PatternFrequency { get; set; }
+        public int PatternInterval { get; set; } = 1;
+        public int PatternDayOfMonth { get; set; }
+        public int PatternMonthOfYear { get; set; }
+        public RecurrencePatternDaysOfWeek PatternDaysOfWeek { get; set; }
+        public RecurrencePatternOccurrenceOfDayInMonth PatternOccurrenceOfDayInMonth { get; set; }
+        public RecurrenceRangeLimit RangeLimit { get; set; }
+        public DateTime RangeStartDate { get; set; }
+        public DateTime RangeEndDate { get; set; }
+        public int RangeMaxOccurrences { get; set; }
+    }
+
     public class Owner : SubObjectBase
     {
         internal UltraCalendarInfo Info;
@@ -88,11 +113,19 @@ namespace Infragistics.Win.UltraWinSchedule
         readonly UltraCalendarInfo info;
         internal Day(UltraCalendarInfo info, DateTime date) { this.info = info; Date = date.Date; }
         public DateTime Date { get; }
-        public DayOfWeek DayOfWeek => Date.DayOfWeek;
+        public DayOfWeekInfo DayOfWeek => new DayOfWeekInfo(Date.DayOfWeek);
         public Week Week => new Week(Date);
         public bool Selected { get => info.SelectedDateRanges.Contains(Date); set { if (value) info.SelectedDateRanges.Add(Date, Date); else info.SelectedDateRanges.Remove(Date); } }
         /// <summary>Appointments that take place on this day.</summary>
         public List<Appointment> Appointments => info.Appointments.Where(a => a.StartDateTime < Date.AddDays(1) && (a.EndDateTime > Date || a.StartDateTime >= Date)).OrderBy(a => a.StartDateTime).ToList();
+    }
+
+    /// <summary>A weekday as the calendar sees it: Monday to Friday are work days.</summary>
+    public class DayOfWeekInfo
+    {
+        internal DayOfWeekInfo(System.DayOfWeek day) { DayOfTheWeek = day; }
+        public System.DayOfWeek DayOfTheWeek { get; }
+        public bool IsWorkDay => DayOfTheWeek != System.DayOfWeek.Saturday && DayOfTheWeek != System.DayOfWeek.Sunday;
     }
 
     public class DateRange { public DateRange(DateTime start, DateTime end) { StartDate = start.Date; EndDate = end.Date; } public DateTime StartDate { get; } public DateTime EndDate { get; } }

@@ -83,11 +83,13 @@ namespace Infragistics.Win
         public DefaultableBoolean Bold { get; set; }
         public DefaultableBoolean Italic { get; set; }
         public DefaultableBoolean Underline { get; set; }
+        public DefaultableBoolean Strikeout { get; set; }
         public string Name { get; set; }
         public float SizeInPoints { get; set; }
         public string BoldAsString { get => Bold.ToString(); set => Bold = ParseBool(value); }
         public string ItalicAsString { get => Italic.ToString(); set => Italic = ParseBool(value); }
         public string UnderlineAsString { get => Underline.ToString(); set => Underline = ParseBool(value); }
+        public string StrikeoutAsString { get => Strikeout.ToString(); set => Strikeout = ParseBool(value); }
         static DefaultableBoolean ParseBool(string s) =>
             Enum.TryParse(s, true, out DefaultableBoolean b) ? b : DefaultableBoolean.Default;
 
@@ -99,6 +101,7 @@ namespace Infragistics.Win
             if (Bold == DefaultableBoolean.True) style |= FontStyle.Bold; else if (Bold == DefaultableBoolean.False) style &= ~FontStyle.Bold;
             if (Italic == DefaultableBoolean.True) style |= FontStyle.Italic; else if (Italic == DefaultableBoolean.False) style &= ~FontStyle.Italic;
             if (Underline == DefaultableBoolean.True) style |= FontStyle.Underline; else if (Underline == DefaultableBoolean.False) style &= ~FontStyle.Underline;
+            if (Strikeout == DefaultableBoolean.True) style |= FontStyle.Strikeout; else if (Strikeout == DefaultableBoolean.False) style &= ~FontStyle.Strikeout;
             string name = string.IsNullOrEmpty(Name) ? baseFont.FontFamily.Name : Name;
             float size = SizeInPoints > 0 ? SizeInPoints : baseFont.SizeInPoints;
             if (style == baseFont.Style && name == baseFont.FontFamily.Name && size == baseFont.SizeInPoints) return null;
@@ -112,9 +115,11 @@ namespace Infragistics.Win
         public Appearance() { }
         public Appearance(string key) { Key = key; }
         public string Key { get; set; }
-        public Color BackColor { get; set; } = Color.Empty;
+        Color backColor = Color.Empty, foreColor = Color.Empty;
+        internal event Action Changed;
+        public Color BackColor { get => backColor; set { backColor = value; Changed?.Invoke(); } }
         public Color BackColor2 { get; set; } = Color.Empty;
-        public Color ForeColor { get; set; } = Color.Empty;
+        public Color ForeColor { get => foreColor; set { foreColor = value; Changed?.Invoke(); } }
         public Color ForeColorDisabled { get; set; } = Color.Empty;
         public Color BorderColor { get; set; } = Color.Empty;
         public Color BorderColor2 { get; set; } = Color.Empty;

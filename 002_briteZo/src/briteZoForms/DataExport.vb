@@ -1,4 +1,5 @@
 Imports System.Text.RegularExpressions
+Imports briteZo.briteZoUI
 
 Namespace briteZoForms
 Public Class talvilixDataExport

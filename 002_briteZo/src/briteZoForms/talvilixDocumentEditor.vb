@@ -1039,7 +1039,7 @@ Public Class talvilixDocumentEditor
                 Try
                     textControl1.Load(DocumentContent, DocumentType, s)
                 Catch ex As Exception
-                    briteZoForms.briteZoGeneral.ShowSystemError()
+                    briteZoGeneral.ShowSystemError()
                     Exit Sub
                 End Try
 

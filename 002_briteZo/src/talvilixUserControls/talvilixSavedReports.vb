@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports briteZo.fenmeVex
+Imports fenmeVex
 Namespace talvilixUserControls
 Public Class talvilixSavedReports
     Inherits talvilixFormAssistant
