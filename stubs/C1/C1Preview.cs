@@ -26,6 +26,7 @@ namespace C1.Win.C1Preview
         private object _document;
         private float _zoom = 1f;
         private const int Gap = 12;
+        private float _dpi = 96f;
 
         public C1PreviewPane() { AutoScroll = true; BackColor = SystemColors.AppWorkspace; DoubleBuffered = true; ResizeRedraw = true; }
 
@@ -58,9 +59,7 @@ namespace C1.Win.C1Preview
         private Size PagePixels()
         {
             var r = Report;
-            if (r == null) return Size.Empty;
-            using (var g = CreateGraphics())
-                return new Size((int)(r.PageSize.Width / 1440f * g.DpiX * _zoom), (int)(r.PageSize.Height / 1440f * g.DpiY * _zoom));
+            return r == null ? Size.Empty : new Size((int)(r.PageSize.Width / 1440f * _dpi * _zoom), (int)(r.PageSize.Height / 1440f * _dpi * _zoom));
         }
 
         private void Relayout()
@@ -87,8 +86,9 @@ namespace C1.Win.C1Preview
             base.OnPaint(e);
             var r = Report;
             if (r == null) return;
-            var size = PagePixels();
             var g = e.Graphics;
+            if (g.DpiX != _dpi) { _dpi = g.DpiX; Relayout(); }
+            var size = PagePixels();
             int left = Math.Max(Gap, (ClientSize.Width - size.Width) / 2) + AutoScrollPosition.X;
             for (int i = 0; i < r.Pages.Count; i++)
             {
@@ -98,11 +98,7 @@ namespace C1.Win.C1Preview
                 g.DrawRectangle(Pens.Black, rect);
                 var state = g.Save();
                 g.SetClip(rect);
-                g.PageUnit = GraphicsUnit.Point;
-                g.PageScale = _zoom;
-                float k = g.DpiX / 72f * _zoom;
-                g.TranslateTransform(rect.X / k, rect.Y / k);
-                r.DrawPage(g, i);
+                r.DrawPage(g, i, rect.X, rect.Y, _dpi / 72f * _zoom);
                 g.Restore(state);
             }
         }

@@ -44,8 +44,8 @@ namespace C1.C1Report
         protected override void OnPrintPage(PrintPageEventArgs e)
         {
             base.OnPrintPage(e);
-            e.Graphics.PageUnit = GraphicsUnit.Point;
-            _report.DrawPage(e.Graphics, _page++);
+            e.Graphics.PageUnit = GraphicsUnit.Display;
+            _report.DrawPage(e.Graphics, _page++, 0, 0, 100f / 72f);
             e.HasMorePages = _page < _report.Pages.Count && !_report.Cancel;
         }
     }
@@ -169,10 +169,17 @@ namespace C1.C1Report
 
         private static bool Shown(Section s) => s.Visible && s.Height > 0;
 
-        /// <summary>Draws one laid-out page; the graphics measure in points from the page's top left corner.</summary>
-        internal void DrawPage(Graphics g, int index)
+        private float _ox, _oy, _k;
+
+        /// <summary>Maps a rectangle in twips on the page to the graphics' units.</summary>
+        private RectangleF Map(double left, double top, double width, double height) =>
+            new RectangleF(_ox + (float)(left / 20) * _k, _oy + (float)(top / 20) * _k, (float)(width / 20) * _k, (float)(height / 20) * _k);
+
+        /// <summary>Draws one laid-out page with its top left corner at (ox, oy) and k graphics units to the point.</summary>
+        internal void DrawPage(Graphics g, int index, float ox, float oy, float k)
         {
             if (index < 0 || index >= Pages.Count) return;
+            _ox = ox; _oy = oy; _k = k;
             var page = Pages[index];
             foreach (var item in page.Items) DrawSection(g, item.Section, item.Row, item.Top, index + 1);
             var pf = Sections[SectionTypeEnum.PageFooter];
@@ -181,16 +188,15 @@ namespace C1.C1Report
 
         private void DrawSection(Graphics g, Section s, DataRow row, double top, int page)
         {
-            float x0 = (float)(Layout.MarginLeft / 20), y0 = (float)(top / 20);
             if (s.BackColor.A > 0)
-                using (var b = new SolidBrush(s.BackColor)) g.FillRectangle(b, x0, y0, (float)(Layout.Width / 20), (float)(s.Height / 20));
-            foreach (var f in s.Fields.List.Where(f => f.Visible)) DrawField(g, f, row, x0, y0, page);
+                using (var b = new SolidBrush(s.BackColor)) g.FillRectangle(b, Map(Layout.MarginLeft, top, Layout.Width, s.Height));
+            foreach (var f in s.Fields.List.Where(f => f.Visible)) DrawField(g, f, row, top, page);
         }
 
-        private void DrawField(Graphics g, Field f, DataRow row, float x0, float y0, int page)
+        private void DrawField(Graphics g, Field f, DataRow row, double top, int page)
         {
-            var r = new RectangleF(x0 + (float)(f.Left / 20), y0 + (float)(f.Top / 20), (float)(f.Width / 20), (float)(f.Height / 20));
-            float penWidth = (float)(f.LineWidth / 20);
+            var r = Map(Layout.MarginLeft + f.Left, top + f.Top, f.Width, f.Height);
+            float penWidth = (float)(f.LineWidth / 20) * _k;
             if (f.LineSlant != LineSlantEnum.NoSlant)
             {
                 using (var pen = new Pen(f.BorderStyle == BorderStyleEnum.Transparent ? f.ForeColor : f.BorderColor, penWidth))
@@ -210,13 +216,15 @@ namespace C1.C1Report
                 var horizontal = a >= 9 ? (IsNumber(value) ? StringAlignment.Far : StringAlignment.Near)
                                         : (StringAlignment)(a % 3);
                 var vertical = a >= 9 ? (StringAlignment)(a - 9) : (StringAlignment)(a / 3);
-                var text_r = new RectangleF(r.X + (float)(f.MarginLeft / 20), r.Y, Math.Max(0, r.Width - (float)(f.MarginLeft / 20)), r.Height);
-                using (var font = f.Font.ToFont())
+                float inset = (float)(f.MarginLeft / 20) * _k;
+                using (var font = f.Font.ToFont(_k))
                 using (var brush = new SolidBrush(f.ForeColor))
                 using (var fmt = new StringFormat { Alignment = horizontal, LineAlignment = vertical, Trimming = StringTrimming.EllipsisCharacter })
                 {
                     if (!f.WordWrap) fmt.FormatFlags |= StringFormatFlags.NoWrap;
-                    g.DrawString(text, font, brush, text_r, fmt);
+                    // a line taller than the field still shows, overflowing it a little
+                    var textRect = new RectangleF(r.X + inset, r.Y, Math.Max(0, r.Width - inset), Math.Max(r.Height, font.GetHeight(g)));
+                    g.DrawString(text, font, brush, textRect, fmt);
                 }
             }
             if (f.BorderStyle != BorderStyleEnum.Transparent)
