@@ -114,6 +114,10 @@ namespace fenmeVex
         {
         }
 
+        public virtual void DataView_AfterAddColumnsForBand(ref talvilixDataView DataViewInst, ref object ControlRef, ref object BandNo, ref object Columns, ref bool isKeyBand)
+        {
+        }
+
         /// <summary>
         /// Returns null rather than an empty collection when not overridden.
         /// </summary>
@@ -290,6 +294,10 @@ namespace fenmeVex
         }
 
         public virtual void DataForm_BeforeControlsPopulated(ref talvilixDataForm DataFormInst, ref object ControlRef)
+        {
+        }
+
+        public virtual void DataForm_AfterControlsPopulated(ref talvilixDataForm DataFormInst, ref object ControlRef)
         {
         }
 

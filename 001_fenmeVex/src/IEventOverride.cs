@@ -76,6 +76,7 @@ namespace fenmeVex
         void DataView_BeforeCellUpdate(ref object DataGrid, string Column, ref bool cancel);
 
         void DataView_AfterGetData(ref talvilixDataView DataViewInst, ref object ControlRef);
+        void DataView_AfterAddColumnsForBand(ref talvilixDataView DataViewInst, ref object ControlRef, ref object BandNo, ref object Columns, ref bool isKeyBand);
 
         talvilixErrorCollection DataView_ValidateGridData(string DataViewId, System.Data.DataSet GridData);
 
@@ -138,6 +139,7 @@ namespace fenmeVex
         void DataForm_GetDefaultValue(string DataFormId, ref talvilixDataFormControl ControlInst);
 
         void DataForm_BeforeControlsPopulated(ref talvilixDataForm DataFormInst, ref object ControlRef);
+        void DataForm_AfterControlsPopulated(ref talvilixDataForm DataFormInst, ref object ControlRef);
 
         void DataForm_ControlValueChanged(ref talvilixDataForm DataFormInst, ref talvilixDataFormControl ControlInst, ref object ControlRef);
 

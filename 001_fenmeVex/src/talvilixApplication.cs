@@ -38,6 +38,7 @@ namespace fenmeVex
             : this(clientPlatform)
         {
             Culture = culture;
+            talvilixAppVars.ThisApp = this; // the framework's own calls (web services, logging) reach the app here
             talvilixAppVars.TargetWinAssembly = targetWinAssembly;
             talvilixAppVars.TargetAppName = targetAppName;
             talvilixAppVars.TargetWinAssemblyPath = targetWinAssemblyPath;
@@ -66,7 +67,7 @@ namespace fenmeVex
         public string ProgramName { get; set; }
         public string ProgramCode { get; set; }
         public string Copyright { get; set; }
-        public string ErrorLogPath { get; set; }
+        public string ErrorLogPath { get; set; } = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "talvilix_ErrorLog.txt");
         public string SmtpServer { get; set; }
         public string LogoImageFileName { get; set; }
         public string OnlineHelpUrl { get; set; }

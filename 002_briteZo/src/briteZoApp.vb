@@ -2150,9 +2150,9 @@ Public Class briteZoApp
 	End Function
 
 	Public Shared Function GetDotNetVersion() As String
-		' The Release value is read from the 32-bit registry view. If the key is missing,
-		' OpenSubKey returns Nothing and this line throws; nothing here catches it.
-		Dim ReleaseKey As Long = CLng(Int(Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry32).OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full\").GetValue("Release")))
+		' The Release value is read from the 32-bit registry view. Where the key is missing (as
+		' under Mono) it counts as 0, which reports no 4.5 or later version.
+		Dim ReleaseKey As Long = CLng(Int(If(Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry32).OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full\")?.GetValue("Release"), 0)))
 		' The thresholds are tested from the highest down, so the first match is the installed
 		' version. Example: 461310 is at least 461308 but below 461808, which gives ".Net 4.7.1".
 		If ReleaseKey >= 528040 Then

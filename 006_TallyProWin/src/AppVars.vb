@@ -10,6 +10,12 @@ Module AppVars
     End Enum
 
     Public ThisTpApp As TpWinApp
+    ' The application object, as briteZo's talvilixAppVars holds it.
+    Public ReadOnly Property ThisApp As briteZo.briteZoApp
+        Get
+            Return briteZo.talvilixAppVars.ThisApp
+        End Get
+    End Property
     Public GenObj As Object
     Public GenDte() As Date
     ''' <summary>

@@ -46,9 +46,9 @@ Public Class Document
                 Select Case Field.FieldName
                     ' The month abbreviation follows the current culture.
                     Case "Today" : Return Format(Date.Now, "dd MMM yyyy")
-                    Case "UserFirstName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.cslApplication).CurrentUser.FirstName
-                    Case "UserLastName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.cslApplication).CurrentUser.LastName
-                    Case "UserName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.cslApplication).CurrentUser.FullName
+                    Case "UserFirstName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.talvilixApplication).CurrentUser.FirstName
+                    Case "UserLastName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.talvilixApplication).CurrentUser.LastName
+                    Case "UserName" : Return CType(briteZo.cslAppVars.ThisApp, fenmeVex.talvilixApplication).CurrentUser.FullName
                 End Select
             Case "InvoiceLines"
                 ' IgnoreField is only ever set True here, so callers must reset it before each
@@ -62,7 +62,7 @@ Public Class Document
 
     Private Shared Function ResolveCompanyMergeField(ByVal Field As fenmeVex.cslDocument.MergeField) As String
         ' Company values come from the current user's company, never from the merge data.
-        Dim CoVal As String = Nothing, DefaultCo As fenmeVex.cslCompany = CType(briteZo.cslAppVars.ThisApp, fenmeVex.cslApplication).CurrentUser.Company
+        Dim CoVal As String = Nothing, DefaultCo As fenmeVex.talvilixCompany = CType(briteZo.cslAppVars.ThisApp, fenmeVex.talvilixApplication).CurrentUser.Company
         Select Case Field.FieldName
             Case "Name" : CoVal = DefaultCo.Name
             Case "Address1" : CoVal = DefaultCo.Address1

@@ -54,14 +54,14 @@ Partial Public Class EventOverride
 
 #Region "Logical Inheritence"
 
-    Public Overrides Function OnAuthenticationError() As fenmeVex.cslApplication.WebServiceErrorNextAction
+    Public Overrides Function OnAuthenticationError() As fenmeVex.talvilixApplication.WebServiceErrorNextAction
         Return briteZo.briteZoApp.OnAuthenticationError
     End Function
 
 #End Region
 
 
-    Public Overrides Sub DataForm_Closing(ByRef DetailViewInst As fenmeVex.cslDetailView, ByRef OwnerGrid As Object, ByRef FormData As Object, ByRef Cancel As Boolean, ByRef CloseReason As Object)
+    Public Overrides Sub DataForm_Closing(ByRef DetailViewInst As fenmeVex.talvilixDetailView, ByRef OwnerGrid As Object, ByRef FormData As Object, ByRef Cancel As Boolean, ByRef CloseReason As Object)
         ' When the application is closing after an authentication error, no checks or prompts run
         ' and the close is never cancelled.
         If briteZo.cslAppVars.ThisApp.IsClosingThroughAuthenticationError Then Exit Sub
@@ -73,7 +73,7 @@ Partial Public Class EventOverride
                 Me._PastExpenseClaims_ReversalInProgress = False
 
             Case "DTL_Apportionments"
-                If CType(CloseReason, fenmeVex.cslDetailView.DataFormCloseReasons) = fenmeVex.cslDetailView.DataFormCloseReasons.DataFormClosed Then
+                If CType(CloseReason, fenmeVex.talvilixDetailView.DataFormCloseReasons) = fenmeVex.talvilixDetailView.DataFormCloseReasons.DataFormClosed Then
                     Dim TimeAllocation As Int32 = GetTimeAllocation(FormDataEntry.DataFormInst.KeyFieldData, 0, 0, False)
                     ' A total of 0 (no allocation at all) is accepted. Any other total, such as
                     ' 60, shows a warning and keeps the form open.
@@ -134,7 +134,7 @@ Partial Public Class EventOverride
 
     End Sub
 
-    Public Overrides Sub DataView_ToolbarClickInitiate(ByRef DataViewInst As fenmeVex.cslDataView, ByVal Target As String, ByVal Parameter As String, ByRef ControlRef As Object, ByVal Band As Byte, ByRef AbortToolbarClick As Boolean)
+    Public Overrides Sub DataView_ToolbarClickInitiate(ByRef DataViewInst As fenmeVex.talvilixDataView, ByVal Target As String, ByVal Parameter As String, ByRef ControlRef As Object, ByVal Band As Byte, ByRef AbortToolbarClick As Boolean)
 
         Dim OwnerDataGrid As briteZo.cslUserControls.cslDataGrid = ControlRef
 
@@ -143,7 +143,7 @@ Partial Public Class EventOverride
             Case "Adhoc_EX", "ExpPast"
                 Select Case Target
 
-                    Case "csl_ViewDetails"
+                    Case "talvilix_ViewDetails"
                         Try
                             If DataViewInst.ID = "ExpPast" Then
                                 ' Only past claims are checked here. Any exception is logged
@@ -154,7 +154,7 @@ Partial Public Class EventOverride
                             fenmeVex.cslLogger.cslDatabase.LogError(ex, False)
                         End Try
 
-                    Case "csl_Delete"
+                    Case "talvilix_Delete"
                         Dim DocumentID As Integer = General.NullI(OwnerDataGrid.grdData.ActiveRow.Cells("DocumentID").Value)
                         ' A DocumentID of 0 means no attachment, so the delete continues without
                         ' asking.
@@ -176,7 +176,7 @@ Partial Public Class EventOverride
 
             Case "DTV_ExpensesTypes"
                 Select Case Target
-                    Case "csl_Delete"
+                    Case "talvilix_Delete"
                         ' Expense types with codes up to 3 are the defaults and cannot be deleted.
                         If (OwnerDataGrid.grdData.ActiveRow.Cells("Code").Value <= 3) Then
                             briteZo.briteZoGeneral.cslMsg("Cannot delete the default Expense Types.")
@@ -189,7 +189,7 @@ Partial Public Class EventOverride
     End Sub
 
 #Region "IsValidMultipleEmailField"
-    Private Sub IsValidMultipleEmailField(ByVal FieldName As String, ByRef DataFormInst As fenmeVex.cslDataForm, ByRef ValidationErrors As fenmeVex.cslErrorCollection)
+    Private Sub IsValidMultipleEmailField(ByVal FieldName As String, ByRef DataFormInst As fenmeVex.talvilixDataForm, ByRef ValidationErrors As fenmeVex.talvilixErrorCollection)
 
         If DataFormInst.ContainsControl(FieldName) AndAlso Not IsNothing(DataFormInst.GetControl(FieldName)) AndAlso DataFormInst.GetControl(FieldName).Value <> "" Then
             Dim listOfEmail() As String = Split(DataFormInst.GetControl(FieldName).Value, ";")

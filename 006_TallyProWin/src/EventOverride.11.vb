@@ -5,7 +5,8 @@ Imports TallyProCommon.TpCompany
 Partial Public Class EventOverride
     Inherits TallyProCommon.EventOverride
 
-    Public Overrides Sub DataView_AfterCellUpdate(ByRef DataGrid As Object, ByVal Column As String, ByRef Row As Object)
+    Public Overrides Sub DataView_AfterCellUpdate(ByRef DataGrid As Object, ByVal Column As String)
+        Dim Row As Object = DataGrid.grdData.ActiveRow
         Try
             Dim grdD As briteZo.cslUserControls.cslDataGrid = DataGrid
             Dim dvSrc As DataSet = grdD.grdData.DataSource
@@ -321,7 +322,7 @@ Partial Public Class EventOverride
 
     End Sub
 
-    Public Overrides Function OnWebServiceUnavailable() As fenmeVex.cslApplication.WebServiceErrorNextAction
+    Public Overrides Function OnWebServiceUnavailable() As fenmeVex.talvilixApplication.WebServiceErrorNextAction
         Return briteZo.briteZoApp.OnWebServiceUnavailable()
     End Function
 

@@ -17,7 +17,7 @@ Imports Infragistics.Win.UltraWinEditors
 Partial Public Class EventOverride
     Inherits TallyProCommon.EventOverride
 
-    Public Overrides Sub DataView_ToolbarClick(ByRef DataViewInst As fenmeVex.cslDataView, ByVal Target As String, ByVal Parameter As String, ByRef ControlRef As Object, ByVal Band As Byte)
+    Public Overrides Sub DataView_ToolbarClick(ByRef DataViewInst As fenmeVex.talvilixDataView, ByVal Target As String, ByVal Parameter As String, ByRef ControlRef As Object, ByVal Band As Byte)
 
 
         Dim DataGrid As cslDataGrid = CType(ControlRef, cslDataGrid)
@@ -186,7 +186,7 @@ Partial Public Class EventOverride
                             BusinessObjects.UpdateEmployee()
                             cslMsg("{Post_SubOk}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             DataGrid.ParentForm.Close()
-                            ThisApp.TestIfFormOpen("csl_Home")
+                            ThisApp.TestIfFormOpen("talvilix_Home")
 
                         Else
 
@@ -228,7 +228,7 @@ Partial Public Class EventOverride
                                    MessageBoxButtons.OK, MessageBoxIcon.Information)
                             DataGrid.ParentForm.Close()
                             ThisApp.TestIfFormOpen(DataViewInst.ID.Replace("_Review", ""), , , False, True)
-                            ThisApp.TestIfFormOpen("csl_Home")
+                            ThisApp.TestIfFormOpen("talvilix_Home")
                         Else
                             ShowSystemError()
                         End If
@@ -539,7 +539,7 @@ Partial Public Class EventOverride
                         If Not blnSubtoPMreq Then
                             cslMsg("{Post_SubOk}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             DataGrid.ParentForm.Close()
-                            ThisApp.TestIfFormOpen("csl_Home")
+                            ThisApp.TestIfFormOpen("talvilix_Home")
                         Else
                             cslMsg("{Msg_NotPostMan}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             DataGrid.ParentForm.Close()
@@ -593,7 +593,7 @@ Partial Public Class EventOverride
                             cslMsg(AppVars.ThisTpApp.CurrentEmployee.FullName + " has been notified that their Postings have been rejected.", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             DataGrid.ParentForm.Close()
                             ThisApp.TestIfFormOpen(DataViewInst.ID.Replace("_Review", ""), , , False, True)
-                            ThisApp.TestIfFormOpen("csl_Home")
+                            ThisApp.TestIfFormOpen("talvilix_Home")
                         Else
                             ShowSystemError()
                         End If

@@ -13,15 +13,7 @@ Imports TWS = TallyProCommon.TpWs
 Partial Public Class EventOverride
     Inherits TallyProCommon.EventOverride
 
-    Private _PrevJobParentForm As String
-    Private _PrevClientParentForm As String
-    Private _InvExported As Boolean
-    Private _CurTransBatch As Int32
-    Private _CurTransYear As Int32
-    Private _CurTransPeriod As Int32
-    Private _CurrentApportionmentGrid As cslDataGrid
-
-    Public Overrides Sub DataForm_AfterSave(ByRef dataFormInst As fenmeVex.cslDataForm, ByRef controlRef As Object)
+    Public Overrides Sub DataForm_AfterSave(ByRef dataFormInst As fenmeVex.talvilixDataForm, ByRef controlRef As Object)
 
         ' The shared handler runs first for every form, before any ID-specific handling below.
         DataForm_AfterSave_Shared(dataFormInst)
@@ -239,7 +231,7 @@ Partial Public Class EventOverride
 
     End Sub
 
-    Public Overrides Sub DataForm_AfterControlsPopulated(ByRef DataFormInst As fenmeVex.cslDataForm, ByRef ControlRef As Object)
+    Public Overrides Sub DataForm_AfterControlsPopulated(ByRef DataFormInst As fenmeVex.talvilixDataForm, ByRef ControlRef As Object)
 
         Select Case DataFormInst.ID
             Case "ExPast"
@@ -288,7 +280,7 @@ Partial Public Class EventOverride
 
     End Sub
 
-    Public Overrides Sub DataForm_BeforeControlsPopulated(ByRef DataFormInst As fenmeVex.cslDataForm, ByRef ControlRef As Object)
+    Public Overrides Sub DataForm_BeforeControlsPopulated(ByRef DataFormInst As fenmeVex.talvilixDataForm, ByRef ControlRef As Object)
 
         Select Case DataFormInst.ID
             Case "DTF_ApportionmentLinks"

@@ -105,7 +105,7 @@ Partial Public Class EventOverride
     ''' end, so a refused form, and a journal form that is allowed to open, leave that flag as
     ''' it was.
     ''' </summary>
-    Public Overrides Sub BeforeChildFormOpen(ByRef ChildFormInst As fenmeVex.cslChildForm, ByRef Cancel As Boolean)
+    Public Overrides Sub BeforeChildFormOpen(ByRef ChildFormInst As fenmeVex.talvilixChildForm, ByRef Cancel As Boolean)
         Select Case ChildFormInst.ID
             Case "TsWeekly", _
                  "Adhoc_TS", "Adhoc_EC", "Adhoc_EX", "Adhoc_JR", _
@@ -230,7 +230,7 @@ Partial Public Class EventOverride
     ''' Adds a custom hours and minutes summary for each of the day columns Hours1 to Hours7 and
     ''' for the TTL total column.
     ''' </summary>
-    Public Overrides Sub DataView_AfterAddColumnsForBand(ByRef DataViewInst As fenmeVex.cslDataView, ByRef ControlRef As Object, ByRef BandNo As Object, ByRef Columns As Object, ByRef isKeyBand As Boolean)
+    Public Overrides Sub DataView_AfterAddColumnsForBand(ByRef DataViewInst As fenmeVex.talvilixDataView, ByRef ControlRef As Object, ByRef BandNo As Object, ByRef Columns As Object, ByRef isKeyBand As Boolean)
         ' Custom summary calculation for hours and minutes, so the result is shown in the correct format for the user.
         ' PostingHoursAndMinutesSummary holds the code for calculating the hours and minutes summary.
         Dim ctlDataGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(ControlRef, Infragistics.Win.UltraWinGrid.UltraGrid)

@@ -140,7 +140,7 @@ Module General
         Dim c As Integer
 
         'translate the title
-        s = CType(briteZo.cslAppVars.ThisApp, fenmeVex.cslApplication).TranslateText(s)
+        s = CType(briteZo.cslAppVars.ThisApp, fenmeVex.talvilixApplication).TranslateText(s)
 
         'loop thru and insert a space in front of every
         'capitalised letter that follows a lowercase 

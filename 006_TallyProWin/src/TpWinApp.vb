@@ -35,6 +35,32 @@ Public Class TpWinApp
     Private WithEvents _tmrAutoSave As Timer
 #End Region
 
+#Region " TpApp state "
+    ' AppVars.ThisTpApp is this instance; the company, user and employee are the ones
+    ' TallyProCommon's TpApp.SetGlobalVars keeps in TallyProCommon.Classes.AppVars.ThisTpApp.
+    Public ReadOnly Property CurrentTpCompany As TpCompany
+        Get
+            Return TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany
+        End Get
+    End Property
+
+    Public ReadOnly Property CurrentTpUser As TpUser
+        Get
+            Return TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpUser
+        End Get
+    End Property
+
+    Public ReadOnly Property CurrentEmployee As TallyProCommon.Employee
+        Get
+            Return TallyProCommon.Classes.AppVars.ThisTpApp.CurrentEmployee
+        End Get
+    End Property
+
+    Public Function UpdateOverdueWorkflows(ds As DataSet, ByRef errs As fenmeVex.talvilixErrorCollection) As Boolean
+        Return TallyProCommon.Classes.AppVars.ThisTpApp.UpdateOverdueWorkflows(ds, errs)
+    End Function
+#End Region
+
 #Region " Auto-Save Timer "
     ''' <summary>
     ''' A single timer is created on first use and reused on later calls. This is a Windows Forms
@@ -88,7 +114,7 @@ Public Class TpWinApp
                 Case 7 : gridName = "Adhoc_JR"
             End Select
             ' send message to grid to save data -> message searches for instance of grid on open form and performs save procedures
-            ThisApp.SendChildFormLink(gridName, "", "csl_SaveGrid", True.ToString)
+            ThisApp.SendChildFormLink(gridName, "", "talvilix_SaveGrid", True.ToString)
         Next
         ThisApp.SetStatusBarText("")
     End Sub
@@ -98,7 +124,7 @@ Public Class TpWinApp
         Dim gridName As String = ""
         gridName = "TsWeekly"
         ' send message to grid to save data -> message searches for instance of grid on open form and performs save procedures
-        ThisApp.SendChildFormLink(gridName, "", "csl_SaveGrid", LeaveInEditMode.ToString)
+        ThisApp.SendChildFormLink(gridName, "", "talvilix_SaveGrid", LeaveInEditMode.ToString)
     End Sub
 
     Public Shared Function Reconcile(ByVal tID() As String) As Boolean
@@ -116,11 +142,11 @@ Public Class TpWinApp
         Dim gridName As String = ""
         gridName = "TsWeekly"
         ' send message to grid to refresh data
-        ThisApp.SendChildFormLink(gridName, "", "csl_RefreshData", True.ToString)
+        ThisApp.SendChildFormLink(gridName, "", "talvilix_RefreshData", True.ToString)
     End Sub
 
     Public Shared Sub RefreshWeeklyGridWithoutSavingFirst()
-        ThisApp.SendChildFormLink("TsWeekly", "", "csl_RefreshDataWithoutSaving", True.ToString)
+        ThisApp.SendChildFormLink("TsWeekly", "", "talvilix_RefreshDataWithoutSaving", True.ToString)
     End Sub
 #End Region
 
@@ -313,7 +339,7 @@ Public Class TpWinApp
     End Function
 
     Private Shared Function SendEmail(ByVal RecipientUserNumber As Integer, ByVal RecipientUserName As String, ByVal ThisUserName As String, ByVal ActionDate As Date, ByVal ActionText As String, ByVal ObjectDesc As String, ByVal ObjectNum As String, ByVal ObjectName As String, ByVal ActionType As String) As Boolean
-        Dim Errors As fenmeVex.cslErrorCollection = Nothing
+        Dim Errors As fenmeVex.talvilixErrorCollection = Nothing
         Dim EmailErr As Boolean = False
         Dim RecipientEmail As String = TpApp.GetUserEmail(RecipientUserNumber, EmailErr)
 
@@ -335,7 +361,7 @@ Public Class TpWinApp
                                  "To Do: " & vbCrLf & vbCrLf & ActionText
 
             Dim ThisUser As New fenmeVex.cslUser(ThisApp.CompanyCode, ThisApp.UserCode)
-            Dim ThisCompany As New fenmeVex.cslCompany(ThisApp.CompanyCode)
+            Dim ThisCompany As New fenmeVex.talvilixCompany(ThisApp.CompanyCode)
             ThisCompany.GetData()
 
             If fenmeVex.cslGeneral.SendEmail("reminders@mailer.example", "TallyPro", RecipientEmail, "", "", "Action Required", Body, System.Net.Mail.MailPriority.High, Nothing, ThisApp.CurrentUser.Company.SmtpServer, fenmeVex.cslEnum.MailFormat.Text, Errors) Then
@@ -1022,7 +1048,7 @@ Public Class TpWinApp
                     For i = 0 To Numbers.GetUpperBound(0)
                         If stdDocIDType1 <> TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.GetInvoiceDocumentId(CInt(Numbers(i))) Then
                             'Error in selection
-                            Dim errorCollection As New fenmeVex.cslErrorCollection()
+                            Dim errorCollection As New fenmeVex.talvilixErrorCollection()
                             ShowError("Selection includes items raised with different Standard Documents - unable to preview." & vbNewLine _
                                       & "Please re-select an individual item or items with matching Standard Documents.")
                             Exit Function
@@ -1048,7 +1074,7 @@ Public Class TpWinApp
 
                     If draftInvoicesDetected AndAlso regularInvoicesDetected Then
                         'Both Draft & Raised-Invoices detected in the selection - throw an error
-                        Dim errorCollection As New fenmeVex.cslErrorCollection()
+                        Dim errorCollection As New fenmeVex.talvilixErrorCollection()
                         ShowError("Selection includes a mixture of draft and non-draft invoices. Please select either only draft, or only non-draft invoices per preview.")
                         Exit Function
                     End If
@@ -1653,8 +1679,8 @@ Public Class TpWinApp
     ''' //Handing validation ONLY for the functional-control
     ''' Private WithEvents frmTemplate As briteZoForms.cslDataForm
     ''' 
-    ''' Private Sub frmTemplate_ValidateAdditionalBusinessCases(ByRef DataFormInst As fenmeVex.cslDataForm, _
-    '''                                                         ByRef ValidationErrors As fenmeVex.cslErrorCollection, _
+    ''' Private Sub frmTemplate_ValidateAdditionalBusinessCases(ByRef DataFormInst As fenmeVex.talvilixDataForm, _
+    '''                                                         ByRef ValidationErrors As fenmeVex.talvilixErrorCollection, _
     '''                                                         ByVal IsFormValidate As Boolean) _
     '''                                    Handles frmTemplate.ValidateAdditionalBusinessCases
     '''     If (DataFormInst.Control Is Nothing) OrElse (DataFormInst.ControlType IsNot GetType(briteZo.cslUserControls.cslComboBox)) Then
@@ -1674,8 +1700,8 @@ Public Class TpWinApp
     ''' <param name="ValidationErrors"></param>
     ''' <param name="IsFormValidate"></param>
     ''' <remarks></remarks>
-    Public Shared Sub ApportionmentValidateMainCodeSelection(ByRef DataFormInst As fenmeVex.cslDataForm, _
-                                                             ByRef ValidationErrors As fenmeVex.cslErrorCollection, _
+    Public Shared Sub ApportionmentValidateMainCodeSelection(ByRef DataFormInst As fenmeVex.talvilixDataForm, _
+                                                             ByRef ValidationErrors As fenmeVex.talvilixErrorCollection, _
                                                              ByVal IsFormValidate As Boolean, _
                                                              Optional ByRef Cancel As Boolean = False)
         If DataFormInst.ContainsControl("MainCode") = False Then

@@ -182,7 +182,7 @@ namespace C1.Win.C1FlexGrid
         }
     }
 
-    public class C1FlexGrid : Control, System.ComponentModel.ISupportInitialize
+    public partial class C1FlexGrid : Control, System.ComponentModel.ISupportInitialize
     {
         internal readonly List<Row> RowList = new List<Row>();
         internal readonly List<Column> ColList = new List<Column>();

@@ -634,7 +634,7 @@ namespace Infragistics.Win.UltraWinGrid
     }
 
     /// <summary>A list used as a grid column's value list; not shown on its own.</summary>
-    public class UltraDropDown : UltraDropDownBase
+    public partial class UltraDropDown : UltraDropDownBase
     {
         public UltraDropDown() { Visible = false; }
         public override string Text { get => DisplayOf(SelectedRow); set => SelectedRow = FindByText(value); }

@@ -80,7 +80,7 @@ namespace fenmeVex.talvilixLogger
 				{
 					// CRLF becomes a space and tabs and lone LFs are removed, so each error stays
 					// one tab-separated line. The file is read back line by line.
-					return talvilixGeneral.AppendToFile(@"C:\Temp\TALVILIX_" + programCode + "_Offline_ErrorLog.txt", DateTime.Now.ToShortDateString() + " " + DateTime.Now.ToShortTimeString() + "\tCompany Number: " + companyNumber + "\tUser Number: " + userNumber + "\t" + errorMessage.Replace("\r\n", " ").Replace("\t", "").Replace("\n", "") + "\t \tLogGeneralError: Database Connection not found." + "\r\n");
+					return talvilixGeneral.AppendToFile(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "TALVILIX_") + programCode + "_Offline_ErrorLog.txt", DateTime.Now.ToShortDateString() + " " + DateTime.Now.ToShortTimeString() + "\tCompany Number: " + companyNumber + "\tUser Number: " + userNumber + "\t" + errorMessage.Replace("\r\n", " ").Replace("\t", "").Replace("\n", "") + "\t \tLogGeneralError: Database Connection not found." + "\r\n");
 				}
 
 				if (talvilixWsHelper.ExecuteSqlStatement(string.Format("INSERT INTO csl_ErrorLog ("
@@ -115,7 +115,7 @@ namespace fenmeVex.talvilixLogger
 					return;
 
 				// This must match the path built in LogError, or queued entries are never found.
-				var filePath = @"C:\Temp\TALVILIX_" + talvilixAppVars.ThisApp.ProgramCode + "_Offline_ErrorLog.txt";
+				var filePath = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "TALVILIX_") + talvilixAppVars.ThisApp.ProgramCode + "_Offline_ErrorLog.txt";
 
 				if (!System.IO.File.Exists(filePath)) 
 					return;

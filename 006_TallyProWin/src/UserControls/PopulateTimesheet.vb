@@ -70,7 +70,7 @@ Public Class PopulateTimesheet
             With CType(ParentControl, cslDataGrid)
 
                 ' ParentControl must be a cslDataGrid on a cslChildForm, or these casts throw.
-                CType(.ParentGridForm, briteZo.briteZoForms.cslChildForm).HideFormAssistant()
+                CType(.ParentGridForm, briteZo.briteZoForms.talvilixChildForm).HideFormAssistant()
 
                 .GetData()
 

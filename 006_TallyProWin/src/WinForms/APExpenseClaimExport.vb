@@ -617,7 +617,7 @@ Public Class APExpenseClaimExport
                         strRowText.Append("""" & Format(CDate(ugrID.Cells("Date").Value), "dd/MM/yyyy") & """" & ",")
                         ' The reference comes from the To date, not from the claim date. A To date
                         ' of 31 March gives EXP_<year>_0331, or BCC_ for card rows.
-                        strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "EXP_", "BCC_") & Year(Me.dtpTo.Value).ToString & "_" & Format(Month(Me.dtpTo.Value), "00") & Format(Day(Me.dtpTo.Value), "00") & ControlChars.Quote & ",")
+                        strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "EXP_", "BCC_") & Year(Me.dtpTo.Value).ToString & "_" & Format(Month(Me.dtpTo.Value), "00") & Format(DateAndTime.Day(Me.dtpTo.Value), "00") & ControlChars.Quote & ",")
                         strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "TP_Expenses", "TP_BCard_" & ugrID.Cells("Name_Formatted").Value.ToString) & "_" & ugrID.Cells("Memo").Value.ToString & ControlChars.Quote & ",")
                         strRowText.Append(Format(dblCost, "0.00") & ",")
                         ' Tax code "N" rows go out as T9 with zero tax. All other rows go out as
@@ -648,7 +648,7 @@ Public Class APExpenseClaimExport
 
             ' Encoding.GetBytes writes no byte-order mark, so the file starts directly with the
             ' first field.
-            Dim buf As Byte() = Encoding.UTF8.GetBytes(strFullText.ToString)
+            Dim buf As Byte() = System.Text.Encoding.UTF8.GetBytes(strFullText.ToString)
             Dim objStream As System.IO.FileStream = Nothing
             Try
 

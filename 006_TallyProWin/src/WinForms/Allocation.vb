@@ -228,7 +228,7 @@ Public Class Allocation
             Dim errors As New fenmeVex.talvilixErrorCollection
             ' CType to Byte throws OverflowException for a year number above 255.
             If Not New tcm.Accounting().PostAccounting(CType(yearNum, Byte), periodNum, "IJ", _
-             CType(cm.talvilixAppVars.ThisApp.CurrentUser.UserNumber, Short), _
+             CType(co.talvilixAppVars.ThisApp.CurrentUser.UserNumber, Short), _
              _salesControl, _purchaseControl, _taxControl, accounts, journals, errors) Then
 
                 ' This ensures the error dialog always has at least one message to show.

@@ -3,7 +3,7 @@ Imports TallyProCommon.Classes
 Imports TallyProCommon.TpCompany
 Namespace WinForms
 Partial Public Class Invoice
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
     Friend WithEvents TalvilixLabel16 As briteZo.talvilixUserControls.talvilixLabel
     Friend WithEvents TalvilixLabel18 As briteZo.talvilixUserControls.talvilixLabel
@@ -14,8 +14,12 @@ Partial Public Class Invoice
     Friend WithEvents TalvilixLabel24 As briteZo.talvilixUserControls.talvilixLabel
     Friend WithEvents TalvilixLabel25 As briteZo.talvilixUserControls.talvilixLabel
 
-    Private _DraftID As String
+    Private _DraftID As String = String.Empty
 
+    ''' <summary>
+    ''' This property is public so a caller can set it. It starts as String.Empty rather than
+    ''' Nothing, so String.IsNullOrEmpty and equality checks both treat "no draft" the same way.
+    ''' </summary>
     Public Property DraftID As String
         Get
             Return _DraftID

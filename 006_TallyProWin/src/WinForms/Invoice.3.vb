@@ -3,7 +3,7 @@ Imports TallyProCommon.Classes
 
 Namespace WinForms
 Partial Public Class Invoice
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
 #Region " Private Methods "
 

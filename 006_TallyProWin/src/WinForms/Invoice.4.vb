@@ -9,7 +9,7 @@ Imports Infragistics.Win
 
 Namespace WinForms
 Partial Public Class Invoice
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
 #Region " Private Variables and Constants "
 

@@ -11,7 +11,7 @@ Imports briteZo.briteZoGeneral
 Namespace WinForms
 
 Partial Public Class Invoice
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
 
 #Region "Methods"

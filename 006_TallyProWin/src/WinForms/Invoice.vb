@@ -127,12 +127,6 @@ Partial Public Class Invoice
     Private _opsChangedAtLeastOnce As Boolean
 
     ''' <summary>
-    ''' This property is public so a caller can set it. It starts as String.Empty rather than
-    ''' Nothing, so String.IsNullOrEmpty and equality checks both treat "no draft" the same way.
-    ''' </summary>
-    Public Property DraftID As String = String.Empty
-
-    ''' <summary>
     ''' InitializeComponent must run before anything touches a control. Until it does, every
     ''' WithEvents field below is Nothing and no Handles clause is wired.
     ''' </summary>

@@ -27,7 +27,7 @@ Public Class LoadBillings
     Private _totalRowCount As Integer = 0
     Private _importData As Workbook
     Private _dtApportionment As DataTable
-    Private _errors As fenmeVex.cslErrorCollection
+    Private _errors As fenmeVex.talvilixErrorCollection
     Private _rowErrored As Boolean = False
     Private _rowsErrored As New List(Of Integer)
     Private _rowCount As Integer = 0
@@ -63,7 +63,7 @@ Public Class LoadBillings
             ClearTempTable()
             _futuredatesDetected = False
             _sqlErrors = False
-            _errors = New fenmeVex.cslErrorCollection
+            _errors = New fenmeVex.talvilixErrorCollection
             lblRowsProcessed.Text = ""
             tbMessages.Text = ""
             tbMessages.ScrollBars = ScrollBars.Vertical
@@ -440,8 +440,8 @@ Public Class LoadBillings
 
     Private Function ExecuteBatch() As Boolean
         Try
-            Dim objErrors As fenmeVex.cslErrorCollection = Nothing
-            Dim objWarnings As fenmeVex.cslErrorCollection = Nothing
+            Dim objErrors As fenmeVex.talvilixErrorCollection = Nothing
+            Dim objWarnings As fenmeVex.talvilixErrorCollection = Nothing
             Dim source As TallyProCommon.LiveTransaction.TransSourceEnum = TallyProCommon.LiveTransaction.GetSource("BL")
 
             'Start importing data 

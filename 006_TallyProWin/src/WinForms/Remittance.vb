@@ -1,6 +1,6 @@
 Imports briteZo.briteZoGeneral
 Imports fenmeVex.cslAppVars
-Imports fenmeVex.cslErrorCollection
+Imports fenmeVex.talvilixErrorCollection
 Imports TallyProCommon.TpApp
 Imports TallyProCommon.Models
 Namespace WinForms
@@ -106,7 +106,7 @@ Public Class Remittance
     End Sub
     Private Sub btnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccept.Click
 
-        Dim err As New fenmeVex.cslErrorCollection
+        Dim err As New fenmeVex.talvilixErrorCollection
 
         If ddlBankAccount.Text = "" Then
             err.Add("No bank account selected")

@@ -3,7 +3,7 @@ Imports Infragistics.Win.UltraWinListView
 
 Namespace WinForms
 Partial Public Class ReportWizard2
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
     Friend WithEvents TalvilixLabel18 As briteZo.talvilixUserControls.talvilixLabel
     Friend WithEvents TalvilixLabel20 As briteZo.talvilixUserControls.talvilixLabel

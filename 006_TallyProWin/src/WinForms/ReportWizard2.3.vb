@@ -14,7 +14,7 @@ Imports Infragistics.Win.UltraWinGrid.DocumentExport
 
 Namespace WinForms
 Partial Public Class ReportWizard2
-    Inherits briteZo.briteZoForms.talvilixPopup
+    Inherits briteZo.briteZoForms.cslPopup
 
 #Region "Declarations"
 

@@ -9,7 +9,7 @@ Imports Infragistics.Win.UltraWinGrid
 
 Namespace WinForms
 Partial Public Class SimplePostings
-    Inherits cslPopup
+    Inherits talvilixPopup
 
     Private Sub btnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptions.Click
 

@@ -296,7 +296,7 @@ Partial Public Class SimplePostings
 
         _errors = New talvilixErrorCollection
         Dim acc As New Accounting
-        If Not acc.PostAccounting(_year, _period, _source, talvilixAppVars.ThisApp.CurrentUser.UserNumber,
+        If Not acc.PostAccounting(_year, _period, _source, briteZo.talvilixAppVars.ThisApp.CurrentUser.UserNumber,
                                   _salesControl, _purchaseControl, _taxControl, _bankCodes, dt, _errors) Then
             ' PostAccounting can fail without reporting a reason, so a generic message keeps the
             ' error dialog from being empty.

@@ -2,8 +2,8 @@ Imports briteZo.briteZoForms
 Imports briteZo.briteZoApp
 Imports briteZo.briteZoGeneral
 Imports briteZo.cslAppVars
-Imports fenmeVex.cslApplication
-Imports fenmeVex.cslErrorCollection
+Imports fenmeVex.talvilixApplication
+Imports fenmeVex.talvilixErrorCollection
 Imports fenmeVex.cslErrorMsg
 Imports TallyProCommon.Classes.AppVars
 
@@ -40,7 +40,7 @@ Public Class UpdateTimesheetDate
     End Sub
 
     Private Function ValidateInput() As Boolean
-        Dim Errors As New fenmeVex.cslErrorCollection
+        Dim Errors As New fenmeVex.talvilixErrorCollection
 
         ' All problems are gathered into one collection, so the user sees every open tab and date
         ' error in a single message.

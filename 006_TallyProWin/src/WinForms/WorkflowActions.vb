@@ -57,7 +57,7 @@ Public Class WorkflowActions
   End Sub
 
   Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-    Dim tmpErrors As New fenmeVex.cslErrorCollection
+    Dim tmpErrors As New fenmeVex.talvilixErrorCollection
     Dim tmpAction As String
 
     If txtTableName.Text = "" Then Call tmpErrors.Add("No Table Entered")

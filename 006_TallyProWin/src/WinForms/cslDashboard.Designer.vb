@@ -1,6 +1,6 @@
 Namespace WinForms
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class cslDashboard
+Partial Class talvilixDashboard
   Inherits briteZo.briteZoForms.cslDashboard
 
   'Form overrides dispose to clean up the component list.

@@ -1,7 +1,7 @@
 Imports briteZo.briteZoGeneral
 Imports briteZo.briteZoUI
 Imports fenmeVex
-Imports fenmeVex.cslApplication
+Imports fenmeVex.talvilixApplication
 Imports briteZo
 Imports TallyProCommon
 Imports TallyProCommon.TpApp
@@ -11,7 +11,7 @@ Imports Infragistics.Win.Misc
 Imports Infragistics.Win.FormattedLinkLabel
 
 Namespace WinForms
-Public Class cslDashboard : Inherits briteZo.briteZoForms.cslDashboard
+Public Class talvilixDashboard : Inherits briteZo.briteZoForms.cslDashboard
   Private _Loading As Boolean = True
   Private _RaiseDelPostValueChanged As Boolean = True
 

@@ -38,7 +38,7 @@ Public Class pelsafen_ServiceDeskTimesheetImport
             End If
 
             Dim wb As Workbook = Workbook.Load(txtFileName.Text)
-            Dim mErr As New fenmeVex.cslErrorCollection
+            Dim mErr As New fenmeVex.talvilixErrorCollection
 
             If wb.Worksheets.Count <> 1 Then
                 MessageBox.Show("The import process has detected " & wb.Worksheets.Count & " worksheets in this file. Please make sure there is 1 worksheet, and try again.", "Multiple worksheets detected", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -16,7 +16,7 @@ Public Class AccountingPeriods
     InitializeComponent()
   End Sub
   Public Overrides Sub InitialiseLayout()
-    MakeImageButton(btnGo, "csl_Go.png")
+    MakeImageButton(btnGo, "talvilix_Go.png")
     GetYears(ddlYearFrom)
     GetYears(ddlYearTo)
     ' Set after GetYears, because choosing a year fires ValueChanged, which rebinds the period

@@ -4,7 +4,7 @@ Namespace UserControls.GridPanels
 Public Class Batches
 
     Public Overrides Sub InitialiseLayout()
-        briteZo.briteZoUI.MakeImageButton(btnGo, "csl_Go.png")
+        briteZo.briteZoUI.MakeImageButton(btnGo, "talvilix_Go.png")
 
         Dim dt As DataTable = Nothing
 

@@ -5,7 +5,7 @@ Public Class Invoices
     Inherits briteZo.cslUserControls.cslGridPanels.cslGridPanel
 
     Public Overrides Sub InitialiseLayout()
-        briteZoUI.MakeImageButton(btnGo, "csl_Go.png")
+        briteZoUI.MakeImageButton(btnGo, "talvilix_Go.png")
         dteFrom.Value = Tools.CslGeneral.GetFirstDayOfMonth(DateTime.Now)
         dteTo.Value = Tools.CslGeneral.GetLastDayOfMonth(DateTime.Now)
     End Sub

@@ -11,9 +11,9 @@ Public Class Transactions
 #Region " Initialise Layout "
 
     Public Overrides Sub InitialiseLayout()
-        briteZo.briteZoUI.MakeImageButton(btnGo, "csl_Go.png")
-        dteFrom.Value = CslGeneral.GetFirstDayOfMonth(Date.Now)
-        dteTo.Value = CslGeneral.GetLastDayOfMonth(Date.Now)
+        briteZo.briteZoUI.MakeImageButton(btnGo, "talvilix_Go.png")
+        dteFrom.Value = Tools.CslGeneral.GetFirstDayOfMonth(Date.Now)
+        dteTo.Value = Tools.CslGeneral.GetLastDayOfMonth(Date.Now)
 
         'intialise Source lookup
         Dim sa(,) As String = New String(0, 0) {}
