@@ -1,6 +1,7 @@
 // Second names of one definition each, for the callers that write them fully qualified (fenmeVex.cslAppVars.ThisApp,
 // fenmeVex.talvilixEnum.AllowDisallow, fenmeVex.cslDocument.MergeField, fenmeVex.cslMenuItemBase.ItemTypes ...), which no
-// project alias reaches. They hold no state and add no members; nothing makes instances of them.
+// project alias reaches. They hold no state and add no members; nothing makes instances of them but cslErrorMsg, the
+// items of talvilixErrorCollection.ErrorMsgs.
 using System.Xml;
 
 namespace fenmeVex
@@ -16,6 +17,8 @@ namespace fenmeVex
     public class talvilixEnum : cslEnum { private talvilixEnum() { } }
 
     public class cslDocument : talvilixDocument { private cslDocument() { } }
+
+    public class cslErrorMsg : talvilixErrorMsg { internal cslErrorMsg(string text) { Text = text; } }
 
     public class cslMenuItemBase : talvilixMenuItemBase { protected cslMenuItemBase(XmlNode Xml) : base(Xml) { } }
 }

@@ -20,6 +20,16 @@ namespace fenmeVex
         public string SmtpServer { get; private set; }
         public string VerCheckerErrorMsg { get; private set; }
         public bool IsConfigured { get; private set; }
+        public string Address1 { get; private set; }
+        public string Address2 { get; private set; }
+        public string Address3 { get; private set; }
+        public string PostTown { get; private set; }
+        public string County { get; private set; }
+        public string PostCode { get; private set; }
+        public string Country { get; private set; }
+        public string Telephone { get; private set; }
+        public string Fax { get; private set; }
+        public string Email { get; private set; }
 
         public talvilixCompany(string coCode) : this(coCode, null) { }
 
@@ -61,6 +71,9 @@ namespace fenmeVex
             PasswordRegEx = Field(row, "PasswordRegEx");
             SmtpServer = Field(row, "SmtpServer");
             VerCheckerErrorMsg = Field(row, "VerCheckerErrorMsg");
+            Address1 = Field(row, "Address1"); Address2 = Field(row, "Address2"); Address3 = Field(row, "Address3");
+            PostTown = Field(row, "PostTown"); County = Field(row, "County"); PostCode = Field(row, "PostCode"); Country = Field(row, "Country");
+            Telephone = Field(row, "Telephone"); Fax = Field(row, "Fax"); Email = Field(row, "Email");
             IsConfigured = row.Table.Columns.Contains("Configured") ? talvilixGeneral.GetBoolean(Field(row, "Configured")) : true;
             return true;
         }

@@ -1,6 +1,8 @@
 // The list of error messages that validation and server calls hand back to the caller.
 using System.Collections;
 using System.Collections.Generic;
+using System.Data;
+using System.Linq;
 using System.Text;
 using System.Xml;
 
@@ -8,7 +10,12 @@ namespace fenmeVex
 {
     public partial class talvilixErrorCollection : IEnumerable<string>
     {
-        private readonly List<string> _Messages = new List<string>();
+        /// <summary>The messages, one row each in its Text column; clearing the table clears the collection.</summary>
+        public DataTable DataTable { get; } = new DataTable("Errors") { Columns = { "Text" } };
+
+        private IEnumerable<string> _Messages { get { return DataTable.Rows.Cast<DataRow>().Select(r => (string)r[0]); } }
+
+        public List<cslErrorMsg> ErrorMsgs { get { return _Messages.Select(m => new cslErrorMsg(m)).ToList(); } }
 
         public talvilixErrorCollection() { }
 
@@ -33,13 +40,13 @@ namespace fenmeVex
             Add(xmlOrMessage);
         }
 
-        public int Count { get { return _Messages.Count; } }
+        public int Count { get { return DataTable.Rows.Count; } }
 
-        public string this[int index] { get { return _Messages[index]; } }
+        public string this[int index] { get { return (string)DataTable.Rows[index][0]; } }
 
         public void Add(string message)
         {
-            _Messages.Add(message);
+            DataTable.Rows.Add(message);
         }
 
         /// <summary>
@@ -47,13 +54,13 @@ namespace fenmeVex
         /// </summary>
         public void Add(string message, bool unique)
         {
-            if (!unique || !_Messages.Contains(message)) _Messages.Add(message);
+            if (!unique || !_Messages.Contains(message)) DataTable.Rows.Add(message);
         }
 
         public void Add(talvilixErrorCollection errors, bool unique)
         {
             if (errors == null) return;
-            foreach (string message in errors._Messages) Add(message, unique);
+            foreach (string message in errors._Messages.ToList()) Add(message, unique);
         }
 
         /// <summary>
@@ -82,7 +89,7 @@ namespace fenmeVex
 
         public void Clear()
         {
-            _Messages.Clear();
+            DataTable.Clear();
         }
 
         public string ToXml()

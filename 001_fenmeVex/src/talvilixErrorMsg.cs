@@ -1,8 +1,13 @@
 // The standard wording of validation and system messages; labels may hold {key} texts, which are translated.
 namespace fenmeVex
 {
-    public static class talvilixErrorMsg
+    public class talvilixErrorMsg
     {
+        /// <summary>The message's text, as the collection's ErrorMsgs hand it out.</summary>
+        public string Text { get; protected set; }
+
+        public override string ToString() { return Text; }
+
         private static string Label(string label)
         {
             return talvilixAppVars.ThisApp == null ? label : talvilixAppVars.ThisApp.TranslateText(label);

@@ -20,6 +20,7 @@ namespace fenmeVex
         public string EMail { get; private set; }
         public string EMailSignature { get; private set; }
         public byte AccessLevel { get; private set; }
+        public string AccessLevelName { get; private set; }
         public string[] Roles { get; private set; } = new string[0];
         public string RolesAsString { get { return string.Join(",", Roles); } }
         public Dictionary<string, List<string>> DataFilters { get; private set; } = new Dictionary<string, List<string>>();
@@ -62,7 +63,7 @@ namespace fenmeVex
                 bool errors = false;
                 string where = "csl_Company = " + CompanyNumber + " AND " +
                     (!string.IsNullOrEmpty(UserNumber) ? "Number = " + talvilixData.MakeNum(UserNumber) : "LogCode = " + talvilixData.MakeStr(LogCode));
-                DataTable dt = GetTable("SELECT * FROM csl_Users WHERE " + where, ref errors);
+                DataTable dt = GetTable("SELECT *, (SELECT l.Name FROM csl_UserAccessLevels l WHERE l.csl_Company = csl_Users.csl_Company AND l.AccessLevel = csl_Users.AccessLevel) AS AccessLevelName FROM csl_Users WHERE " + where, ref errors);
                 if (errors || dt == null || dt.Rows.Count != 1) return false;
                 DataRow row = dt.Rows[0];
                 UserNumber = talvilixCompany.Field(row, "Number");
@@ -72,6 +73,7 @@ namespace fenmeVex
                 EMail = talvilixCompany.Field(row, "EMail");
                 EMailSignature = talvilixCompany.Field(row, "EMailSignature");
                 AccessLevel = talvilixGeneral.GetByte(talvilixCompany.Field(row, "AccessLevel"));
+                AccessLevelName = talvilixCompany.Field(row, "AccessLevelName");
                 LogEvents = talvilixGeneral.GetBoolean(talvilixCompany.Field(row, "LogEvents"));
                 LastLogin = row.Table.Columns.Contains("LastLogin") && row["LastLogin"] is DateTime ? (DateTime)row["LastLogin"] : DateTime.MinValue;
                 Roles = talvilixCompany.Field(row, "Roles").Replace(" ", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries);

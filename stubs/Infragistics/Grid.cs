@@ -197,7 +197,7 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraGridLayout
     {
-        internal UltraGridLayout(UltraGridBase grid) { Grid = grid; UIElement = new UltraGridUIElement(grid); Bands = new BandsCollection(); }
+        internal UltraGridLayout(UltraGridBase grid) { Grid = grid; UIElement = new UltraGridUIElement(grid); Bands = new BandsCollection(this); }
         public UltraGridBase Grid { get; }
         public BandsCollection Bands { get; internal set; }
         public UltraGridOverride Override { get; } = new UltraGridOverride();
@@ -235,8 +235,12 @@ namespace Infragistics.Win.UltraWinGrid
     public class BandsCollection : IEnumerable
     {
         internal readonly List<UltraGridBand> List = new List<UltraGridBand>();
+        readonly UltraGridLayout layout;
+        UltraGridBand unbound;
+        internal BandsCollection(UltraGridLayout layout = null) { this.layout = layout; }
         public int Count => List.Count;
-        public UltraGridBand this[int index] => List[index];
+        // A grid always has its first band, also before data is bound.
+        public UltraGridBand this[int index] => index == 0 && List.Count == 0 ? unbound ?? (unbound = new UltraGridBand(layout, null, null, 0)) : List[index];
         public UltraGridBand this[string key] => List.First(b => string.Equals(b.Key, key, StringComparison.OrdinalIgnoreCase));
         public bool Exists(string key) => List.Any(b => string.Equals(b.Key, key, StringComparison.OrdinalIgnoreCase));
         public BandEnumerator GetEnumerator() => new BandEnumerator(List);

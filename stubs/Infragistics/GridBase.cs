@@ -45,7 +45,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (view != null) view.ListChanged -= OnListChanged;
             table = ResolveTable(dataSource, dataMember);
             view = table == null ? null : new DataView(table);
-            var bands = new BandsCollection();
+            var bands = new BandsCollection(DisplayLayout);
             if (table != null) AddBands(bands, table, null, new HashSet<DataTable>());
             DisplayLayout.Bands = bands;
             rowCache.Clear();

@@ -12,7 +12,7 @@ Public Class StartUpTests
     ''' briteZoApp with its user folder moved to a test folder, so the test leaves the user's own
     ''' settings alone.
     ''' </summary>
-    Private Class TestApp
+    Friend Class TestApp
         Inherits briteZoApp
         Private ReadOnly _folder As String
         Public Sub New(folder As String)

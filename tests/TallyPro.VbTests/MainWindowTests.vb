@@ -1,0 +1,35 @@
+Imports briteZo
+Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
+Imports Infragistics.Win.UltraWinExplorerBar
+Imports Infragistics.Win.UltraWinTree
+Imports Xunit
+
+''' <summary>
+''' The main window (issue 8), behind the licence check: its navigation comes from the seeded app
+''' structure, and a navigation link opens its data view with the rows from the database.
+''' </summary>
+Public Class MainWindowTests
+    <Fact>
+    Public Sub NavigationFromTheSeedAndALinkOpensItsDataView()
+        Using session As New LoggedInSession()
+            ' As briteZoApp.Start: the main form is created after the login and run as the main window.
+            talvilixAppVars.MainFormRef = New talvilixMain
+            Dim main As talvilixMain = talvilixAppVars.MainFormRef
+            main.Show()
+            Application.DoEvents()
+
+            Dim nav As UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), UltraExplorerBar)
+            Dim setup As UltraExplorerBarGroup = nav.Groups.Cast(Of UltraExplorerBarGroup)().Single(Function(g) g.Text = "Setup")
+            Dim links As UltraTree = CType(setup.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
+            Dim usersLink As UltraTreeNode = links.Nodes.Single(Function(n) n.Text = "Users")
+
+            main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(usersLink.Tag)))
+            Application.DoEvents()
+
+            Dim grid As talvilixDataGrid = CType(main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0), talvilixDataGrid)
+            Assert.Equal(1, grid.RowCount)
+            Assert.Equal({"ADMIN"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+End Class
