@@ -15,6 +15,8 @@ namespace fenmeVex
             _dc = dc;
         }
 
+        public talvilixData dc => _dc;
+
         public void Start(ref bool errors)
         {
             try
@@ -37,6 +39,19 @@ namespace fenmeVex
         public void ExecuteSQLStatement(string commandText, ref bool errors)
         {
             Run(commandText, ref errors, false, out _);
+        }
+
+        public void ExecuteSQLStatement(string commandText)
+        {
+            bool errors = false;
+            ExecuteSQLStatement(commandText, ref errors);
+        }
+
+        /// <summary>The query's rows, read inside the transaction; a failure undoes it like a failed statement.</summary>
+        public System.Data.DataTable GetDataTable(string commandText, ref bool errors)
+        {
+            object value;
+            return Run(commandText, ref errors, null, out value) ? (System.Data.DataTable)value : null;
         }
 
         public object GetScalarValue(string commandText, ref bool errors)
@@ -86,7 +101,7 @@ namespace fenmeVex
             Close();
         }
 
-        private bool Run(string commandText, ref bool errors, bool scalar, out object value)
+        private bool Run(string commandText, ref bool errors, bool? scalar, out object value)
         {
             value = null;
             if (_Transaction == null)
@@ -98,7 +113,13 @@ namespace fenmeVex
             {
                 using (DbCommand cmd = talvilixData.CreateCommand(_Connection, commandText, _Transaction))
                 {
-                    if (scalar) value = cmd.ExecuteScalar();
+                    if (scalar == null)
+                    {
+                        var table = new System.Data.DataTable();
+                        using (DbDataReader reader = cmd.ExecuteReader()) table.Load(reader);
+                        value = table;
+                    }
+                    else if (scalar.Value) value = cmd.ExecuteScalar();
                     else cmd.ExecuteNonQuery();
                 }
                 return true;
@@ -107,7 +128,7 @@ namespace fenmeVex
             {
                 errors = true;
                 RollBack();
-                _dc.LogDbError(ex, commandText, scalar ? "Transaction GetScalarValue" : "Transaction ExecuteSQLStatement");
+                _dc.LogDbError(ex, commandText, scalar == null ? "Transaction GetDataTable" : scalar.Value ? "Transaction GetScalarValue" : "Transaction ExecuteSQLStatement");
                 return false;
             }
         }

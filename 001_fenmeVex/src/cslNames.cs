@@ -1,7 +1,7 @@
 // Second names of one definition each, for the callers that write them fully qualified (fenmeVex.cslAppVars.ThisApp,
 // fenmeVex.talvilixEnum.AllowDisallow, fenmeVex.cslDocument.MergeField, fenmeVex.cslMenuItemBase.ItemTypes ...), which no
 // project alias reaches. They hold no state and add no members; nothing makes instances of them but cslErrorMsg, the
-// items of talvilixErrorCollection.ErrorMsgs.
+// items of talvilixErrorCollection.ErrorMsgs, and cslUser, which TallyProWin makes as talvilixUser's client constructor.
 using System.Xml;
 
 namespace fenmeVex
@@ -17,6 +17,8 @@ namespace fenmeVex
     public class talvilixEnum : cslEnum { private talvilixEnum() { } }
 
     public class cslDocument : talvilixDocument { private cslDocument() { } }
+
+    public class cslUser : talvilixUser { public cslUser(string coCode, string logCode) : base(coCode, logCode) { } }
 
     public class cslErrorMsg : talvilixErrorMsg { internal cslErrorMsg(string text) { Text = text; } }
 

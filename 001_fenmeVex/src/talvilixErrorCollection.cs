@@ -13,7 +13,7 @@ namespace fenmeVex
         /// <summary>The messages, one row each in its Text column; clearing the table clears the collection.</summary>
         public DataTable DataTable { get; } = new DataTable("Errors") { Columns = { "Text" } };
 
-        private IEnumerable<string> _Messages { get { return DataTable.Rows.Cast<DataRow>().Select(r => (string)r[0]); } }
+        private IEnumerable<string> _Messages { get { return DataTable.Rows.Cast<DataRow>().Select(r => r[0] as string); } }
 
         public List<cslErrorMsg> ErrorMsgs { get { return _Messages.Select(m => new cslErrorMsg(m)).ToList(); } }
 
@@ -42,7 +42,7 @@ namespace fenmeVex
 
         public int Count { get { return DataTable.Rows.Count; } }
 
-        public string this[int index] { get { return (string)DataTable.Rows[index][0]; } }
+        public string this[int index] { get { return DataTable.Rows[index][0] as string; } }
 
         public void Add(string message)
         {

@@ -51,6 +51,12 @@ namespace fenmeVex
             return talvilixCompany.GetTable(dc, sql, ref errors);
         }
 
+        public bool GetData(bool isMultiCompany)
+        {
+            IsMultiCompany = isMultiCompany;
+            return GetData();
+        }
+
         public bool GetData()
         {
             try

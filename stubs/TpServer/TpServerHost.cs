@@ -17,6 +17,7 @@ namespace TpServer
         {
             ServerDatabase.Open(databasePath);
             talvilixAppVars.ThisApp = new talvilixServerApp();
+            TallyProService.SetUpSeededCompany();
             _Server = new SoapServer(port);
             _Server.Add(new SoapService("talvilixAppServices.asmx", typeof(fenmeVex.talvilixServer.talvilixAppServices), new FrameworkService()));
             _Server.Add(new SoapService("cslAppServices.asmx", typeof(TallyProCommon.TpServer.cslAppServices), new TallyProService()));
