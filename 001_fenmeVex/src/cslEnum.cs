@@ -46,7 +46,7 @@ namespace fenmeVex
 
         public enum ToolbarControlTypes : byte { Button = 1, Label = 2, ImageAndLabel = 3 }
 
-        public enum AllowDisallow : byte { NotSet, Allow, Disallow, None }
+        public enum AllowDisallow : byte { NotSet, Allow, Disallow, None = NotSet }
 
         /// <summary>
         /// Members are numbered from zero in declaration order; keep that order stable.

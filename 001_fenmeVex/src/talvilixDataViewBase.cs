@@ -52,7 +52,7 @@ namespace fenmeVex
 			UserAccessLevelList = 8,
 			// names briteZo uses
 			DetailView = DataGrid, Report = ReportList, ReportView = ReportViewList, ConfigurationView = ConfigurationList, Config = ConfigurationList,
-			UserRoleView = UserAccessLevelList, Security_Roles = UserAccessLevelList, Detail = 9, Document = 10, Info = 11
+			UserRoleView = UserAccessLevelList, Security_Roles = UserAccessLevelList, Detail = DataGrid, Document = 10, Info = 11
 		}
 
 

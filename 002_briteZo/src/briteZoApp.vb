@@ -837,8 +837,10 @@ Public Class briteZoApp
 	Public Function LoadChildForm(ByVal ChildFormId As String, Optional ByVal Parameter As String = "",
 												Optional ByVal ExtraData As String = "",
 												Optional CustomDll As String = "",
-												Optional ByVal KeyFieldData As String = "") As Boolean
-		Return DoLoadChildForm(ChildFormId, Parameter, ExtraData, KeyFieldData, Nothing, "", Nothing, CustomDll)
+												Optional ByVal KeyFieldData As String = "",
+												Optional ByVal ExtraObjectData As Object = Nothing,
+												Optional ByVal OwnerGrid As talvilixUserControls.talvilixDataGrid = Nothing) As Boolean
+		Return DoLoadChildForm(ChildFormId, Parameter, ExtraData, KeyFieldData, Nothing, "", OwnerGrid, CustomDll, False, ExtraObjectData)
 	End Function
 	
 	''' <summary>
@@ -869,7 +871,8 @@ Public Class briteZoApp
 																					 Optional ByVal DataViewFilterID As String = "",
 																					 Optional ByRef DataViewOwnerGrid As talvilixUserControls.talvilixDataGrid = Nothing,
 																					 Optional CustomDll As String = "",
-																					Optional ByVal Clone As Boolean = False) As Boolean
+																					Optional ByVal Clone As Boolean = False,
+																					Optional ByVal ExtraObjectData As Object = Nothing) As Boolean
 		' An open form with the same ID and parameter is activated and counts as loaded. It is not
 		' rebuilt with the new ExtraData or key data.
 		If TestIfFormOpen(ChildFormId, Parameter) Then
@@ -917,6 +920,7 @@ Public Class briteZoApp
 					.ChildFormInst = ChildFormBase
 					.Parameter = Parameter
 					.ExtraData = ExtraData
+					.ExtraObjectData = ExtraObjectData
 					.DataViewInst = DataViewBase
 					.Build()
 				End With
@@ -932,6 +936,7 @@ Public Class briteZoApp
 					.ChildFormInst = ChildFormBase
 					.Parameter = Parameter
 					.ExtraData = ExtraData
+					.ExtraObjectData = ExtraObjectData
 					.DetailViewInst = DetailViewBase
 					.KeyFieldData = KeyFieldData
 					.DataFormStaticValues = DataFormStaticValues
@@ -955,6 +960,7 @@ Public Class briteZoApp
 						.ChildFormInst = ChildFormBase
 						.Parameter = Parameter
 						.ExtraData = ExtraData
+						.ExtraObjectData = ExtraObjectData
 						.Build()
 					End With
 				End If
@@ -1841,8 +1847,9 @@ Public Class briteZoApp
 														ByVal Target As String, Optional ByVal Parameter As String = "",
 														Optional ByVal ExtraData As String = "", _
 														Optional ByVal CustomDll As String = "",
-														Optional ByVal KeyFieldData As String = "")
-		talvilixAppVars.MainFormRef.OpenLinkTarget(New fenmeVex.talvilixLink(LinkType, Target, Parameter, ExtraData, CustomDll), KeyFieldData)
+														Optional ByVal KeyFieldData As String = "",
+														Optional ByVal Data As Object = Nothing)
+		talvilixAppVars.MainFormRef.OpenLinkTarget(New fenmeVex.talvilixLink(LinkType, Target, Parameter, ExtraData, CustomDll), KeyFieldData, Data)
 	End Sub
 
 	<Obsolete("This method is deprecated, as part of new data export on April 2017")>

@@ -3,6 +3,7 @@
 Public Class cslButton : Inherits talvilixButton : End Class
 Public Class cslOptionSet : Inherits talvilixOptionSet : End Class
 Public Class cslNumericalInput : Inherits talvilixNumericalInput : End Class
+Public Class cslFileHandler : Inherits briteZoForms.talvilixFileHandler : End Class
 
 ''' <summary>
 ''' The application object and main window under the csl name.

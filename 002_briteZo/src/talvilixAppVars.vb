@@ -6,4 +6,9 @@ Public Module talvilixAppVars
     Public ThisApp As briteZoApp
     Public ThisUser As talvilixUser
     Public MainFormRef As briteZoForms.talvilixMain
+
+    ''' <summary>Values of ThisApp.UserAccessSecurityModel: model 1 checks roles only, model 0 access levels.</summary>
+    Public Enum AccessSecurityModel As Byte
+        ModuleAccessLevel = 0
+    End Enum
 End Module

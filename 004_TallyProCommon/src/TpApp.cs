@@ -1578,6 +1578,12 @@ namespace TallyProCommon
             return false;
         }
 
+        public static bool EmployeeDepartmentExists(string code)
+        {
+            bool errors = false;
+            return EmployeeDepartmentExists(code, ref errors);
+        }
+
         public static bool EmployeeDepartmentExists(string code, ref bool errors)
         {
             return cslWsHelper.GetExists("SELECT TOP 1 * FROM Employees WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Department = " + CslData.MakeStr(code) + " AND Status <> 9", ref errors);

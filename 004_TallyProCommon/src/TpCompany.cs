@@ -880,6 +880,12 @@ public class TpCompany : cslBoBase
         return errors ? 0 : int.Parse(data);
     }
 
+    public int GetInvoiceDocumentId(int invoiceId)
+    {
+        bool errors = false;
+        return GetInvoiceDocumentId(invoiceId, ref errors);
+    }
+
     public int GetInvoiceDocumentId(int invoiceId, ref bool errors)
     {
         var tableName = "Invoices";
@@ -2159,7 +2165,7 @@ public class TpCompany : cslBoBase
         var periodEnd = new DateTime();
         var nextPeriodStart = new DateTime();
         string description;
-        var model = new Accounting();
+        var model = new Accounting(dc);
 
         for (byte periodNumber = 1; periodNumber <= numberOfPeriods; periodNumber++)
         {
@@ -2250,7 +2256,7 @@ public class TpCompany : cslBoBase
     /// <summary>Create a new year, except when the last year to be created is already in the system</summary>
     public bool CreateNewYear()
     {
-        var model = new Accounting();
+        var model = new Accounting(dc);
         return model.CreateNewYear(YearNumber);
     }
 
@@ -2315,7 +2321,7 @@ public class TpCompany : cslBoBase
     /// <param name="lockCurrentPeriod">Do you want the current period (that you are coming out of) to be locked</param> 
     public bool PerformPeriodEnd(bool lockCurrentPeriod, string nominalPlControl, bool moveBudgets)
     {
-        var model = new Accounting();
+        var model = new Accounting(dc);
         if (!model.PerformPeriodEnd(YearNumber, PeriodNumber, IsInLastPeriod, lockCurrentPeriod,
                 nominalPlControl, moveBudgets))
             return false;

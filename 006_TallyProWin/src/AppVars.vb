@@ -7,6 +7,7 @@ Module AppVars
         [Report] 'prints report by first showing the print preview dialog
         Export 'if available, provides a way for a user to specify an export type (E.g. Excel, PDF, MS-Word etc.) and/or export to a different location.
         Other
+        Designer
     End Enum
 
     Public ThisTpApp As TpWinApp

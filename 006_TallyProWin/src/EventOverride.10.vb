@@ -78,7 +78,7 @@ Partial Public Class EventOverride
                     ' A total of 0 (no allocation at all) is accepted. Any other total, such as
                     ' 60, shows a warning and keeps the form open.
                     If TimeAllocation <> 100 And TimeAllocation <> 0 Then
-                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.JobCodes Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                             briteZo.briteZoGeneral.cslMsg("Time Allocation for this Apportionment " & fenmeVex.cslAppVars.ThisApp.TranslateText("{Job}") & " is " & TimeAllocation.ToString & "%", MessageBoxButtons.OK, MessageBoxIcon.Warning, "Time Allocation not 100%")
                         Else
                             briteZo.briteZoGeneral.cslMsg("Time Allocation for this Apportionment " & fenmeVex.cslAppVars.ThisApp.TranslateText("{Client}") & " is " & TimeAllocation.ToString & "%", MessageBoxButtons.OK, MessageBoxIcon.Warning, "Time Allocation not 100%")
@@ -110,7 +110,7 @@ Partial Public Class EventOverride
                             Next
                             If HasApportionment = True Then
                                 'update all children's cost-specific which are blank
-                                If briteZo.briteZoGeneral.cslMsg("{Matter_P} exist on the Apportionment Parent.Do you want to automatically extend {Matter_P} to Children?", MessageBoxIcon:=MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+                                If briteZo.briteZoGeneral.cslMsg("{Matter_P} exist on the Apportionment Parent.Do you want to automatically extend {Matter_P} to Children?", Icon:=MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                                     ' The insert is called for every linked child, not only the
                                     ' ones found empty. HasCostSpecific is passed by reference on
                                     ' each call.

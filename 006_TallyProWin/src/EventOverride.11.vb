@@ -24,7 +24,7 @@ Partial Public Class EventOverride
                                 Dim thisTime As Decimal = Nothing
                                 If Not IsDBNull(Row.Cells(String.Format("Hours{0}", day)).Value) Then
                                     thisTime = CDec(Row.Cells(String.Format("Hours{0}", day)).Value)
-                                    If AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.tpHoursAndMinutes Then
+                                    If AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.AsHoursAndMinutes Then
                                         ' In hours-and-minutes mode a cell such as 7.30 means 7 h
                                         ' 30 min. It is converted to decimal hours before summing,
                                         ' so 7.30 becomes 7 + 30/60 = 7.5.
@@ -34,7 +34,7 @@ Partial Public Class EventOverride
                                     End If
                                 End If
                             Next
-                            If AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.tpHoursAndMinutes Then
+                            If AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.AsHoursAndMinutes Then
                                 ' This converts the decimal total back to hours.minutes. For
                                 ' example, 7.5 + 1.75 = 9.25 becomes 9 + 0.25 * 60 / 100 = 9.15,
                                 ' meaning 9 h 15 min.
@@ -292,7 +292,7 @@ Partial Public Class EventOverride
 
     Private Shared Function OverrideSalesCodeSelection(DataGridCtl As briteZo.cslUserControls.cslDataGrid) As briteZo.cslUserControls.cslDataGrid
         ' All three company settings must hold for a new sales code to clear the job.
-        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.tpNameOnly = True AndAlso AppVars.ThisTpApp.CurrentTpCompany.JobPostingSelection = JobPostingSelectionEnum.Jobs AndAlso AppVars.ThisTpApp.CurrentTpCompany.TimesheetSelectClientClearJobs = True Then
+        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.Commercial = True AndAlso AppVars.ThisTpApp.CurrentTpCompany.JobPostingSelection = JobPostingSelectionEnum.JobsDirect AndAlso AppVars.ThisTpApp.CurrentTpCompany.TimesheetSelectClientClearJobs = True Then
             ' SkipAfterCellUpdate is set again before each cleared cell, not once for both.
             DataGridCtl.SkipAfterCellUpdate = True
             DataGridCtl.grdData.ActiveRow.Cells("JobTitle").Value = Nothing

@@ -84,7 +84,7 @@ Partial Public Class EventOverride
                             Dim nDocID As Integer = theGrid.grdData.ActiveRow.Cells("DocumentID").Value
                             Dim strTitle As String = theCell.Value
 
-                            Dim tpDoc As New Document
+                            Dim tpDoc As New TallyProCommon.Document
                             tpDoc.Id = NullI(nDocID)
                             tpDoc.Title = strTitle
                             If Not tpDoc.ViewDocument() Then
@@ -123,7 +123,7 @@ Partial Public Class EventOverride
                                     Else
                                         ' The document is deleted first. The row's link is cleared
                                         ' only when that delete returns True.
-                                        If Document.DeleteDocument(lngDocID) Then
+                                        If TallyProCommon.Document.DeleteDocument(lngDocID) Then
                                             Try
                                                 If dataViewInst.ID = "ExpPast" Then
                                                     If Not cslWsHelper.ExecuteSqlStatement($"UPDATE [TransactionsLive] SET [DocumentID] = NULL WHERE [csl_Company] = {AppVars.ThisTpApp.CurrentTpCompany.Number} AND [tID] = {CslData.MakeNum(theGrid.grdData.ActiveRow.Cells("ID").Value)}") Then
@@ -161,7 +161,7 @@ Partial Public Class EventOverride
                             Dim nDocID As Integer = theGrid.grdData.ActiveRow.Cells("DocumentID").Value
                             Dim strTitle As String = theCell.Value
 
-                            Dim tpDoc As New Document
+                            Dim tpDoc As New TallyProCommon.Document
                             tpDoc.Id = NullI(nDocID)
                             tpDoc.Title = strTitle
                             If Not tpDoc.ViewDocument() Then
@@ -184,7 +184,7 @@ Partial Public Class EventOverride
         Dim DG As briteZo.cslUserControls.cslDataGrid = CType(DataGrid, briteZo.cslUserControls.cslDataGrid)
         Dim ds As DataSet = CType(DG.grdData.DataSource, DataSet)
 
-        Select Case CType(DG.DataViewInst, AppStructureIdentObject).ID
+        Select Case DG.DataViewInst.ID
             Case "Adhoc_EX", "ExpPast"
                 If IsDBNull(Row.Cells("DocumentID").Value) AndAlso IsDBNull(Row.Cells("AddDocument").Value) Then
                     ' AddDocument is read-only in the dataset, so the lock is lifted just long
@@ -214,7 +214,7 @@ Partial Public Class EventOverride
     ''' save.
     ''' </summary>
     Public Overrides Sub DataForm_BeforeSave(ByRef dataFormInst As cslDataForm, ByRef cancelSave As Boolean)
-        Select Case CType(dataFormInst, AppStructureIdentObject).ID
+        Select Case dataFormInst.ID
             Case "DTF_Client", "DTF_ProspectiveClient", "DTF_Client_Zenlator"
                 'lets check the postcode
                 If dataFormInst.ContainsControl("Postcode") AndAlso dataFormInst.ContainsControl("Code") AndAlso

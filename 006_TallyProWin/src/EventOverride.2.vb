@@ -44,7 +44,7 @@ Partial Public Class EventOverride
                                 End If
 
                                 Select Case AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits
-                                    Case TpCompany.TimePostingUnitsEnum.HoursAndMinutesAsUnits
+                                    Case TpCompany.TimePostingUnitsEnum.AsHoursAndMinutes
                                         ' In hours-and-minutes mode a cell such as 1.30 means 1 h
                                         ' 30 min. It is turned into decimal hours before adding: 1
                                         ' + (30 / 60 * 100) / 100 = 1.5.
@@ -60,7 +60,7 @@ Partial Public Class EventOverride
                             Dim bReadOnly = MyDataSet.Tables(0).Columns("TTL").ReadOnly
                             MyDataSet.Tables(0).Columns("TTL").ReadOnly = False
                             Select Case AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits
-                                Case TpCompany.TimePostingUnitsEnum.HoursAndMinutesAsUnits
+                                Case TpCompany.TimePostingUnitsEnum.AsHoursAndMinutes
                                     ' This turns the decimal total back into hours-and-minutes
                                     ' form, so 3.75 becomes 3 + (75 / 100 * 60) / 100 = 3.45,
                                     ' meaning 3 h 45 min.
@@ -86,7 +86,7 @@ Partial Public Class EventOverride
                     ' old totals.
                     If Not ex.Message.Contains("Key already exists") Then
                         ShowError("An error occurred whilst calculating the hours")
-                        LogError(ex)
+                        talvilixDatabase.LogError(ex)
                     End If
                 End Try
 
@@ -114,7 +114,7 @@ Partial Public Class EventOverride
                 Catch ex As Exception
                     If Not ex.Message.Contains("Key already exists") Then
                         ShowError("An error occurred whilst calculating the hours")
-                        LogError(ex)
+                        talvilixDatabase.LogError(ex)
                     End If
                 End Try
 

@@ -23,7 +23,7 @@ Partial Public Class EventOverride
 
 
         ' IDs not listed here get no extra constraints.
-        Select Case CType(dataViewInst, AppStructureIdentObject).ID
+        Select Case dataViewInst.ID
             Case "DTV_PostingsForBatch"
                 ' The filters apply only once a batch above zero is set. The three apply together,
                 ' so the batch must match in the current period and year. With batch 0 nothing is
@@ -72,7 +72,7 @@ Partial Public Class EventOverride
             Case "TsWeekly_Review", "Adhoc_TS_Review", "Adhoc_JR_Review", "Adhoc_EC_Review", "Adhoc_PC_Review", "Adhoc_WO_Review", "Adhoc_BL_Review", "Adhoc_EX_Review"
 
                 ' Adjust the toolbar;
-                If (CType(dataViewInst, AppStructureIdentObject).ID = "TsWeekly_Review") Then
+                If (dataViewInst.ID = "TsWeekly_Review") Then
 
                     ' If the company does not apportion time, the weekly review leaves these three
                     ' buttons as they are.
@@ -124,14 +124,14 @@ Partial Public Class EventOverride
 
                 ' Journal review always allows editing and never rejecting, whatever
                 ' BypassPostingInput returns.
-                If (CType(dataViewInst, AppStructureIdentObject).ID = "Adhoc_JR_Review") Then
+                If (dataViewInst.ID = "Adhoc_JR_Review") Then
                     briteZo.talvilixAppVars.ThisApp.SetToolbarItemVisibility(dataViewInst.ToolbarId, "Post_Reject", False)
                     briteZo.talvilixAppVars.ThisApp.SetToolbarItemVisibility(dataViewInst.ToolbarId, "Post_Edit", True)
 
                 Else
                     ' If posting input is bypassed, the screen acts as an approver. Reject is
                     ' shown, Edit is hidden and Submit is relabelled Approve.
-                    If (Not TpWinApp.BypassPostingInput(CType(dataViewInst, AppStructureIdentObject).ID)) Then
+                    If (Not TpWinApp.BypassPostingInput(dataViewInst.ID)) Then
 
                         briteZo.talvilixAppVars.ThisApp.SetToolbarItemVisibility(dataViewInst.ToolbarId, "Post_Reject", False)
                         briteZo.talvilixAppVars.ThisApp.SetToolbarItemVisibility(dataViewInst.ToolbarId, "Post_Edit", True)
@@ -161,9 +161,9 @@ Partial Public Class EventOverride
 
                     ' With EX_SLS on (off by default), the expense approval list is cut to
                     ' StatusID 2 in the query itself.
-                    If (CType(dataViewInst, AppStructureIdentObject).ID = "Adhoc_EX_Review") Then
+                    If (dataViewInst.ID = "Adhoc_EX_Review") Then
 
-                        If (TpWinApp.BypassPostingInput(CType(dataViewInst, AppStructureIdentObject).ID)) Then
+                        If (TpWinApp.BypassPostingInput(dataViewInst.ID)) Then
                             dataViewInst.RemoveSqlConstraint("OnlySubmitted")
                             dataViewInst.AddSqlConstraint("OnlySubmitted", "[StatusID] = 2")
                         End If
@@ -212,7 +212,7 @@ Partial Public Class EventOverride
             Case "Clients_Postings_Lk", "Clients_Lk", "MyClients_Lk"
 
                 ' Apply a constraint by department (Only Costing Invoices - Costing Type Department);
-                If (AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Department) Then
+                If (AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Professional) Then
 
                     If Not IsNothing(AppVars.ThisTpApp.CurrentEmployee) Then
                         If (AppVars.ThisTpApp.CurrentTpCompany.DepartmentMapping = True) Then

@@ -222,10 +222,10 @@ Partial Public Class EventOverride
                     'Nothing Required
                 ElseIf fenmeVex.talvilixAppVars.ThisApp.CurrentUser.IsInRole("9") Then
                     'Restrict access to only those expenses that this Level 1 Administrator is responsible for
-                    dataViewInst.AddSqlConstraint(s:="[ExpenseAuthority] = " & TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpUser.Number, strId:="RestrictPastPostings")
+                    dataViewInst.AddSqlConstraint(SqlConstraint:="[ExpenseAuthority] = " & TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpUser.Number, ConstraintID:="RestrictPastPostings")
                 ElseIf fenmeVex.talvilixAppVars.ThisApp.CurrentUser.IsInRole("5") Then
                     'Restrict access to only those expenses that this Level 1 Administrator is responsible for
-                    dataViewInst.AddSqlConstraint(s:="[ExpenseAuthority] = " & TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpUser.Number & " AND [Employee] <> " & thisTpUser.Number, strId:="RestrictPastPostings")
+                    dataViewInst.AddSqlConstraint(SqlConstraint:="[ExpenseAuthority] = " & TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpUser.Number & " AND [Employee] <> " & thisTpUser.Number, ConstraintID:="RestrictPastPostings")
                 End If
 
             Case "PostPast"
@@ -239,7 +239,7 @@ Partial Public Class EventOverride
                     'Nothing Required
                 Else
                     'Restrict access to only those postings that this Employee is responsible for
-                    dataViewInst.AddSqlConstraint(s:="[Employee] = " & thisTpUser.Number, strId:="RestrictPastPostings")
+                    dataViewInst.AddSqlConstraint(SqlConstraint:="[Employee] = " & thisTpUser.Number, ConstraintID:="RestrictPastPostings")
                 End If
 
             Case "TsPast"
@@ -249,7 +249,7 @@ Partial Public Class EventOverride
                     ' In minutes mode, the decimal Hours columns and the per-row hours-and-minutes
                     ' columns are hidden and the subtotal variants are shown. Any other setting
                     ' shows the decimal columns instead.
-                    If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TallyProCommon.TpCompany.TimePostingUnitsEnum.MINUTES Then
+                    If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TallyProCommon.TpCompany.TimePostingUnitsEnum.AsHoursAndMinutes Then
                         For i As Integer = 1 To 7
                             ' Each column is checked for Nothing first because a layout may not
                             ' contain every variant.

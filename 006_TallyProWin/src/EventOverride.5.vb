@@ -285,7 +285,7 @@ Partial Public Class EventOverride
                         ' validates review
                         DataGrid.SaveGridData(False, objResponse)
 
-                        If enuSource = LiveTransaction.TransSourceEnum.Expense Then
+                        If enuSource = LiveTransaction.TransSourceEnum.ExpenseClaim Then
 
                             If AppVars.ThisTpApp.CurrentTpCompany.GetConfigItem(Of Boolean)("EXCRV", False) = True Then
                                 DataGrid.GetData()
@@ -314,7 +314,7 @@ Partial Public Class EventOverride
                         objResponse = Nothing
                         Dim blnFault As Boolean = False
 
-                        If enuSource = LiveTransaction.TransSourceEnum.Timesheet Or enuSource = LiveTransaction.TransSourceEnum.PurchaseInvoice Or enuSource = LiveTransaction.TransSourceEnum.Expense Then 'Is the current transaction classed as 'on behalf' ie there a different responsible party?
+                        If enuSource = LiveTransaction.TransSourceEnum.Timesheet Or enuSource = LiveTransaction.TransSourceEnum.OtherCost Or enuSource = LiveTransaction.TransSourceEnum.ExpenseClaim Then 'Is the current transaction classed as 'on behalf' ie there a different responsible party?
                             If strSource = "JR" Then
                                 Dim intJournalEntry As Integer = 0 'Need to get the responsible party from the journal entry
                                 For Each drw As Infragistics.Win.UltraWinGrid.UltraGridRow In DataGrid.grdData.Rows
@@ -398,7 +398,7 @@ Partial Public Class EventOverride
 
                         Select Case enuSource
 
-                            Case LiveTransaction.TransSourceEnum.Timesheet, LiveTransaction.TransSourceEnum.PurchaseInvoice
+                            Case LiveTransaction.TransSourceEnum.Timesheet, LiveTransaction.TransSourceEnum.OtherCost
 
                                 ' Posting blockout check
                                 If enuSource = LiveTransaction.TransSourceEnum.Timesheet Then
@@ -461,7 +461,7 @@ Partial Public Class EventOverride
 
                                 End If
 
-                            Case LiveTransaction.TransSourceEnum.Expense
+                            Case LiveTransaction.TransSourceEnum.ExpenseClaim
 
                                 Dim aryEntries As New List(Of String)
 
@@ -558,7 +558,7 @@ Partial Public Class EventOverride
                         Dim lstData As New List(Of String)()
 
                         If AppVars.ThisTpApp.CurrentTpCompany.GetConfigItem(Of Boolean)("EX_SLS", False) = True AndAlso
-                           enuSource = LiveTransaction.TransSourceEnum.Expense Then
+                           enuSource = LiveTransaction.TransSourceEnum.ExpenseClaim Then
 
                             DataGrid.grdData.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.CommitRow)
                             DataGrid.grdData.Update()
@@ -751,7 +751,7 @@ Partial Public Class EventOverride
                         If cslMsg("Delete posting?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No OrElse Not TpApp.DeleteTransaction(intId) Then Exit Sub
 
                         If strSource = "EX" And intDocumentID <> 0 Then
-                            Document.DeleteDocument(intDocumentID)
+                            TallyProCommon.Document.DeleteDocument(intDocumentID)
                         End If
 
                         DataGrid.GetData()
@@ -1088,7 +1088,7 @@ Partial Public Class EventOverride
                     Case "ChangeStatus"
                         Dim enuStatus As MainCodeBase.LiveStatusEnum = CByte(Parameter)
 
-                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.SingleCosting AndAlso enuStatus = MainCodeBase.LiveStatusEnum.LIVE Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial AndAlso enuStatus = MainCodeBase.LiveStatusEnum.LIVE Then
                             Dim sc As New Client
                             sc.Code = DataGrid.GetSelected("SalesCode")
                             sc.GetData()
@@ -1108,7 +1108,7 @@ Partial Public Class EventOverride
                             Exit Sub
                         End If
 
-                        Dim StatusDepsAct As Job.StatusDependenciesActivation = Job.StatusDependenciesActivation.DoNothing
+                        Dim StatusDepsAct As Job.StatusDependenciesActivation = Job.StatusDependenciesActivation.Ignore
 
                         If AppVars.ThisTpApp.CurrentTpCompany.Number = 788 AndAlso enuStatus = MainCodeBase.LiveStatusEnum.LIVE Then
 
@@ -1126,9 +1126,9 @@ Partial Public Class EventOverride
                                     Dim objUserAnswer As DialogResult = cslMsg($"The associated cost centre: '{cslNo}' is marked as inactive. Would you like to mark it as active now? If you choose 'No' then the {{Job}} will be made live, and the cost centre will be blank", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
                                     If objUserAnswer = DialogResult.Yes Then
-                                        StatusDepsAct = Job.StatusDependenciesActivation.MakeCostCentreActive
+                                        StatusDepsAct = Job.StatusDependenciesActivation.Activate
                                     ElseIf objUserAnswer = DialogResult.No Then
-                                        StatusDepsAct = Job.StatusDependenciesActivation.EmptyCostCentre
+                                        StatusDepsAct = Job.StatusDependenciesActivation.Blank
                                     Else
                                         Exit Sub
                                     End If
@@ -1488,7 +1488,7 @@ Partial Public Class EventOverride
                             Dim tr_document As New LiveTransaction
                             tr_document.Id = strKeyFieldData
                             If tr_document.GetData Then
-                                If tr_document.Source = LiveTransaction.TransSourceEnum.Sales Or tr_document.Source = LiveTransaction.TransSourceEnum.Purchase Then
+                                If tr_document.Source = LiveTransaction.TransSourceEnum.Invoice Or tr_document.Source = LiveTransaction.TransSourceEnum.OtherCost Then
                                     Exit Sub
                                 End If
                             End If
@@ -1547,7 +1547,7 @@ Partial Public Class EventOverride
                         If cslMsg("{Conf_Emp_ChangeStat} " + Employee.GetStatusText(enuStatus), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                             Exit Sub
                         End If
-                        If AppVars.ThisTpApp.CurrentTpCompany.PricingModel = TpCompany.PricingModels.FreeWithLimits AndAlso enuStatus = Employee.LiveStatusEnum.LIVE Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.PricingModel = TpCompany.PricingModels.Free AndAlso enuStatus = Employee.LiveStatusEnum.LIVE Then
                             If Not TpApp.CanAddObjectBasedOnPricingModel(True) Then
                                 ShowError("
 Sorry, you can't add another employee because your TallyPro Free license doesn’t allow this.
@@ -1673,7 +1673,7 @@ Thank you.")
                     Case "ChangeStatus"
                         Dim enuStatus As MainCodeBase.LiveStatusEnum = CByte(Parameter)
 
-                        If AppVars.ThisTpApp.CurrentTpCompany.PricingModel = TpCompany.PricingModels.FreeWithLimits AndAlso enuStatus = MainCodeBase.LiveStatusEnum.LIVE Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.PricingModel = TpCompany.PricingModels.Free AndAlso enuStatus = MainCodeBase.LiveStatusEnum.LIVE Then
                             If Not TpApp.CanAddObjectBasedOnPricingModel(False) Then
                                 ShowError("
 Sorry, you can't add another " + fenmeVex.cslAppVars.ThisApp.TranslateText("{Client}") + " because your TallyPro Free license doesn’t allow this.
@@ -1692,7 +1692,7 @@ Thank you.")
 
 
                         Dim SCpriority As Boolean
-                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.SingleCosting AndAlso (enuStatus = MainCodeBase.LiveStatusEnum.INACTIVE Or enuStatus = MainCodeBase.LiveStatusEnum.Prospective_Disabled) Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial AndAlso (enuStatus = MainCodeBase.LiveStatusEnum.Dormant Or enuStatus = MainCodeBase.LiveStatusEnum.Prospective) Then
                             ' Checks the client has no live jobs
                             Dim objClient As New Client
                             SCpriority = False
@@ -1766,14 +1766,14 @@ Thank you.")
 
                         ' Validates deletion
                         Dim objResponse As New cslErrorCollection
-                        Invoice.ValidateDelete(CNullI(DataGrid.GetSelectedKey()), CBool(DataGrid.GetSelected("Draft")), objResponse)
+                        TallyProCommon.Invoice.ValidateDelete(CNullI(DataGrid.GetSelectedKey()), CBool(DataGrid.GetSelected("Draft")), objResponse)
                         If objResponse IsNot Nothing AndAlso objResponse.Count > 0 Then
                             ShowError(objResponse)
                             Exit Sub
                         End If
 
                         ' Deletes invoice
-                        If Not Invoice.DeleteInvoice(CNullI(DataGrid.GetSelectedKey()), CBool(DataGrid.GetSelected("Draft"))) Then Exit Sub
+                        If Not TallyProCommon.Invoice.DeleteInvoice(CNullI(DataGrid.GetSelectedKey()), CBool(DataGrid.GetSelected("Draft"))) Then Exit Sub
 
                         cslMsg("Invoice successfully deleted", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         DataGrid.GetData()

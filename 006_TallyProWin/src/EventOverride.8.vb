@@ -303,7 +303,7 @@ Partial Public Class EventOverride
                         With TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany
                             ' Only when the company setting is Timesheets_no_work_breakdowns
                             ' is the work type copied into tSubCode.
-                            If .SubCodeUsage = TpCompany.SubCodesUsageEnum.Timesheets_no_work_breakdowns Then
+                            If .SubCodeUsage = TpCompany.SubCodesUsageEnum.WorkTypesUsed Then
                                 CType(ControlRef, talvilixDataEntry).SetControlValue("tSubCode", ControlInst.Value)
                             Else
                                 ' Do nothing

@@ -59,7 +59,7 @@ Partial Public Class EventOverride
                     ElseIf linkExists Then
                         ' The wording follows the costing type: Jobs companies see the {Job} term,
                         ' and all others see {Client}.
-                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Jobs Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                             validationErrors.Add("The selected " & talvilixAppVars.ThisApp.TranslateText("{Job}") & " is already linked to this Apportionment " & talvilixAppVars.ThisApp.TranslateText("{Job}"))
                         Else
                             validationErrors.Add("The selected " & talvilixAppVars.ThisApp.TranslateText("{Client}") & " is already linked to this Apportionment " & talvilixAppVars.ThisApp.TranslateText("{Client}"))
@@ -179,7 +179,7 @@ Partial Public Class EventOverride
             Case "DTF_Client", "DTF_Client_Zenlator"
                 ' These apportionment rules for clients apply only under Timesheets costing with
                 ' time apportionment switched on.
-                If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Timesheets Then
+                If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Professional Then
                     If AppVars.ThisTpApp.CurrentTpCompany.ApportionTime Then
 
                         'Following allows only one column ticked when not apportioning that record.

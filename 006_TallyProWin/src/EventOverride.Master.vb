@@ -70,7 +70,7 @@ Partial Public Class EventOverride
                 End If
             Case "DTF_Client", "DTF_Client_Zenlator"
                 'Save the added subCode to the current company if MappedFilter is set to Y
-                If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.DepartmentMapping AndAlso TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.TimeCosting Then
+                If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.DepartmentMapping AndAlso TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial Then
                     If dataFormInst.IsAddNew Then
                         Dim subCode As String = dataFormInst.NewItemKeyFieldData
                         If subCode <> "" Then
@@ -347,7 +347,7 @@ Partial Public Class EventOverride
                         ' For sales costing the main-code list is filtered by the form's
                         ' SalesCode. The sub-code list is filtered by the selected main code,
                         ' keeping unmapped sub-codes and those mapped to that sales code.
-                        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.SalesCosting Then
+                        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                             Code = DataFormInst.GetControl("SalesCode").Value
 
                             Dim cboGridCodes As cslComboBox = CType(DataFormInst.GetControl("tMainCode").Control, cslComboBox)

@@ -793,7 +793,7 @@ Public Class TpWinApp
         ' Only the letter, invoice and statement print types open the editable document viewer.
         ' Every other type, including PaymentPrint and EmailEditor, opens the e-mail editor with
         ' the standard document's name as its subject.
-        If Type = StandardDocument.StandardDocumentTypes.LetterPrint Or Type = StandardDocument.StandardDocumentTypes.InvoicePrint Or Type = StandardDocument.StandardDocumentTypes.StatementPrint Then
+        If Type = StandardDocument.StandardDocumentTypes.Letter Or Type = StandardDocument.StandardDocumentTypes.Invoice Or Type = StandardDocument.StandardDocumentTypes.Statement Then
             Dim frmDocViewer As New WinForms.DocumentViewer
             frmDocViewer.DocumentSource = Source
             frmDocViewer.ObjectNumbers = Numbers
@@ -960,19 +960,19 @@ Public Class TpWinApp
     End Function
 
     Public Shared Function SelectStandardLetter(ByVal Source As String, ByVal Numbers() As String, ByVal Name As String) As Boolean
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.LetterPrint, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Letter, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
     End Function
 
     Public Shared Function SelectStandardStatement(ByVal Source As String, ByVal Numbers() As String, ByVal Name As String) As Boolean
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.StatementPrint, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Statement, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
     End Function
 
     Public Shared Function SelectStandardRemittance(ByVal Source As String, ByVal Numbers() As String, ByVal Name As String) As Boolean
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.PaymentPrint, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Remittance, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=Nothing, RecipientType:=String.Empty)
     End Function
 
     Public Shared Function SelectStandardInvoice(ByVal Numbers() As String) As Boolean
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.InvoicePrint, Source:="I", Numbers:=Numbers, Name:="", EmailAddresses:=Nothing, RecipientType:=String.Empty)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Invoice, Source:="I", Numbers:=Numbers, Name:="", EmailAddresses:=Nothing, RecipientType:=String.Empty)
     End Function
 
     Public Shared Function SelectStandardEmail(ByVal Source As String, ByVal Numbers() As String, ByVal Name As String, ByVal EmailAddresses() As String, ByVal RecipientType As String) As Boolean
@@ -995,7 +995,7 @@ Public Class TpWinApp
             Return False
         End If
 
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.EmailEditor, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=EmailAddresses, RecipientType:=RecipientType)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Email, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=EmailAddresses, RecipientType:=RecipientType)
     End Function
 
     Private Shared Function SelectStandardDocument(ByVal Type As StandardDocument.StandardDocumentTypes, ByVal Source As String, ByVal Numbers() As String, ByVal Name As String, ByVal EmailAddresses() As String, ByVal RecipientType As String) As Boolean
@@ -1219,7 +1219,7 @@ Public Class TpWinApp
             Case "Generic" : ExportFormat = Invoice.ExportFormats.Generic
             Case "SageLine50" : ExportFormat = Invoice.ExportFormats.SageLine50
             Case "KashFlow" : ExportFormat = Invoice.ExportFormats.KashFlow
-            Case "BespokeExp" : ExportFormat = Invoice.ExportFormats.BespokeExports
+            Case "BespokeExp" : ExportFormat = Invoice.ExportFormats.Bespoke
         End Select
 
         Dim ExportData As Byte() = Nothing
@@ -1453,7 +1453,7 @@ Public Class TpWinApp
             Dim ArgEmailAddresses As String() = Nothing
             ' Remittance advices are shown for all codes through the private preview. PaymentPrint
             ' is not one of the viewer types, so this opens the e-mail editor.
-            PreviewStandardDocument(Source:="P", Type:=StandardDocument.StandardDocumentTypes.PaymentPrint _
+            PreviewStandardDocument(Source:="P", Type:=StandardDocument.StandardDocumentTypes.Remittance _
                                                  , Numbers:=Codes, DocumentID:=10, Name:="" _
                                                  , EmailAddresses:=ArgEmailAddresses _
                                                  , RecipientType:="")
@@ -1493,11 +1493,11 @@ Public Class TpWinApp
 
 #Region " Reports "
     Public Shared Function ReportWizard(ByVal ReportType As String _
-                                        , ByVal ReportKey As Integer _
-                                        , ByVal DesignMode As Boolean _
-                                        , ByVal ReportName As String _
-                                        , ByVal RunMode As Boolean _
-                                        , ByVal AdhocMode As Boolean _
+                                        , Optional ByVal ReportKey As Integer = 0 _
+                                        , Optional ByVal DesignMode As Boolean = False _
+                                        , Optional ByVal ReportName As String = "" _
+                                        , Optional ByVal RunMode As Boolean = False _
+                                        , Optional ByVal AdhocMode As Boolean = False _
                                         , Optional ByVal GridControl As briteZo.cslUserControls.cslDataGrid = Nothing _
                                         , Optional ByVal Ro As ReportOptions = Nothing) As Boolean
         Dim rptFrm As New WinForms.ReportWizard2(ReportType, ReportKey, DesignMode, ReportName, RunMode, AdhocMode, GridControl, Ro)
@@ -1730,10 +1730,10 @@ Public Class TpWinApp
                                                             Disallow)
 
 
-        Dim MainCodeTYpe As String = IIf(TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Jobs, _
+        Dim MainCodeTYpe As String = IIf(TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial, _
                                          fenmeVex.cslAppVars.ThisApp.TranslateText("{Job}"), fenmeVex.cslAppVars.ThisApp.TranslateText("{Client}"))
 
-        Dim MainCodeTypeP As String = IIf(TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Jobs, _
+        Dim MainCodeTypeP As String = IIf(TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial, _
                                          fenmeVex.cslAppVars.ThisApp.TranslateText("{Job_P}"), fenmeVex.cslAppVars.ThisApp.TranslateText("{Client_P}"))
 
         ' A result above 1 means the chosen code's chargeable and non-chargeable time settings

@@ -7,3 +7,19 @@ namespace Infragistics.Win.UltraWinGrid
         public event DropDownEventHandler AfterCloseUp;
     }
 }
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    /// <summary>The enumerator RowsCollection.GetEnumerator returns, over a copy of the rows taken when it starts.</summary>
+    public class RowEnumerator : System.Collections.Generic.IEnumerator<UltraGridRow>
+    {
+        readonly System.Collections.Generic.List<UltraGridRow> rows;
+        int index = -1;
+        internal RowEnumerator(System.Collections.Generic.List<UltraGridRow> rows) { this.rows = rows; }
+        public UltraGridRow Current => rows[index];
+        object System.Collections.IEnumerator.Current => Current;
+        public bool MoveNext() => ++index < rows.Count;
+        public void Reset() => index = -1;
+        public void Dispose() { }
+    }
+}

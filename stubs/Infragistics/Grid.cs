@@ -691,7 +691,8 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Moves a row to another position among its siblings.</summary>
         public void Move(UltraGridRow row, int newIndex) { List.Remove(row); List.Insert(Math.Max(0, Math.Min(newIndex, List.Count)), row); }
         public UltraGridRow GetRowWithListIndex(int index) => List.FirstOrDefault(r => r.DataRow != null && r.DataRow.Table.Rows.IndexOf(r.DataRow) == index);
-        public IEnumerator<UltraGridRow> GetEnumerator() => List.ToList().GetEnumerator();
+        public RowEnumerator GetEnumerator() => new RowEnumerator(List.ToList());
+        IEnumerator<UltraGridRow> IEnumerable<UltraGridRow>.GetEnumerator() => GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
     }
 

@@ -355,7 +355,7 @@ namespace Infragistics.Win.UltraWinTabControl
         void RaiseSelected()
         {
             var now = SelectedTab;
-            if (now == lastSelected) return;
+            if (now == lastSelected || Initializing) return;
             var prev = lastSelected; lastSelected = now;
             SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(prev, now));
         }

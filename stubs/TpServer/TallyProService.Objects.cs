@@ -296,9 +296,13 @@ namespace TpServer
         static partial void SetUpCompanyOne()
         {
             string info = null;
-            if (!ConfigureCompany(1, (byte)TpCompany.CostingTypes.Professional, "System", "Administrator", "SA", "admin@example.com", (byte)TpCompany.PeriodUsageEnum.UseYearsAndPeriods,
-                (byte)TpCompany.PeriodTypes.Months, 12, 1, new DateTime(DateTime.Today.Year, 1, 1), true, (byte)TpCompany.SubCodesUsageEnum.NotUsed, ref info) && info != AlreadyConfigured)
-                Console.Error.WriteLine("TpServer: company 1 was not configured: " + info);
+            try
+            {
+                if (ConfigureCompany(1, (byte)TpCompany.CostingTypes.Professional, "System", "Administrator", "SA", "admin@example.com", (byte)TpCompany.PeriodUsageEnum.UseYearsAndPeriods,
+                    (byte)TpCompany.PeriodTypes.Months, 12, 1, new DateTime(DateTime.Today.Year, 1, 1), true, (byte)TpCompany.SubCodesUsageEnum.NotUsed, ref info) || info == AlreadyConfigured) return;
+            }
+            catch (Exception ex) { info = ex.ToString(); }
+            Console.Error.WriteLine("TpServer: company 1 was not configured: " + info);
         }
 
         #region Helpers

@@ -19,17 +19,19 @@ Public Class MainWindowTests
             main.Show()
             Application.DoEvents()
 
-            Dim nav As UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), UltraExplorerBar)
-            Dim setup As UltraExplorerBarGroup = nav.Groups.Cast(Of UltraExplorerBarGroup)().Single(Function(g) g.Text = "Setup")
-            Dim links As UltraTree = CType(setup.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
-            Dim usersLink As UltraTreeNode = links.Nodes.Single(Function(n) n.Text = "Users")
-
-            main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(usersLink.Tag)))
-            Application.DoEvents()
-
-            Dim grid As talvilixDataGrid = CType(main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0), talvilixDataGrid)
+            Dim grid As talvilixDataGrid = OpenFromNavigation(main, "Setup", "Users")
             Assert.Equal(1, grid.RowCount)
             Assert.Equal({"ADMIN"}, grid.GetAllDisplay())
         End Using
     End Sub
+
+    ''' <summary>Clicks a link of a navigation group as the user does and returns the grid of the view it opens.</summary>
+    Friend Shared Function OpenFromNavigation(main As talvilixMain, group As String, link As String) As talvilixDataGrid
+        Dim nav As UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), UltraExplorerBar)
+        Dim grp As UltraExplorerBarGroup = nav.Groups.Cast(Of UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
+        Dim links As UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
+        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
+        Application.DoEvents()
+        Return CType(main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0), talvilixDataGrid)
+    End Function
 End Class

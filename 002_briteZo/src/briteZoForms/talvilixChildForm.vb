@@ -125,6 +125,12 @@ Public Class talvilixChildForm
         End Set
     End Property
 
+    ''' <summary>
+    ''' Data other than text handed to the form when it is opened (LoadChildForm, OpenLinkTarget).
+    ''' </summary>
+    <Category("TALVILIX")> _
+    Public Property ExtraObjectData As Object
+
     Public ReadOnly Property IsUsingCustomDpiSettings() As Boolean
         Get
             ' Any DPI other than 96 counts as custom; for example, 120 at 125% scaling returns

@@ -17,6 +17,9 @@ Public Class talvilixEmailEditor
         ToRecipient = 0
         CcRecipient = 1
         BccRecipient = 2
+        [To] = ToRecipient
+        Cc = CcRecipient
+        Bcc = BccRecipient
     End Enum
 
     ''' <summary>

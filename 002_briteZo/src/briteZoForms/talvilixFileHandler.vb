@@ -38,6 +38,11 @@ Namespace briteZoForms
             End Using
         End Sub
 
+        ''' <summary>True for the file types the open dialog offers, which the text control shows.</summary>
+        Public Shared Function IsViewableFileType(fileName As String) As Boolean
+            Return {".docx", ".doc", ".rtf", ".htm", ".html", ".txt"}.Contains(LCase(IO.Path.GetExtension(fileName)))
+        End Function
+
         Private Shared Function FormatOf(fileName As String) As StreamType
             Select Case IO.Path.GetExtension(fileName).ToLowerInvariant()
                 Case ".docx" : Return StreamType.WordprocessingML

@@ -353,7 +353,7 @@ Public Class talvilixMain
 		End If
 	End Sub
 
-	Public Sub OpenLinkTarget(Link As talvilixLink, Optional KeyFieldData As String = "")
+	Public Sub OpenLinkTarget(Link As talvilixLink, Optional KeyFieldData As String = "", Optional Data As Object = Nothing)
 
 		' A link with an empty target does nothing.
 		If Link.Target <> "" Then
@@ -412,7 +412,7 @@ Public Class talvilixMain
 			If CoreTarget = False Then
 				Select Case Link.ItemType
 					Case talvilixMenuItemBase.ItemTypes.Browse
-						talvilixAppVars.ThisApp.LoadChildForm(Link.Target, Link.Parameter, Link.ExtraData, Link.CustomDll, KeyFieldData)
+						talvilixAppVars.ThisApp.LoadChildForm(Link.Target, Link.Parameter, Link.ExtraData, Link.CustomDll, KeyFieldData, Data)
 					Case talvilixMenuItemBase.ItemTypes.Form
 						talvilixAppVars.ThisApp.OpenForm(Link.Target, True, False, False, Nothing, Nothing, False, Link.Parameter, False, Link.ExtraData, Link.CustomDll)
 

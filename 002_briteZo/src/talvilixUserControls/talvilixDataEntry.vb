@@ -778,6 +778,7 @@ Public Class talvilixDataEntry
                 End If
             Next
         Next
+        talvilixAppVars.ThisApp.Override.DataForm_AfterControlsPopulated(_DataFormInst, Me)
 
         ' Populating from the record or from defaults is not a user edit.
         _UnSavedChanges = False

@@ -108,6 +108,7 @@ Partial Public Class talvilixDataGrid
 				.Formula = col.Formula
 			End With
 		Next
+		talvilixAppVars.ThisApp.Override.DataView_AfterAddColumnsForBand(_DataViewInst, (grdData), band, columns, isKeyBand)
 	End Sub
 
 	''' <summary>

@@ -27,7 +27,7 @@ Namespace UI
                     ' Zero and negative values are skipped.
                     If d > 0 Then
                         If _Source = "TsWeekly" OrElse _Source = "TsWeekly_Review" Then
-                            If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.HoursAndMinutes Then
+                            If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.AsHoursAndMinutes Then
                                 ' Values are h.mm, where the fraction is minutes; they are turned
                                 ' into decimal hours so minutes add up correctly. For example,
                                 ' 1.30 adds 1 + 30/60 = 1.5.
@@ -55,7 +55,7 @@ Namespace UI
                 Dim MyVal As Decimal = CDec(Fix(_TotalsHM) + (((_TotalsHM * 100) Mod 100) / 100) * 60 / 100)
                 ReturnValue = String.Format("{0:0.00}", MyVal)
             Else
-                If _Source <> "PostPast" AndAlso TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.HoursAndMinutes Then
+                If _Source <> "PostPast" AndAlso TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.AsHoursAndMinutes Then
                     ' _Totals is read here as decimal hours and shown as h.mm.
                     Dim MyVal As Decimal = CDec(Fix(_Totals) + (((_Totals * 100) Mod 100) / 100) * 60 / 100)
                     ReturnValue = String.Format("{0:0.00}", MyVal)

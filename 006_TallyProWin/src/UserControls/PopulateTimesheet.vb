@@ -8,7 +8,7 @@ Public Class PopulateTimesheet
     Private Sub PopulateTimesheet_Load(sender As Object, _
                                        e As EventArgs) Handles MyBase.Load
 
-        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Job Then
+        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial Then
             rblType.Items(0).DisplayText = "My Clients"
         End If
 

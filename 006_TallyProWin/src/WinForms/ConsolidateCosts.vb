@@ -25,7 +25,7 @@ Public Class ConsolidateCosts
 
     Private Sub BuildForm()
         Me.Header = "{ConsCosts}"
-        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Projects Then
+        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Professional Then
             'Projects based costing
             Me.lblIntro.Text = "{Prmpt_CostCons_Pro}"
         End If
@@ -39,7 +39,7 @@ Public Class ConsolidateCosts
             Me.lblMainCode.Text = "{All}"
         Else
             'Using a specific main code
-            If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Jobs Then
+            If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial Then
                 Dim objJob As New TallyProCommon.Job
                 objJob.Code = _MainCode
                 If Not objJob.GetData Then

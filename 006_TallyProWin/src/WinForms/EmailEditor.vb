@@ -207,7 +207,7 @@ Public Class EmailEditor
         Dim nStart As Int16 = sHTML.IndexOf("<body")
         Dim nEnd As Int16 = sHTML.IndexOf(">", nStart)
         sHTML = sHTML.Insert(nEnd + 1, HTML.ToString)
-        Dim oDocument = New Document With
+        Dim oDocument = New TallyProCommon.Document With
         {
             .AppObject = DocumentSource,
             .ObjectCode = ObjectNumbers(_Index),

@@ -414,14 +414,14 @@ Public Class Forecast
             .DisplayLayout.Override.HeaderClickAction = Infragistics.Win.UltraWinGrid.HeaderClickAction.SortSingle
 
             ' groups
-            .DisplayLayout.Bands(0).Columns(0).Header.Caption = CStr(IIf(CostingType = TallyProCommon.TpCompany.CostingTypes.Jobs, "Job Code", "Client Code"))
+            .DisplayLayout.Bands(0).Columns(0).Header.Caption = CStr(IIf(CostingType = TallyProCommon.TpCompany.CostingTypes.Commercial, "Job Code", "Client Code"))
             .DisplayLayout.Bands(0).Columns(0).Header.Fixed = True
             .DisplayLayout.Bands(0).Columns(0).Width = 44
 
             .DisplayLayout.Bands(0).Columns(1).Header.Caption = "Job Description"
             .DisplayLayout.Bands(0).Columns(1).Header.Fixed = True
             .DisplayLayout.Bands(0).Columns(1).Width = 110
-            .DisplayLayout.Bands(0).Columns(1).Hidden = CBool(IIf(CostingType = TallyProCommon.TpCompany.CostingTypes.Clients, True, False))
+            .DisplayLayout.Bands(0).Columns(1).Hidden = CBool(IIf(CostingType = TallyProCommon.TpCompany.CostingTypes.Professional, True, False))
             .DisplayLayout.Bands(0).Columns(1).CellMultiLine = Infragistics.Win.DefaultableBoolean.True
 
             .DisplayLayout.Bands(0).Columns(2).Header.Caption = "Client Code"
@@ -707,7 +707,7 @@ Public Class Forecast
             Select Case Idx
                 Case 27 'Dormant
                     If CType(e.Cell.Text, Boolean) = True Then     'Marked as dormant
-                        If (TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.AllowDeleteUnbilledTime = TallyProCommon.TpCompany.DeleteUnbilledEnum.Yes Or TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.AllowDeleteUnbilledTime = TallyProCommon.TpCompany.DeleteUnbilledEnum.ProOnly) Then
+                        If (TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.AllowDeleteUnbilledTime = TallyProCommon.TpCompany.DeleteUnbilledEnum.DormantOnly Or TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.AllowDeleteUnbilledTime = TallyProCommon.TpCompany.DeleteUnbilledEnum.DormantOrDeletion) Then
                             ' WIP c/f less this period's write off must be within 1 either way.
                             ' For example, 500 and 499 is allowed, and 500 and 400 is refused.
                             ' This check applies only when the company allows unbilled time to be

@@ -43,7 +43,7 @@ Partial Public Class Invoice
         tab1.Tabs(3).Enabled = False
 
         ' Order-ledger companies do not pick jobs, so the job controls are hidden.
-        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.OrderLedger Then
+        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.Professional Then
             lblJob.Visible = False
             ddlJobs.Visible = False
         End If
@@ -132,7 +132,7 @@ Partial Public Class Invoice
 
         ' Only job-ledger companies can limit the list to cost-ledger clients, and only when the
         ' box is ticked.
-        LinkCostLedgerClients = CBool(IIf(AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.JobLedger, True, False))
+        LinkCostLedgerClients = CBool(IIf(AppVars.ThisTpApp.CurrentTpCompany.CostingType = CostingTypes.Commercial, True, False))
         If LinkCostLedgerClients = True And chkLinkCostLedger.Checked = False Then
             LinkCostLedgerClients = False
         End If

@@ -392,7 +392,7 @@ Partial Public Class Invoice
 
                 ' Jobs are only loaded when the cost ledger link is ticked and the company costs
                 ' by job.
-                If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Job Then
+                If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                     ddlJobs.Enabled = True
                     GetTPJobs()
                 End If

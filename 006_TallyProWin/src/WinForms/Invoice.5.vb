@@ -67,7 +67,7 @@ Namespace WinForms
                         If ddlPeriods.Text = "" Then ShowError("No Period Selected") : Exit Sub
                     End If
 
-                    If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Job Then
+                    If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                         If ddlJobs.Text = "" Then ShowError("No " + lblJob.Text.Substring(0, lblJob.Text.Length - 2) + " Selected") : Exit Sub
                     End If
 
@@ -96,7 +96,7 @@ Namespace WinForms
 
                     ' Uses the same condition as the job check above, so _jobCode is read only
                     ' once a job has been validated.
-                    If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Job Then
+                    If chkLinkCostLedger.Checked And AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                         _jobCode = ddlJobs.SelectedItem.DataValue.ToString
                         _mainCode = _jobCode
                     Else
@@ -105,8 +105,8 @@ Namespace WinForms
 
                     ' Defaults to the current calendar month, e.g. 1 March to 31 March. Checking
                     ' Show All below then disables these pickers.
-                    dteFrom.Value = GetFirstDayOfMonth(Date.Now)
-                    dteTo.Value = GetLastDayOfMonth(Date.Now)
+                    dteFrom.Value = talvilixGeneral.GetFirstDayOfMonth(Date.Now)
+                    dteTo.Value = talvilixGeneral.GetLastDayOfMonth(Date.Now)
 
                     chkShowAll.Checked = True
 
@@ -355,7 +355,7 @@ Namespace WinForms
                         txtName.Text = ""
                         btnPreview.Visible = False
 
-                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Job Then
+                        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
                             ddlJobs.Text = ""
                             ddlJobs.Enabled = False
                         End If

@@ -22,14 +22,14 @@ Public Class MergeData
     End Sub
     Private Sub BuildForm()
         Header = "{MrgData}"
-        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Project Then
+        If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Professional Then
             lblIntro.Text = "{Prmpt_Merge_Pro}"
         End If
         SetFields()
     End Sub
     Private Sub SetFields()
         ' Jobs can be merged only under basic costing.
-        If AppVars.ThisTpApp.CurrentTpCompany.CostingType <> TpCompany.CostingTypes.Basic Then
+        If AppVars.ThisTpApp.CurrentTpCompany.CostingType <> TpCompany.CostingTypes.Commercial Then
             rbnJobs.Visible = False
         End If
         'get data 

@@ -44,7 +44,7 @@ Public Class talvilixDashboard : Inherits briteZo.briteZoForms.cslDashboard
 
     'Alerts
     With TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany
-      If .PeriodUsage = TpCompany.PeriodUsageEnum.Full Then
+      If .PeriodUsage = TpCompany.PeriodUsageEnum.UseYearsAndPeriods Then
         lnkPYEnd.Value = "{Period} " & .PeriodNumber.ToString & " - " & .CurrentPeriodEnd.ToString("dd MMMM yyyy")
       Else
         UltraLabel18.Text = ""
@@ -68,11 +68,11 @@ Public Class talvilixDashboard : Inherits briteZo.briteZoForms.cslDashboard
         lblWeekStart.Text = .TimesheetStartString
         ' Last week starts 7 days before the timesheet start and counts all posting types. This
         ' week counts only timesheet postings.
-        Amount = .GetHoursForWeek(.TimesheetStart.AddDays(-7), LiveTransaction.TimesheetPostingTypes.All)
-        AmountUnits = .GetHoursForWeek(.TimesheetStart, LiveTransaction.TimesheetPostingTypes.Timesheet)
+        Amount = .GetHoursForWeek(.TimesheetStart.AddDays(-7), LiveTransaction.TimesheetPostingTypes.Live)
+        AmountUnits = .GetHoursForWeek(.TimesheetStart, LiveTransaction.TimesheetPostingTypes.Weekly)
 
         'Check how entered time should be displayed
-        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TpCompany.TimePostingUnitsEnum.Time Then
+        If TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TpCompany.TimePostingUnitsEnum.AsHoursAndMinutes Then
           'Time entry
           lblHoursLastWeek.Text = String.Format("{0:0.00}", Fix(Amount) + (((Amount * 100 Mod 100) / 100 * 60) / 100))
           ' Shows decimal hours as hours.minutes. For example, 7.5 gives 7 + ((750 Mod 100) / 100

@@ -1,0 +1,66 @@
+Imports briteZo
+Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' The detail form (issue 8), behind the licence check: a record added from a grid is saved to the
+''' database, opened again from the grid, edited and saved; an empty required field gets the
+''' form's own message and is not saved.
+''' </summary>
+Public Class DetailFormTests
+    <Fact>
+    Public Sub RecordAddedAndEditedFromTheGridAndRequiredFieldMessage()
+        Using session As New LoggedInSession()
+            talvilixAppVars.MainFormRef = New talvilixMain
+            Dim main As talvilixMain = talvilixAppVars.MainFormRef
+            main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(main, "Setup", "Departments")
+            Assert.Equal(0, grid.RowCount)
+
+            ' Add new from the grid's toolbar, fill the form, save: the grid reloads from the database.
+            grid.ProcessToolbarClick("talvilix_AddNew", "")
+            Dim detail As talvilixDetailViewForm = CType(main.ActiveMdiChild, talvilixDetailViewForm)
+            SetText(detail, "Code", "ACC")
+            SetText(detail, "Name", "Accounts")
+            Assert.Null(Save(detail))
+            Assert.Equal({"Accounts"}, grid.GetAllDisplay())
+
+            ' Opened again from the grid, the form reads the record back; an edit is saved.
+            grid.ProcessToolbarClick("talvilix_ViewDetails", "")
+            detail = CType(main.ActiveMdiChild, talvilixDetailViewForm)
+            Assert.Equal("Accounts", CType(detail.DataEntryInst.DataFormInst.GetControl("Name").Control, talvilixTextBox).Text)
+            SetText(detail, "Name", "Accounts and tax")
+            Assert.Null(Save(detail))
+            Assert.Equal({"Accounts and tax"}, grid.GetAllDisplay())
+
+            ' The required field left empty: the form's message, and nothing saved.
+            SetText(detail, "Name", "")
+            Assert.Equal("Name must be entered.", Save(detail))
+            grid.ProcessToolbarClick("talvilix_RefreshData", "True")
+            Assert.Equal({"Accounts and tax"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
+        CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
+    End Sub
+
+    ''' <summary>Saves as the toolbar does; returns the text of the error box the save shows, if any.</summary>
+    Private Shared Function Save(detail As talvilixDetailViewForm) As String
+        Dim shown As String = Nothing
+        Dim watch As New Timer With {.Interval = 50}
+        AddHandler watch.Tick, Sub()
+                                   For Each box In Application.OpenForms.OfType(Of talvilixErrorBox)().ToList()
+                                       shown = box.Message
+                                       box.Close()
+                                   Next
+                               End Sub
+        watch.Start()
+        detail.ProcessToolbarClick("talvilix_Save", "0")
+        watch.Dispose()
+        Application.DoEvents()
+        Return shown
+    End Function
+End Class
