@@ -33,7 +33,7 @@ namespace TallyProCommon
                     Tools.CslGeneral.CopyObject(x, ref c);
                     return true;
 
-                case cslEnum.CallOriginEnum.Desktop:
+                case cslEnum.CallOriginEnum.Server:
                     bool desktopError = false;
                     var sql = $"SELECT TOP 1 Code, Name, Partner, Manager, DepStatus FROM Departments_V WHERE csl_Company = {dc.CompanyNumber} AND Code = '{(DepCode ?? "").Replace("'", "''")}'";
                     var ds = dc.GetNameValueHashtable(sql, ref desktopError);
@@ -66,7 +66,7 @@ namespace TallyProCommon
                 case cslEnum.CallOriginEnum.WebClient:
                     return TpWs.ChangeDepartmentStatus(ToXml(), status);
 
-                case cslEnum.CallOriginEnum.Desktop:
+                case cslEnum.CallOriginEnum.Server:
                     bool desktopError = false;
                     // Doubling single quotes keeps a code containing an apostrophe inside the
                     // string literal.

@@ -91,7 +91,7 @@ namespace TallyProCommon
                 case cslEnum.CallOriginEnum.WebClient:
                     return TpWs.GetStatementMergeData(ToXml(), ref errors);
 
-                case cslEnum.CallOriginEnum.Desktop:
+                case cslEnum.CallOriginEnum.Server:
 
                     // The same escaped code is used in both queries, which keeps a quote in the
                     // client code from ending the literal.

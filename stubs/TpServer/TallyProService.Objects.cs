@@ -181,11 +181,11 @@ namespace TpServer
 
         #region Departments and filters (Department, Statement: WebClient / Desktop)
 
-        public string GetDepartmentData(string code, ref bool errors) { using (var s = As(O.Desktop)) { var d = new Department(s.Dc) { DepCode = code }; return Xml(d, d.GetData(), ref errors); } }
-        public bool ChangeDepartmentStatus(string departmentInst, byte departmentStatus) { using (var s = As(O.Desktop)) return s.Bo<Department>(departmentInst).ChangeStatus(departmentStatus); }
+        public string GetDepartmentData(string code, ref bool errors) { using (var s = As(O.Server)) { var d = new Department(s.Dc) { DepCode = code }; return Xml(d, d.GetData(), ref errors); } }
+        public bool ChangeDepartmentStatus(string departmentInst, byte departmentStatus) { using (var s = As(O.Server)) return s.Bo<Department>(departmentInst).ChangeStatus(departmentStatus); }
         public bool ChangeDepartmentMappingFilterStatus(string appObject, string[] mainCode, string[] departmentCode, bool enable, ref bool errors) { using (var s = As(O.Server)) return new DepartmentFilterMapping(s.Dc).ChangeFilterStatus_Server(appObject, mainCode, departmentCode, enable, ref errors); }
         public bool ChangeDepartmentMappingFilterStatus_ByMainCode(string appObject, string mainCode, bool enable, ref bool errors) { using (var s = As(O.Server)) return new DepartmentFilterMapping(s.Dc).ChangeFilterStatus_Server(appObject, mainCode, enable, ref errors); }
-        public DataSet GetStatementMergeData(string statementInst, ref bool errors) { using (var s = As(O.Desktop)) return s.Bo<Statement>(statementInst).GetMergeData(ref errors); }
+        public DataSet GetStatementMergeData(string statementInst, ref bool errors) { using (var s = As(O.Server)) return s.Bo<Statement>(statementInst).GetMergeData(ref errors); }
 
         #endregion
 
