@@ -360,7 +360,7 @@ namespace TallyProCommon
 		public static bool IsLinkedUserValid(int employeeNumber, int userNumber, out string message, out bool errors)
 		{
 			errors = false;
-			if (cslAppVars.CalledFrom == cslEnum.CallOriginEnum.Live)
+			if (cslAppVars.CalledFrom == cslEnum.CallOriginEnum.Live || cslAppVars.CalledFrom == cslEnum.CallOriginEnum.AppWeb)
 			{
 				if (cslAppVars.UseWebApi)
 				{

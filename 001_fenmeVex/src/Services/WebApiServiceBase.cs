@@ -19,12 +19,10 @@ namespace fenmeVex.Services
         private const string authController = "auth";
         private const string sessionController = "session";
 
-        private readonly string _baseUrl = "http://localhost/tallypro/22.2/api";
+        private readonly string _baseUrl;
 
         public WebApiServiceBase(string baseUrl)
         {
-            // The constructor argument replaces the default URL, so the default only applies if
-            // this assignment is removed.
             _baseUrl = baseUrl;
         }
 

@@ -15,9 +15,10 @@ namespace TallyProCommon.Services
     {
         private const string clientController = "client";
         private const string employeeController = "employee";
-        private const string baseUrl = "http://localhost/tallyproapi";
+        // The API's address is the "TallyProApiUrl" setting, e.g. http://127.0.0.1:8091/tallyproapi.
+        private static string baseUrl => AppConfigHelper.GetConfigValue("TallyProApiUrl");
 
-        public WebApiService() : base("http://localhost/tallyproapi") { }
+        public WebApiService() : base(baseUrl) { }
 
         /// <summary>
         /// Returns true only when the service replies with an empty or whitespace body; any other
