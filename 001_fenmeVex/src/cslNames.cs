@@ -10,6 +10,8 @@ namespace fenmeVex
 
     public class cslWsHelper : talvilixWsHelper { private cslWsHelper() { } }
 
+    public class cslDataConnection : talvilixDataConnection { private cslDataConnection() { } }
+
     public class cslGeneral : talvilixGeneral { private cslGeneral() { } }
 
     public partial class talvilixGeneral { protected talvilixGeneral() { } }

@@ -11,6 +11,9 @@ namespace fenmeVex
 
         public static talvilixApplication ThisApp { get; set; }
 
+        // The signed-in user, as TallyProWin's import screens read it.
+        public static talvilixUser CurrentUser => ThisApp?.CurrentUser;
+
         public static talvilixEnum.CallOriginEnum CalledFrom { get; set; } = talvilixEnum.CallOriginEnum.FromClient;
 
         public static Assembly EntryAssembly { get; set; }

@@ -160,7 +160,7 @@ namespace fenmeVex
         }
 
         /// <summary>
-        /// Reads Config.xml and the user's User.xml, sets up the proxy and asks the hooks for the configuration.
+        /// Reads Config.xml and the user's User.xml and sets up the proxy.
         /// </summary>
         public bool GetInitialData()
         {
@@ -184,13 +184,6 @@ namespace fenmeVex
                     }
                     errors = false;
                 }
-
-                try
-                {
-                    Hashtable overrideConfig = Override.GetConfig();
-                    if (overrideConfig != null) Config = overrideConfig;
-                }
-                catch (NotImplementedException) { }
                 return true;
             }
             catch (Exception ex)
@@ -411,6 +404,13 @@ namespace fenmeVex
             _FullConfigurationXml = xml;
             if (!SetFullConfigurationData()) return false;
             Override.AfterFullConfigurationDataRetrieved();
+            // The program's configuration hook answers for the signed-in company, so it is asked only now.
+            try
+            {
+                Hashtable overrideConfig = Override.GetConfig();
+                if (overrideConfig != null) Config = overrideConfig;
+            }
+            catch (NotImplementedException) { }
             return true;
         }
 

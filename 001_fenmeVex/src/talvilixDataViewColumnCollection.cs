@@ -61,6 +61,8 @@ namespace fenmeVex
                 if ((C.DataField ?? string.Empty) == (DataField ?? string.Empty)) return true;
             return false;
         }
+        // The name TallyProWin calls it by.
+        public bool GetContains(string DataField) { return get_Contains(DataField); }
         #endregion
 
         #region constructors

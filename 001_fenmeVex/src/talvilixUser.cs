@@ -136,8 +136,12 @@ namespace fenmeVex
             else if (newPassword != newPasswordRepeat) errors.Add(talvilixErrorMsg.Invalid("{NewPwdRpt}"));
             else if (!string.IsNullOrEmpty(Company?.PasswordRegEx) && !System.Text.RegularExpressions.Regex.IsMatch(newPassword, Company.PasswordRegEx))
                 errors.Add(talvilixErrorMsg.Invalid("{NewPwd}"));
+            if (errors.Count == 0 && userNumber == 0 && !talvilixWs.CheckForExistingSession(CompanyCode, LogCode, currentPassword, IsMultiCompany, "", 0))
+                errors.Add(talvilixErrorMsg.Invalid("{CurrPwd}"));
             if (errors.Count > 0) return false;
-            return talvilixWs.ChangeUserPassword_External(newPassword);
+            bool failed = false;
+            if (userNumber != 0) ResetPassword(userNumber.ToString(), newPassword, ref failed);
+            return userNumber != 0 ? !failed : talvilixWs.ChangeUserPassword_External(newPassword);
         }
 
         /// <summary>

@@ -100,6 +100,16 @@ public class TpCompany : cslBoBase
         AsSixMinuteUnits = 2
     }
 
+    /// <summary>The mergeType MergeObjects takes: a client or job code changed, or merged into another.</summary>
+    public enum MergeActionType : byte
+    {
+        None = 0,
+        ChangeClient = 1,
+        MergeClients = 2,
+        ChangeJob = 3,
+        MergeJobs = 4
+    }
+
     public enum EmployeeWeeklyTemplateEnum : byte
     {
         WeeklyGrid,

@@ -225,7 +225,7 @@ Partial Public Class EventOverride
                     Dim clientsWithSamePostCode() As String = postCodeChecker.GetClientsWithSamePostCode(clientCode, Nothing)
                     If clientsWithSamePostCode IsNot Nothing AndAlso clientsWithSamePostCode.Count > 0 Then
                         If briteZo.briteZoGeneral.ShowErrorDialog("The following clients exist with the same postcode:" & Chr(13) & Chr(10) & Chr(13) & Chr(10) &
-                                               $"{CslGeneral.GetReadableList(clientsWithSamePostCode)} {Chr(13) & Chr(10) & Chr(13) & Chr(10)}" &
+                                               $"{Tools.CslGeneral.GetReadableList(clientsWithSamePostCode)} {Chr(13) & Chr(10) & Chr(13) & Chr(10)}" &
                                                "Ignore and continue saving?") = DialogResult.No Then
                             ' Only a No answer cancels; any other answer lets the save go ahead.
                             cancelSave = True

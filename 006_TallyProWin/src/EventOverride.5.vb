@@ -1466,7 +1466,7 @@ Partial Public Class EventOverride
                         Dim strObjectCode As String = ""
 
                         Dim strKeyFieldData As String = DataGrid.ParentDetailViewForm.KeyFieldData
-                        Dim strContentId = DirectCast(DataGrid.ParentDetailViewForm, cslChildForm).ChildFormInst.ContentId
+                        Dim strContentId = DirectCast(DataGrid.ParentDetailViewForm, briteZo.briteZoForms.talvilixChildForm).ChildFormInst.ContentId
 
                         Select Case strContentId
                             Case "DTL_Client"
@@ -1483,7 +1483,7 @@ Partial Public Class EventOverride
                                 strObjectCode = "P"
                         End Select
 
-                        If DirectCast(DataGrid.ParentDetailViewForm, cslChildForm).ChildFormInst.ContentId = "PostPast" Then
+                        If DirectCast(DataGrid.ParentDetailViewForm, briteZo.briteZoForms.talvilixChildForm).ChildFormInst.ContentId = "PostPast" Then
 
                             Dim tr_document As New LiveTransaction
                             tr_document.Id = strKeyFieldData

@@ -78,7 +78,7 @@ Partial Public Class EventOverride
                                     With CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox)
                                         ' The sub code list is restricted to the chosen main
                                         ' code.
-                                        .DataViewInst.AddSqlConstraint("MainCode", $"MainCode = {TalvilixData.MakeStr(NewMainCodeValue)}")
+                                        .DataViewInst.AddSqlConstraint("MainCode", $"MainCode = {Tools.DataIO.TalvilixData.MakeStr(NewMainCodeValue)}")
                                         .GetData()
                                     End With
                                     ' The work type comes from the selected sub code row, so
@@ -169,7 +169,7 @@ Partial Public Class EventOverride
                                     ' The old constraint is removed first, so a new sales code
                                     ' replaces the previous filter instead of adding to it.
                                     .DataViewInst.RemoveSqlConstraint("SalesCode")
-                                    .DataViewInst.AddSqlConstraint("SalesCode", "SalesCode = " & TalvilixData.MakeStr(SalesCodeValue))
+                                    .DataViewInst.AddSqlConstraint("SalesCode", "SalesCode = " & Tools.DataIO.TalvilixData.MakeStr(SalesCodeValue))
                                     .GetData()
                                 End With
                             End If
@@ -177,7 +177,7 @@ Partial Public Class EventOverride
                                 DataFormInst.TestExistsField = "Text3"
                                 With CType(CType(DataFormInst.GetControl("Text3"), talvilixDataFormControl).Control, talvilixComboBox)
                                     .DataViewInst.RemoveSqlConstraint("SalesCode")
-                                    .DataViewInst.AddSqlConstraint("SalesCode", "SalesCode = " & TalvilixData.MakeStr(SalesCodeValue))
+                                    .DataViewInst.AddSqlConstraint("SalesCode", "SalesCode = " & Tools.DataIO.TalvilixData.MakeStr(SalesCodeValue))
                                     .GetData()
                                 End With
                             End If
@@ -287,13 +287,13 @@ Partial Public Class EventOverride
                 Select Case ControlInst.DataField
                     Case "tValue5"
                         ' Update the BaseRate value
-                        Dim iTsUnits As Decimal = TalvilixGeneral.NotNull(ControlInst.OriginalValue, TalvilixGeneral.DataTypes.Numeric)
+                        Dim iTsUnits As Decimal = Tools.TalvilixGeneral.NotNull(ControlInst.OriginalValue, Tools.TalvilixGeneral.DataTypes.Numeric)
                         ' The rate per unit comes from the original tValue1 over the original
                         ' units. For example, 200 over 4 units gives 50, so changing the units
                         ' to 6 sets tValue1 to 300.00. When the original units are zero or
                         ' less, tValue1 is left alone, which also avoids dividing by zero.
                         If iTsUnits > 0 Then
-                            Dim iBaseRate As Decimal = TalvilixGeneral.NotNull(DataFormInst.GetControl("tValue1").OriginalValue, TalvilixGeneral.DataTypes.Numeric) / iTsUnits
+                            Dim iBaseRate As Decimal = Tools.TalvilixGeneral.NotNull(DataFormInst.GetControl("tValue1").OriginalValue, Tools.TalvilixGeneral.DataTypes.Numeric) / iTsUnits
                             Dim newBaseRateValue As Decimal
                             ' A non-numeric unit value sets tValue1 to 0.00.
                             If IsNumeric(ControlInst.Value) Then newBaseRateValue = CType(ControlInst.Value, Double) * Convert.ToDouble(iBaseRate) Else newBaseRateValue = 0
@@ -301,7 +301,7 @@ Partial Public Class EventOverride
                         End If
                     Case "tText3"
                         With TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany
-                            ' Only when the company setting is Timesheets_no_work_breakdowns
+                            ' Only when the company setting is WorkTypesUsed
                             ' is the work type copied into tSubCode.
                             If .SubCodeUsage = TpCompany.SubCodesUsageEnum.WorkTypesUsed Then
                                 CType(ControlRef, talvilixDataEntry).SetControlValue("tSubCode", ControlInst.Value)

@@ -60,9 +60,9 @@ Partial Public Class EventOverride
                         ' The wording follows the costing type: Jobs companies see the {Job} term,
                         ' and all others see {Client}.
                         If AppVars.ThisTpApp.CurrentTpCompany.CostingType = TpCompany.CostingTypes.Commercial Then
-                            validationErrors.Add("The selected " & talvilixAppVars.ThisApp.TranslateText("{Job}") & " is already linked to this Apportionment " & talvilixAppVars.ThisApp.TranslateText("{Job}"))
+                            validationErrors.Add("The selected " & briteZo.talvilixAppVars.ThisApp.TranslateText("{Job}") & " is already linked to this Apportionment " & briteZo.talvilixAppVars.ThisApp.TranslateText("{Job}"))
                         Else
-                            validationErrors.Add("The selected " & talvilixAppVars.ThisApp.TranslateText("{Client}") & " is already linked to this Apportionment " & talvilixAppVars.ThisApp.TranslateText("{Client}"))
+                            validationErrors.Add("The selected " & briteZo.talvilixAppVars.ThisApp.TranslateText("{Client}") & " is already linked to this Apportionment " & briteZo.talvilixAppVars.ThisApp.TranslateText("{Client}"))
                         End If
                     End If
                 End If
@@ -119,10 +119,10 @@ Partial Public Class EventOverride
                 ' VAT contained in a VAT-inclusive gross is gross / (100 / rate + 1), rounded to 2
                 ' places. For example, a gross of 120.00 at 20% gives 120 / (5 + 1) = 20.00, so
                 ' any VAT above 20.00 is rejected.
-                Dim vatCalc = General.CNullDec(TalvilixData.MakeNum(grossDisplayTotal / ((100.0@ / VatPercent) + 1), 2))
+                Dim vatCalc = General.CNullDec(Tools.DataIO.TalvilixData.MakeNum(grossDisplayTotal / ((100.0@ / VatPercent) + 1), 2))
                 ' Only VAT above the calculated maximum is rejected, so lower VAT, including zero,
                 ' passes.
-                If tValue2 > General.CNullDec(TalvilixData.MakeNum(vatCalc, 2)) Then
+                If tValue2 > General.CNullDec(Tools.DataIO.TalvilixData.MakeNum(vatCalc, 2)) Then
                     'Current VAT exceeds the calculated value based on the configured rate.
                     validationErrors.Add(String.Format("The maximum allowed VAT for a gross of £{0} is £{1}, based on a standard rate of {2}%", grossDisplayTotal.ToString("0.00"), vatCalc.ToString("0.00"), VatPercent.ToString("0.##")))
                     Exit Select
@@ -267,7 +267,7 @@ Partial Public Class EventOverride
                     ' The placeholder order differs between the three licence messages, and here
                     ' {2} is the line break. Check the argument order whenever one of these
                     ' messages is edited.
-                    validationErrors.Add(String.Format("{2}Sorry, you can't add another {0} because your TallyPro Free license doesn’t allow this.{2}{2}If you'd like to upgrade your license, please contact us at:{2}{2}{1}{2}{2}Or telephone +44 (0) 1632 960000{2}{2}Thank you.", talvilixAppVars.ThisApp.TranslateText("{Client}"), "licensing@vendor-support.example", vbCrLf))
+                    validationErrors.Add(String.Format("{2}Sorry, you can't add another {0} because your TallyPro Free license doesn’t allow this.{2}{2}If you'd like to upgrade your license, please contact us at:{2}{2}{1}{2}{2}Or telephone +44 (0) 1632 960000{2}{2}Thank you.", briteZo.talvilixAppVars.ThisApp.TranslateText("{Client}"), "licensing@vendor-support.example", vbCrLf))
                 End If
 
             Case "DTF_Employee", "DTF_Employee_280"

@@ -75,7 +75,7 @@ namespace Infragistics.Win
     public enum TextTrimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
     public enum ToolTipImage { Default, None, Info, Warning, Error, Custom }
     public enum UIElementBorderStyle { Default, None, Solid, Dotted, Dashed, Inset, Raised, InsetSoft, RaisedSoft, Etched, Rounded1, Rounded4 }
-    public enum UIElementButtonStyle { Default, Button, Borderless, Flat, Button3D, PopupBorderless }
+    public enum UIElementButtonStyle { Default, Button, Borderless, Flat, Button3D, PopupBorderless, VisualStudio2005Toolbar }
 
     /// <summary>Font settings of an appearance.</summary>
     public class FontData

@@ -105,8 +105,8 @@ Namespace WinForms
 
                     ' Defaults to the current calendar month, e.g. 1 March to 31 March. Checking
                     ' Show All below then disables these pickers.
-                    dteFrom.Value = talvilixGeneral.GetFirstDayOfMonth(Date.Now)
-                    dteTo.Value = talvilixGeneral.GetLastDayOfMonth(Date.Now)
+                    dteFrom.Value = Tools.CslGeneral.GetFirstDayOfMonth(Date.Now)
+                    dteTo.Value = Tools.CslGeneral.GetLastDayOfMonth(Date.Now)
 
                     chkShowAll.Checked = True
 

@@ -262,7 +262,7 @@ Public Class LoadBillings
                         _rowErrored = True
                     Else
                         If clientHasJobs.ToString = "1" And _isProfessionalInsteadOfCommercial = False Then
-                            If GetScalarValue("SELECT CASE WHEN EXISTS(SELECT 1 FROM [dbo].[CostLedger] WHERE SalesCode = '" & Replace(CStr(_importData.Worksheets(_importWorksheetIndex).GetCell(_clientColLetterIndex & y.ToString, CellReferenceMode.A1).Value), "'", "''") & "' AND Code = '" & Replace(CStr(_importData.Worksheets(_importWorksheetIndex).GetCell(_jobColLetterIndex & y.ToString, CellReferenceMode.A1).Value), "'", "''") & "' AND Status IN (0,NULL)) THEN 1 ELSE 0 END", _sqlErrors) = "1" Then
+                            If GetScalarValue("SELECT CASE WHEN EXISTS(SELECT 1 FROM [dbo].[CostLedger] WHERE SalesCode = '" & Strings.Replace(CStr(_importData.Worksheets(_importWorksheetIndex).GetCell(_clientColLetterIndex & y.ToString, CellReferenceMode.A1).Value), "'", "''") & "' AND Code = '" & Strings.Replace(CStr(_importData.Worksheets(_importWorksheetIndex).GetCell(_jobColLetterIndex & y.ToString, CellReferenceMode.A1).Value), "'", "''") & "' AND Status IN (0,NULL)) THEN 1 ELSE 0 END", _sqlErrors) = "1" Then
                             Else
                                 _errors.Add("Invalid data on row(" & y & "), cell (Job). The 'Job' is not accepted. Only null or zero status values are accepted.")
                                 _errorIndexes.Add(_errors.Count - 1, y - 1)

@@ -131,8 +131,8 @@ Public Class Accounting
             dteToValue = Date.Parse(dteTo.Value)
 
             'Add the constraint
-            Me.DataViewInst.AddSqlConstraint("TransFrom", "[tDate] >= " & talvilixData.MakeDateTime(dteFromValue))
-            Me.DataViewInst.AddSqlConstraint("TransTo", "[tDate] <= " & talvilixData.MakeDateTime(dteToValue))
+            Me.DataViewInst.AddSqlConstraint("TransFrom", "[tDate] >= " & Tools.DataIO.TalvilixData.MakeDateTime(dteFromValue))
+            Me.DataViewInst.AddSqlConstraint("TransTo", "[tDate] <= " & Tools.DataIO.TalvilixData.MakeDateTime(dteToValue))
 
         Else
             'remove any date constraint
