@@ -17,7 +17,7 @@ namespace Infragistics.Win.UltraWinSchedule
     public enum OwnerDisplayStyle { Default, Merged, Separate }
     public enum OwnerNavigationStyle { Default, Scrollbar, OwnersPage }
     public enum ResizeMode { Default, AutoSize, Fixed }
-    public enum SchedulePrintStyle { DayView, WeekView, MonthView }
+    public enum SchedulePrintStyle { DayView, WeekView, MonthView, Day = DayView, Week = WeekView, Month = MonthView }
     public enum ViewStyle { Default, Standard, Office2003, Office2007 }
     public enum DayViewGroupingStyle { UnGrouped, TimeGroupPerOwner, TimeGroupPerSelectedOwners }
     public enum AllowRecurringAppointments { Default, True, False }
@@ -69,19 +69,22 @@ namespace Infragistics.Win.UltraWinSchedule
         protected override void Added(Owner item) { item.Info = info; }
     }
 
+    /// <summary>An appointment; a change to what the views show refreshes them.</summary>
     public class Appointment
     {
         internal UltraCalendarInfo Info;
+        DateTime start, end; string subject = "", ownerKey = ""; bool allDay;
+        void Changed() => Info?.Changed();
         public Appointment() { }
         public Appointment(DateTime start, DateTime end) { StartDateTime = start; EndDateTime = end; }
-        public DateTime StartDateTime { get; set; }
-        public DateTime EndDateTime { get; set; }
-        public string Subject { get; set; } = "";
+        public DateTime StartDateTime { get => start; set { start = value; Changed(); } }
+        public DateTime EndDateTime { get => end; set { end = value; Changed(); } }
+        public string Subject { get => subject; set { subject = value; Changed(); } }
         public string Description { get; set; } = "";
         public string Location { get; set; } = "";
-        public bool AllDayEvent { get; set; }
+        public bool AllDayEvent { get => allDay; set { allDay = value; Changed(); } }
         public object Tag { get; set; }
-        public string OwnerKey { get; set; } = "";
+        public string OwnerKey { get => ownerKey; set { ownerKey = value; Changed(); } }
         public Owner Owner
         {
             get => Info != null && Info.Owners.IndexOf(OwnerKey) >= 0 ? Info.Owners[OwnerKey] : null;
@@ -98,7 +101,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public Appointment Add(DateTime start, string subject) => Add(start, start.AddMinutes(30), subject);
         public new void Clear() { base.Clear(); info.Changed(); }
         public new void Remove(Appointment a) { base.Remove(a); info.Changed(); }
-        public void RemoveAllAppointmentsForOwner(Owner owner) { RemoveAll(a => a.OwnerKey == owner?.Key); info.Changed(); }
+        public void RemoveAllAppointmentsForOwner(Owner owner) { RemoveAll(a => a.OwnerKey == (owner?.Key ?? "")); info.Changed(); }
     }
 
     public class Week
@@ -134,6 +137,7 @@ namespace Infragistics.Win.UltraWinSchedule
         public new DateRange Add(DateRange r) { base.Add(r); return r; }
         public DateRange Add(DateTime start, DateTime end) => Add(new DateRange(start, end));
         public DateRange Add(DateTime date) => Add(date, date);
+        public DateRange Add(DateTime date, int days) => Add(date, date.AddDays(days - 1));
         public bool Contains(DateTime d) => this.Any(r => d.Date >= r.StartDate && d.Date <= r.EndDate);
         internal void Remove(DateTime d) => RemoveAll(r => r.StartDate == d.Date && r.EndDate == d.Date);
     }
@@ -158,7 +162,12 @@ namespace Infragistics.Win.UltraWinSchedule
         public DateTime MinDate { get; set; } = new DateTime(1900, 1, 1);
         public DateTime MaxDate { get; set; } = new DateTime(2100, 12, 31);
         public bool AllowRecurringAppointments { get; set; }
-        public bool DisplayAppointmentDialog { get; set; } = true;
+        /// <summary>Asks for a new appointment's dialog: BeforeDisplayAppointmentDialog may cancel it and show its own; uncancelled, the appointment is added as it is.</summary>
+        public void DisplayAppointmentDialog(DateTime start, DateTime end, bool allDayEvent)
+        {
+            var a = new Appointment(start, end) { AllDayEvent = allDayEvent, Info = this };
+            if (RaiseBeforeDialog(a, false)) Appointments.Add(a);
+        }
         public event DisplayAppointmentDialogEventHandler BeforeDisplayAppointmentDialog;
         internal event EventHandler ContentsChanged;
         internal void Changed() => ContentsChanged?.Invoke(this, EventArgs.Empty);
@@ -242,7 +251,7 @@ namespace Infragistics.Win.UltraWinSchedule
         {
             list.Items.Clear();
             if (info == null) return;
-            var first = info.ActiveDay?.Date ?? DateTime.Today;
+            var first = info.SelectedDateRanges.Count > 0 ? info.SelectedDateRanges.Min(r => r.StartDate) : info.ActiveDay?.Date ?? DateTime.Today;
             if (DaysShown == 7) first = new Week(first).FirstDate;
             foreach (var a in info.Appointments.Where(a => a.StartDateTime < first.AddDays(DaysShown) && a.EndDateTime >= first).OrderBy(a => a.StartDateTime))
                 list.Items.Add(new ListViewItem(new[] { a.StartDateTime.ToShortDateString(), a.AllDayEvent ? "" : a.StartDateTime.ToShortTimeString() + "-" + a.EndDateTime.ToShortTimeString(), a.Owner?.Name ?? "", a.Subject }) { Tag = a });
