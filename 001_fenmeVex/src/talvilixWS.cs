@@ -372,7 +372,7 @@ namespace fenmeVex
 
         #region Exception Handling
 
-        static talvilixApplication.WebServiceErrorNextAction HandleError(Exception ex)
+        internal static talvilixApplication.WebServiceErrorNextAction HandleError(Exception ex)
         {
             talvilixLogger.talvilixDatabase.LogError(ex, "Web Service Failure", true);
 
@@ -380,7 +380,8 @@ namespace fenmeVex
             {
                 if (((WebException)ex).Status == WebExceptionStatus.ProtocolError)
                 {
-                    if (ex.Message.ToLower().Contains("401: unauthorized"))
+                    // Mono's SOAP client leaves the status out of the message; its response still carries it.
+                    if (ex.Message.ToLower().Contains("401: unauthorized") || (((WebException)ex).Response as HttpWebResponse)?.StatusCode == HttpStatusCode.Unauthorized)
                     {
                         return talvilixAppVars.ThisApp.Override.OnAuthenticationError();
                     }

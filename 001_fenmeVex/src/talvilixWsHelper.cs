@@ -15,7 +15,7 @@ namespace fenmeVex
 
         private static void LogError(Exception ex)
         {
-            talvilixLogger.talvilixDatabase.LogError(ex, "Web Service Failure", true);
+            talvilixWs.HandleError(ex); // logs it; a 401 (session ended) asks for the password again, as on the other server calls
         }
 
         public static DataSet GetDataSet(string commandText, ref bool errors)

@@ -699,6 +699,7 @@ Public Class briteZoApp
 					FormRef = .CreateInstance("AppDesktop.briteZoForms." & FormName)
 				End If
 			Catch ex As Exception
+				FormRef = Nothing ' a failed lookup (e.g. no entry assembly) must not leave the placeholder form behind
 			End Try
 		End With
 			

@@ -18,6 +18,7 @@ Public Class MainWindowTests
             Dim main As talvilixMain = talvilixAppVars.MainFormRef
             main.Show()
             Application.DoEvents()
+            Assert.IsAssignableFrom(Of talvilixDashboard)(main.MdiChildren.Single(Function(f) f.Name = "frmHome"))
 
             Dim grid As talvilixDataGrid = OpenFromNavigation(main, "Setup", "Users")
             Assert.Equal(1, grid.RowCount)
