@@ -27,7 +27,7 @@ namespace fenmeVex
         /// the client side (their calls go through TpWs) and the server side (their SQL runs on dc) by several
         /// names; each name is one of the two origins, so every object takes the client's or the server's path.
         /// </summary>
-        public enum CallOriginEnum : byte { FromClient = 1, FromServer = 2, Client = FromClient, Server = FromServer, Desktop = FromClient, Live = FromClient, WinApp = FromClient, TpApp = FromClient, cofClient = FromClient, ClientApplication = FromClient, WebService = FromClient, WebClient = FromClient, ClientAppCalledViaWebService = FromClient, WebApp = FromClient, ExcAddIn = FromServer, Tallyman = FromServer, cofServer = FromServer, ServerApplication = FromServer, Direct = FromServer, ClientAppCalledDirect = FromServer, WindowsApp = FromServer, UBZ = 3, AppWeb, Win }
+        public enum CallOriginEnum : byte { FromClient = 1, FromServer = 2, Client = FromClient, Server = FromServer, Desktop = FromClient, Live = FromClient, WinApp = FromClient, TpApp = FromClient, cofClient = FromClient, ClientApplication = FromClient, WebService = FromClient, WebClient = FromClient, ClientAppCalledViaWebService = FromClient, WebApp = FromClient, ExcAddIn = FromServer, Tallyman = FromServer, cofServer = FromServer, ServerApplication = FromServer, Direct = FromServer, ClientAppCalledDirect = FromServer, WindowsApp = FromServer, UBZ = 3, AppWeb, Win = FromClient }
 
         public enum DeleteMethod : byte { Physical, Virtual, HardDelete = Physical, VirtualDelete = Virtual }
 

@@ -18,6 +18,7 @@ CREATE TABLE [dbo].[Actions] (
 GO
 CREATE TABLE [dbo].[ActionTypes] (
     [csl_Company] smallint NOT NULL,
+    [Id] int,
     [Description] nvarchar(max),
     [Source] nvarchar(255)
 )
@@ -131,6 +132,7 @@ CREATE TABLE [dbo].[CostLedger] (
     [Code] nvarchar(255),
     [SalesCode] nvarchar(255),
     [Status] int,
+    [Provision] decimal(18, 2),
     [Title] nvarchar(255),
     [Text4] nvarchar(255),
     [Department] nvarchar(255),
@@ -467,32 +469,33 @@ CREATE TABLE [dbo].[FavouritesByAppObject] (
 GO
 CREATE TABLE [dbo].[InvoiceAllocations] (
     [csl_Company] smallint NOT NULL,
-    [TransactionID] int,
     [InvoiceID] int,
-    [tID] int
+    [InvoiceType] int,
+    [TransactionID] int,
+    [Percentage] decimal(18, 4)
 )
 GO
 CREATE TABLE [dbo].[InvoiceAllocations_Draft] (
     [csl_Company] smallint NOT NULL,
+    [InvoiceDraftID] int,
     [TransactionID] int,
-    [InvoiceDraftID] int
+    [Percentage] decimal(18, 4)
 )
 GO
 CREATE TABLE [dbo].[InvoiceLines] (
     [csl_Company] smallint NOT NULL,
     [ID] int,
-    [Memo] nvarchar(max),
-    [Hours] decimal(18, 2),
-    [Charge] decimal(18, 2),
-    [TaxCharge] decimal(18, 2),
-    [Financial] nvarchar(255),
-    [Phase] int,
-    [TaxCode] nvarchar(255),
     [InvoiceID] int,
     [LineOrder] int,
-    [Accounts_Nominal] nvarchar(255),
+    [Memo] nvarchar(max),
+    [Hours] decimal(18, 2),
     [NetValue] decimal(18, 2),
     [Tax1] decimal(18, 2),
+    [Tax2] decimal(18, 2),
+    [WriteOff] decimal(18, 2),
+    [Accounts_Nominal] nvarchar(255),
+    [Phase] int,
+    [TaxCode] nvarchar(255),
     PRIMARY KEY ([csl_Company], [ID])
 )
 GO
@@ -500,14 +503,17 @@ CREATE TABLE [dbo].[InvoiceLines_Draft] (
     [csl_Company] smallint NOT NULL,
     [ID] int,
     [InvoiceDraftID] int,
-    [Phase] int,
     [LineOrder] int,
-    [Accounts_Nominal] nvarchar(255),
     [Memo] nvarchar(max),
     [Hours] decimal(18, 2),
     [NetValue] decimal(18, 2),
+    [Tax1] decimal(18, 2),
+    [Tax2] decimal(18, 2),
+    [WriteOff] decimal(18, 2),
+    [Accounts_Nominal] nvarchar(255),
+    [Phase] int,
     [TaxCode] nvarchar(255),
-    [Tax1] decimal(18, 2)
+    [AllocationTransactionID] int
 )
 GO
 CREATE TABLE [dbo].[InvoiceParagraphs] (
@@ -523,19 +529,73 @@ GO
 CREATE TABLE [dbo].[Invoices] (
     [csl_Company] smallint NOT NULL,
     [ID] int,
+    [Type] int,
+    [InvoiceNumber] nvarchar(255),
+    [InvoiceDate] datetime,
+    [SalesCode] nvarchar(255),
+    [CostCode] nvarchar(255),
+    [OrderReference] nvarchar(255),
+    [PaymentTerms] nvarchar(255),
+    [InvoiceMemo] nvarchar(max),
+    [DocumentID] int,
+    [DateProduced] datetime,
+    [ProducedBy] int,
+    [InvoiceName] nvarchar(255),
+    [InvoiceContact] nvarchar(255),
+    [Address1] nvarchar(255),
+    [Address2] nvarchar(255),
+    [Address3] nvarchar(255),
+    [PostTown] nvarchar(255),
+    [County] nvarchar(255),
+    [Postcode] nvarchar(255),
+    [Country] nvarchar(255),
+    [TaxNumber] nvarchar(255),
+    [NetValue] decimal(18, 2),
+    [Tax1] decimal(18, 2),
+    [Tax2] decimal(18, 2),
+    [WriteOff] decimal(18, 2),
+    [Accounts_SalesCode] nvarchar(255),
+    [Accounts_Nominal] nvarchar(255),
     [Exported] bit,
     [ExportedTimeStamp] datetime,
-    [InvoiceNumber] nvarchar(255),
-    [DocumentID] int,
-    [SalesCode] nvarchar(255),
+    [TaxCode] nvarchar(255),
     PRIMARY KEY ([csl_Company], [ID])
 )
 GO
 CREATE TABLE [dbo].[Invoices_Draft] (
     [csl_Company] smallint NOT NULL,
-    [DocumentID] int,
     [ID] int,
-    [SalesCode] nvarchar(255)
+    [Type] int,
+    [InvoiceNumber] nvarchar(255),
+    [InvoiceDate] datetime,
+    [SalesCode] nvarchar(255),
+    [CostCode] nvarchar(255),
+    [OrderReference] nvarchar(255),
+    [PaymentTerms] nvarchar(255),
+    [InvoiceMemo] nvarchar(max),
+    [DocumentID] int,
+    [DateProduced] datetime,
+    [ProducedBy] int,
+    [InvoiceName] nvarchar(255),
+    [InvoiceContact] nvarchar(255),
+    [Address1] nvarchar(255),
+    [Address2] nvarchar(255),
+    [Address3] nvarchar(255),
+    [PostTown] nvarchar(255),
+    [County] nvarchar(255),
+    [Postcode] nvarchar(255),
+    [Country] nvarchar(255),
+    [TaxNumber] nvarchar(255),
+    [NetValue] decimal(18, 2),
+    [Tax1] decimal(18, 2),
+    [Tax2] decimal(18, 2),
+    [WriteOff] decimal(18, 2),
+    [Accounts_SalesCode] nvarchar(255),
+    [Accounts_Nominal] nvarchar(255),
+    [Exported] bit,
+    [ExportedTimeStamp] datetime,
+    [TaxCode] nvarchar(255),
+    [AllocationOption] int
 )
 GO
 CREATE TABLE [dbo].[NominalChart] (
@@ -641,9 +701,8 @@ CREATE TABLE [dbo].[QUARIZO_Employee_Audit] (
 GO
 CREATE TABLE [dbo].[ResourcePlan] (
     [csl_Company] smallint NOT NULL,
-    [ScheduleInfo] nvarchar(max),
     [Number] int,
-    [Info] nvarchar(max)
+    [ScheduleInfo] varbinary(max)
 )
 GO
 CREATE TABLE [dbo].[SalesLedger] (
@@ -652,6 +711,7 @@ CREATE TABLE [dbo].[SalesLedger] (
     [Title] nvarchar(255),
     [Balance] decimal(18, 2),
     [Status] int,
+    [Provision] decimal(18, 2),
     [BalanceBF] decimal(18, 2),
     [Address1] nvarchar(255),
     [Address2] nvarchar(255),
@@ -1113,7 +1173,10 @@ SELECT b.[Code],
     NULL AS [DepartmentName],
     b.[Reference],
     b.[csl_Company],
-    NULL AS [SalesCode]
+    NULL AS [SalesCode],
+    b.[Status],
+    NULL AS [Apportionment],
+    CASE WHEN EXISTS (SELECT 1 FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[SalesCode] = b.[Code] AND j.[Status] = 0) THEN 'True' ELSE 'False' END AS [HasLiveJobs]
 FROM [dbo].[SalesLedger] b
 GO
 CREATE VIEW [dbo].[CostSpecifics_V] AS
@@ -1181,7 +1244,11 @@ SELECT b.[Code],
 FROM [dbo].[ExpenseTypes] b
 GO
 CREATE VIEW [dbo].[Invoices_V] AS
-SELECT b.[csl_Company]
+SELECT b.*, NULL AS [Department]
+FROM [dbo].[Invoices] b
+GO
+CREATE VIEW [dbo].[Invoices_V2] AS
+SELECT b.*, CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType]
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[Invoices_StandardDocument_V] AS
@@ -1198,7 +1265,10 @@ SELECT b.[csl_Company],
 FROM [dbo].[InvoiceLines] b
 GO
 CREATE VIEW [dbo].[Invoices_Export_KashFlow_SL_V] AS
-SELECT b.[csl_Company]
+SELECT b.[csl_Company], b.[InvoiceNumber], CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType], b.[InvoiceDate], b.[SalesCode],
+    (SELECT s.[Title] FROM [SalesLedger] s WHERE s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SalesCode]) AS [SalesTitle], b.[InvoiceMemo], b.[NetValue],
+    b.[NetValue] AS [LineRate], 1 AS [LineQuantity], b.[Tax1] AS [LineVatAmount], b.[NetValue] + b.[Tax1] AS [GrossValue], b.[Accounts_Nominal], b.[TaxCode],
+    b.[OrderReference], b.[Exported], b.[ExportedTimeStamp]
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[Jobs_V] AS
@@ -1266,7 +1336,7 @@ SELECT b.[tSource] AS [Source],
     b.[tMemo] AS [Memo],
     b.[tValue5] AS [Hours],
     b.[tValue1] AS [Charge],
-    b.[tValue1] AS [Billing],
+    CASE WHEN b.[tSource] IN ('SI', 'BL', 'CB') THEN b.[tValue1] ELSE 0 END AS [Billing],
     b.[tUser] AS [UserPosting],
     b.[tConsolidation] AS [Consolidated],
     b.[csl_Company],
@@ -1280,7 +1350,11 @@ SELECT b.[tSource] AS [Source],
     b.[tEmployee] AS [Employee],
     NULL AS [Description],
     NULL AS [EmployeeCategory],
-    b.[tMainCode] AS [Code]
+    b.[tMainCode] AS [Code],
+    b.[tDate] AS [Date],
+    (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [Employees] e WHERE e.[csl_Company] = b.[csl_Company] AND e.[Number] = b.[tEmployee]) AS [EmployeeName],
+    (SELECT j.[SalesCode] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobClientCode],
+    NULL AS [ClientTitle]
 FROM [dbo].[TransactionsLive] b
 GO
 CREATE VIEW [dbo].[TransLiveWeekly_V] AS
@@ -1352,10 +1426,10 @@ SELECT b.[ID],
     b.[csl_Company],
     b.[Employee],
     b.[StartDate],
-    NULL AS [TTL],
+    ISNULL(b.[Hours1], 0) + ISNULL(b.[Hours2], 0) + ISNULL(b.[Hours3], 0) + ISNULL(b.[Hours4], 0) + ISNULL(b.[Hours5], 0) + ISNULL(b.[Hours6], 0) + ISNULL(b.[Hours7], 0) AS [TTL],
     NULL AS [HasApportionment],
-    NULL AS [HasJob],
-    NULL AS [HasHours]
+    CASE WHEN ISNULL(b.[MainCode], '') <> '' THEN 1 ELSE 0 END AS [HasJob],
+    CASE WHEN ABS(ISNULL(b.[Hours1], 0) + ISNULL(b.[Hours2], 0) + ISNULL(b.[Hours3], 0) + ISNULL(b.[Hours4], 0) + ISNULL(b.[Hours5], 0) + ISNULL(b.[Hours6], 0) + ISNULL(b.[Hours7], 0)) > 0 THEN 1 ELSE 0 END AS [HasHours]
 FROM [dbo].[TransactionsWeekly] b
 GO
 CREATE VIEW [dbo].[WorkTypes_V] AS
@@ -1373,10 +1447,21 @@ SELECT b.[Code],
     NULL AS [Notes]
 FROM [dbo].[WorkTypes] b
 GO
+CREATE VIEW [dbo].[InvoiceAllocations_Draft_V] AS
+SELECT a.[csl_Company], a.[InvoiceDraftID], a.[TransactionID], a.[Percentage]
+FROM [dbo].[InvoiceAllocations_Draft] a
+GO
 CREATE VIEW [dbo].[WorkflowPhasesOverdue_V] AS
 SELECT b.[csl_Company],
     b.[ActualUser]
 FROM [dbo].[WorkflowActuals] b
+WHERE b.[ActualDate] IS NULL AND b.[DateDue] < GETDATE()
+GO
+-- Report wizard views (TpApp.GetReportViews): "zzz" + costing type letter + source (R report, G graph) + "_0_" + name + data selection letter.
+CREATE VIEW [dbo].[zzzPR_0_TimeL] AS
+SELECT t.[csl_Company] AS [_csl_Company], e.[FirstName] + N' ' + e.[LastName] AS [Employee], t.[tMainCode] AS [Code], t.[tDate] AS [Date], t.[tValue5] AS [Hours]
+FROM [dbo].[TransactionsLive] t LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = t.[csl_Company] AND e.[Number] = t.[tEmployee]
+WHERE t.[tSource] = N'TS'
 GO
 
 -- Procedures and functions: plainest working form of what the code calls.

@@ -250,9 +250,8 @@ namespace TallyProCommon
 
         /// <summary>
         /// Moves this client to newStatus after the firm's rules are checked. Rule failures are
-        /// added to validationErrors, and in the ExcAddIn path they block the update. The WinApp
-        /// path returns the service's error flag, so true there means an error occurred; the
-        /// ExcAddIn path returns true on success.
+        /// added to validationErrors, and in the ExcAddIn path they block the update. Both paths
+        /// return true on success.
         /// </summary>
         public bool ChangeStatus(LiveStatusEnum newStatus, ref cslErrorCollection validationErrors)
         {
@@ -395,7 +394,7 @@ namespace TallyProCommon
             }
 
             // Reached only from the WinApp path, since every other path returns earlier.
-            return errors;
+            return !errors;
         }
 
         /// <summary>

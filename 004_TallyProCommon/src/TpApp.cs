@@ -1163,7 +1163,7 @@ namespace TallyProCommon
                     break;
             }
 
-            query = query + joins;
+            query = query + joins.Replace(" c.", " " + alias.Substring(0, 1) + ".");
 
             alias = alias.Substring(0, 1);
 

@@ -47,6 +47,11 @@ namespace Infragistics.Win.UltraWinGrid
             view = table == null ? null : new DataView(table);
             var bands = new BandsCollection(DisplayLayout);
             if (table != null) AddBands(bands, table, null, new HashSet<DataTable>());
+            // As the suite: on a new binding a band keeps the layout of the columns it still has; only new columns take NewColumnLoadStyle.
+            foreach (var b in bands.List)
+                if (DisplayLayout.Bands?.List.ElementAtOrDefault(b.Index) is UltraGridBand ob)
+                    foreach (var c in b.Columns.List.Where(c => ob.Columns.Exists(c.Key)))
+                    { var oc = ob.Columns[c.Key]; c.Hidden = oc.Hidden; c.Width = oc.Width; c.Header.Caption = oc.Header.Caption; c.Format = oc.Format; c.CellActivation = oc.CellActivation; c.ValueList = oc.ValueList; }
             DisplayLayout.Bands = bands;
             rowCache.Clear();
             rows = null;
@@ -543,7 +548,15 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         internal override void OnBeforeCellUpdate(BeforeCellUpdateEventArgs e) => BeforeCellUpdate?.Invoke(this, e);
-        internal override void OnAfterCellUpdate(UltraGridCell c) { if (!c.Column.IsBound) dgv.InvalidateColumn(dgv.Columns[c.Column.Key]?.Index ?? 0); AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); }
+        // As the suite's grid: an event is not raised again from inside its own handler (a cell set there fires no second AfterCellUpdate).
+        bool inAfterCellUpdate;
+        internal override void OnAfterCellUpdate(UltraGridCell c)
+        {
+            if (!c.Column.IsBound) dgv.InvalidateColumn(dgv.Columns[c.Column.Key]?.Index ?? 0);
+            if (inAfterCellUpdate) return;
+            inAfterCellUpdate = true;
+            try { AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); } finally { inAfterCellUpdate = false; }
+        }
         internal override void OnAfterRowUpdate(UltraGridRow r) => AfterRowUpdate?.Invoke(this, new RowEventArgs(r));
 
         internal override bool DeleteRows(UltraGridRow[] list, bool prompt)

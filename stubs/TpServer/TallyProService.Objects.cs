@@ -2,8 +2,8 @@
 // rebuilds the business object the client sent (its ToXml) or builds it as its own code does, hands it a talvilixData
 // for the session's company and user, and runs its server path with CalledFrom set to the origin that object's switch
 // sends to the SQL on dc. Not served (no server path in the project's code, the SOAP fault names them):
-// ApportionmentLinkExists, ApportionmentValidateChargeableTimeFlags, GetApportionmentTimeAllocation,
-// ChangeSubCodeWorkTypeFilterMapping(_BySubCode), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2).
+// ApportionmentValidateChargeableTimeFlags, GetApportionmentTimeAllocation, ChangeSubCodeWorkTypeFilterMapping(_BySubCode)
+// (see TallyProService.Apportionment.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2).
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -143,7 +143,7 @@ namespace TpServer
         /// <summary>The client's answer is its error flag (true: failed), as Client.ChangeStatus reads it.</summary>
         public bool ChangeClientStatus(string clientInst, byte newStatus, ref string validationErrors)
         { using (var s = As(O.ExcAddIn)) { cslErrorCollection v = null; bool ok = s.Bo<Client>(clientInst).ChangeStatus((MainCodeBase.LiveStatusEnum)newStatus, ref v); validationErrors = v?.ToXml(); return !ok; } }
-        public string[] GetClientsWithSamePostCode(string postCode, string clientCode) { using (var s = As(O.WinApp)) return new PostCodeChecker(postCode, O.WinApp).GetClientsWithSamePostCode(clientCode, s.Dc); }
+        public string[] GetClientsWithSamePostCode(string postCode, string clientCode) { using (var s = As(O.Server)) return new PostCodeChecker(postCode, O.Server).GetClientsWithSamePostCode(clientCode, s.Dc); }
         public string GetContact(string number, ref bool errors) { using (var s = As(O.ExcAddIn)) { var c = new Contact(s.Dc) { Number = number }; return Xml(c, c.GetData(), ref errors); } }
         public DataSet GetContactMergeData(string contactInst, ref bool errors) { using (var s = As(O.ExcAddIn)) return s.Bo<Contact>(contactInst).GetMergeData(ref errors); }
 

@@ -178,7 +178,7 @@ Public Class talvilixDetailViewForm
 
                 'do we have a data view? if so add the grid
                 If Not _DataView Is Nothing Then
-                    _ctlGrid = New talvilixDataGrid
+                    _ctlGrid = New cslUserControls.cslDataGrid
 
                     With _ctlGrid
                         If Not talvilixAppVars.ThisApp Is Nothing Then
@@ -207,7 +207,7 @@ Public Class talvilixDetailViewForm
                 If _DataForm Is Nothing Then Exit Sub
 
                 If talvilixUIGeneral.TestRolesAndAccessLevels(_DataForm.ReadRoles, _DataForm.ReadLevel) = True Then
-                    _ctlData = New talvilixDataEntry
+                    _ctlData = New cslUserControls.cslDataEntry
 
                     With _ctlData
                         .ParentDetailViewForm = Me

@@ -22,7 +22,7 @@ Partial Class talvilixGridForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ctlDataGrid = New briteZo.talvilixUserControls.talvilixDataGrid()
+        Me.ctlDataGrid = New briteZo.cslUserControls.cslDataGrid()
         CType(Me.grpMainContent, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.grpMainContent.SuspendLayout()
         CType(Me.grpFormAssistant, System.ComponentModel.ISupportInitialize).BeginInit()

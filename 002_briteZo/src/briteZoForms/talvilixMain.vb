@@ -414,7 +414,7 @@ Public Class talvilixMain
 					Case talvilixMenuItemBase.ItemTypes.Browse
 						talvilixAppVars.ThisApp.LoadChildForm(Link.Target, Link.Parameter, Link.ExtraData, Link.CustomDll, KeyFieldData, Data)
 					Case talvilixMenuItemBase.ItemTypes.Form
-						talvilixAppVars.ThisApp.OpenForm(Link.Target, True, False, False, Nothing, Nothing, False, Link.Parameter, False, Link.ExtraData, Link.CustomDll)
+						If Not talvilixAppVars.ThisApp.OpenForm(Link.Target, True, False, False, Nothing, Nothing, False, Link.Parameter, False, Link.ExtraData, Link.CustomDll) Then talvilixAppVars.ThisApp.LoadChildForm(Link.Target, Link.Parameter, Link.ExtraData, Link.CustomDll, KeyFieldData, Data) ' a target naming no form class is a child form ID (the home page's links)
 
 					Case talvilixMenuItemBase.ItemTypes.Url
 						talvilixAppVars.ThisApp.OpenUrl(Link.Target)

@@ -12,7 +12,7 @@ namespace TallyProCommon.Services
         }
 
         /// <summary>
-        /// The web app asks the web service and the desktop app runs the stored procedure; any
+        /// The client asks the web service and the server runs the stored procedure; any
         /// other origin gets null. dc must be supplied for the desktop path or it throws.
         /// </summary>
         public string[] GetClientsWithSamePostCode(string clientCode, cslData dc = null)
@@ -22,7 +22,7 @@ namespace TallyProCommon.Services
                 return TpWs.GetClientsWithSamePostCode(_postCode, clientCode);
             }
 
-            if (_calledFrom == fenmeVex.cslEnum.CallOriginEnum.WinApp)
+            if (_calledFrom == fenmeVex.cslEnum.CallOriginEnum.FromServer)
             {
                 // Postcode and client code go through MakeStr before being joined into the EXEC
                 // text, while the company number is inserted as it is.

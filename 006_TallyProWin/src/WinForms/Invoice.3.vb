@@ -64,7 +64,7 @@ Partial Public Class Invoice
         dsC = AppVars.ThisTpApp.CurrentTpCompany.GetLiveTransactions(_mainCode, 0, vDateFrom, vDateTo, 0, fail)
 
         'Get all fully-allocated costs (or those allocated to this draft invoice)
-        ds2 = fenmeVex.talvilixWsHelper.GetDataTable($"SELECT DISTINCT [TransactionID] FROM [InvoiceAllocations_Draft] WHERE [talvilix_Company] = {fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber} {IIf(_inv.Draft, $"AND [InvoiceDraftID] <> {_inv.Id}", "")}", fail)
+        ds2 = fenmeVex.talvilixWsHelper.GetDataTable($"SELECT DISTINCT [TransactionID] FROM [InvoiceAllocations_Draft] WHERE [csl_Company] = {fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber} {IIf(_inv.Draft, $"AND [InvoiceDraftID] <> {_inv.Id}", "")}", fail)
         ' A failed lookup only warns. ds2 may then be Nothing, so the marking loop below is
         ' skipped and no cost is disabled. When the invoice is a draft, its own allocations are
         ' left out of ds2, so its own costs stay selectable.

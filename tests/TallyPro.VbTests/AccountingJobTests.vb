@@ -1,0 +1,190 @@
+Imports briteZo.talvilixUserControls
+Imports Infragistics.Win.UltraWinGrid
+Imports TallyProWin.WinForms
+Imports Xunit
+
+''' <summary>
+''' Accounting jobs (issue 11), behind the licence check, from where the main window offers them.
+''' </summary>
+Public Class AccountingJobTests
+    ''' <summary>
+    ''' Posting batches, toolbar "NewBatch": a nominal journal is picked in NewPostingBatch and typed into
+    ''' SimplePostings; unbalanced it gets the code's message, balanced it is posted to the ledgers;
+    ''' toolbar "Delete" then takes the posted batch out again.
+    ''' </summary>
+    <Fact>
+    Public Sub NominalJournalValidatedAndPosted()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO NominalLedger (csl_Company, Code, Title, Type, Balance) VALUES (1, '4000', 'Fees', 'P', 0)")
+            s.Execute("INSERT INTO NominalLedger (csl_Company, Code, Title, Type, Balance) VALUES (1, '7000', 'Rent', 'P', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+
+            Dim firstTry As List(Of String) = Nothing
+            Dim d As New Dialogs()
+            d.Reply(DialogResult.Yes).Answer(Of NewPostingBatch)(
+                Sub(f)
+                    Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
+                    ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "NJ")
+                    Click(f, "btnAccept")
+                End Sub)
+            WhenReady(Of SimplePostings)(
+                Function(f) Rows(f) IsNot Nothing,
+                Sub(f)
+                    Dim g As UltraGrid = Rows(f)
+                    TypeRow(g, 0, "4000", 100D, Nothing)
+                    TypeRow(g, 1, "7000", Nothing, 90D)
+                    Click(f, "btnPost")
+                    firstTry = d.Messages.ToList()
+                    TypeRow(g, 1, "7000", Nothing, 100D)
+                    Click(f, "btnPost")
+                    If f.Visible Then f.Close()
+                End Sub)
+            Dim shown As List(Of String) = d.Run(Sub() grid.ProcessToolbarClick("NewBatch", ""))
+
+            Assert.Contains(firstTry, Function(m) m.Contains("Journals must balance to zero"))
+            Assert.Contains(shown, Function(m) m.Contains("New Batch Succesfully Posted"))
+            Assert.Equal(100D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '4000'")))
+            Assert.Equal(-100D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '7000'")))
+
+            ' The posted batch is listed; toolbar "Delete" on it (DeletePostingBatch) takes it out and rebuilds the balances.
+            grid.grdData.ActiveRow = grid.grdData.Rows.Cast(Of UltraGridRow)().First(Function(r) r.Cells("tSource").Text = "NJ" AndAlso r.Cells("tBatch").Text <> "0")
+            shown = New Dialogs().Reply(DialogResult.Yes).Answer(Of DeletePostingBatch)(Sub(f) Click(f, "btnAccept")).Run(Sub() grid.ProcessToolbarClick("Delete", ""))
+            Assert.Equal({"Delete Postings Batch?"}, shown)
+            Assert.Equal(0, CInt(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tSource = 'NJ' AND tBatch > 0")))
+            Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '4000'")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Accounting link "PeriodYearEnd": the period end with "lock current period" moves the company to the
+    ''' next period and locks the closed one, which a new posting batch then no longer offers.
+    ''' </summary>
+    <Fact>
+    Public Sub PeriodEndLocksThePeriod()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim form As Form = OpenLink(s.Main, "PeriodYearEnd")
+            Assert.Equal("1", CType(form.Controls.Find("txtCurrentPeriod", True)(0), Control).Text)
+            CType(form.Controls.Find("chkLockCurrent", True)(0), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = True
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(
+                Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)}))
+            Assert.Equal(2, shown.Count)
+            Assert.Equal(2, CInt(s.Scalar("SELECT [Data] FROM csl_Config WHERE csl_Company = 1 AND [Code] = 'ZPCP'")))
+            Assert.Equal(1, CInt(s.Scalar("SELECT COUNT(*) FROM Periods WHERE PYear = 1 AND Period = 1 AND Locked = 1")))
+
+            ' The locked period is no longer offered for a new batch.
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim offered As List(Of Object) = Nothing
+            Call New Dialogs().Answer(Of NewPostingBatch)(
+                Sub(f)
+                    offered = CType(f.Controls.Find("ddlPeriod", True)(0), talvilixDropDownList).Items.Cast(Of Infragistics.Win.ValueListItem)().Select(Function(i) i.DataValue).ToList()
+                    Click(f, "btnClose")
+                End Sub).Run(Sub()
+                                 WhenReady(Of SimplePostings)(Function(f) False, Nothing) ' activates it only
+                                 grid.ProcessToolbarClick("NewBatch", "")
+                             End Sub)
+            Assert.DoesNotContain(offered, Function(p) CInt(p) = 1)
+            Assert.Contains(offered, Function(p) CInt(p) = 2)
+        End Using
+    End Sub
+
+    ''' <summary>Accounting link "Years", toolbar "CreateYear": the next year and its periods are created after the current one.</summary>
+    <Fact>
+    Public Sub CreateNewYearFromTheYearsGrid()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Years")
+            Assert.Equal(1, grid.RowCount)
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("CreateYear", ""))
+            Assert.Single(shown)
+            Assert.Equal(2, grid.RowCount)
+            Dim yearStart As Date = CDate(s.Scalar("SELECT FromDate FROM Years WHERE PYear = 2"))
+            Assert.Equal(CDate(s.Scalar("SELECT ToDate FROM Years WHERE PYear = 1")).AddDays(1), yearStart)
+            Assert.Equal(CInt(s.Scalar("SELECT COUNT(*) FROM Periods WHERE PYear = 1")), CInt(s.Scalar("SELECT COUNT(*) FROM Periods WHERE PYear = 2")))
+        End Using
+    End Sub
+
+    ''' <summary>Posting batches, toolbar "Validation": the quick postings test finds the ledger in balance, then a stray posting out of it.</summary>
+    <Fact>
+    Public Sub QuickPostingsTest()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Assert.Equal("Postings Ok", RunQuickTest(grid))
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tValue1) VALUES (1, 9001, 1, 1, 7, 1, 'NJ', 'N', '4000', 25)")
+            Assert.Equal("Error - Postings Balance = 25.00", RunQuickTest(grid))
+        End Using
+    End Sub
+
+    Private Shared Function RunQuickTest(grid As talvilixDataGrid) As String
+        Dim result As String = Nothing
+        Call New Dialogs().Answer(Of Validation)(
+            Sub(f)
+                CType(f.Controls.Find("opsValidations", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet).CheckedIndex = 0
+                Click(f, "btnValidate")
+                result = CStr(CType(f.Controls.Find("flgResults", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)(3, 1))
+                Click(f, "btnClose")
+            End Sub).Run(Sub() grid.ProcessToolbarClick("Validation", ""))
+        Return result
+    End Function
+
+    ''' <summary>Clicks a link of the Accounting navigation group and returns the form it opens.</summary>
+    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, link As String) As Form
+        Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
+        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = "Accounting")
+        Dim links As Infragistics.Win.UltraWinTree.UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
+        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
+        Application.DoEvents()
+        Return main.ActiveMdiChild
+    End Function
+
+    ''' <summary>Runs the action once a dialog of type T is open and ready, from a timer tick inside its modal loop.</summary>
+    Private Shared Sub WhenReady(Of T As Form)(ready As Func(Of T, Boolean), act As Action(Of T))
+        Dim watch As New Timer With {.Interval = 100}
+        Dim activated As Boolean = False
+        AddHandler watch.Tick, Sub()
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Exit Sub
+                                   ' Under Xvfb no window manager activates a new dialog; the user's click on it does, once.
+                                   If Not activated Then activated = True : GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty}) : Exit Sub
+                                   If Not ready(f) Then Exit Sub
+                                   watch.Dispose()
+                                   If act IsNot Nothing Then act(f)
+                               End Sub
+        watch.Start()
+    End Sub
+
+    Private Shared Function Rows(f As Form) As UltraGrid
+        Dim g As UltraGrid = CType(f.Controls.Find("grdPostings", True)(0), UltraGrid)
+        If g.DataSource Is Nothing OrElse Application.OpenForms.OfType(Of NewPostingBatch)().Any() Then Return Nothing
+        Return g
+    End Function
+
+    Private Shared Sub Click(f As Form, button As String)
+        CType(f.Controls.Find(button, True)(0), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a journal row as the user does, cell by cell; the grid keeps a blank row last.</summary>
+    Private Shared Sub TypeRow(g As UltraGrid, row As Integer, code As String, debit As Decimal?, credit As Decimal?)
+        Dim values As New List(Of KeyValuePair(Of String, Object)) From {
+            New KeyValuePair(Of String, Object)("Ledger", "N"), New KeyValuePair(Of String, Object)("Code", code),
+            New KeyValuePair(Of String, Object)("Title", "Journal " & code),
+            New KeyValuePair(Of String, Object)("Reference", "J1"), New KeyValuePair(Of String, Object)("NominalCode", code),
+            New KeyValuePair(Of String, Object)("Gross", If(debit.HasValue, CObj(debit.Value), DBNull.Value)),
+            New KeyValuePair(Of String, Object)("VAT", If(credit.HasValue, CObj(credit.Value), DBNull.Value))}
+        For Each v In values
+            If Not g.DisplayLayout.Bands(0).Columns(v.Key).Hidden AndAlso v.Value IsNot DBNull.Value Then
+                g.Rows(row).Cells(v.Key).Activate()
+                g.Rows(row).Cells(v.Key).Value = v.Value
+            End If
+        Next
+        g.Rows(row).Cells("Date").Activate()
+        Application.DoEvents()
+    End Sub
+End Class

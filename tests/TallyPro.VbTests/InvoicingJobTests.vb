@@ -1,0 +1,117 @@
+Imports System.Reflection
+Imports briteZo
+Imports briteZo.talvilixUserControls
+Imports Infragistics.Win.UltraWinGrid
+Imports Xunit
+
+''' <summary>
+''' Invoicing (issue 12), behind the licence check, from the Invoices view of the main window's
+''' Invoicing group: the invoice wizard raising an invoice for work in progress, and the exports.
+''' </summary>
+Public Class InvoicingJobTests
+    <Fact>
+    Public Sub WizardRaisesAFinalInvoiceForWorkInProgress()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Address1, PostTown) VALUES (1, 'ACME', 'Acme Ltd', 0, '1 High St', 'Leeds')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tMemo, tValue5, tValue1, tConsolidation) VALUES (1, 1, 'TS', 'ACME', '2026-01-05', 'Audit planning', 2, 200, 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tMemo, tValue5, tValue1, tConsolidation) VALUES (1, 2, 'TS', 'ACME', '2026-01-06', 'Audit fieldwork', 3, 150, 0)")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Standard invoice', '3', 'I')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+
+            Dim failure As Exception = Nothing
+            Dim status As String = Nothing, totals As String = Nothing, lines As String() = Nothing
+            Dim d As New Dialogs()
+            d.Answer(Of TallyProWin.WinForms.Invoice)(
+                Sub(f)
+                    Try
+                        Dim clients As talvilixComboBox = Ctl(f, "cboClients")
+                        clients.Value = "ACME"
+                        CloseUp(clients)
+                        Ctl(f, "ddlDocument").Value = 1
+                        Ctl(f, "ddlNominal").Text = "4000"
+                        Ctl(f, "ddlVAT").Text = "20"
+                        Ctl(f, "btnNext").PerformClick()
+                        ' Nothing allocated: the wizard's own message, and it stays on the allocation step.
+                        Ctl(f, "opsOptions").Value = "3"
+                        Ctl(f, "btnNext").PerformClick()
+                        ' Allocate both costs to phase 1 and populate the invoice with them.
+                        Dim costs As UltraGrid = Ctl(f, "grdCosts")
+                        For Each r As UltraGridRow In costs.Rows
+                            r.Cells("Select").Value = True
+                        Next
+                        Ctl(f, "btnNext").PerformClick()
+                        lines = CType(Ctl(f, "grdInvoiceLines"), UltraGrid).Rows.Select(Function(r) r.Cells("Memo").Text & " " & r.Cells("Charge").Text).ToArray()
+                        totals = Ctl(f, "lblCharge").Text & " + " & Ctl(f, "lblTax").Text
+                        Ctl(f, "btnNext").PerformClick()
+                        Ctl(f, "btnNext").PerformClick()
+                        status = Ctl(f, "lblStatus").Text
+                    Catch ex As Exception
+                        failure = ex
+                    End Try
+                    f.Close()
+                End Sub)
+            d.Answer(Of TallyProWin.WinForms.ProcessInvoice)(Sub(p) Ctl(p, "btnFinal").PerformClick())
+            d.Run(Sub() grid.ProcessToolbarClick("NewInvoice", ""))
+            Assert.Null(failure)
+            Assert.Equal({"No Charge Allocated"}, d.Messages)
+            Assert.Equal("Invoice Number 1 Created", status)
+            Assert.Equal({"Audit planning 200.00", "Audit fieldwork 150.00"}, lines)
+            Assert.Equal("350.00 + 70.00", totals)
+            Assert.Equal("350.00|70.00|2", CStr(s.Scalar("SELECT printf('%.2f|%.2f|', NetValue, Tax1) || (SELECT COUNT(*) FROM InvoiceLines) FROM Invoices WHERE InvoiceNumber = '1'")))
+            ' The work in progress is consolidated into the invoice, and the invoice is in the ledger and the grid.
+            Assert.Equal(2L, s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tSource = 'TS' AND tConsolidation = 9"))
+            Assert.Equal(-350D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'SI' AND tReference = 'INV~1'")))
+            Assert.Contains("1", grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheFileForEachToolbarTypeAndMarksTheInvoiceExported()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Invoices (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, InvoiceMemo, NetValue, Tax1, Tax2, TaxCode, Accounts_SalesCode, Accounts_Nominal, Exported) VALUES (1, 7, 1, '7', '2026-01-31', 'ACME', 'January work', 350, 70, 0, 'S', 'ACME', '4000', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            Dim file As String = IO.Path.GetTempFileName()
+            Try
+                Dim expected As New Dictionary(Of String, String) From {
+                    {"Exp_Generic", "Invoice,7,31/01/2026,ACME,"},
+                    {"Exp_SageLine50", "SI,ACME,4000,,31/01/2026,7,January work,350,S,70,1,,Tally"},
+                    {"Exp_KashFlow", "Invoice Number,Invoice Type,"}}
+                For Each exportType In expected.Keys
+                    CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
+                    Dim d As New Dialogs()
+                    d.Reply(DialogResult.Yes)
+                    d.Answer(Of TallyProWin.WinForms.ExportInvoice)(
+                        Sub(f)
+                            Ctl(f, "rblSelect").CheckedIndex = 0
+                            Ctl(f, "txtFileName").Text = file
+                            Ctl(f, "btnAccept").PerformClick()
+                        End Sub)
+                    d.Run(Sub() grid.ProcessToolbarClick(exportType, ""))
+                    Assert.Equal("Export File [" & file & "] Created", d.Messages.Last())
+                    Assert.StartsWith(expected(exportType), IO.File.ReadAllText(file))
+                    If exportType <> "Exp_Generic" Then Assert.Equal("Selected invoice(s) was/were exported before. Do you want to export the invoice(s) again?", d.Messages.First())
+                Next
+            Finally
+                IO.File.Delete(file)
+            End Try
+            ' The invoice is marked exported.
+            Assert.Equal(1L, s.Scalar("SELECT COUNT(*) FROM Invoices WHERE Exported = 1"))
+        End Using
+    End Sub
+
+    ''' <summary>A control of a form by its field name, as the user sees it.</summary>
+    Private Shared Function Ctl(f As Form, name As String) As Object
+        Return f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    ''' <summary>Closes a drop-down as the user does after picking an item (its AfterCloseUp runs).</summary>
+    Private Shared Sub CloseUp(c As Control)
+        Dim box As ComboBox = If(TypeOf c Is ComboBox, CType(c, ComboBox), c.Controls.OfType(Of ComboBox)().First())
+        GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
+    End Sub
+End Class

@@ -1,0 +1,70 @@
+Imports briteZo
+Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' Master data on TallyPro's data forms (issue 16), behind the licence check: records added and
+''' edited through their data views and forms with TallyPro's EventOverride rules.
+''' </summary>
+Public Class MasterDataJobTests
+    <Fact>
+    Public Sub ClientAddedAndTheSamePostcodeRuleCancelsASecondClientsSave()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim log As New Dialogs()
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            SetText(detail, "Code", "ACME")
+            SetText(detail, "Title", "Acme Ltd")
+            SetText(detail, "Postcode", "AB1 2CD")
+            Assert.Empty(Save(detail, log))
+            Assert.Equal("Acme Ltd", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT Status FROM SalesLedger WHERE Code = 'ACME'")))
+
+            ' A second client at the same postcode: the rule lists the first; No cancels the save.
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            SetText(detail, "Code", "BETA")
+            SetText(detail, "Title", "Beta plc")
+            SetText(detail, "Postcode", "AB12CD")
+            Dim asked As String = Nothing
+            log.Answer(Of talvilixErrorDialog)(Sub(d)
+                                                   asked = d.Message
+                                                   d.DialogResult = DialogResult.No
+                                               End Sub)
+            Save(detail, log)
+            Assert.Contains("ACME - Acme Ltd", asked)
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'BETA'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub JobAddedWithTheNextJobCode()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, '41', 'Audit', 'ACME', 0)")
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
+            Dim log As New Dialogs()
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            SetText(detail, "Title", "Accounts 2024")
+            SetText(detail, "SalesCode", "ACME")
+            Assert.Empty(Save(detail, log))
+            Assert.Equal("Accounts 2024", s.Scalar("SELECT Title FROM CostLedger WHERE Code = '42'"))
+        End Using
+    End Sub
+
+    Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
+        CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
+    End Sub
+
+    ''' <summary>Saves as the toolbar does; returns the messages the save shows.</summary>
+    Private Shared Function Save(detail As talvilixDetailViewForm, log As Dialogs) As List(Of String)
+        log.Messages.Clear()
+        Return log.Run(Sub() detail.ProcessToolbarClick("talvilix_Save", "0"))
+    End Function
+End Class

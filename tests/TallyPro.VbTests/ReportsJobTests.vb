@@ -1,0 +1,215 @@
+Imports Xunit
+
+''' <summary>
+''' Reports, charts, forecast and dashboard (issue 15), behind the licence check, as the main window offers them.
+''' </summary>
+Public Class ReportsJobTests
+    ''' <summary>The home page's counts: to-do actions, then a posting delegate picked in its combo and that employee's week hours.</summary>
+    <Fact>
+    Public Sub DashboardShowsToDoCountAndDelegateWeekHours()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status, PostingDelegate, UserNumber) VALUES (1, 5, 'Ann', 'Lee', 0, 1, 0)")
+            s.Execute("INSERT INTO Actions (csl_Company, ToDo, UserNumber, Number, Description) VALUES (1, 1, 1, 1, 'Call'), (1, 1, 1, 2, 'Write'), (1, 0, 1, 3, 'Done')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim home As Form = s.Main.MdiChildren.Single(Function(f) f.Name = "frmHome")
+            Assert.IsType(Of TallyProWin.WinForms.talvilixDashboard)(home)
+            Assert.StartsWith("2 ", CStr(Find(home, "lnkToDoItems").Value))
+            ' Its link opens the to-do list.
+            ClickLink(Find(home, "lnkToDoItems"))
+            Application.DoEvents()
+            Dim todo As briteZo.talvilixUserControls.talvilixDataGrid = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
+            Assert.Equal("ToDo", todo.DataViewInst.ID)
+            Assert.Contains("Call", todo.GetAllDisplay())
+
+            ' Picking the delegate makes that employee current and refreshes the page.
+            Find(home, "cmbDelegates").Value = "5"
+            Application.DoEvents()
+            Dim emp = TallyProCommon.Classes.AppVars.ThisTpApp.CurrentEmployee
+            Assert.Equal(5, CInt(emp.Number))
+            s.Execute("INSERT INTO TransactionsWeekly (csl_Company, Employee, ID, StartDate, Hours1, Hours2) VALUES (1, 5, 1, '" & emp.TimesheetStart.ToString("yyyy-MM-dd HH:mm:ss") & "', 7.5, 4)")
+            ClickLink(Find(home, "lnkRefresh"))
+            Application.DoEvents()
+            Assert.Equal(emp.TimesheetStartString, Find(home, "lblWeekStart").Text)
+            Assert.Equal("11.5", Find(home, "lblHoursThisWeek").Text)
+        End Using
+    End Sub
+
+    ''' <summary>The report wizard from the Reports view's toolbar: a view, columns, a grouping, the no-name message, save; the saved report runs again.</summary>
+    <Fact>
+    Public Sub ReportWizardBuildsOverAViewSavesAndRunsAgain()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status) VALUES (1, 5, 'Ann', 'Lee', 0), (1, 6, 'Bob', 'Ray', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'J1', '2026-03-02 00:00:00', 7.5), (1, 2, 'TS', 6, 'J2', '2026-03-03 00:00:00', 4), (1, 3, 'TS', 5, 'J2', '2026-03-04 00:00:00', 2), (1, 4, 'EX', 5, 'J1', '2026-03-04 00:00:00', 9)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Reports")
+
+            Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(
+                Sub(w) Drive(w,
+                Sub()
+                    Dim views = Member(w, "ddlDataViews")
+                    views.Value = "zzzPR_0_TimeL"
+                    Member(w, "btnNext").PerformClick()
+                    ' Ticked as the user does, on the list's own items.
+                    For Each item As ListViewItem In CType(Member(w, "ulvAvailableColumns").Controls(0), ListView).Items
+                        If item.Text.Trim() = "Employee" OrElse item.Text.Trim() = "Hours" Then item.Checked = True
+                    Next
+                    Member(w, "btnNext").PerformClick()
+                    ' Employee becomes the grouping.
+                    Dim reporting = Member(w, "ulvReportingColumns")
+                    reporting.Items(0).Activate()
+                    Member(w, "btnLeft").PerformClick()
+                    Member(w, "btnNext").PerformClick()
+                    Member(w, "ddlSave").Text = "Me Only"
+                    Member(w, "btnNext").PerformClick()
+                    Member(w, "txtReportName").Text = "Hours by employee"
+                    Member(w, "btnNext").PerformClick()
+                End Sub)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+            Assert.Null(_Failure)
+            Assert.Equal({"No Report Name Specified"}, messages)
+            Dim built As briteZo.talvilixUserControls.talvilixDataGrid = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
+            Assert.Equal({"Ann Lee:2", "Ann Lee:7.5", "Bob Ray:4"}, HoursByEmployee(built))
+            Assert.Equal(1, CInt(s.Scalar("SELECT COUNT(*) FROM csl_Reports WHERE ReportName = 'Hours by employee' AND ReportType = 'R'")))
+
+            ' The saved report, run again from the Reports view, over a row added since.
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 5, 'TS', 6, 'J1', '2026-03-05 00:00:00', 1.25)")
+            reports.grdData.ActiveRow = reports.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells("ReportName").Value) = "Hours by employee")
+            messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(Sub(w) Drive(w, Sub() Member(w, "btnNext").PerformClick())).Run(Sub() reports.ProcessToolbarClick("RunReport", ""))
+            Assert.Null(_Failure)
+            Assert.Empty(messages)
+            built = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
+            Assert.Equal({"Ann Lee:2", "Ann Lee:7.5", "Bob Ray:1.25", "Bob Ray:4"}, HoursByEmployee(built))
+        End Using
+    End Sub
+
+    ''' <summary>Runs the steps inside a modal dialog; a failed step closes the dialog and is kept for the test to check.</summary>
+    ''' <summary>The forecast from the Accounting group: a forecast period typed in, uploaded, and read back on reload.</summary>
+    <Fact>
+    Public Sub ForecastTypedIsUploadedAndReadBack()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Acme', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = OpenLink(s.Main, "Accounting", "Forecast")
+            Assert.IsType(Of TallyProWin.WinForms.Forecast)(f)
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("LoadForecast", "")
+            Application.DoEvents()
+            Dim company = TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany
+            Dim periods = Member(f, "ddlPeriods")
+            periods.SelectedItem = CType(periods.Items, IEnumerable).Cast(Of Infragistics.Win.ValueListItem)().Single(Function(i) CInt(i.Tag) = company.YearNumber)
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = Member(f, "grdForecast")
+            Assert.Equal("C1", CStr(grid.Rows(0).Cells(0).Value))
+            ' The last of the twelve periods is a forecast one.
+            grid.Rows(0).Cells(17).Value = 500
+            Dim messages = New Dialogs().Reply(DialogResult.Yes, DialogResult.Yes).Run(Sub() CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("UploadForecast", ""))
+            Assert.Equal({"Upload Changes?", "Changes Uploaded - Reload Forecast?"}, messages)
+            Assert.Equal(500D, CDec(s.Scalar("SELECT Value6 FROM PeriodValues WHERE csl_Company = 1 AND AppObject = 'C' AND Code = 'C1' AND Period = 12")))
+            grid = Member(f, "grdForecast")
+            Assert.Equal(500, CInt(grid.Rows(0).Cells(17).Value))
+        End Using
+    End Sub
+
+    ''' <summary>Charts from the Reports group: an employee's actual daily hours for a week, from the seeded time postings.</summary>
+    <Fact>
+    Public Sub ChartDrawsAnEmployeesActualHoursForTheWeek()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status) VALUES (1, 5, 'Ann', 'Lee', 0), (1, 6, 'Bob', 'Ray', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'J1', '2026-03-02 00:00:00', 7.5), (1, 2, 'TS', 6, 'J2', '2026-03-03 00:00:00', 4), (1, 3, 'TS', 5, 'J2', '2026-03-04 00:00:00', 2), (1, 4, 'EX', 5, 'J1', '2026-03-04 00:00:00', 9)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = OpenLink(s.Main, "Reports", "Charts")
+            Assert.IsType(Of TallyProWin.WinForms.Charts)(f)
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
+            Application.DoEvents()
+            Member(f, "ddlViewType").SelectedIndex = 0
+            Member(f, "dtpEDate").Value = New Date(2026, 3, 4)
+            Dim employees = Member(f, "ddlEmployee")
+            employees.SelectedItem = CType(employees.Items, IEnumerable).Cast(Of Infragistics.Win.ValueListItem)().Single(Function(i) i.DisplayText = "Ann Lee")
+            Member(f, "uceActual").Checked = True
+            Member(f, "ddlChartTypes").SelectedIndex = 0
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            Dim data As DataTable = Member(f, "chtMain").Data.DataSource
+            Assert.Equal(8, data.Columns.Count)
+            Assert.Equal({"Actual", "7.5", "0", "2", "0", "0", "0", "0"}, data.Rows.Cast(Of DataRow)().Single().ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>The report viewer from the Reports group: a stored report definition listed, its parameter asked for, its rows loaded into the preview.</summary>
+    <Fact>
+    Public Sub ReportViewerRunsAStoredReportWithItsParameter()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status) VALUES (1, 5, 'Ann', 'Lee', 0), (1, 6, 'Bob', 'Ray', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'J1', '2026-03-02 00:00:00', 7.5), (1, 2, 'TS', 6, 'J2', '2026-03-03 00:00:00', 4), (1, 3, 'TS', 5, 'J2', '2026-03-04 00:00:00', 2)")
+            Dim definition = "<Reports><Report><Name>Hours since</Name><DataSource><RecordSource>PARAMETERS [From Date] DateTime; SELECT e.FirstName AS Name, t.tValue5 AS Hours FROM TransactionsLive t JOIN Employees e ON e.csl_Company = t.csl_Company AND e.Number = t.tEmployee WHERE t.tSource = 'TS' AND t.tDate >= [From Date] ORDER BY t.tDate</RecordSource></DataSource>" &
+                "<Fields><Field><Name>Param1</Name><Section>PageHeader</Section><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>fName</Name><Section>Detail</Section><Text>Name</Text><Calculated>true</Calculated><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field></Fields></Report></Reports>"
+            s.Execute("INSERT INTO csl_Reports (csl_Company, ReportKey, ReportName, ReportType, ReportAccesslevel, ReportXML) VALUES (0, 1, 'Time', 'P', 0, '" & definition.Replace("'", "''") & "')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = Nothing
+            Assert.Empty(New Dialogs().Run(Sub() f = OpenLink(s.Main, "Reports", "ReportViewer")))
+            Assert.IsType(Of TallyProWin.WinForms.ReportViewer)(f)
+            Dim messages = New Dialogs().Run(Sub() CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", ""))
+            Assert.Empty(messages)
+            Dim reportsList = Member(f, "ulvReports")
+            Assert.Equal({"Hours since"}, CType(reportsList.Items, IEnumerable).Cast(Of Object)().Select(Function(i) CStr(i.Key)).ToArray())
+            CType(reportsList.Controls(0), ListView).Items(0).Selected = True
+            reportsList.Items(0).Activate()
+            reportsList.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reportsList, {EventArgs.Empty})
+            messages = New Dialogs().Answer(Of TallyProWin.WinForms.Parameters)(
+                Sub(p) Drive(p,
+                Sub()
+                    Dim picker As Object = CType(Member(p, "GroupBox2"), Control).Controls.Cast(Of Control)().Single(Function(c) CStr(c.Tag) = "From Date")
+                    picker.Value = New Date(2026, 3, 3)
+                    Member(p, "btnAccept").PerformClick()
+                End Sub)).Run(Sub() Member(f, "btnOk").PerformClick())
+            Assert.Null(_Failure)
+            Assert.Empty(messages)
+            Dim report = Member(f, "C1Report1")
+            Assert.Equal("03 Mar 2026", report.Fields("Param1").Text)
+            Dim rows As DataTable = report.DataSource.Recordset
+            Assert.Equal({"Bob:4", "Ann:2"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & ":" & CDec(r("Hours")).ToString("0.##")).ToArray())
+            Assert.Same(report, Member(f, "ppvReport").Document)
+        End Using
+    End Sub
+
+    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String) As Form
+        Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = main.Controls.Find("expNav", True)(0)
+        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
+        Dim links As Infragistics.Win.UltraWinTree.UltraTree = grp.Container.Controls.OfType(Of briteZo.talvilixUserControls.talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0)
+        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
+        Application.DoEvents()
+        Return main.ActiveMdiChild
+    End Function
+
+    Private _Failure As Exception
+
+    Private Shared Function HoursByEmployee(grid As briteZo.talvilixUserControls.talvilixDataGrid) As String()
+        Return grid.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) CStr(r.Cells("Employee").Value) & ":" & CDec(r.Cells("Hours").Value).ToString("0.##")).ToArray()
+    End Function
+
+    Private Sub Drive(dialog As Form, steps As Action)
+        Try
+            steps()
+        Catch ex As Exception
+            dialog.Close()
+            _Failure = ex
+        End Try
+    End Sub
+
+    Private Shared Function Member(owner As Object, name As String) As Object
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim p = owner.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(owner)
+        Return owner.GetType().GetField("_" & name, flags).GetValue(owner)
+    End Function
+
+    Private Shared Sub ClickLink(link As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
+    End Sub
+
+    Private Shared Function Find(parent As Control, name As String) As Object
+        Return parent.Controls.Find(name, True).Single()
+    End Function
+End Class
