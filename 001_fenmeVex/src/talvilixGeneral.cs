@@ -381,7 +381,7 @@ namespace fenmeVex
                 catch (Exception ex) { }
 
 
-                var saveEmailsToFolder = System.Configuration.ConfigurationManager.AppSettings["saveEmailsToFolder"];
+                var saveEmailsToFolder = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.None).AppSettings.Settings["saveEmailsToFolder"]?.Value;
 
                 // When this folder is configured, messages are written as files into it and are
                 // not sent over the network. This check comes after the relay settings, so it
@@ -565,7 +565,7 @@ namespace fenmeVex
                 catch (Exception ex) { }
 
 
-                var saveEmailsToFolder = System.Configuration.ConfigurationManager.AppSettings["saveEmailsToFolder"];
+                var saveEmailsToFolder = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.None).AppSettings.Settings["saveEmailsToFolder"]?.Value;
 
                 // A configured folder turns sending into writing files there, overriding any relay
                 // settings chosen above.

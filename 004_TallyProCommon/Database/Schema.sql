@@ -395,7 +395,7 @@ CREATE TABLE [dbo].[Documents] (
     [Author] nvarchar(255),
     [FileName] nvarchar(255),
     [Title] nvarchar(255),
-    [Category] nvarchar(255),
+    [Category] int DEFAULT 0,
     [Date] datetime,
     [Notes] nvarchar(max),
     PRIMARY KEY ([csl_Company], [ID])
@@ -406,7 +406,7 @@ CREATE TABLE [dbo].[Employees] (
     [Number] int,
     [FirstName] nvarchar(255),
     [LastName] nvarchar(255),
-    [Status] int,
+    [Status] int DEFAULT 0,
     [Department] nvarchar(255),
     [UserNumber] int,
     [PostingAuthority] int,
@@ -1247,6 +1247,13 @@ CREATE VIEW [dbo].[Invoices_V] AS
 SELECT b.*, NULL AS [Department]
 FROM [dbo].[Invoices] b
 GO
+CREATE VIEW [dbo].[InvoicesAndDrafts_V] AS
+SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], 0 AS [Draft]
+FROM [dbo].[Invoices] b
+UNION ALL
+SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], 1 AS [Draft]
+FROM [dbo].[Invoices_Draft] d
+GO
 CREATE VIEW [dbo].[Invoices_V2] AS
 SELECT b.*, CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType]
 FROM [dbo].[Invoices] b
@@ -1379,15 +1386,15 @@ SELECT b.[ID],
     b.[SubCode],
     b.[Memo],
     b.[tValue],
-    NULL AS [ApportionmentC],
-    NULL AS [ApportionmentS],
+    CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentC],
+    CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentS],
     b.[Hours],
     b.[csl_Company],
     b.[EmployeeOrUser],
     b.[Source],
-    NULL AS [HasDate],
-    NULL AS [HasJob],
-    NULL AS [HasValue],
+    CASE WHEN b.[tDate] IS NULL THEN 0 ELSE 1 END AS [HasDate],
+    CASE WHEN ISNULL(b.[MainCode], '') = '' THEN 0 ELSE 1 END AS [HasJob],
+    CASE WHEN ISNULL(b.[tValue], 0) = 0 AND ISNULL(b.[Hours], 0) = 0 THEN 0 ELSE 1 END AS [HasValue],
     NULL AS [ClientTitle],
     NULL AS [Client],
     (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [JobTitle],

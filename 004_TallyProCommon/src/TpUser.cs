@@ -513,9 +513,10 @@ namespace TallyProCommon
                 
                 switch (source)
                 {
+                    case LiveTransaction.TransSourceEnum.Billing:
                     case LiveTransaction.TransSourceEnum.WriteOff:
                     {
-                            // Write-offs and work balances are staged as positive amounts and
+                            // Billings, write-offs and work balances are staged as positive amounts and
                             // posted as negative charges; for example, a staged 50.00 posts as
                             // -50.00.
                             transaction.Charge = (Convert.ToDecimal(dr["tValue"]) * -1);

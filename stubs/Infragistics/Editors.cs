@@ -471,7 +471,7 @@ namespace Infragistics.Win.UltraWinEditors.UltraWinCalc
                 if (t == "") return null;
                 try { return Evaluate(t); } catch (FormatException) { return null; }
             }
-            set => Text = value == null || value is DBNull ? "" : Convert.ToDecimal(value).ToString(CultureInfo.CurrentCulture);
+            set => Text = value == null || value is DBNull || (value is string s && s.Trim() == "") ? "" : Convert.ToDecimal(value).ToString(CultureInfo.CurrentCulture);
         }
 
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); ValueChanged?.Invoke(this, e); }

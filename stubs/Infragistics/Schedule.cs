@@ -54,8 +54,16 @@ namespace Infragistics.Win.UltraWinSchedule
         public string Name { get; set; }
         public bool Visible { get; set; } = true;
         public bool Locked { get; set; }
-        public List<Appointment> GetAppointmentsInRange(DateTime start, DateTime end) =>
-            Info?.Appointments.Where(a => a.OwnerKey == Key && a.StartDateTime < end && a.EndDateTime > start).ToList() ?? new List<Appointment>();
+        public AppointmentsSubsetCollection GetAppointmentsInRange(DateTime start, DateTime end) =>
+            new AppointmentsSubsetCollection(Info, Info?.Appointments.Where(a => a.OwnerKey == Key && a.StartDateTime < end && a.EndDateTime > start) ?? Enumerable.Empty<Appointment>());
+    }
+
+    /// <summary>Some of the calendar's appointments; Clear removes them from the calendar.</summary>
+    public class AppointmentsSubsetCollection : List<Appointment>
+    {
+        readonly UltraCalendarInfo info;
+        internal AppointmentsSubsetCollection(UltraCalendarInfo info, IEnumerable<Appointment> items) : base(items) { this.info = info; }
+        public new void Clear() { foreach (var a in this) info?.Appointments.Remove(a); base.Clear(); }
     }
 
     public class OwnersCollection : KeyedList<Owner>
@@ -191,7 +199,7 @@ namespace Infragistics.Win.UltraWinSchedule
 
         public void Load(Stream stream, CalendarInfoCategories categories)
         {
-            var root = XElement.Load(stream);
+            var root = XElement.Parse(new StreamReader(stream).ReadToEnd().TrimEnd((char)0)); // a saved blob may carry spare zero bytes after the XML
             if ((categories & CalendarInfoCategories.Owners) != 0)
                 foreach (var o in root.Elements("Owners").Elements("Owner"))
                 {

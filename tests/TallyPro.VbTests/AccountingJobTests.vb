@@ -133,10 +133,65 @@ Public Class AccountingJobTests
         Return result
     End Function
 
-    ''' <summary>Clicks a link of the Accounting navigation group and returns the form it opens.</summary>
-    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, link As String) As Form
+    ''' <summary>Clients and jobs link "ConsolidateCosts" (all main codes): the totals it calculates, then the consolidation.</summary>
+    <Fact>
+    Public Sub ConsolidateAllCosts()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9001, 1, 1, 0, 1, 'TS', 'C', 'J1', DATEADD(day, -1, GETDATE()), 3, 150, 0, 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9002, 1, 1, 0, 1, 'BL', 'C', 'J1', DATEADD(day, -1, GETDATE()), 0, 0, 100, 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim form As Form = OpenLink(s.Main, "ConsolidateCosts", "Clients and jobs")
+            Click(form, "btnCalculate")
+            Assert.Equal({"3.00", "150.00", "100.00", "50.00"}, {"lblHours", "lblCost", "lblBilling", "lblNet"}.Select(Function(n) form.Controls.Find(n, True)(0).Text))
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() Click(form, "btnProceed"))
+            Assert.Equal(2, shown.Count)
+            ' The job's time and billing are marked consolidated and carried in one cost and one billing consolidation posting.
+            Assert.Equal(2, CInt(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tID IN (9001, 9002) AND tConsolidation = 9")))
+            Assert.Equal(150D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'CC' AND tMainCode = 'J1'")))
+            Assert.Equal(-100D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'CB' AND tMainCode = 'J1'")))
+        End Using
+    End Sub
+
+    ''' <summary>Cash book, toolbar "BankReconciliation": the statement balance typed in, the unreconciled postings and the difference the report works out.</summary>
+    <Fact>
+    Public Sub BankReconciliationReport()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO CashLedger (csl_Company, Code, Title, Balance, NominalCode) VALUES (1, '1200', 'Current account', 500, '1200')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tReference, tMemo, tValue1) VALUES (1, 9001, 1, 1, 1, 1, 'BP', 'B', '1200', GETDATE(), 'CHQ1', 'Rent', -40)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Cash book")
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            Dim typeIn As New Timer With {.Interval = 100}
+            AddHandler typeIn.Tick, Sub()
+                                        Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType() Is GetType(Form) AndAlso f.Visible) ' the runtime's input box
+                                        If box Is Nothing Then Exit Sub
+                                        typeIn.Dispose()
+                                        FindAll(Of TextBox)(box).First().Text = "520"
+                                        FindAll(Of Button)(box).First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK").PerformClick()
+                                    End Sub
+            typeIn.Start()
+            grid.ProcessToolbarClick("BankReconciliation", "")
+            Application.DoEvents()
+            Dim report As C1.Win.C1FlexGrid.C1FlexGrid = CType(s.Main.ActiveMdiChild.Controls.Find("flgData", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            Dim byLabel = Function(label As String) CStr(report(Enumerable.Range(0, report.Rows.Count).Single(Function(r) CStr(report(r, 0)) = label), 6))
+            Assert.Equal("520.00", byLabel("Balance Per Statement"))
+            Assert.Equal("-40.00", CStr(report(12, 5)))
+            Assert.Equal("480.00", byLabel("Reconciled Balance"))
+            Assert.Equal("500.00", byLabel("Cash Book Balance"))
+            Assert.Equal("-20.00", byLabel("Unreconciled Difference"))
+        End Using
+    End Sub
+
+    Private Shared Function FindAll(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, Enumerable.Empty(Of T)()).Concat(FindAll(Of T)(c)))
+    End Function
+
+    ''' <summary>Clicks a link of a navigation group (Accounting unless named) and returns the form it opens.</summary>
+    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, link As String, Optional group As String = "Accounting") As Form
         Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
-        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = "Accounting")
+        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
         Dim links As Infragistics.Win.UltraWinTree.UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
         main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
         Application.DoEvents()

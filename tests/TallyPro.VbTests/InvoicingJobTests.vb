@@ -59,11 +59,21 @@ Public Class InvoicingJobTests
             Assert.Equal("Invoice Number 1 Created", status)
             Assert.Equal({"Audit planning 200.00", "Audit fieldwork 150.00"}, lines)
             Assert.Equal("350.00 + 70.00", totals)
-            Assert.Equal("350.00|70.00|2", CStr(s.Scalar("SELECT printf('%.2f|%.2f|', NetValue, Tax1) || (SELECT COUNT(*) FROM InvoiceLines) FROM Invoices WHERE InvoiceNumber = '1'")))
+            Assert.Equal(350D, CDec(s.Scalar("SELECT NetValue FROM Invoices WHERE InvoiceNumber = '1'")))
+            Assert.Equal(70D, CDec(s.Scalar("SELECT Tax1 FROM Invoices WHERE InvoiceNumber = '1'")))
+            Assert.Equal(70D, CDec(s.Scalar("SELECT SUM(Tax1) FROM InvoiceLines WHERE InvoiceID = 1")))
             ' The work in progress is consolidated into the invoice, and the invoice is in the ledger and the grid.
             Assert.Equal(2L, s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tSource = 'TS' AND tConsolidation = 9"))
             Assert.Equal(-350D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'SI' AND tReference = 'INV~1'")))
             Assert.Contains("1", grid.GetAllDisplay())
+
+            ' Delete from the grid's toolbar: the company posts without linked accounting, so the invoice has no
+            ' sales-ledger posting of this year and the code's own check keeps it.
+            CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
+            Dim del As New Dialogs()
+            del.Run(Sub() grid.ProcessToolbarClick("DeleteInvoice", ""))
+            Assert.Equal({"This invoice is not from current year, so cannot be deleted."}, del.Messages)
+            Assert.Equal(1L, s.Scalar("SELECT COUNT(*) FROM Invoices"))
         End Using
     End Sub
 

@@ -83,7 +83,6 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
-    ''' <summary>Runs the steps inside a modal dialog; a failed step closes the dialog and is kept for the test to check.</summary>
     ''' <summary>The forecast from the Accounting group: a forecast period typed in, uploaded, and read back on reload.</summary>
     <Fact>
     Public Sub ForecastTypedIsUploadedAndReadBack()
@@ -185,10 +184,12 @@ Public Class ReportsJobTests
 
     Private _Failure As Exception
 
+    ''' <summary>The report's rows under their employee group rows, as "employee:hours".</summary>
     Private Shared Function HoursByEmployee(grid As briteZo.talvilixUserControls.talvilixDataGrid) As String()
-        Return grid.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) CStr(r.Cells("Employee").Value) & ":" & CDec(r.Cells("Hours").Value).ToString("0.##")).ToArray()
+        Return grid.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridGroupByRow)().SelectMany(Function(g) g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)()).Select(Function(r) CStr(r.Cells("Employee").Value) & ":" & CDec(r.Cells("Hours").Value).ToString("0.##")).ToArray()
     End Function
 
+    ''' <summary>Runs the steps inside a modal dialog; a failed step closes the dialog and is kept for the test to check.</summary>
     Private Sub Drive(dialog As Form, steps As Action)
         Try
             steps()

@@ -11,7 +11,7 @@ Public Class talvilixTemplateDesigner
 
 #Region " Properties "
     ''' <summary>
-    ''' Word-format bytes loaded into the editor when the form loads. Saving does not write back to
+    ''' Internal-format bytes (the format the merger reads) loaded into the editor when the form loads. Saving does not write back to
     ''' this property.
     ''' </summary>
     Public Property DocumentContent As Byte()
@@ -1203,7 +1203,7 @@ Public Class talvilixTemplateDesigner
 
 #Region "Load MergeField-Textfield"
     ''' <summary>
-    ''' Raised by SaveTemplateDocument with the serialised Word bytes. A handler that fails must set
+    ''' Raised by SaveTemplateDocument with the serialised internal-format bytes. A handler that fails must set
     ''' Errors to True. DocumentContent is never updated from a save, so these bytes reach the owner
     ''' only through this event.
     ''' </summary>
@@ -1222,7 +1222,7 @@ Public Class talvilixTemplateDesigner
     End Sub
 
     ''' <summary>
-    ''' Loads DocumentContent as a Word document. When DocumentContent is Nothing the control keeps
+    ''' Loads DocumentContent in the internal format. When DocumentContent is Nothing the control keeps
     ''' its empty document. If loading throws, the error is shown and page settings and field flags
     ''' are not applied.
     ''' </summary>
@@ -1230,7 +1230,7 @@ Public Class talvilixTemplateDesigner
         If Me.DocumentContent Is Nothing Then Exit Sub
         Dim myLoadSetting As New TXTextControl.LoadSettings()
         Try
-            textControl1.Load(_DocumentContent, TXTextControl.BinaryStreamType.MSWord, myLoadSetting)
+            textControl1.Load(_DocumentContent, TXTextControl.BinaryStreamType.InternalUnicodeFormat, myLoadSetting)
         Catch ex As Exception
             ShowSystemError()
             Exit Sub
@@ -1288,7 +1288,7 @@ Public Class talvilixTemplateDesigner
     End Sub
 
     ''' <summary>
-    ''' Saves the control as a Word document and hands the bytes to SaveTemplate handlers.
+    ''' Saves the control in the internal format and hands the bytes to SaveTemplate handlers.
     ''' WasUpdated and the dirty flag change only after serialising succeeds and no handler reports
     ''' an error. CloseAfterwards closes the form only on that same success path, so a failed
     ''' save-and-close leaves the form open with its changes intact.
@@ -1303,7 +1303,7 @@ Public Class talvilixTemplateDesigner
         Try
             ' Page size and margins go through SaveSettings so the saved document carries the same
             ' page layout that LoadTemplateDocument read from LoadSettings.
-            Me.textControl1.Save(myContent, TXTextControl.BinaryStreamType.MSWord, mySettings)
+            Me.textControl1.Save(myContent, TXTextControl.BinaryStreamType.InternalUnicodeFormat, mySettings)
         Catch ex As Exception
             ShowSystemError()
             Exit Sub

@@ -126,7 +126,7 @@ Partial Class ReportWizard2
         Me.ultraGridPrintDocument1 = New Infragistics.Win.UltraWinGrid.UltraGridPrintDocument(Me.components)
         Me.SuspendLayout()
 
-        'Data page: the data view, value type, cost rows, columns and filter
+        'Setup page: the data view
         Me.CslLabel8.Text = "Data View:" : Me.CslLabel5.Text = "Values:" : Me.lblData.Text = "Columns:"
         Me.rblDataType.Items.Add(0, "Hours") : Me.rblDataType.Items.Add(1, "Quantity") : Me.rblDataType.Items.Add(2, "Values 2")
         Me.rblDataType.Items.Add(3, "Values 3") : Me.rblDataType.Items.Add(4, "Values 4") : Me.rblDataType.Items.Add(5, "Values in currency")
@@ -137,22 +137,27 @@ Partial Class ReportWizard2
         Me.tlpCosts1.Visible = False : Me.tlpCosts2.Visible = False
         Me.btnRight.Text = ">" : Me.btnLeft.Text = "<" : Me.btnUp.Text = "Up" : Me.btnDown.Text = "Down"
         Me.LayOut(Me.TableLayoutPanel1, 1, Me.btnRight, Me.btnLeft, Me.btnUp, Me.btnDown)
-        Me.LayOut(Me.tplColumns, 3, Me.ulvAvailableColumns, Me.TableLayoutPanel1, Me.ulvReportingColumns)
+        Me.LayOut(Me.tplColumns, 1, Me.ulvAvailableColumns)
         Me.lblStart.Text = "Start:" : Me.lblEnd.Text = "End:" : Me.UltraLabel6.Text = "Filter:"
         Me.LayOut(Me.TableLayoutPanel4, 5, Me.UltraLabel6, Me.lblStart, Me.dtpStart, Me.lblEnd, Me.dtpEnd)
         Me.TableLayoutPanel4.Dock = DockStyle.Fill : Me.Panel1.Controls.Add(Me.TableLayoutPanel4)
         Me.LayOut(Me.tplFilter, 1, Me.Panel1, Me.ulvFields2)
         Me.tplFilter.RowStyles.Add(New RowStyle(SizeType.Absolute, 30)) : Me.tplFilter.RowStyles.Add(New RowStyle(SizeType.Absolute, 0))
-        Me.LayOut(Me.tlpData, 2, Me.CslLabel8, Me.ddlDataViews, Me.CslLabel5, Me.rblDataType, Me.tlpCosts1, Me.tlpCosts2, Me.lblData, Me.tplColumns, Me.CslLabel10, Me.tplFilter)
+        Me.LayOut(Me.tlpData, 2, Me.CslLabel8, Me.ddlDataViews)
         Me.tplColumns.Height = 220 : Me.ulvFields2.Height = 160
         Me.UltraTabPageControl1.Controls.Add(Me.tlpData)
 
-        'Groupings page
-        Me.lblReportingColumns.Text = "Reporting Columns:" : Me.lblGroupedColumns.Text = "Grouped Column:"
-        Me.LayOut(Me.tplGroupings, 2, Me.lblReportingColumns, Me.lblGroupedColumns, Me.CslLabel11, Me.ulvGroupedColumns)
-        Me.UltraTabPageControl2.Controls.Add(Me.tplGroupings)
+        'Filters page: the columns reported and the filter of each
+        Dim tlpFilters As New TableLayoutPanel()
+        Me.LayOut(tlpFilters, 1, Me.lblData, Me.tplColumns, Me.CslLabel10, Me.tplFilter)
+        Me.UltraTabPageControl2.Controls.Add(tlpFilters)
 
-        'Output page: the periods the data is output in
+        'Grouping page: the reporting columns, the buttons that move them and the grouped ones
+        Me.lblReportingColumns.Text = "Reporting Columns:" : Me.lblGroupedColumns.Text = "Grouped Column:"
+        Me.LayOut(Me.tplGroupings, 3, Me.lblReportingColumns, Me.CslLabel11, Me.lblGroupedColumns, Me.ulvReportingColumns, Me.TableLayoutPanel1, Me.ulvGroupedColumns)
+        Me.UltraTabPageControl3.Controls.Add(Me.tplGroupings)
+
+        'Data page: the value type, cost rows, the periods the data is output in and the dates
         Me.lblDataOutput.Text = "Data Output:" : Me.lblFinalColumn.Text = "Final Column" : Me.chkPositions.Text = "Restrict Positions"
         Me.ddlDataOutput1.Name = "ddlDataOutput1" : Me.ddlDataOutput2.Name = "ddlDataOutput2" : Me.ddlDataOutput3.Name = "ddlDataOutput3" : Me.ddlDataOutput4.Name = "ddlDataOutput4"
         Me.nipDataOutput1.Name = "nipDataOutput1" : Me.nipDataOutput2.Name = "nipDataOutput2" : Me.nipDataOutput3.Name = "nipDataOutput3" : Me.nipDataOutput4.Name = "nipDataOutput4"
@@ -161,14 +166,13 @@ Partial Class ReportWizard2
         Me.LayOut(Me.tlpProduction, 3, Me.lblDataOutput, Me.CslLabel7, Me.UltraLabel5, Me.ddlDataOutput1, Me.nipDataOutput1, Me.chkTotalColumn1,
                   Me.ddlDataOutput2, Me.nipDataOutput2, Me.chkTotalColumn2, Me.ddlDataOutput3, Me.nipDataOutput3, Me.chkTotalColumn3,
                   Me.ddlDataOutput4, Me.nipDataOutput4, Me.chkTotalColumn4, Me.lblFinalColumn, Me.ckhTotalFinalColumn, Me.chkPositions)
-        Me.UltraTabPageControl3.Controls.Add(Me.tlpProduction)
-
-        'Production page: the dates the report runs for
         Me.UltraLabel1.Text = "From:" : Me.UltraLabel4.Text = "To:" : Me.CslLabel16.Text = "Effective:"
         Me.LayOut(Me.TableLayoutPanel2, 2, Me.UltraLabel1, Me.dtpFrom, Me.UltraLabel4, Me.dtpTo, Me.CslLabel16, Me.dtpEffective)
-        Me.UltraTabPageControl4.Controls.Add(Me.TableLayoutPanel2)
+        Dim tlpValues As New TableLayoutPanel()
+        Me.LayOut(tlpValues, 2, Me.CslLabel5, Me.rblDataType, Me.tlpCosts1, Me.tlpCosts2, Me.tlpProduction, Me.TableLayoutPanel2)
+        Me.UltraTabPageControl4.Controls.Add(tlpValues)
 
-        'Save page: name, access, format, page set-up and output file
+        'Output page: save, name, access, format, page set-up and output file
         Me.lblReportName.Text = "Report Name:" : Me.CslLabel22.Text = "Graph Type:" : Me.CslLabel17.Text = "Page Header:" : Me.CslLabel20.Text = "Page Footer:"
         Me.TalvilixLabel2.Text = "Save:" : Me.CslLabel2.Text = "Format:" : Me.CslLabel6.Text = "End Graphic:" : Me.CslLabel9.Text = "Merge Cells:"
         Me.lblReportAccess.Text = "Access:" : Me.lblReportData.Text = "Data Filter:" : Me.chkRotateLabel.Text = "Rotate:" : Me.lblPageSetup.Text = "Page:"
@@ -182,7 +186,7 @@ Partial Class ReportWizard2
 
         'The pages in wizard order
         Dim pages() As Infragistics.Win.UltraWinTabControl.UltraTabPageControl = {Me.UltraTabPageControl1, Me.UltraTabPageControl2, Me.UltraTabPageControl3, Me.UltraTabPageControl4, Me.UltraTabPageControl5}
-        Dim titles() As String = {"Data", "Groupings", "Output", "Production", "Save"}
+        Dim titles() As String = {"Setup", "Filters", "Grouping", "Data", "Output"}
         Me.tab1.Controls.Add(Me.UltraTabSharedControlsPage1)
         Me.tab1.SharedControlsPage = Me.UltraTabSharedControlsPage1
         For i As Integer = 0 To 4

@@ -1,0 +1,132 @@
+Imports briteZo
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' CRM, documents and workflow jobs (issue 14, continued), behind the licence check, from where the
+''' main window offers them.
+''' </summary>
+Public Class CrmJobTests2
+    <Fact>
+    Public Sub LetterFromATemplateMergesTheClientAndIsSavedAndReopened()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Address1, Status) VALUES (1, 'ACME', 'Acme Ltd', '1 High Street', 0)")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Welcome letter', '0', 'S')")
+            ' The template, as the document designer stores it: text with the client's merge fields.
+            Dim template As New TXTextControl.TextControl()
+            template.Text = "Dear , of "
+            template.Selection.Start = 5
+            template.TextFields.Add(New TXTextControl.TextField("Title") With {.Name = "Clients|Clients|Title|Title|False"})
+            template.Selection.Start = template.Text.Length
+            template.TextFields.Add(New TXTextControl.TextField("Address1") With {.Name = "Clients|Clients|Address1|Address1|True"})
+            Dim content() As Byte = Nothing
+            template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
+            Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
+            s.Main.Show()
+            Application.DoEvents()
+
+            ' The client's detail view, its Documents tab, toolbar "AddDocument": built from the template, titled.
+            Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            clients.ProcessToolbarClick("talvilix_ViewDetails", "")
+            Dim docs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single()
+            Dim log As New Dialogs()
+            log.Answer(Of TallyProWin.WinForms.NewDocument)(
+                Sub(f)
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "rblSelect").Value = "D"
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "ddlStandardDocuments").SelectedIndex = 0
+                    Ctl(Of Control)(f, "txtTitle").Text = "Welcome to Acme"
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                End Sub)
+            log.Run(Sub() docs.ProcessToolbarClick("AddDocument", ""))
+            Assert.Empty(log.Messages)
+            Assert.Equal("Welcome to Acme", s.Scalar("SELECT Title FROM Documents WHERE Code = 'S' AND ObjectCode = 'ACME'"))
+
+            ' Toolbar "ViewDocument" on the listed letter: the stored letter holds the client's fields.
+            docs.grdData.ActiveRow = docs.grdData.Rows.Single()
+            log.Run(Sub() docs.ProcessToolbarClick("ViewDocument", ""))
+            Assert.Empty(log.Messages)
+            Dim viewer As TallyProWin.WinForms.DocumentViewer = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.DocumentViewer)
+            Assert.Equal("Dear Acme Ltd, of 1 High Street", Ctl(Of TXTextControl.TextControl)(viewer, "txcDoc").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FollowUpActionsReminderEmailArrivesInThePickupFolder()
+        Using s As New TpWinSession()
+            ' The pickup folder of the test's own App.config.
+            Dim folder As String = "/tmp/TallyPro/ClientMail"
+            Dim before As String() = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder), {})
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO ActionTypes (csl_Company, Id, Description, Source) VALUES (1, 1, 'Phone call', 'S')")
+            s.Execute("UPDATE csl_Users SET Email = 'admin@example.com' WHERE csl_Company = 1")
+            s.Main.Show()
+            Application.DoEvents()
+
+            ' Clients grid, toolbar "Actions": a follow-up for tomorrow with its reminder e-mail.
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim log As New Dialogs()
+            log.Answer(Of TallyProWin.WinForms.Action)(
+                Sub(f)
+                    Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called about year end"
+                    Ctl(Of talvilixDropDownList)(f, "ddlActionType1").SelectedIndex = 0
+                    Ctl(Of talvilixCheckBox)(f, "chkNextAction").Checked = True
+                    Ctl(Of talvilixTextBox)(f, "txtAction2").Text = "Chase the accounts"
+                    Ctl(Of talvilixDropDownList)(f, "ddlActionType2").SelectedIndex = 0
+                    Ctl(Of talvilixDatePicker)(f, "dtpDateTime2").Value = Now.AddDays(1)
+                    Ctl(Of talvilixCheckBox)(f, "chkSendEmail").Checked = True
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                End Sub)
+            log.Run(Sub() grid.ProcessToolbarClick("Actions", ""))
+            Assert.Empty(log.Messages)
+            Dim mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(folder).Except(before).Single())
+            Assert.Contains("To: admin@example.com", mail)
+            Assert.Contains("Subject: Action Required", mail)
+            Assert.Contains("Chase the accounts", mail)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MergingTwoClientsLeavesTheContactsWithTheClientKept()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Balance, BalanceBF) VALUES (1, 'ACME', 'Acme Ltd', 0, 100, 10)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Balance, BalanceBF) VALUES (1, 'ACME2', 'Acme Limited', 0, 50, 5)")
+            s.Execute("INSERT INTO ClientContacts (csl_Company, Number, Name, SalesCode) VALUES (1, 1, 'Jane Smith', 'ACME2')")
+            s.Main.Show()
+            Application.DoEvents()
+
+            ' "MergeData" in the main window's navigation: ACME2 merged into ACME, confirmed.
+            ClickLink(s.Main, "Clients and jobs", "MergeData")
+            Dim f As TallyProWin.WinForms.MergeData = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
+            Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboFrom").Value = "ACME2"
+            ' The kept client picked from the "to" box's list.
+            Dim toBox As ComboBox = Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboTo").Controls.OfType(Of ComboBox)().Single()
+            toBox.DroppedDown = True
+            toBox.SelectedIndex = toBox.FindStringExact("ACME")
+            toBox.DroppedDown = False
+            Dim log As New Dialogs()
+            log.Reply(DialogResult.Yes)
+            log.Run(Sub() Ctl(Of Button)(f, "btnProceed").PerformClick())
+            Assert.Equal(2, log.Messages.Count)
+            Assert.Equal("ACME", s.Scalar("SELECT SalesCode FROM ClientContacts WHERE Number = 1"))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME2'")))
+            Assert.Equal(150D, CDec(s.Scalar("SELECT Balance FROM SalesLedger WHERE Code = 'ACME'")))
+        End Using
+    End Sub
+
+    ''' <summary>Clicks a navigation link as MainWindowTests.OpenFromNavigation does, for links that open no grid.</summary>
+    Private Shared Sub ClickLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String)
+        Dim nav = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
+        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
+        Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
+        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+End Class
