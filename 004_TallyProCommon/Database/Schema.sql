@@ -885,8 +885,10 @@ CREATE TABLE [dbo].[TransactionsLive] (
 GO
 CREATE TABLE [dbo].[TransactionsPosting] (
     [csl_Company] smallint NOT NULL,
-    [tSource] nvarchar(255),
+    [tID] int,
     [tUser] int,
+    [tSource] nvarchar(255),
+    [Date] datetime,
     [CashCode] nvarchar(255),
     [Line] int,
     [Ledger] nvarchar(255),
@@ -898,8 +900,7 @@ CREATE TABLE [dbo].[TransactionsPosting] (
     [VAT] decimal(18, 2),
     [Net] decimal(18, 2),
     [NominalCode] nvarchar(255),
-    [CostCode] nvarchar(255),
-    [tID] int
+    [CostCode] nvarchar(255)
 )
 GO
 CREATE TABLE [dbo].[TransactionsStatusChangeLog] (
@@ -1084,7 +1085,8 @@ CREATE TABLE [dbo].[Workflows] (
     [csl_Company] smallint NOT NULL,
     [Name] nvarchar(255),
     [Code] nvarchar(255),
-    [AppObject] nvarchar(255)
+    [AppObject] nvarchar(255),
+    [WorkflowType] int
 )
 GO
 CREATE TABLE [dbo].[WorkTypes] (
@@ -1259,16 +1261,17 @@ SELECT b.*, CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [Inv
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[Invoices_StandardDocument_V] AS
-SELECT NULL AS [Type],
-    NULL AS [InvoiceType],
-    b.[csl_Company],
-    b.[ID]
+SELECT b.[csl_Company], b.[ID], b.[Type], b.[InvoiceNumber], b.[InvoiceDate], b.[OrderReference], b.[CostCode], b.[SalesCode],
+    c.[Title] AS [CostTitle], b.[InvoiceContact], b.[InvoiceName], b.[Address1], b.[Address2], b.[Address3], b.[PostTown], b.[County],
+    b.[Postcode], b.[Country], b.[TaxNumber] AS [VATNumber], b.[InvoiceMemo] AS [InvoiceMessage], b.[NetValue], b.[TaxCode], b.[Tax1], b.[Tax2],
+    ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS [GrossValue], s.[Reference]
 FROM [dbo].[Invoices] b
+LEFT JOIN [dbo].[CostLedger] c ON c.[csl_Company] = b.[csl_Company] AND c.[Code] = b.[CostCode]
+LEFT JOIN [dbo].[SalesLedger] s ON s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SalesCode]
 GO
 CREATE VIEW [dbo].[InvoiceLines_StandardDocument_V] AS
-SELECT b.[csl_Company],
-    b.[InvoiceID],
-    b.[ID]
+SELECT b.[csl_Company], b.[InvoiceID], b.[ID], b.[Memo], b.[Hours], b.[NetValue], b.[TaxCode], b.[Tax1], b.[Tax2],
+    ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS [GrossValue]
 FROM [dbo].[InvoiceLines] b
 GO
 CREATE VIEW [dbo].[Invoices_Export_KashFlow_SL_V] AS

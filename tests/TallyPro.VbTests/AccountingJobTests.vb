@@ -58,6 +58,45 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
+    ''' A journal closed unposted is saved when the user says so; the next new batch reopens it from
+    ''' NewPostingBatch, and closing with No deletes the saved postings.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedJournalReopensAndIsDeleted()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO NominalLedger (csl_Company, Code, Title, Type, Balance) VALUES (1, '4000', 'Fees', 'P', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim reopened As Integer = -1
+            For Each answer In {DialogResult.Yes, DialogResult.No}
+                Dim reply As DialogResult = answer
+                Dim d As New Dialogs()
+                d.Reply(reply).Answer(Of NewPostingBatch)(
+                    Sub(f)
+                        Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
+                        ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "NJ")
+                        Click(f, "btnAccept")
+                    End Sub)
+                WhenReady(Of SimplePostings)(
+                    Function(f) Rows(f) IsNot Nothing,
+                    Sub(f)
+                        If reply = DialogResult.Yes Then
+                            TypeRow(Rows(f), 0, "4000", 100D, Nothing)
+                        Else
+                            reopened = Rows(f).Rows.Count - 1
+                        End If
+                        f.Close()
+                    End Sub)
+                d.Run(Sub() grid.ProcessToolbarClick("NewBatch", ""))
+                If reply = DialogResult.Yes Then Assert.Equal(1, CInt(s.Scalar("SELECT COUNT(*) FROM TransactionsPosting WHERE tSource = 'NJ' AND Code = '4000' AND Gross = 100")))
+            Next
+            Assert.Equal(1, reopened)
+            Assert.Equal(0, CInt(s.Scalar("SELECT COUNT(*) FROM TransactionsPosting")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Accounting link "PeriodYearEnd": the period end with "lock current period" moves the company to the
     ''' next period and locks the closed one, which a new posting batch then no longer offers.
     ''' </summary>
