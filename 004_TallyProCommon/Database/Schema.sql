@@ -1264,14 +1264,14 @@ CREATE VIEW [dbo].[Invoices_StandardDocument_V] AS
 SELECT b.[csl_Company], b.[ID], b.[Type], b.[InvoiceNumber], b.[InvoiceDate], b.[OrderReference], b.[CostCode], b.[SalesCode],
     c.[Title] AS [CostTitle], b.[InvoiceContact], b.[InvoiceName], b.[Address1], b.[Address2], b.[Address3], b.[PostTown], b.[County],
     b.[Postcode], b.[Country], b.[TaxNumber] AS [VATNumber], b.[InvoiceMemo] AS [InvoiceMessage], b.[NetValue], b.[TaxCode], b.[Tax1], b.[Tax2],
-    ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS [GrossValue], s.[Reference]
+    CAST(ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS decimal(18, 2)) AS [GrossValue], s.[Reference]
 FROM [dbo].[Invoices] b
 LEFT JOIN [dbo].[CostLedger] c ON c.[csl_Company] = b.[csl_Company] AND c.[Code] = b.[CostCode]
 LEFT JOIN [dbo].[SalesLedger] s ON s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SalesCode]
 GO
 CREATE VIEW [dbo].[InvoiceLines_StandardDocument_V] AS
 SELECT b.[csl_Company], b.[InvoiceID], b.[ID], b.[Memo], b.[Hours], b.[NetValue], b.[TaxCode], b.[Tax1], b.[Tax2],
-    ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS [GrossValue]
+    CAST(ISNULL(b.[NetValue], 0) + ISNULL(b.[Tax1], 0) + ISNULL(b.[Tax2], 0) AS decimal(18, 2)) AS [GrossValue]
 FROM [dbo].[InvoiceLines] b
 GO
 CREATE VIEW [dbo].[Invoices_Export_KashFlow_SL_V] AS
@@ -1463,7 +1463,17 @@ FROM [dbo].[InvoiceAllocations_Draft] a
 GO
 CREATE VIEW [dbo].[WorkflowPhasesOverdue_V] AS
 SELECT b.[csl_Company],
-    b.[ActualUser]
+    b.[ActualUser],
+    b.[ActualsKey],
+    b.[AppObject],
+    b.[ObjectKey],
+    b.[WorkflowCode],
+    b.[Phase],
+    b.[Description],
+    b.[DateDue],
+    CASE b.[AnticipatedAction] WHEN '1' THEN 'Confirm' WHEN '2' THEN 'Accept/Reject' WHEN '3' THEN 'Auto Accept' ELSE 'None' END AS [Type],
+    CAST(0 AS bit) AS [Accept],
+    CAST(0 AS bit) AS [Reject]
 FROM [dbo].[WorkflowActuals] b
 WHERE b.[ActualDate] IS NULL AND b.[DateDue] < GETDATE()
 GO

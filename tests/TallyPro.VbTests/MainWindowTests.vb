@@ -23,6 +23,13 @@ Public Class MainWindowTests
             Dim grid As talvilixDataGrid = OpenFromNavigation(main, "Setup", "Users")
             Assert.Equal(1, grid.RowCount)
             Assert.Equal({"ADMIN"}, grid.GetAllDisplay())
+
+            ' The data channel carries the client's SQL to the server: a row written through it is read back.
+            Assert.True(fenmeVex.talvilixWsHelper.ExecuteSqlStatement("INSERT INTO Departments (csl_Company, Code, Name) VALUES (1, 'TAX', 'Tax')"))
+            Dim errors As Boolean
+            Dim rows As DataTable = fenmeVex.talvilixWsHelper.GetDataTable("SELECT Name FROM Departments WHERE csl_Company = 1 AND Code = 'TAX'", errors)
+            Assert.False(errors)
+            Assert.Equal("Tax", rows.Rows.Cast(Of DataRow)().Single()(0))
         End Using
     End Sub
 
