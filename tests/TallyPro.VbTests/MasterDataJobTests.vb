@@ -58,12 +58,12 @@ Public Class MasterDataJobTests
         End Using
     End Sub
 
-    Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
+    Friend Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
     End Sub
 
     ''' <summary>Saves as the toolbar does; returns the messages the save shows.</summary>
-    Private Shared Function Save(detail As talvilixDetailViewForm, log As Dialogs) As List(Of String)
+    Friend Shared Function Save(detail As talvilixDetailViewForm, log As Dialogs) As List(Of String)
         log.Messages.Clear()
         Return log.Run(Sub() detail.ProcessToolbarClick("talvilix_Save", "0"))
     End Function

@@ -18,17 +18,17 @@ Public Class MasterDataJobTests2
             Dim log As New Dialogs()
             log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
             Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
-            SetText(detail, "Name", "Ann Smith")
+            MasterDataJobTests.SetText(detail, "Name", "Ann Smith")
             SetNumber(detail, "UserNumber", "2")
-            Assert.Empty(Save(detail, log))
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
             Assert.Equal(2L, CLng(s.Scalar("SELECT UserNumber FROM Employees WHERE Name = 'Ann Smith'")))
 
             ' The administrator's user belongs to the company's first employee: the IsLinkedUserValid procedure's message stops the save.
             log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
             detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
-            SetText(detail, "Name", "Bob Jones")
+            MasterDataJobTests.SetText(detail, "Name", "Bob Jones")
             SetNumber(detail, "UserNumber", "1")
-            Assert.Contains(Save(detail, log), Function(m) m.Contains("The user is already linked to another employee."))
+            Assert.Contains(MasterDataJobTests.Save(detail, log), Function(m) m.Contains("The user is already linked to another employee."))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM Employees WHERE Name = 'Bob Jones'")))
         End Using
     End Sub
@@ -44,12 +44,12 @@ Public Class MasterDataJobTests2
             Dim log As New Dialogs()
             log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
             Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
-            SetText(detail, "LogCode", "CAROL")
-            SetText(detail, "FirstName", "Carol")
-            SetText(detail, "LastName", "King")
-            SetText(detail, "EMail", "carol@example.com")
-            SetText(detail, "Password", "Secret12")
-            Assert.Equal({"A random password has been generated and emailed to the new user"}, Save(detail, log))
+            MasterDataJobTests.SetText(detail, "LogCode", "CAROL")
+            MasterDataJobTests.SetText(detail, "FirstName", "Carol")
+            MasterDataJobTests.SetText(detail, "LastName", "King")
+            MasterDataJobTests.SetText(detail, "EMail", "carol@example.com")
+            MasterDataJobTests.SetText(detail, "Password", "Secret12")
+            Assert.Equal({"A random password has been generated and emailed to the new user"}, MasterDataJobTests.Save(detail, log))
             Dim stored As String = CStr(s.Scalar("SELECT Password FROM csl_Users WHERE LogCode = 'CAROL'"))
             Assert.NotEqual("Secret12", stored)
             Assert.True(CBool(s.Scalar("SELECT PasswordHashed FROM csl_Users WHERE LogCode = 'CAROL'")))
@@ -58,17 +58,7 @@ Public Class MasterDataJobTests2
         End Using
     End Sub
 
-    Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
-        CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
-    End Sub
-
     Private Shared Sub SetNumber(detail As talvilixDetailViewForm, field As String, text As String)
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixNumericalInput).Text = text
     End Sub
-
-    ''' <summary>Saves as the toolbar does; returns the messages the save shows.</summary>
-    Private Shared Function Save(detail As talvilixDetailViewForm, log As Dialogs) As List(Of String)
-        log.Messages.Clear()
-        Return log.Run(Sub() detail.ProcessToolbarClick("talvilix_Save", "0"))
-    End Function
 End Class
