@@ -324,10 +324,11 @@ namespace fenmeVex
         }
 
         /// <summary>
-        /// Creates a table with one column for each column of the data table (its type, text up to its MaxLength).
+        /// Creates a table, in place of any of that name, with one column for each column of the data table (its type, text up to its MaxLength).
         /// </summary>
         public void CreateSQLTable(string tableName, DataTable data)
         {
+            ExecuteSQLStatement("IF EXISTS (SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = N'" + tableName.Replace("'", "''") + "') DROP TABLE [" + tableName.Replace("]", "]]") + "]");
             System.Text.StringBuilder sql = new System.Text.StringBuilder("CREATE TABLE [" + tableName.Replace("]", "]]") + "] (");
             for (int i = 0; i < data.Columns.Count; i++)
             {

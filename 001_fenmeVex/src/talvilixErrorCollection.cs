@@ -84,7 +84,7 @@ namespace fenmeVex
 
         public static talvilixErrorCollection FromXml(string xml)
         {
-            return new talvilixErrorCollection(xml);
+            return string.IsNullOrEmpty(xml) ? null : new talvilixErrorCollection(xml);
         }
 
         public void Clear()

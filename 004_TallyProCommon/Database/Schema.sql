@@ -35,7 +35,8 @@ CREATE TABLE [dbo].[ApportionmentLinks] (
     [AcceptRoundingHit] bit,
     [MainCode] nvarchar(255),
     [Apportionment] nvarchar(255),
-    [ID] int
+    [ID] int,
+    [Value] int
 )
 GO
 CREATE TABLE [dbo].[Apportionments] (
@@ -367,6 +368,16 @@ CREATE TABLE [dbo].[csl_ReportViews] (
     [ID] int
 )
 GO
+CREATE TABLE [dbo].[csl_SavedReports] (
+    [ID] int IDENTITY(1, 1),
+    [csl_Company] smallint NOT NULL,
+    [csl_User] int,
+    [ReportID] nvarchar(255),
+    [ReportType] int,
+    [Name] nvarchar(255),
+    [Parameters] nvarchar(max)
+)
+GO
 CREATE TABLE [dbo].[DepartmentFilterMappings] (
     [csl_Company] smallint NOT NULL,
     [AppObject] nvarchar(255),
@@ -456,8 +467,8 @@ CREATE TABLE [dbo].[ExpenseTypes] (
 GO
 CREATE TABLE [dbo].[Favourites] (
     [csl_Company] smallint NOT NULL,
-    [MainCode] nvarchar(255),
-    [Employee] int
+    [Employee] int,
+    [MainCode] nvarchar(255)
 )
 GO
 CREATE TABLE [dbo].[FavouritesByAppObject] (
@@ -675,7 +686,7 @@ CREATE TABLE [dbo].[PurchaseLedger] (
 )
 GO
 CREATE TABLE [dbo].[QUARIZO_Employee_Audit] (
-    [csl_Company] smallint NOT NULL,
+    [csl_Company] smallint,
     [ID] int,
     [Number] int,
     [Rate] decimal(18, 2),
@@ -696,7 +707,8 @@ CREATE TABLE [dbo].[QUARIZO_Employee_Audit] (
     [EmploymentType] nvarchar(255),
     [ResourceType] nvarchar(255),
     [PayrollNumber] nvarchar(255),
-    [ChangeCause] nvarchar(255)
+    [ChangeCause] nvarchar(255),
+    [UserNumber] int
 )
 GO
 CREATE TABLE [dbo].[ResourcePlan] (
@@ -721,6 +733,7 @@ CREATE TABLE [dbo].[SalesLedger] (
     [Country] nvarchar(255),
     [Email] nvarchar(255),
     [Postcode] nvarchar(255),
+    [SmartAddress] nvarchar(max),
     [PreventNonChargeableTime] bit,
     [PreventChargeableTime] bit,
     [Telephone] nvarchar(255),
@@ -743,6 +756,12 @@ CREATE TABLE [dbo].[SalesLedger] (
     [CostCentre] nvarchar(255),
     [WorkType] nvarchar(255),
     PRIMARY KEY ([csl_Company], [Code])
+)
+GO
+CREATE TABLE [dbo].[SubCodeWorkTypeFilterMappings] (
+    [csl_Company] smallint NOT NULL,
+    [SubCode] nvarchar(255),
+    [WorkType] nvarchar(255)
 )
 GO
 CREATE TABLE [dbo].[Stages] (
@@ -932,7 +951,16 @@ CREATE TABLE [dbo].[TransactionsTemp] (
     [SubCode] nvarchar(255),
     [Hours] decimal(18, 2),
     [Employee] int,
-    [Category] nvarchar(255)
+    [Category] nvarchar(255),
+    [tVATAmount] decimal(18, 2),
+    [tVATCode] nvarchar(255),
+    [tItemPrice] decimal(18, 2),
+    [tCostPrice] decimal(18, 2),
+    [DocumentID] int,
+    [AddDocument] nvarchar(255),
+    [DeleteDocument] nvarchar(255),
+    [EntryID] int,
+    [ErrorInfo] nvarchar(max)
 )
 GO
 CREATE TABLE [dbo].[TransactionsTempArchive] (
@@ -1152,7 +1180,7 @@ SELECT NULL AS [Value],
 FROM [dbo].[Employees] b
 GO
 CREATE VIEW [dbo].[ApportionmentLinks_V] AS
-SELECT NULL AS [Value],
+SELECT b.[Value],
     b.[Apportionment],
     b.[csl_Company],
     b.[MainCode],
@@ -1205,6 +1233,16 @@ CREATE VIEW [dbo].[Departments_V] AS
 SELECT b.[csl_Company]
 FROM [dbo].[Departments] b
 GO
+CREATE VIEW [dbo].[DepartmentFilterMappings_S_V] AS
+SELECT m.[csl_Company], m.[Code] AS [ClientCode], d.[Code] AS [DepartmentCode], d.[Name] AS [DepartmentName],
+    CASE WHEN EXISTS (SELECT 1 FROM [dbo].[DepartmentFilterMappings] f WHERE f.[csl_Company] = m.[csl_Company] AND f.[AppObject] = N'S' AND f.[MainCode] = m.[Code] AND f.[DepartmentCode] = d.[Code]) THEN 1 ELSE 0 END AS [Enabled]
+FROM [dbo].[SalesLedger] m INNER JOIN [dbo].[Departments] d ON d.[csl_Company] = m.[csl_Company]
+GO
+CREATE VIEW [dbo].[DepartmentFilterMappings_C_V] AS
+SELECT m.[csl_Company], m.[Code] AS [JobCode], d.[Code] AS [DepartmentCode], d.[Name] AS [DepartmentName],
+    CASE WHEN EXISTS (SELECT 1 FROM [dbo].[DepartmentFilterMappings] f WHERE f.[csl_Company] = m.[csl_Company] AND f.[AppObject] = N'C' AND f.[MainCode] = m.[Code] AND f.[DepartmentCode] = d.[Code]) THEN 1 ELSE 0 END AS [Enabled]
+FROM [dbo].[CostLedger] m INNER JOIN [dbo].[Departments] d ON d.[csl_Company] = m.[csl_Company]
+GO
 CREATE VIEW [dbo].[Employees_V] AS
 SELECT b.[StdHours],
     b.[LastTimeSheet],
@@ -1228,7 +1266,7 @@ SELECT b.[StdHours],
     b.[Rate3],
     b.[Rate4],
     b.[Rate5],
-    NULL AS [HasStopwatchPostings],
+    CASE WHEN EXISTS (SELECT 1 FROM [Stopwatch] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Employee] = b.[Number]) THEN 1 ELSE 0 END AS [HasStopwatchPostings],
     b.[StopwatchDate],
     NULL AS [Email],
     b.[CostRate],
@@ -1250,10 +1288,10 @@ SELECT b.*, NULL AS [Department]
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[InvoicesAndDrafts_V] AS
-SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], 0 AS [Draft]
+SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], b.[InvoiceDate], 0 AS [Draft]
 FROM [dbo].[Invoices] b
 UNION ALL
-SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], 1 AS [Draft]
+SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], d.[InvoiceDate], 1 AS [Draft]
 FROM [dbo].[Invoices_Draft] d
 GO
 CREATE VIEW [dbo].[Invoices_V2] AS
@@ -1304,12 +1342,22 @@ SELECT b.[Title],
 FROM [dbo].[CostLedger] b
 GO
 CREATE VIEW [dbo].[QUARIZO_Employee_Audit_Feed_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[QUARIZO_Employee_Audit] b
+SELECT e.[csl_Company], e.[Number], ISNULL(e.[StdHours], 0) AS [ContractedHours], e.[PostingManager] AS [DSPManager], e.[Category] AS [ResourceType], e.[Category] AS [EmploymentType], e.[PayrollNumber], e.[JobLevelDepartmentCode] AS [COP], d.[Name] AS [COPName], NULL AS [JobFamily], NULL AS [JobRole], NULL AS [JobLevelId], NULL AS [JobLevel], NULL AS [JobTitle]
+FROM [dbo].[Employees] e LEFT JOIN [dbo].[Departments] d ON d.[csl_Company] = e.[csl_Company] AND d.[Code] = e.[JobLevelDepartmentCode]
 GO
 CREATE VIEW [dbo].[QUARIZO_Employee_Audit_RateFinder_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[QUARIZO_Employee_Audit] b
+SELECT r.[csl_Company], r.[Number], r.[Value], NULL AS [JobTitle], e.[JobLevelDepartmentCode] AS [DepartmentCode], NULL AS [DepartmentName], NULL AS [JobFamilyName], NULL AS [JobRoleName], NULL AS [JobLevelName], NULL AS [JobLevelId], NULL AS [EffectiveDate]
+FROM [dbo].[AdvancedEmployeeRates_V] r JOIN [dbo].[Employees] e ON e.[csl_Company] = r.[csl_Company] AND e.[Number] = r.[Number]
+GO
+-- The Welnetix HR import cache (TpApp.ImportWelnetixData replaces it with the sheet's columns) and its grid, DTV_WelnetixImport.
+CREATE TABLE [dbo].[zzImp_QUARIZO_Welnetix] ([PayrollNumber] int, [FirstName] nvarchar(200), [LastName] nvarchar(200), [ContractedHours] float, [Manager] int, [EmploymentType] nvarchar(200), [Job] nvarchar(200))
+GO
+CREATE VIEW [dbo].[QUARIZO_WelnetixImport_V] AS
+SELECT c.[csl_Company], w.[PayrollNumber], w.[FirstName], w.[LastName], w.[ContractedHours], w.[Manager], w.[EmploymentType], w.[Job],
+    CASE WHEN e.[Number] IS NULL OR ISNULL(e.[StdHours], 0) <> ISNULL(w.[ContractedHours], 0) OR ISNULL(e.[PostingManager], 0) <> ISNULL(w.[Manager], 0)
+        OR ISNULL(e.[Category], N'') <> ISNULL(w.[EmploymentType], N'') OR ISNULL(e.[JobLevelDepartmentCode], N'') <> ISNULL(w.[Job], N'') THEN 1 ELSE 0 END AS [ActionRequired]
+FROM [dbo].[zzImp_QUARIZO_Welnetix] w CROSS JOIN [dbo].[csl_Companies] c
+LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = c.[csl_Company] AND e.[PayrollNumber] = CAST(CAST(w.[PayrollNumber] AS int) AS nvarchar(255))
 GO
 CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExportData_EmployeeSummary_V] AS
 SELECT d.[ExportID], d.[csl_Company], d.[EntryID], e.[PayrollNumber], e.[FirstName], e.[EMail] AS [Email],
@@ -1323,7 +1371,8 @@ JOIN [dbo].[TransactionsLive] l ON l.[csl_Company] = d.[csl_Company] AND l.[Entr
 LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number] = l.[tEmployee]
 GO
 CREATE VIEW [dbo].[QUARIZO_ExpenseClaimExports_V] AS
-SELECT [ID], [ReportDate], [ReportVersion], [UserNumber]
+SELECT [ID], [ReportDate], [ReportVersion], [UserNumber],
+    (SELECT MIN(d.[csl_Company]) FROM [dbo].[QUARIZO_ExpenseClaimExportData] d WHERE d.[ExportID] = [ID]) AS [csl_Company]
 FROM [dbo].[QUARIZO_ExpenseClaimExports]
 GO
 CREATE VIEW [dbo].[QUARIZO_ValidateExpenseClaimExport_V] AS
@@ -1335,13 +1384,21 @@ LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = l.[csl_Company] AND e.[Number
 WHERE s.[StatusID] = 4
 GO
 CREATE VIEW [dbo].[SubCodeWorkTypeFilterMappings_LiveMapped_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[DepartmentFilterMappings] b
+SELECT b.[csl_Company], b.[SubCode], b.[WorkType]
+FROM [dbo].[SubCodeWorkTypeFilterMappings] b
+    INNER JOIN [dbo].[SalesLedger] s ON s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SubCode] AND ISNULL(s.[Status], 0) = 0
+    INNER JOIN [dbo].[WorkTypes] w ON w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[WorkType] AND ISNULL(w.[Status], 0) = 0
+GO
+CREATE VIEW [dbo].[SubCodeWorkTypeFilterMappings_V] AS
+SELECT s.[csl_Company], s.[Code] AS [SubCode], w.[Code] AS [WorkType], w.[Description] AS [WorkTypeDescription],
+    CASE WHEN EXISTS (SELECT 1 FROM [dbo].[SubCodeWorkTypeFilterMappings] f WHERE f.[csl_Company] = s.[csl_Company] AND f.[SubCode] = s.[Code] AND f.[WorkType] = w.[Code]) THEN 1 ELSE 0 END AS [Enabled]
+FROM [dbo].[SalesLedger] s INNER JOIN [dbo].[WorkTypes] w ON w.[csl_Company] = s.[csl_Company]
 GO
 CREATE VIEW [dbo].[TransLive_V] AS
 SELECT b.[tSource] AS [Source],
     b.[tMainCode] AS [MainCode],
     b.[tText2] AS [WorkType],
+    (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText2]) AS [WorkTypeDescription],
     b.[tSubCode] AS [SubCode],
     b.[tMemo] AS [Memo],
     b.[tValue5] AS [Hours],
@@ -1351,6 +1408,7 @@ SELECT b.[tSource] AS [Source],
     b.[tConsolidation] AS [Consolidated],
     b.[csl_Company],
     b.[tID] AS [ID],
+    b.[tID], b.[tSource], b.[tDate], b.[tYear], b.[tPeriod], b.[tBatch], b.[tBatch] AS [Batch], b.[tBool], b.[aID], b.[tReference], b.[tLedger], b.[tMainCode], b.[tSubCode], b.[tNomCode], b.[tMemo], b.[tUser], b.[tLevel1], b.[tLevel2], b.[tValue1], b.[tValue2], b.[tValue3], b.[tValue5], (ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue3], 0)) * CASE WHEN b.[tLedger] = 'P' THEN -1 ELSE 1 END AS [ValueBalance], b.[tValue1] * -1 AS [tValue1_Rev], b.[tValue2] * -1 AS [tValue2_Rev], CASE WHEN b.[tValue1] > 0 THEN b.[tValue1] ELSE 0 END AS [Nom_Debit], CASE WHEN b.[tValue1] < 0 THEN b.[tValue1] * -1 ELSE 0 END AS [Nom_Credit],
     b.[tLedger] AS [Ledger],
     b.[tValue2] AS [Cost],
     b.[tValue3] AS [WriteOff],
@@ -1359,20 +1417,41 @@ SELECT b.[tSource] AS [Source],
     (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobTitle],
     b.[tEmployee] AS [Employee],
     NULL AS [Description],
-    NULL AS [EmployeeCategory],
+    b.[tCategory] AS [EmployeeCategory],
     b.[tMainCode] AS [Code],
     b.[tDate] AS [Date],
     (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [Employees] e WHERE e.[csl_Company] = b.[csl_Company] AND e.[Number] = b.[tEmployee]) AS [EmployeeName],
+    b.[JournalID], b.[tYear] AS [PostYear], b.[tPeriod] AS [PostPeriod],
+    b.[EntryID], b.[ParentEntryID], b.[tValue1] AS [GrossAmount], b.[tVAT] AS [VAT],
+    (SELECT t.[StatusID] FROM [TransStatuses_V] t WHERE t.[csl_Company] = b.[csl_Company] AND t.[EntryID] = b.[EntryID]) AS [StatusID],
+    (SELECT MAX(j.[JournalID]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [IsSourceForJournal],
+    (SELECT MAX(j.[UserPosting]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [JournalInPlaceByUser],
     (SELECT j.[SalesCode] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobClientCode],
     NULL AS [ClientTitle]
 FROM [dbo].[TransactionsLive] b
 GO
+-- Live timesheet postings laid out by weekday (weeks from Monday), for past time (TsPast) and timesheets filled from past postings.
 CREATE VIEW [dbo].[TransLiveWeekly_V] AS
-SELECT b.[csl_Company]
-FROM [dbo].[TransactionsWeekly] b
+SELECT b.[csl_Company], b.[EntryID], b.[tEmployee] AS [Employee], b.[tDate] AS [Date], DATEADD(day, -(DATEDIFF(day, '1900-01-01', b.[tDate]) % 7), b.[tDate]) AS [WeekStart],
+    b.[tMainCode] AS [MainCode], (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobTitle], NULL AS [JobClientTitle],
+    b.[tSubCode] AS [SubCode], NULL AS [SubCodeDescription], b.[tText2] AS [WorkType], (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText2]) AS [WorkTypeDescription],
+    b.[tMemo] AS [Memo], b.[tValue5] AS [Hours], b.[JournalID],
+    (SELECT MAX(j.[JournalID]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [IsSourceForJournal],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 1 THEN b.[tValue5] END AS [Hours2], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 1 THEN b.[tValue5] END AS [Hours2_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 2 THEN b.[tValue5] END AS [Hours3], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 2 THEN b.[tValue5] END AS [Hours3_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 3 THEN b.[tValue5] END AS [Hours4], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 3 THEN b.[tValue5] END AS [Hours4_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 4 THEN b.[tValue5] END AS [Hours5], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 4 THEN b.[tValue5] END AS [Hours5_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 5 THEN b.[tValue5] END AS [Hours6], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 5 THEN b.[tValue5] END AS [Hours6_AsHoursAndMinutes_SubTotals],
+    CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 6 THEN b.[tValue5] END AS [Hours7], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 6 THEN b.[tValue5] END AS [Hours7_AsHoursAndMinutes_SubTotals]
+FROM [dbo].[TransactionsLive] b
+WHERE b.[tSource] = N'TS'
 GO
 CREATE VIEW [dbo].[TransSales_StandardDocument_V] AS
-SELECT b.[csl_Company]
+SELECT b.[csl_Company], b.[tLedger], b.[tMainCode], b.[tDate], b.[tSource], b.[tReference], b.[tMemo],
+    CONVERT(nvarchar, CAST(ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue2], 0) AS decimal(18, 2))) AS [ValueNet], CONVERT(nvarchar, CAST(ISNULL(b.[tValue2], 0) AS decimal(18, 2))) AS [ValueTax],
+    CONVERT(nvarchar, CAST(ISNULL(b.[tValue1], 0) AS decimal(18, 2))) AS [ValueGross], CONVERT(nvarchar, CAST(ISNULL(b.[tValue3], 0) AS decimal(18, 2))) AS [ValueReceipts],
+    CONVERT(nvarchar, CAST(ISNULL(b.[tValue3], 0) AS decimal(18, 2))) AS [ValueAllocated], CONVERT(nvarchar, CAST(ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue3], 0) AS decimal(18, 2))) AS [ValueBalance]
 FROM [dbo].[TransactionsLive] b
 GO
 CREATE VIEW [dbo].[TransStatuses_V] AS
@@ -1380,6 +1459,16 @@ SELECT l.[csl_Company], l.[EntryID], l.[StatusID], s.[Name] AS [Status]
 FROM [dbo].[TransactionsStatusChangeLog] l
 LEFT JOIN [dbo].[TransactionsStatuses] s ON s.[csl_Company] = l.[csl_Company] AND s.[ID] = l.[StatusID]
 WHERE l.[ID] = (SELECT MAX(x.[ID]) FROM [dbo].[TransactionsStatusChangeLog] x WHERE x.[csl_Company] = l.[csl_Company] AND x.[EntryID] = l.[EntryID])
+GO
+CREATE VIEW [dbo].[TransJournal_V] AS
+SELECT b.[ID], b.[tDate], b.[MainCode], b.[WorkType], b.[SubCode], b.[Memo], b.[tValue], b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Hours], b.[Category], b.[tCostPrice],
+    b.[JournalID], b.[IsBase], b.[Charge], b.[tBand], b.[Period], p.[Period] AS [PeriodNumber], p.[PYear], ISNULL(p.[Locked], 0) AS [PeriodIsLocked],
+    0 AS [ApportionmentC], 0 AS [ApportionmentS], b.[csl_Company], b.[EmployeeOrUser], b.[UserPosting], b.[Source],
+    (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [Employees] e WHERE e.[csl_Company] = b.[csl_Company] AND e.[Number] = b.[EmployeeOrUser]) AS [EmployeeName],
+    CASE WHEN b.[tDate] IS NULL THEN 0 ELSE 1 END AS [HasDate],
+    CASE WHEN ISNULL(b.[MainCode], '') = '' THEN 0 ELSE 1 END AS [HasJob],
+    CASE WHEN ISNULL(b.[tValue], 0) = 0 AND ISNULL(b.[Hours], 0) = 0 THEN 0 ELSE 1 END AS [HasValue]
+FROM [dbo].[TransactionsJournal] b LEFT JOIN [dbo].[Periods] p ON p.[csl_Company] = b.[csl_Company] AND p.[ID] = b.[Period]
 GO
 CREATE VIEW [dbo].[TransTemp_V] AS
 SELECT b.[ID],
@@ -1392,6 +1481,7 @@ SELECT b.[ID],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentC],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentS],
     b.[Hours],
+    b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Category], b.[tCostPrice], b.[DocumentID], b.[EntryID],
     b.[csl_Company],
     b.[EmployeeOrUser],
     b.[Source],
@@ -1482,6 +1572,13 @@ CREATE VIEW [dbo].[zzzPR_0_TimeL] AS
 SELECT t.[csl_Company] AS [_csl_Company], e.[FirstName] + N' ' + e.[LastName] AS [Employee], t.[tMainCode] AS [Code], t.[tDate] AS [Date], t.[tValue5] AS [Hours]
 FROM [dbo].[TransactionsLive] t LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = t.[csl_Company] AND e.[Number] = t.[tEmployee]
 WHERE t.[tSource] = N'TS'
+GO
+CREATE VIEW [dbo].[zzzPG_0_TimeL] AS
+SELECT * FROM [dbo].[zzzPR_0_TimeL]
+GO
+-- Report parameter lookups (Parameters.SetDropDown): company, value, shown text.
+CREATE VIEW [dbo].[prvClients] AS
+SELECT [csl_Company], [Code], [Title] AS [Name] FROM [dbo].[SalesLedger]
 GO
 
 -- Procedures and functions: plainest working form of what the code calls.
@@ -1622,8 +1719,8 @@ BEGIN
         RETURN
     DECLARE @NewEntryID int
     SET @NewEntryID = dbo.NextTransactionEntryID()
-    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID])
-    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Gross2, [tValue5], [tText2], @VAT2, [tCostPrice], [tCategory], @NewEntryID, @EntryID
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Gross2, [tValue5], [tText2], @VAT2, [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
     FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
     UPDATE [dbo].[TransactionsLive] SET [tValue1] = @Gross1, [tVAT] = @VAT1 WHERE [csl_Company] = @Company AND [EntryID] = @EntryID
     INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
@@ -1636,8 +1733,8 @@ GO
 CREATE PROCEDURE [dbo].[CopyExpenseEntry] @Company int, @User int, @EntryID int, @Sign int, @NewEntryID int OUTPUT AS
 BEGIN
     SET @NewEntryID = dbo.NextTransactionEntryID()
-    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue2], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID])
-    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Sign * [tValue1], @Sign * [tValue2], @Sign * [tValue5], [tText2], @Sign * [tVAT], @Sign * [tCostPrice], [tCategory], @NewEntryID, @EntryID
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue2], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Sign * [tValue1], @Sign * [tValue2], @Sign * [tValue5], [tText2], @Sign * [tVAT], @Sign * [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
     FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
     INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
 END

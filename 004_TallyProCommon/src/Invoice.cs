@@ -69,7 +69,7 @@ namespace TallyProCommon
 
         #region GetData
         
-        private string MainCode { get; set; }
+        public string MainCode { get; set; }
         
         public bool GetData()
         {

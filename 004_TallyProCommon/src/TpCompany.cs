@@ -1583,7 +1583,7 @@ public class TpCompany : cslBoBase
     {
         var error = false;
         var trans = new cslDataTransaction(dc);
-        var passwordEncoded = "";
+        var passwordEncoded = password;
 
         var company = new cslCompany(dc.CompanyNumber);
         company.GetData(dc);

@@ -1639,6 +1639,12 @@ Thank you.")
                         TpWinApp.SelectStandardLetter("S", DataGrid.GetMultiSelectedKey(), strClientTitle)
                     Case "StandardStatement"
                         TpWinApp.SelectStandardStatement("M", DataGrid.GetMultiSelectedKey(), strClientTitle)
+                    Case "AddWorkflow"
+                        Dim frmAddWorkflow As New WinForms.AddWorkflow
+                        frmAddWorkflow.lblAppObject.Text = "S"
+                        frmAddWorkflow.lblObjectKey.Text = strCode
+                        frmAddWorkflow.ShowDialog()
+                        frmAddWorkflow.Dispose()
 
                     Case "AddMyClients"
 
@@ -1974,6 +1980,11 @@ Thank you.")
                         ElseIf objErrorCollection.Count > 0 Then
                             ShowError(objErrorCollection)
                         End If
+                    Case "UpdateWorkflow"
+                        Dim frmUpdateWorkflow As New WinForms.UpdateWorkflow
+                        frmUpdateWorkflow.lblActualKey.Text = DataGrid.GetSelectedKey()
+                        If frmUpdateWorkflow.ShowDialog() = DialogResult.OK Then DataGrid.GetData()
+                        frmUpdateWorkflow.Dispose()
 
                 End Select
 

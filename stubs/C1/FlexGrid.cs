@@ -59,7 +59,7 @@ namespace C1.Win.C1FlexGrid
     {
         private readonly Dictionary<string, CellStyle> _styles = new Dictionary<string, CellStyle>();
         public CellStyle Normal { get; } = new CellStyle("Normal");
-        public CellStyle Add(string name) { var s = new CellStyle(name); _styles[name] = s; return s; }
+        public CellStyle Add(string name) { var s = new CellStyle(name) { Font = Normal.Font ?? System.Windows.Forms.Control.DefaultFont }; _styles[name] = s; return s; }
         public CellStyle this[string name] => name == "Normal" ? Normal : _styles.TryGetValue(name, out var s) ? s : null;
     }
 
@@ -366,7 +366,7 @@ namespace C1.Win.C1FlexGrid
                         else cell.Value = Convert.ToString(v);
                         if (RowList[r].Styles.TryGetValue(c, out var st) && st.Font != null) cell.Style.Font.Bold = st.Font.Bold;
                     }
-                wb.SaveAs(fileName);
+                using (var file = System.IO.File.Create(fileName)) wb.SaveAs(file); // an .xls name gets the workbook too
             }
         }
 

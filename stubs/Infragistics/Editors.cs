@@ -226,7 +226,7 @@ namespace Infragistics.Win.UltraWinEditors
             if (dataSource == null) return;
             IList list = ListBindingHelper.GetList(dataSource, dataMember) as IList;
             if (list == null) return;
-            var props = ListBindingHelper.GetListItemProperties(dataSource, dataMember, null);
+            var props = ListBindingHelper.GetListItemProperties(list);
             var vp = valueMember != "" ? props.Find(valueMember, true) : null;
             var dp = displayMember != "" ? props.Find(displayMember, true) : null;
             var range = new List<ValueListItem>();

@@ -548,7 +548,8 @@ namespace Infragistics.Win.UltraWinGrid
                 {
                     var dr = Row.DataRow;
                     if (dr.RowState == DataRowState.Deleted || dr.RowState == DataRowState.Detached && dr.Table == null) return null;
-                    return dr.RowState == DataRowState.Deleted ? dr[Column.DataColumn, DataRowVersion.Original] : dr[Column.DataColumn];
+                    var v = dr.RowState == DataRowState.Deleted ? dr[Column.DataColumn, DataRowVersion.Original] : dr[Column.DataColumn];
+                    return v is DBNull && dr.Table.ExtendedProperties.ContainsKey("ItemList") ? null : v; // a list's item holds Nothing, not DBNull
                 }
                 return UnboundValue;
             }

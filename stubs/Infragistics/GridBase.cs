@@ -90,9 +90,10 @@ namespace Infragistics.Win.UltraWinGrid
             // Any other list: a table copied from its items' properties.
             var list = ListBindingHelper.GetList(source, member) as IEnumerable;
             if (list == null) return null;
-            var props = ListBindingHelper.GetListItemProperties(source, member, null);
+            var props = ListBindingHelper.GetListItemProperties(list);
             var dt = new DataTable("List");
-            foreach (PropertyDescriptor p in props) dt.Columns.Add(p.Name, Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType);
+            dt.ExtendedProperties["ItemList"] = true;
+            foreach (PropertyDescriptor p in props) dt.Columns.Add(p.Name, (Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType) is Type t && !t.IsEnum ? t : typeof(object)); // an enum value stays itself
             foreach (var item in list) dt.Rows.Add(props.Cast<PropertyDescriptor>().Select(p => p.GetValue(item) ?? DBNull.Value).ToArray());
             dt.AcceptChanges();
             return dt;
@@ -520,7 +521,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal override void SelectRow(UltraGridRow r, bool selected) { var g = GridRowOf(r); if (g != null) g.Selected = selected; }
         internal override List<UltraGridRow> SelectedRowList() => dgv.SelectedRows.Cast<DataGridViewRow>().OrderBy(g => g.Index).Select(g => RowAt(g.Index)).Where(r => r != null).ToList();
         internal override void ClearSelection() => dgv.ClearSelection();
-        internal override void AutoSizeColumn(UltraGridColumn c) { var dc = dgv.Columns[c.Key]; if (dc != null) { dc.Width = dc.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true); c.Width = dc.Width; } }
+        internal override void AutoSizeColumn(UltraGridColumn c) { if (layoutPending || dgv.Columns[c.Key] == null) SyncColumns(); var dc = dgv.Columns[c.Key]; if (dc != null) { dc.Width = dc.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true); c.Width = dc.Width; } }
 
         internal override void ScrollRows(RowScrollAction action)
         {

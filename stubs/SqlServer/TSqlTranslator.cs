@@ -102,6 +102,7 @@ namespace SqlServer
                 string w = k.Text.ToUpperInvariant();
                 bool call = next != null && next.Kind == TokenKind.Open && (prev == null || prev.Kind != TokenKind.Dot);
                 if (w == "TRUNCATE" && next != null && next.Is("TABLE")) { Sep(sb).Append("DELETE FROM"); i++; continue; }
+                if (w == "INSERT" && next != null && !next.Is("INTO")) { Sep(sb).Append("INSERT INTO"); continue; } // INTO is optional in T-SQL
                 if (w == "INFORMATION_SCHEMA" && next != null && next.Kind == TokenKind.Dot && i + 2 < t.Count)
                 {
                     Sep(sb).Append("INFORMATION_SCHEMA_").Append(t[i + 2].Name.ToUpperInvariant());

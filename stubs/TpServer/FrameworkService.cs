@@ -254,13 +254,13 @@ namespace TpServer
         {
             string folder = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(ServerDatabase.FilePath), "Exports");
             System.IO.Directory.CreateDirectory(folder);
-            new talvilixDataExport(Dc).Start_Server(exportTitle, exportId, tableNames, folder, password, userEmailAddress, smtpServer);
+            new talvilixDataExport(Dc).Start_Server(exportTitle, exportId, tableNames, folder + System.IO.Path.DirectorySeparatorChar, password, userEmailAddress, SmtpServer(smtpServer));
             return true;
         }
 
         public fenmeVex.talvilixServer.talvilixDataExportDefinition[] GetDataExportDefinitions()
         {
-            return new talvilixDataExport(Dc).GetDataExportDefinitions()
+            return new talvilixDataExport(Dc).GetDataExportDefinitions()?
                 .Select(d => new fenmeVex.talvilixServer.talvilixDataExportDefinition { Id = d.Id, Name = d.Name, View = d.View, AccessLevel = d.AccessLevel }).ToArray();
         }
 

@@ -2,8 +2,8 @@
 // rebuilds the business object the client sent (its ToXml) or builds it as its own code does, hands it a talvilixData
 // for the session's company and user, and runs its server path with CalledFrom set to the origin that object's switch
 // sends to the SQL on dc. Not served (no server path in the project's code, the SOAP fault names them):
-// ApportionmentValidateChargeableTimeFlags, GetApportionmentTimeAllocation, ChangeSubCodeWorkTypeFilterMapping(_BySubCode)
-// (see TallyProService.Apportionment.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2).
+// ChangeSubCodeWorkTypeFilterMapping_BySubCode (the apportionment operations are in TallyProService.Apportionment.cs,
+// the sub-code mappings in .Master2.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2).
 using System;
 using System.Collections.Generic;
 using System.Data;

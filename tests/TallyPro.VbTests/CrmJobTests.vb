@@ -15,20 +15,10 @@ Public Class CrmJobTests
             s.Main.Show()
             Application.DoEvents()
 
-            ' Clients grid, toolbar "Actions": this action and a follow-up for tomorrow (no e-mail: see the report).
+            ' Clients grid, toolbar "Actions": this action and a follow-up for tomorrow, with no reminder e-mail.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
             Dim log As New Dialogs()
-            log.Answer(Of TallyProWin.WinForms.Action)(
-                Sub(f)
-                    Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called about year end"
-                    Ctl(Of talvilixDropDownList)(f, "ddlActionType1").SelectedIndex = 0
-                    Ctl(Of talvilixCheckBox)(f, "chkNextAction").Checked = True
-                    Ctl(Of talvilixTextBox)(f, "txtAction2").Text = "Chase the accounts"
-                    Ctl(Of talvilixDropDownList)(f, "ddlActionType2").SelectedIndex = 0
-                    Ctl(Of talvilixDatePicker)(f, "dtpDateTime2").Value = Now.AddDays(1)
-                    Ctl(Of talvilixCheckBox)(f, "chkSendEmail").Checked = False
-                    Ctl(Of Button)(f, "btnAccept").PerformClick()
-                End Sub)
+            log.Answer(Of TallyProWin.WinForms.Action)(Sub(f) FillAction(f, False))
             log.Run(Sub() grid.ProcessToolbarClick("Actions", ""))
             Assert.Empty(log.Messages)
             Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM Actions WHERE AppObject = 'S' AND ObjectCode = 'ACME'")))
@@ -72,6 +62,18 @@ Public Class CrmJobTests
     Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
         Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
         g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
+    End Sub
+
+    ''' <summary>Fills the Action dialog: this action, a follow-up for tomorrow, with or without its reminder e-mail; accepts.</summary>
+    Friend Shared Sub FillAction(f As TallyProWin.WinForms.Action, sendEmail As Boolean)
+        Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called about year end"
+        Ctl(Of talvilixDropDownList)(f, "ddlActionType1").SelectedIndex = 0
+        Ctl(Of talvilixCheckBox)(f, "chkNextAction").Checked = True
+        Ctl(Of talvilixTextBox)(f, "txtAction2").Text = "Chase the accounts"
+        Ctl(Of talvilixDropDownList)(f, "ddlActionType2").SelectedIndex = 0
+        Ctl(Of talvilixDatePicker)(f, "dtpDateTime2").Value = Now.AddDays(1)
+        Ctl(Of talvilixCheckBox)(f, "chkSendEmail").Checked = sendEmail
+        Ctl(Of Button)(f, "btnAccept").PerformClick()
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T

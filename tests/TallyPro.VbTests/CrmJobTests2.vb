@@ -28,7 +28,7 @@ Public Class CrmJobTests2
             ' The client's detail view, its Documents tab, toolbar "AddDocument": built from the template, titled.
             Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
             clients.ProcessToolbarClick("talvilix_ViewDetails", "")
-            Dim docs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single()
+            Dim docs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
             Dim log As New Dialogs()
             log.Answer(Of TallyProWin.WinForms.NewDocument)(
                 Sub(f)
@@ -65,17 +65,7 @@ Public Class CrmJobTests2
             ' Clients grid, toolbar "Actions": a follow-up for tomorrow with its reminder e-mail.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
             Dim log As New Dialogs()
-            log.Answer(Of TallyProWin.WinForms.Action)(
-                Sub(f)
-                    Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called about year end"
-                    Ctl(Of talvilixDropDownList)(f, "ddlActionType1").SelectedIndex = 0
-                    Ctl(Of talvilixCheckBox)(f, "chkNextAction").Checked = True
-                    Ctl(Of talvilixTextBox)(f, "txtAction2").Text = "Chase the accounts"
-                    Ctl(Of talvilixDropDownList)(f, "ddlActionType2").SelectedIndex = 0
-                    Ctl(Of talvilixDatePicker)(f, "dtpDateTime2").Value = Now.AddDays(1)
-                    Ctl(Of talvilixCheckBox)(f, "chkSendEmail").Checked = True
-                    Ctl(Of Button)(f, "btnAccept").PerformClick()
-                End Sub)
+            log.Answer(Of TallyProWin.WinForms.Action)(Sub(f) CrmJobTests.FillAction(f, True))
             log.Run(Sub() grid.ProcessToolbarClick("Actions", ""))
             Assert.Empty(log.Messages)
             Dim mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(folder).Except(before).Single())
@@ -106,7 +96,7 @@ Public Class CrmJobTests2
             Dim log As New Dialogs()
             log.Reply(DialogResult.Yes)
             log.Run(Sub() Ctl(Of Button)(f, "btnProceed").PerformClick())
-            Assert.Equal(2, log.Messages.Count)
+            Assert.Equal({"Merge client [ACME2 - Acme Limited] into [ACME - Acme Ltd]? [ACME2 - Acme Limited] will be removed.", "The change has been made."}, log.Messages)
             Assert.Equal("ACME", s.Scalar("SELECT SalesCode FROM ClientContacts WHERE Number = 1"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME2'")))
             Assert.Equal(150D, CDec(s.Scalar("SELECT Balance FROM SalesLedger WHERE Code = 'ACME'")))
@@ -114,7 +104,7 @@ Public Class CrmJobTests2
     End Sub
 
     ''' <summary>Clicks a navigation link as MainWindowTests.OpenFromNavigation does, for links that open no grid.</summary>
-    Private Shared Sub ClickLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String)
+    Friend Shared Sub ClickLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String)
         Dim nav = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
         Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
         Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)

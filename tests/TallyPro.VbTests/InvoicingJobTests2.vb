@@ -30,6 +30,7 @@ Public Class InvoicingJobTests2
 
             ' Invoices grid, toolbar "Preview": the invoice's own standard document is chosen and merged.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            InvoicingJobTests3.ShowAll(grid)
             CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
             Dim log As New Dialogs()
             log.Answer(Of TallyProWin.WinForms.SelectDocument)(Sub(f) Ctl(Of Button)(f, "btnAccept").PerformClick())
@@ -49,6 +50,7 @@ Public Class InvoicingJobTests2
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            InvoicingJobTests3.ShowAll(grid)
 
             ' The wizard, as InvoicingJobTests walks it, ends with "Draft" instead of "Final".
             Dim failure As Exception = Nothing

@@ -10,12 +10,10 @@ Imports Xunit
 ''' main window with no error box, message box or exception, and close again.
 ''' </summary>
 Public Class NavigationTests
-    ''' <summary>Links that cannot open from the navigation alone, with the reason.</summary>
-    Private Shared ReadOnly Exceptions As New Dictionary(Of String, String) From {
-        {"TsWeekly_Review", "the code's own box 'There are currently no postings to be submitted' until the weekly timesheet holds postings"},
-        {"Adhoc_JR", "the code's own box: journals are edited only after a transaction is negated from Past Postings"},
-        {"TsPast", "its posting layout reads a child band of postings under a weekly parent band the seed does not yet define"},
-        {"CFC_ReportViewer", "SetDropDowns selects the first of the csl_Reports rows of type P, which need seeded reports"}
+    ''' <summary>Links whose screen the code itself refuses on a fresh database, with its box.</summary>
+    Private Shared ReadOnly Refusals As New Dictionary(Of String, String) From {
+        {"TsWeekly_Review", "There are currently no postings to be submitted"},
+        {"Adhoc_JR", "You do not have any unsubmitted journal data. In order to edit and submit journal data you must first right click and negate a transaction from Past Postings."}
     }
 
     <Fact>
@@ -47,7 +45,7 @@ Public Class NavigationTests
                     Dim links As UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
                     For Each node As UltraTreeNode In links.Nodes.Cast(Of UltraTreeNode)().ToList()
                         Dim name As String = grp.Text & " / " & node.Text
-                        If Exceptions.ContainsKey(New fenmeVex.talvilixLink(CStr(node.Tag)).Target) Then Continue For
+                        Dim target As String = New fenmeVex.talvilixLink(CStr(node.Tag)).Target
                         count += 1
                         d.Messages.Clear()
                         threadErrors.Clear()
@@ -67,6 +65,8 @@ Public Class NavigationTests
                         Dim opened As Form() = s.Main.MdiChildren.Except(before).ToArray()
                         If thrown IsNot Nothing Then
                             failures.Add(name & ": " & thrown.ToString())
+                        ElseIf Refusals.ContainsKey(target) Then
+                            If Not (d.Messages.Count = 1 AndAlso d.Messages(0) = Refusals(target) AndAlso opened.Length = 0) Then failures.Add(name & ": expected its box, saw: " & String.Join(" | ", d.Messages))
                         ElseIf d.Messages.Count > 0 Then
                             failures.Add(name & ": box: " & String.Join(" | ", d.Messages))
                         ElseIf threadErrors.Count > 0 Then

@@ -135,15 +135,15 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
-    ''' <summary>The report viewer from the Reports group: a stored report definition listed, its parameter asked for, its rows loaded into the preview.</summary>
+    ''' <summary>The report viewer from the Reports group: the seeded report listed, its date and client lookup asked for, its rows loaded into the preview.</summary>
     <Fact>
     Public Sub ReportViewerRunsAStoredReportWithItsParameter()
         Using s As New TpWinSession()
             s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status) VALUES (1, 5, 'Ann', 'Lee', 0), (1, 6, 'Bob', 'Ray', 0)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'J1', '2026-03-02 00:00:00', 7.5), (1, 2, 'TS', 6, 'J2', '2026-03-03 00:00:00', 4), (1, 3, 'TS', 5, 'J2', '2026-03-04 00:00:00', 2)")
-            Dim definition = "<Reports><Report><Name>Hours since</Name><DataSource><RecordSource>PARAMETERS [From Date] DateTime; SELECT e.FirstName AS Name, t.tValue5 AS Hours FROM TransactionsLive t JOIN Employees e ON e.csl_Company = t.csl_Company AND e.Number = t.tEmployee WHERE t.tSource = 'TS' AND t.tDate >= [From Date] ORDER BY t.tDate</RecordSource></DataSource>" &
-                "<Fields><Field><Name>Param1</Name><Section>PageHeader</Section><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>fName</Name><Section>Detail</Section><Text>Name</Text><Calculated>true</Calculated><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field></Fields></Report></Reports>"
-            s.Execute("INSERT INTO csl_Reports (csl_Company, ReportKey, ReportName, ReportType, ReportAccesslevel, ReportXML) VALUES (0, 1, 'Time', 'P', 0, '" & definition.Replace("'", "''") & "')")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Acme', 0), (1, 'C2', 'Beta', 0)")
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, 'J1', 'Audit', 'C1', 0), (1, 'J2', 'Tax', 'C1', 0), (1, 'J3', 'Books', 'C2', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 4, 'TS', 6, 'J3', '2026-03-05 00:00:00', 3)")
             s.Main.Show()
             Application.DoEvents()
             Dim f As Form = Nothing
@@ -152,7 +152,7 @@ Public Class ReportsJobTests
             Dim messages = New Dialogs().Run(Sub() CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", ""))
             Assert.Empty(messages)
             Dim reportsList = Member(f, "ulvReports")
-            Assert.Equal({"Hours since"}, CType(reportsList.Items, IEnumerable).Cast(Of Object)().Select(Function(i) CStr(i.Key)).ToArray())
+            Assert.Equal({"Time by client"}, CType(reportsList.Items, IEnumerable).Cast(Of Object)().Select(Function(i) CStr(i.Key)).ToArray())
             CType(reportsList.Controls(0), ListView).Items(0).Selected = True
             reportsList.Items(0).Activate()
             reportsList.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reportsList, {EventArgs.Empty})
@@ -161,14 +161,18 @@ Public Class ReportsJobTests
                 Sub()
                     Dim picker As Object = CType(Member(p, "GroupBox2"), Control).Controls.Cast(Of Control)().Single(Function(c) CStr(c.Tag) = "From Date")
                     picker.Value = New Date(2026, 3, 3)
+                    ' The client lookup: its value reaches the query, its text the page header.
+                    Dim client As Object = CType(Member(p, "GroupBox2"), Control).Controls.Cast(Of Control)().Single(Function(c) CStr(c.Tag) = "Client:prvClients|Name")
+                    client.Value = "C1"
                     Member(p, "btnAccept").PerformClick()
                 End Sub)).Run(Sub() Member(f, "btnOk").PerformClick())
             Assert.Null(_Failure)
             Assert.Empty(messages)
             Dim report = Member(f, "C1Report1")
-            Assert.Equal("03 Mar 2026", report.Fields("Param1").Text)
+            Assert.Equal("03 Mar 2026", report.Fields("Param2").Text)
+            Assert.Equal("Acme", report.Fields("Param3").Text)
             Dim rows As DataTable = report.DataSource.Recordset
-            Assert.Equal({"Bob:4", "Ann:2"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & ":" & CDec(r("Hours")).ToString("0.##")).ToArray())
+            Assert.Equal({"Bob Ray:J2:4", "Ann Lee:J2:2"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("Employee") & ":" & r("Job") & ":" & CDec(r("Hours")).ToString("0.##")).ToArray())
             Assert.Same(report, Member(f, "ppvReport").Document)
         End Using
     End Sub

@@ -18,7 +18,7 @@ Public Class TimeJobTests
     Public Sub WeeklyTimesheetPopulateReviewRejectAndSubmit()
         Using s As New TpWinSession()
             ' The administrator's own employee (made by the company's configuration): last timesheet week ended 7 Jan 2024.
-            s.Execute("UPDATE Employees SET Status = 0, LastTimeSheet = '2024-01-07', Rate1 = 100, CostRate = 40 WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07', Rate1 = 100, CostRate = 40 WHERE csl_Company = 1 AND Number = 1")
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
             s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ADV', 'Advice', 1, 0, 1)")
             s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, 'C001', 1)")

@@ -312,17 +312,17 @@ namespace fenmeVex.talvilixServer
 
         public void StartDataExportAsync(string exportTitle, string exportId, int[] tableNames, string password, string userEmailAddress, string smtpServer)
         {
-            this.InvokeAsync("StartDataExport", new object[] {exportTitle, exportId, tableNames, password, userEmailAddress, smtpServer}, null, null);
+            this.InvokeAsync("StartDataExport", new object[] {exportTitle, exportId, tableNames, password, userEmailAddress, smtpServer}, _ => { }, null);
         }
 
         public void KeepAliveAsync()
         {
-            this.InvokeAsync("KeepAlive", new object[0], null, null);
+            this.InvokeAsync("KeepAlive", new object[0], _ => { }, null);
         }
 
         public void HashAllPasswordsAsync()
         {
-            this.InvokeAsync("HashAllPasswords", new object[0], null, null);
+            this.InvokeAsync("HashAllPasswords", new object[0], _ => { }, null);
         }
     }
 }

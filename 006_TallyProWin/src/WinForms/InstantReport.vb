@@ -111,11 +111,11 @@ Public Class InstantReport
         oJob.GetData()
 
         Dim dtC As DataTable = TpApp.GetDataTable("SELECT Code, Description FROM Categories WHERE " _
-                & "talvilix_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
+                & "csl_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
                 & "AND AppObject = 'T' " _
                 & "ORDER BY Code", bIsError)
         Dim dtS As DataTable = TpApp.GetDataTable("SELECT Code, Description FROM CostDefaults WHERE " _
-                & "talvilix_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
+                & "csl_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
                 & "ORDER BY Code", bIsError)
 
         If Not bIsError Then
@@ -138,7 +138,7 @@ Public Class InstantReport
                 Next
 
                 sSQL &= " FROM (SELECT Code, [Description] FROM [dbo].[CostDefaults] " & _
-                        "WHERE talvilix_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & ") CD "
+                        "WHERE csl_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & ") CD "
 
                 ' Each category gets one grouped subquery, aliased by its quoted code. The LEFT
                 ' OUTER JOIN keeps every cost type row even when nothing was charged to it.
@@ -147,7 +147,7 @@ Public Class InstantReport
                         & "SELECT t.SubCode" _
                         & ", SUM(t.Charge) AS " & QuoteName(drC.Item("Description").ToString) & " " _
                         & "FROM TransLive_V t " _
-                        & "WHERE talvilix_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
+                        & "WHERE csl_Company = " & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & " " _
                         & "AND t.EmployeeCategory = '" & Replace(drC.Item("Code").ToString, "'", "''") & "' " _
                         & "AND t.MainCode = '" & Replace(oJob.Code, "'", "''") & "' " _
                         & "GROUP BY t.SubCode) " & QuoteName(drC.Item("Code").ToString) & " " _

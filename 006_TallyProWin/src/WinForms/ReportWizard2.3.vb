@@ -253,10 +253,10 @@ Partial Public Class ReportWizard2
 
         'FORMAT TAB
         With ddlFormat
-            ' Source "R" offers only Grid, and other sources offer chart and image formats. Index
-            ' 0 selects Grid or Chart.
+            ' Source "R" offers the grid, a printed report, PDF and XPS, and other sources offer
+            ' chart and image formats. Index 0 selects Grid or Chart.
             If _ro.Source = "R" Then
-                .Items.Add("Grid")
+                .Items.Add("Grid") : .Items.Add("Report") : .Items.Add("PDF") : .Items.Add("XPS")
             Else
                 .Items.Add("Chart")
                 .Items.Add("PNG")

@@ -217,7 +217,7 @@ Public Class WelnetixResolver
 
                     ' Reads back the employee's Number by payroll number after the new-employee
                     ' fix. The creation audit entry is keyed on this value.
-                    Dim newEmpId As Integer = fenmeVex.talvilixWsHelper.GetScalarValue(String.Format("SELECT TOP 1 [Number] FROM [Employees] WHERE [talvilix_Company] = 788 AND [PayrollNumber] = {0}", Tools.DataIO.TalvilixData.MakeStr(payroll)), DBfail)
+                    Dim newEmpId As Integer = fenmeVex.talvilixWsHelper.GetScalarValue(String.Format("SELECT TOP 1 [Number] FROM [Employees] WHERE [csl_Company] = 788 AND [PayrollNumber] = {0}", Tools.DataIO.TalvilixData.MakeStr(payroll)), DBfail)
 
                     If DBfail Then
                         dr.Cells("WelnetixUpdateResult").Value = "Error verifying new employee record"

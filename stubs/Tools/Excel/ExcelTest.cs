@@ -22,7 +22,7 @@ namespace Tools.Excel
                 while (reader.Read())
                 {
                     var values = new object[reader.FieldCount];
-                    reader.GetValues(values);
+                    for (int i = 0; i < values.Length; i++) values[i] = reader.GetValue(i);
                     if (names == null)
                     {
                         names = new string[values.Length];

@@ -79,6 +79,7 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 message.To.Add(new MailAddress(emailAddress));
             }
             message.Subject = "Expense Claims";
+            message.Body = string.Empty; // Mono's pickup-folder writer needs a body beside the attachments
             message.IsBodyHtml = true;
             message.From = new MailAddress(String.Concat(ConfigurationManager.AppSettings["EmailFromDisplayName"], "<", ConfigurationManager.AppSettings["EmailFromAddress"], ">"));
 
