@@ -736,6 +736,7 @@ CREATE TABLE [dbo].[SalesLedger] (
     [SmartAddress] nvarchar(max),
     [PreventNonChargeableTime] bit,
     [PreventChargeableTime] bit,
+    [Apportionment] bit,
     [Telephone] nvarchar(255),
     [Fax] nvarchar(255),
     [Reference] nvarchar(255),
@@ -1394,6 +1395,11 @@ SELECT s.[csl_Company], s.[Code] AS [SubCode], w.[Code] AS [WorkType], w.[Descri
     CASE WHEN EXISTS (SELECT 1 FROM [dbo].[SubCodeWorkTypeFilterMappings] f WHERE f.[csl_Company] = s.[csl_Company] AND f.[SubCode] = s.[Code] AND f.[WorkType] = w.[Code]) THEN 1 ELSE 0 END AS [Enabled]
 FROM [dbo].[SalesLedger] s INNER JOIN [dbo].[WorkTypes] w ON w.[csl_Company] = s.[csl_Company]
 GO
+CREATE VIEW [dbo].[PurchaseLedger_V] AS
+SELECT p.[csl_Company], p.[Code], p.[Title], p.[Balance],
+    CAST((SELECT ISNULL(SUM(t.[tValue5]), 0) FROM [dbo].[TransactionsLive] t WHERE t.[csl_Company] = p.[csl_Company] AND t.[tLedger] = 'P' AND t.[tSource] = 'PI' AND t.[tMainCode] = p.[Code]) AS decimal(18, 2)) AS [ToPay]
+FROM [dbo].[PurchaseLedger] p
+GO
 CREATE VIEW [dbo].[TransLive_V] AS
 SELECT b.[tSource] AS [Source],
     b.[tMainCode] AS [MainCode],
@@ -1408,7 +1414,7 @@ SELECT b.[tSource] AS [Source],
     b.[tConsolidation] AS [Consolidated],
     b.[csl_Company],
     b.[tID] AS [ID],
-    b.[tID], b.[tSource], b.[tDate], b.[tYear], b.[tPeriod], b.[tBatch], b.[tBatch] AS [Batch], b.[tBool], b.[aID], b.[tReference], b.[tLedger], b.[tMainCode], b.[tSubCode], b.[tNomCode], b.[tMemo], b.[tUser], b.[tLevel1], b.[tLevel2], b.[tValue1], b.[tValue2], b.[tValue3], b.[tValue5], (ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue3], 0)) * CASE WHEN b.[tLedger] = 'P' THEN -1 ELSE 1 END AS [ValueBalance], b.[tValue1] * -1 AS [tValue1_Rev], b.[tValue2] * -1 AS [tValue2_Rev], CASE WHEN b.[tValue1] > 0 THEN b.[tValue1] ELSE 0 END AS [Nom_Debit], CASE WHEN b.[tValue1] < 0 THEN b.[tValue1] * -1 ELSE 0 END AS [Nom_Credit],
+    b.[tID], b.[tSource], b.[tDate], b.[tYear], b.[tPeriod], b.[tBatch], b.[tBatch] AS [Batch], b.[tBool], b.[aID], b.[tReference], b.[tLedger], b.[tMainCode], b.[tSubCode], b.[tNomCode], b.[tMemo], b.[tUser], b.[tLevel1], b.[tLevel2], b.[tValue1], b.[tValue2], b.[tValue3], b.[tValue5], CAST((ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue3], 0)) * CASE WHEN b.[tLedger] = 'P' THEN -1 ELSE 1 END AS decimal(18, 2)) AS [ValueBalance], CAST(b.[tValue1] * -1 AS decimal(18, 2)) AS [tValue1_Rev], CAST(b.[tValue2] * -1 AS decimal(18, 2)) AS [tValue2_Rev], CAST(CASE WHEN b.[tValue1] > 0 THEN b.[tValue1] ELSE 0 END AS decimal(18, 2)) AS [Nom_Debit], CAST(CASE WHEN b.[tValue1] < 0 THEN b.[tValue1] * -1 ELSE 0 END AS decimal(18, 2)) AS [Nom_Credit],
     b.[tLedger] AS [Ledger],
     b.[tValue2] AS [Cost],
     b.[tValue3] AS [WriteOff],
@@ -1488,7 +1494,7 @@ SELECT b.[ID],
     CASE WHEN b.[tDate] IS NULL THEN 0 ELSE 1 END AS [HasDate],
     CASE WHEN ISNULL(b.[MainCode], '') = '' THEN 0 ELSE 1 END AS [HasJob],
     CASE WHEN ISNULL(b.[tValue], 0) = 0 AND ISNULL(b.[Hours], 0) = 0 THEN 0 ELSE 1 END AS [HasValue],
-    NULL AS [ClientTitle],
+    (SELECT c.[Title] FROM [CostLedger] j JOIN [SalesLedger] c ON c.[csl_Company] = j.[csl_Company] AND c.[Code] = j.[SalesCode] WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [ClientTitle],
     NULL AS [Client],
     (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[MainCode]) AS [JobTitle],
     NULL AS [Job],

@@ -399,6 +399,8 @@ namespace SqlServer
                     values = rows.Select(r => r[i]).Where(v => v != null && !(v is DBNull)).ToList();
                     var types = values.Select(v => v.GetType()).Distinct().ToList();
                     type = types.Count == 1 ? types[0] : types.All(x => x == typeof(int) || x == typeof(long) || x == typeof(decimal)) && types.Count > 0 ? typeof(decimal) : types.Count == 0 ? typeof(string) : typeof(object);
+                    if (type == typeof(decimal)) foreach (var r in rows) if (r[i] is int || r[i] is long) r[i] = Convert.ToDecimal(r[i]);
+                    values = rows.Select(r => r[i]).Where(v => v != null && !(v is DBNull)).ToList();
                 }
                 if (values.Any(v => !type.IsInstanceOfType(v))) type = typeof(object);
                 table.Columns.Add(unique, type);

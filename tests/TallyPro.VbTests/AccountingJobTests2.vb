@@ -339,6 +339,39 @@ Partial Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A new bank receipts batch imports the credits of an OFX bank statement for the cash book whose sort code and
+    ''' account number it names; the receipt, given its customer, is posted.
+    ''' </summary>
+    <Fact>
+    Public Sub OfxStatementImportedAsBankReceipts()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("UPDATE CashLedger SET SortCode = '401122', AccountNumber = '12345678' WHERE Code = 'B1'")
+            Dim day As String = CDate(s.Scalar("SELECT FromDate FROM Periods WHERE PYear = 1 AND Period = 1")).ToString("yyyyMMdd")
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Statement_" & Guid.NewGuid().ToString("N") & ".ofx")
+            IO.File.WriteAllText(file, "OFXHEADER:100" & vbCrLf & "DATA:OFXSGML" & vbCrLf & vbCrLf &
+                "<OFX><BANKMSGSRSV1><STMTTRNRS><STMTRS><BANKACCTFROM><BANKID>401122</BANKID><ACCTID>12345678</ACCTID></BANKACCTFROM><BANKTRANLIST>" &
+                "<STMTTRN><TRNTYPE>CREDIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>150.00</TRNAMT><NAME>CLIENT ONE</NAME><MEMO>INV1</MEMO></STMTTRN>" &
+                "<STMTTRN><TRNTYPE>DEBIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>-20.00</TRNAMT><NAME>RENT</NAME><MEMO>DD</MEMO></STMTTRN>" &
+                "</BANKTRANLIST></STMTRS></STMTTRNRS></BANKMSGSRSV1></OFX>")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim imported As String = Nothing
+            Dim shown As List(Of String) = PostBatch(grid, "BR",
+                Sub(g)
+                    imported = String.Join("|", {"CashCode", "Reference", "Memo", "Gross", "Net"}.Select(Function(c) CStr(g.Rows(0).Cells(c).Value))) & "|" & g.Rows.Count
+                    TypeCells(g, 0, "Ledger", "S", "Code", "C1", "Title", "Client one")
+                End Sub, 2, importFile:=file)
+            IO.File.Delete(file)
+            Assert.Equal("B1|CREDIT|CLIENT ONE\INV1|150.00|150.00|2", imported)
+            Assert.Contains(shown, Function(m) m.Contains("New Batch Succesfully Posted"))
+            Assert.Equal(150D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
+            Assert.Equal(-150D, CDec(s.Scalar("SELECT Balance FROM SalesLedger WHERE Code = 'C1'")))
+        End Using
+    End Sub
+
     ''' <summary>Company control accounts, ledgers and a tax rate the accounting jobs post to.</summary>
     Private Shared Sub Arrange(s As TpWinSession)
         For Each n In {"1100|Debtors|B", "2100|Creditors|B", "2200|VAT|B", "1200|Bank|B", "4000|Fees|P", "7000|Rent|P"}
@@ -356,12 +389,13 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>Opens a new batch of the given type from the grid's toolbar, types its rows and posts it; returns the boxes shown.</summary>
-    Private Shared Function PostBatch(grid As talvilixDataGrid, source As String, typeRows As Action(Of UltraGrid), Optional clicks As Integer = 1, Optional d As Dialogs = Nothing) As List(Of String)
+    Private Shared Function PostBatch(grid As talvilixDataGrid, source As String, typeRows As Action(Of UltraGrid), Optional clicks As Integer = 1, Optional d As Dialogs = Nothing, Optional importFile As String = "") As List(Of String)
         If d Is Nothing Then d = New Dialogs()
         d.Reply(DialogResult.Yes).Answer(Of NewPostingBatch)(
             Sub(f)
                 Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
                 ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = source)
+                f.Controls.Find("txtImport", True)(0).Text = importFile
                 Click(f, "btnAccept")
             End Sub)
         WhenReady(Of SimplePostings)(

@@ -211,7 +211,7 @@ Public Class talvilixComboBox
             tblId.Rows.InsertAt(rw, 0)
         End If
 
-        If Not ExecOk OrElse ds Is Nothing Then
+        If ExecOk OrElse ds Is Nothing Then ' GetDataSet's last argument is set on an error
             Return False ' Problem executing dataview
         End If
         ' Binds to the first table. Its name must match the band the columns were added to.

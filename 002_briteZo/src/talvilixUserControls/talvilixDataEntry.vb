@@ -429,7 +429,7 @@ Public Class talvilixDataEntry
                 End With
                 Return tmp
             Case fenmeVex.talvilixDataFormControl.ControlTypes.Lookup
-                Dim tmp As New talvilixComboBox
+                Dim tmp As New cslUserControls.cslComboBox
                 With tmp
                     .Name = "cmb" & controlInst.DataField
 

@@ -81,7 +81,7 @@ Public Class APExpenseClaimExport
 
         ' Only employees of the current company whose Status is null or 0 are listed. Each item's
         ' value is the employee Number, which LoadData puts into its filter.
-        Dim strSQL As String = "SELECT Number, FirstName + ' ' + LastName AS [Name] FROM Employees WHERE talvilix_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber & " AND ISNULL(Status, 0) = 0 ORDER BY FirstName"
+        Dim strSQL As String = "SELECT Number, FirstName + ' ' + LastName AS [Name] FROM Employees WHERE csl_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber & " AND ISNULL(Status, 0) = 0 ORDER BY FirstName"
         dt = fenmeVex.talvilixWsHelper.GetDataTable(strSQL, blnError)
         If blnError = False Then
             For i = 0 To dt.Rows.Count - 1
@@ -97,7 +97,7 @@ Public Class APExpenseClaimExport
         ' in January the range runs from 1 December to 31 December of the year before.
         Me.dtpTo.Value = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, 1, CDate(Me.dtpFrom.Value)))
 
-        strSQL = "SELECT Rate, Title FROM TaxLedger WHERE talvilix_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
+        strSQL = "SELECT Rate, Title FROM TaxLedger WHERE csl_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber
         dt = fenmeVex.talvilixWsHelper.GetDataTable(strSQL, blnError)
         If blnError = False Then
             For i = 0 To dt.Rows.Count - 1
@@ -195,9 +195,9 @@ Public Class APExpenseClaimExport
                             "CONVERT(nvarchar(20), Number) + ISNULL(SUBSTRING(FirstName, 1, 1), '') + ISNULL(LastName, '') AS [Name_Formatted], " & _
                             "ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS [Name] " & _
                         "FROM TransLive_V t " & _
-                        "LEFT OUTER JOIN CostLedger c ON c.talvilix_Company = t.talvilix_Company AND c.Code = t.MainCode " & _
-                        "LEFT OUTER JOIN Employees e ON e.talvilix_Company = t.talvilix_Company AND e.Number = t.Employee " & _
-                        "WHERE t.talvilix_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber & " " & strEmployee & "AND t.Source = 'EC' " & _
+                        "LEFT OUTER JOIN CostLedger c ON c.csl_Company = t.csl_Company AND c.Code = t.MainCode " & _
+                        "LEFT OUTER JOIN Employees e ON e.csl_Company = t.csl_Company AND e.Number = t.Employee " & _
+                        "WHERE t.csl_Company = " & fenmeVex.talvilixAppVars.ThisApp.CurrentUser.CompanyNumber & " " & strEmployee & "AND t.Source = 'EC' " & _
                         "AND t.Date BETWEEN '" & Format(Me.dtpFrom.Value, "dd MMM yyyy") & "' AND '" & Format(Me.dtpTo.Value, "dd MMM yyyy") & "' " & _
                         "ORDER BY Temp, t.Date"
 

@@ -276,6 +276,8 @@ Public Class elvifen_ServiceDeskTimesheetImport
                         If dateisnumeric Then
                             rowDateLogged = DateTime.FromOADate(_importData.Worksheets(_importWorksheetIndex).GetCell(_dateLoggedColLetterIndex & row.ToString(), CellReferenceMode.A1).Value)
                             dateLogged = MakeStr(rowDateLogged.ToString("yyyy-MM-dd HH:mm:ss"))
+                        Else
+                            dateLogged = MakeStr(Date.Parse(dateLogged).ToString("yyyy-MM-dd HH:mm:ss"))
                         End If
 
                         customerCode = MakeStr(_importData.Worksheets(_importWorksheetIndex).GetCell(_customerCodeColLetterIndex & row.ToString(), CellReferenceMode.A1).Value)

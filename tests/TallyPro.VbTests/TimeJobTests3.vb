@@ -1,0 +1,522 @@
+Imports briteZo
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' Time, expenses and scheduling (issue 13), continued: ad hoc postings, the stopwatch, write-offs,
+''' negations, expense claims, imports and the timesheet's day view and start date, behind the
+''' licence check, from the "Time and expenses" group.
+''' </summary>
+Public Class TimeJobTests3
+    ''' <summary>
+    ''' Ad hoc time postings: typed into the grid, moved to review, rejected back with a reason,
+    ''' reviewed again and submitted as live postings, which "Past postings" lists by the
+    ''' Transactions panel's dates and source.
+    ''' </summary>
+    <Fact>
+    Public Sub AdhocPostingsReviewRejectSubmitAndPastPostingsPanel()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
+            ' Ad hoc time goes before the weekly timesheet's start (8 Jan); the value is in hours.
+            AddRow(grid, New Date(2024, 1, 3), 2.5D, "Board minutes")
+            AddRow(grid, New Date(2024, 1, 4), 1.25D, "Call")
+            d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
+            Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_TS_Review")
+            Assert.Equal(2, review.RowCount)
+
+            ' Rejected with a reason: the postings stay unposted and come back to the ad hoc grid.
+            d.Answer(Of TallyProWin.WinForms.PostingRejection)(Sub(f)
+                                                                   CType(f.Controls.Find("txtReason", True).Single(), TextBox).Text = "Wrong job"
+                                                                   CType(f.Controls.Find("btnAccept", True).Single(), Button).PerformClick()
+                                                               End Sub)
+            d.Run(Sub() review.ProcessToolbarClick("Post_Reject", ""))
+            Assert.Contains("has been notified that their Postings have been rejected", d.Messages.Last())
+            grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
+            Assert.Equal(2, grid.RowCount)
+
+            ' Reviewed again and submitted: live postings priced at the employee's rate.
+            d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
+            review = OpenGrid(s, "Adhoc_TS_Review")
+            d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
+            Assert.Equal(3.75D, CDec(s.Scalar("SELECT SUM(tValue5) FROM TransactionsLive WHERE tSource = 'TS' AND tEmployee = 1 AND tMainCode = 'C001'")))
+            Assert.Equal(375D, CDec(s.Scalar("SELECT SUM(tValue1) FROM TransactionsLive WHERE tSource = 'TS'")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp")))
+
+            ' Past postings, filtered by the Transactions panel's dates and source.
+            grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past postings")
+            Dim panel As Control = grid.Controls.Find("dteFrom", True).Single().Parent.Parent
+            Assert.IsType(Of TallyProWin.UserControls.GridPanels.Transactions)(panel)
+            CType(panel.Controls.Find("dteFrom", True)(0), Object).Value = New Date(2024, 1, 1)
+            CType(panel.Controls.Find("dteTo", True)(0), Object).Value = New Date(2024, 1, 31)
+            Dim source As Object = panel.Controls.Find("ddlSource", True)(0)
+            source.Value = "'TS'"
+            Go(panel)
+            Assert.Equal(2, grid.RowCount)
+            source.Value = "'WO','CW'"
+            Go(panel)
+            Assert.Equal(0, grid.RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The stopwatch: started, its start moved back 90 minutes, stopped (hours worked out from the
+    ''' times) and posted to this week's timesheet on today's day.
+    ''' </summary>
+    <Fact>
+    Public Sub StopwatchStartStopAndPostToTimesheet()
+        Using s As New TpWinSession()
+            Arrange(s)
+            ' Last timesheet a week ago: the timesheet week (from Monday) is this week.
+            s.Execute("UPDATE Employees SET LastTimeSheet = '" & Today.AddDays(-7).ToString("yyyy-MM-dd") & "' WHERE csl_Company = 1 AND Number = 1")
+            TallyProCommon.Classes.AppVars.ThisTpApp.CurrentEmployee.GetData()
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Stopwatch")
+            d.Run(Sub() grid.ProcessToolbarClick("StartNew", ""))
+            Dim monday As Date = Today.AddDays(-((Today.DayOfWeek + 6) Mod 7))
+            Dim firstDay As Integer = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek
+            If Today.AddDays(-((Today.DayOfWeek - firstDay + 7) Mod 7)) <> monday.AddDays(-((monday.DayOfWeek - firstDay + 7) Mod 7)) Then
+                ' A Sunday where weeks begin on Sunday: the timesheet week is not this week.
+                Assert.Equal("{Errors_Stp_CurrWkPost}", d.Messages.Single())
+                Return
+            End If
+            Assert.Equal(1, grid.RowCount)
+            grid.UpdateCellValue(0, "MainCode", "C001")
+            grid.UpdateCellValue(0, "WorkType", "ADV")
+            grid.UpdateCellValue(0, "StartTime", CDate(grid.GetCellValue(0, "StartTime")).AddMinutes(-90))
+            d.Run(Sub() grid.ProcessToolbarClick("Stop", ""))
+            Dim hours As Decimal = CDec(s.Scalar("SELECT Hours FROM Stopwatch WHERE csl_Company = 1 AND Employee = 1 AND EndTime IS NOT NULL"))
+            Assert.InRange(hours, 1.5D, 1.52D)
+
+            d.Run(Sub() grid.ProcessToolbarClick("PostToTs", ""))
+            Assert.Empty(d.Messages)
+            Assert.Equal(0, grid.RowCount)
+            Assert.Equal(hours, CDec(s.Scalar("SELECT Hours" & ((Today.DayOfWeek + 6) Mod 7 + 1) & " FROM TransactionsWeekly WHERE Employee = 1 AND MainCode = 'C001' AND WorkType = 'ADV'")))
+        End Using
+    End Sub
+
+    ''' <summary>Write-offs, posted by the user: typed in, reviewed and submitted as negative charges on the client.</summary>
+    <Fact>
+    Public Sub WriteOffsReviewedAndSubmitted()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings WO")
+            AddRow(grid, New Date(2024, 1, 10), 80D, "Goodwill")
+            d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
+            Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_WO_Review")
+            Assert.Equal(1, review.RowCount)
+            d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
+            Assert.Equal(-80D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'WO' AND tMainCode = 'C001' AND tUser = 1")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A past posting negated from "Past postings": the period picked in NegateTransaction, the
+    ''' negating journal entry made and the journal opened with it.
+    ''' </summary>
+    <Fact>
+    Public Sub NegateTransactionOpensAJournal()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'ADV', '2026-01-10', 2, 200, 1, 1, 1, 0, 'Advice')")
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past postings")
+            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
+            showAll.Checked = True
+            Go(showAll.Parent)
+            grid.grdData.Rows(0).Selected = True
+            Dim periods As Integer
+            d.Answer(Of TallyProWin.WinForms.NegateTransaction)(Sub(f)
+                                                                    periods = CType(f.Controls.Find("ddlPeriod", True)(0), Object).Items.Count
+                                                                    CType(f.Controls.Find("btnAccept", True)(0), Object).PerformClick()
+                                                                End Sub)
+            d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("NegateTransaction", ""))
+            ' The open periods from the posting's (January) to the current one (January).
+            Assert.Equal(1, periods)
+            Assert.Equal(-200D, CDec(s.Scalar("SELECT Charge FROM TransactionsJournal WHERE JournalID = 7 AND Hours = -2 AND Period = 1 AND UserPosting = '1'")))
+            Assert.Equal(1, OpenGrid(s, "Adhoc_JR").RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An approved expense claim (120.00 with 20.00 VAT) split from "Past expenses": 48.00 with 8.00 VAT
+    ''' typed in SplitExpense becomes a new entry and the rest stays on the claim; the new entry
+    ''' cannot be split again.
+    ''' </summary>
+    <Fact>
+    Public Sub SplitExpenseSplitsAnApprovedClaim()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'C001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
+            s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 4, 1)")
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past expenses")
+            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
+            showAll.Checked = True
+            Go(showAll.Parent)
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            d.Answer(Of TallyProWin.WinForms.SplitExpense)(Sub(f)
+                                                               CType(f.Controls.Find("numGrossAmount2", True)(0), Object).Value = 48D
+                                                               CType(f.Controls.Find("numVAT2", True)(0), Object).Value = 8D
+                                                               CType(f.Controls.Find("btnAccept", True)(0), Object).PerformClick()
+                                                           End Sub)
+            d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("SplitExpense", ""))
+            Assert.Equal("Entry: 5 successfully split.", d.Messages.Last())
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE EntryID = 5 AND tValue1 = 72 AND tVAT = 12")))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE EntryID = 6 AND ParentEntryID = 5 AND tValue1 = 48 AND tVAT = 8")))
+
+            grid.grdData.ActiveRow = grid.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CInt(r.Cells("EntryID").Value) = 6)
+            d.Run(Sub() grid.ProcessToolbarClick("SplitExpense", ""))
+            Assert.StartsWith("This entry is the result of a previous split or reversal", d.Messages.Last())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Expense claims: a claim on hold approved from "Past expenses", processed from "Process expense
+    ''' claims" (status processed, an export, the report mailed with its three files), and the report
+    ''' sent again from "Previous expense claim exports".
+    ''' </summary>
+    <Fact>
+    Public Sub ExpenseClaimsApprovedProcessedAndReported()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim started As Date = Now.AddSeconds(-1)
+            s.Execute("UPDATE Employees SET PayrollNumber = 'P100' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'C001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
+            s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 7, 1)")
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past expenses")
+            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
+            showAll.Checked = True
+            Go(showAll.Parent)
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("MarkAsApproved", ""))
+            Assert.Equal(4L, CLng(s.Scalar("SELECT StatusID FROM TransStatuses_V WHERE EntryID = 5")))
+
+            grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Process expense claims")
+            Assert.Equal(1, grid.RowCount)
+            d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("ProcessExpenseClaims", ""))
+            Assert.Equal("Data successfully processed, exported, and files emailed to recipients.", d.Messages.Last())
+            Assert.Equal(5L, CLng(s.Scalar("SELECT StatusID FROM TransStatuses_V WHERE EntryID = 5")))
+            Assert.Equal(0, grid.RowCount)
+            Assert.Contains(IO.Directory.GetFiles("/tmp/TallyPro/Mail").Where(Function(f) IO.File.GetLastWriteTime(f) >= started), Function(f) IO.File.ReadAllText(f).Contains("_PAY_V1.csv"))
+
+            grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Previous expense claim exports")
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            d.Reply(DialogResult.No).Run(Sub() grid.ProcessToolbarClick("ReExportExpenseClaim", ""))
+            Assert.Equal("Data successfully exported, and files emailed to recipients.", d.Messages.Last())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' APExpenseClaims: a claim typed into its grid is saved as an expense claim posting (source, type
+    ''' and memo kept together in the memo) and moved to review; opened again, the grid reads it back.
+    ''' </summary>
+    <Fact>
+    Public Sub APExpenseClaimsSavedAndMovedToReview()
+        ' The form writes the date as a long date; a UK user's (the stand-in database reads "09 January 2024").
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("en-GB")
+        Try
+            Using s As New TpWinSession()
+                Arrange(s)
+                s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Audit 2024')")
+                s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'EXP', 'Expenses', 1, 0, 1)")
+                Dim d As New Dialogs()
+                Dim rows As DataTable = OpenClaims(s)
+                rows.Rows.Add(New Date(2024, 1, 9), "C001", "J001", "EXP", "B", "CE", "Client lunch", "25.50", DBNull.Value)
+                d.Run(Sub() CType(s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims), Object).ProcessToolbarClick("Post_Review", ""))
+                Assert.Empty(d.Messages)
+                Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'EC' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'EXP' AND Memo = 'B - CE - Client lunch' AND tValue = 25.5 AND tDate = '2024-01-09 00:00:00'")))
+                Assert.Equal(1, OpenGrid(s, "Adhoc_EC_Review").RowCount)
+
+                Assert.Equal({"Acme Ltd", "Audit 2024", "EXP", "B", "CE", "Client lunch", "25.5", "J001"}, OpenClaims(s).Rows(0).ItemArray.Skip(1).Select(Function(v) CStr(v)))
+                ' Saved again as read back: the claim stays as it was.
+                d.Run(Sub() CType(s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims), Object).ProcessToolbarClick("csl_SaveGrid", ""))
+                Assert.Equal("Expense details saved", d.Messages.Single())
+                Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'EC' AND MainCode = 'J001' AND Memo = 'B - CE - Client lunch' AND tValue = 25.5 AND tDate = '2024-01-09 00:00:00'")))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' APExpenseClaimExport: January's claims of all employees listed with their nominal codes,
+    ''' departments and tax codes, then exported to the supplier CSV file.
+    ''' </summary>
+    <Fact>
+    Public Sub APExpenseClaimExportWritesTheSupplierFile()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title, Department) VALUES (1, 'J001', 'C001', 0, 'Audit 2024', 'AUD')")
+            s.Execute("UPDATE Employees SET Department = 'TAX', Text1 = 'SUP01' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO TaxLedger (csl_Company, Code, Title, Rate) VALUES (1, 'T1', 'Standard', 20)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
+            Dim d As New Dialogs()
+            OpenLink(s, "APExpenseClaimExport")
+            Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaimExport)
+            CType(form.Controls.Find("chkAllEmployees", True)(0), Object).Checked = True
+            Dim rate As Object = form.Controls.Find("ddlTaxRate", True)(0)
+            rate.SelectedIndex = 0
+            CType(form.Controls.Find("dtpFrom", True)(0), Object).Value = New Date(2024, 1, 1)
+            CType(form.Controls.Find("dtpTo", True)(0), Object).Value = New Date(2024, 1, 31)
+            d.Run(Sub() CType(form.Controls.Find("btnOk", True)(0), Object).PerformClick())
+            Assert.Empty(d.Messages)
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "claims_" & Guid.NewGuid().ToString("N") & ".csv")
+            ' Mono's save dialog: the file name typed and "Save" pressed.
+            Dim watch As New Timer With {.Interval = 100}
+            AddHandler watch.Tick, Sub()
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().FullName.Contains("DialogForm"))
+                                       If box Is Nothing Then Return
+                                       watch.Stop()
+                                       AllControls(box).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = file
+                                       AllControls(box).OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                                   End Sub
+            watch.Start()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("btnExport", True)(0), {EventArgs.Empty})
+            watch.Dispose()
+            Dim lines As String() = IO.File.ReadAllLines(file)
+            IO.File.Delete(file)
+            ' Personal stationery under ENC: the employee's supplier code and department, nominal 7410, 20% tax taken out.
+            Assert.Equal("""PI"",""SUP01"",""7410"",""TAX"",""09/01/2024"",""EXP_2024_0131"",""TP_Expenses_Paper"",100.00,""T2"",20.00,1,"""",""Tally""", lines(0))
+            ' Card postage: the card account, the job's department, nominal 5010, no tax.
+            Assert.StartsWith("""PI"",""BARC02"",""5010"",""AUD"",""10/01/2024"",""BCC_2024_0131"",", lines(1))
+            Assert.EndsWith("_Stamps"",30.00,""T9"",0.00,1,"""",""Tally""", lines(1))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The service desk timesheet import: a workbook made by the tester (sheet "TimesheetImport", dates
+    ''' typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiceDeskTimesheetImportsAnExcelFileAsPostings()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Support 2024')")
+            s.Execute("INSERT INTO CostSpecifics (csl_Company, MainCode, Code, ID, Description) VALUES (1, 'J001', 'SD01', 1, 'Service desk')")
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "servicedesk_" & Guid.NewGuid().ToString("N") & ".xlsx")
+            Dim book As New Infragistics.Documents.Excel.Workbook()
+            Dim sheet = book.Worksheets.Add("TimesheetImport")
+            Dim rows As Object()() = {
+                New Object() {"Employee Number", "Date", "Customer Code", "Project Code", "Memo", "Hours quantity", "Activity Code"},
+                New Object() {1, "2024-01-03", "C001", "SD01", "Password resets", 2.5, "ADV"},
+                New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
+            For r = 0 To rows.Length - 1
+                For c = 0 To 6
+                    sheet.Rows(r).Cells(c).Value = rows(r)(c)
+                Next
+            Next
+            book.Save(file)
+            Dim d As New Dialogs()
+            OpenLink(s, "elvifen_ServiceDeskTimesheetImport")
+            Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
+            form.Controls.Find("txtFileName", True).Single().Text = file
+            Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
+            d.Run(Sub()
+                      GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
+                      Dim until As Date = Now.AddSeconds(20)
+                      Do While messages.Text = "" AndAlso Now < until
+                          Application.DoEvents()
+                          Threading.Thread.Sleep(20)
+                      Loop
+                  End Sub)
+            IO.File.Delete(file)
+            Assert.Equal("Data imported successfully.", messages.Text)
+            ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
+            Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))
+            Assert.Equal(3.75D, CDec(s.Scalar("SELECT SUM(tValue) FROM TransactionsTemp")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsELVIFEN")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The service desk incidents import: a one-sheet workbook made by the tester, each row an employee's
+    ''' (by payroll ID) incidents and time on a date, becomes ad hoc time postings; a bad date is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiceDeskIncidentsImportBecomesPostings()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("UPDATE Employees SET PayrollNumber = 'P100' WHERE csl_Company = 1 AND Number = 1")
+            Dim header As Object() = {"Calendar_Year", "Calendar_Month_Number", "Date", "Submitter", "First_Name", "Last_Name", "Email_Address", "Payroll_ID", "Company", "Count_Total_Incidents", "Count_Sev_1_3", "Count_Sev_4_5", "Total_Time", "Time_Sev_1_3", "Time_Sev_4_5"}
+            Dim row As Object() = {2024, 1, "2024-01-05", "desk", "System", "Administrator", "admin@example.com", "P100", "DEMO", 4, 1, 3, 3, 1, 2}
+            OpenLink(s, "pelsafen_ServiceDeskTimesheetImport")
+            Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.pelsafen_ServiceDeskTimesheetImport)
+            Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
+
+            Assert.StartsWith("!!  The following errors occurred:", ImportWorkbook(form, header, New Object() {2024, 1, "not a date"}.Concat(row.Skip(3)).ToArray()))
+            Assert.Contains("Invalid data on row(2), cell (Date). Cannot convert value to a date.", messages.Text)
+            Assert.Equal("Service data imported successfully.", ImportWorkbook(form, header, row))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND tDate = '2024-01-05 00:00:00' AND tValue = 3 AND Memo = 'Service desk: 4 incidents'")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsPELSAFEN")))
+        End Using
+    End Sub
+
+    ''' <summary>Saves the rows as the tester's one-sheet workbook, proceeds with it and returns the form's message.</summary>
+    Private Shared Function ImportWorkbook(form As Form, ParamArray rows As Object()()) As String
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "incidents_" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim book As New Infragistics.Documents.Excel.Workbook()
+        Dim sheet = book.Worksheets.Add("Incidents")
+        For r = 0 To rows.Length - 1
+            For c = 0 To rows(r).Length - 1
+                sheet.Rows(r).Cells(c).Value = rows(r)(c)
+            Next
+        Next
+        book.Save(file)
+        form.Controls.Find("txtFileName", True).Single().Text = file
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
+        IO.File.Delete(file)
+        Return form.Controls.Find("tbMessages", True).Single().Text
+    End Function
+
+    ''' <summary>
+    ''' UpdateTimesheetDate: a date that is no Monday gets the form's message; a Monday moves the
+    ''' employee's timesheet start there (last timesheet the day before).
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateTimesheetDateMovesTheTimesheetStart()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            OpenLink(s, "UpdateTimesheetDate")
+            Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.UpdateTimesheetDate)
+            Dim day As Object = form.Controls.Find("dteTs", True)(0)
+            Assert.Equal(New Date(2024, 1, 8), CDate(day.Value))
+            Dim update As Action = Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplUpdate", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
+            day.Value = New Date(2024, 1, 16)
+            d.Run(update)
+            Assert.Single(d.Messages)
+            Assert.Equal(New Date(2024, 1, 7), CDate(s.Scalar("SELECT LastTimeSheet FROM Employees WHERE csl_Company = 1 AND Number = 1")))
+            day.Value = New Date(2024, 1, 15)
+            d.Reply(DialogResult.Yes).Run(update)
+            Assert.Equal(New Date(2024, 1, 14), CDate(s.Scalar("SELECT LastTimeSheet FROM Employees WHERE csl_Company = 1 AND Number = 1")))
+            Assert.Equal(New Date(2024, 1, 15), TallyProCommon.Classes.AppVars.ThisTpApp.CurrentEmployee.TimesheetStart)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Submitting an employee's postings that need a posting authority: SelectPostingManager offers the
+    ''' line managers, the one chosen gets the approval request and nothing is posted yet.
+    ''' </summary>
+    <Fact>
+    Public Sub SubmittedPostingsReferredToAPostingManager()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO csl_Users (csl_Company, Number, LogCode, FirstName, LastName, EMail, LineManager, AccessLevel, LockedOut, FailedLogins, DesktopAccess) VALUES (1, 2, 'ANNE', 'Anne', 'Partner', 'anne@example.com', 1, 10, 0, 0, 1)")
+            s.Execute("INSERT INTO csl_Users (csl_Company, Number, LogCode, FirstName, LastName, EMail, LineManager, AccessLevel, LockedOut, FailedLogins, DesktopAccess) VALUES (1, 3, 'BOB', 'Bob', 'Manager', 'bob@example.com', 1, 10, 0, 0, 1)")
+            s.Execute("UPDATE Employees SET PostingAuthority = 2 WHERE csl_Company = 1 AND Number = 1")
+            TallyProCommon.Classes.AppVars.ThisTpApp.CurrentEmployee.GetData()
+            Dim started As Date = Now.AddSeconds(-1)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
+            AddRow(grid, New Date(2024, 1, 3), 2.5D, "Board minutes")
+            d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
+            Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_TS_Review")
+            Dim offered As Integer, preselected As Object = Nothing
+            d.Answer(Of TallyProWin.WinForms.SelectPostingManager)(Sub(f)
+                                                                       Dim managers As Object = f.Controls.Find("ddlPostingManagers", True)(0)
+                                                                       offered = CType(managers.DataSource, DataTable).Rows.Count
+                                                                       preselected = managers.Value
+                                                                       managers.Value = 3
+                                                                       CType(f.Controls.Find("btnAccept", True)(0), Object).PerformClick()
+                                                                   End Sub)
+            d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
+            ' Both line managers offered, the employee's own posting authority first chosen; the postings wait for Bob.
+            Assert.Equal(2, offered)
+            Assert.Equal(2, CInt(preselected))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsLive")))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS'")))
+            Assert.Contains(IO.Directory.GetFiles("/tmp/TallyPro/Mail").Where(Function(f) IO.File.GetLastWriteTime(f) >= started).Select(Function(f) IO.File.ReadAllText(f)), Function(m) m.Contains("To: bob@example.com") AndAlso m.Contains("submitted for approval"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' WeeklyTime, the day view of the timesheet week (from Monday 8 January): appointments saved,
+    ''' read back when the view opens again, and moved to review as weekly postings with their hours
+    ''' on their days.
+    ''' </summary>
+    <Fact>
+    Public Sub WeeklyTimeAppointmentsSavedAndTransferredAsWeeklyPostings()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim info As Infragistics.Win.UltraWinSchedule.UltraCalendarInfo = OpenWeeklyTime(s)
+            info.Appointments.Add(New Date(2024, 1, 9, 9, 0, 0), New Date(2024, 1, 9, 11, 30, 0), "Audit planning").Tag = "C001|C001||ADV|Planning"
+            info.Appointments.Add(New Date(2024, 1, 11, 14, 0, 0), New Date(2024, 1, 11, 14, 45, 0), "Call").Tag = "C001|C001||ADV|Call"
+            Dim form As TallyProWin.WinForms.WeeklyTime = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
+            d.Run(Sub() form.ProcessToolbarClick("SavePostings", ""))
+            form.Close()
+            info = OpenWeeklyTime(s)
+            Assert.Equal({"Audit planning", "Call"}, info.Appointments.Select(Function(a) a.Subject).OrderBy(Function(t) t))
+
+            form = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
+            d.Run(Sub() form.ProcessToolbarClick("Post_Review", ""))
+            Assert.Empty(d.Messages)
+            Assert.Equal(2, OpenGrid(s, "TsWeekly_Review").RowCount)
+            ' Tuesday 2h30, Thursday 45 minutes.
+            Assert.Equal(2.5D, CDec(s.Scalar("SELECT Hours2 FROM TransactionsWeekly WHERE Employee = 1 AND Memo = 'Planning' AND MainCode = 'C001' AND WorkType = 'ADV' AND Hours4 IS NULL")))
+            Assert.Equal(0.75D, CDec(s.Scalar("SELECT Hours4 FROM TransactionsWeekly WHERE Employee = 1 AND Memo = 'Call' AND Hours2 IS NULL")))
+        End Using
+    End Sub
+
+    Private Shared Function OpenWeeklyTime(s As TpWinSession) As Infragistics.Win.UltraWinSchedule.UltraCalendarInfo
+        OpenLink(s, "WeeklyTime")
+        Dim form As TallyProWin.WinForms.WeeklyTime = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
+        Return CType(GetType(TallyProWin.WinForms.WeeklyTime).GetProperty("ultraCalendarInfo1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Infragistics.Win.UltraWinSchedule.UltraCalendarInfo)
+    End Function
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Private Shared Function OpenClaims(s As TpWinSession) As DataTable
+        OpenLink(s, "APExpenseClaims")
+        Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims)
+        Return CType(CType(form.Controls.Find("grdData", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).DataSource, DataTable)
+    End Function
+
+    Private Shared Sub OpenLink(s As TpWinSession, text As String)
+        Dim nav = CType(s.Main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
+        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = "Time and expenses")
+        Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
+        s.Main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = text).Tag)))
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Go(panel As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel.Controls.Find("btnGo", True)(0), {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Arrange(s As TpWinSession)
+        s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07', Rate1 = 100, CostRate = 40 WHERE csl_Company = 1 AND Number = 1")
+        s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
+        s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ADV', 'Advice', 1, 0, 1)")
+        TallyProCommon.TpApp.RefreshTallyProData()
+        s.Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a new row into the grid's data as the user does in its add-row line.</summary>
+    Private Shared Sub AddRow(grid As talvilixDataGrid, day As Date, hours As Decimal, memo As String)
+        Dim rows As DataTable = CType(grid.grdData.DataSource, DataSet).Tables(0)
+        Dim r As DataRow = rows.NewRow()
+        r("MainCode") = "C001"
+        r("WorkType") = "ADV"
+        r("tDate") = day
+        r("tValue") = hours
+        r("Memo") = memo
+        rows.Rows.Add(r)
+    End Sub
+
+    Private Shared Function OpenGrid(s As TpWinSession, dataViewId As String) As talvilixDataGrid
+        Application.DoEvents()
+        Return s.Main.MdiChildren.SelectMany(Function(f) f.Controls.Find("ctlDataGrid", True)).Cast(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = dataViewId)
+    End Function
+End Class
