@@ -1231,7 +1231,7 @@ SELECT b.[Number],
 FROM [dbo].[csl_Users] b
 GO
 CREATE VIEW [dbo].[Departments_V] AS
-SELECT b.[csl_Company]
+SELECT b.[csl_Company], b.[Code], b.[Name], NULL AS [Partner], NULL AS [Manager], b.[DepStatus]
 FROM [dbo].[Departments] b
 GO
 CREATE VIEW [dbo].[DepartmentFilterMappings_S_V] AS

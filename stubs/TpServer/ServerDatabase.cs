@@ -30,7 +30,12 @@ namespace TpServer
                 string scripts = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database");
                 SqlServerFactory.CreateDatabase(FilePath, File.ReadAllText(Path.Combine(scripts, "Schema.sql")), File.ReadAllText(Path.Combine(scripts, "Seed.sql")));
             }
+            RegisterConnection();
+        }
 
+        /// <summary>The setting talvilixData reads; Mono reloads the configuration (dropping it) when a SOAP client is created.</summary>
+        private static void RegisterConnection()
+        {
             ConnectionStringSettingsCollection settings = ConfigurationManager.ConnectionStrings;
             if (settings["talvilixData"] != null) settings.Remove("talvilixData");
             settings.Add(new ConnectionStringSettings("talvilixData", ConnectionString, SqlServerFactory.InvariantName));
@@ -39,6 +44,7 @@ namespace TpServer
         /// <summary>The project's own data access for a session's company and user.</summary>
         public static talvilixData Data(Session session)
         {
+            if (ConfigurationManager.ConnectionStrings["talvilixData"] == null) RegisterConnection();
             talvilixData dc = new talvilixData();
             if (session != null)
             {
