@@ -168,7 +168,9 @@ CREATE TABLE [dbo].[CostSpecifics] (
     [Notes] nvarchar(max),
     [Department] nvarchar(255),
     [Restricted] bit,
-    [Status] int
+    [Status] int,
+    [Band] int,
+    [Chargeable] bit
 )
 GO
 CREATE TABLE [dbo].[csl_Companies] (
@@ -652,25 +654,20 @@ CREATE TABLE [dbo].[Periods] (
 GO
 CREATE TABLE [dbo].[PeriodValues] (
     [csl_Company] smallint NOT NULL,
-    [Code] nvarchar(255),
-    [Period] int,
-    [PYear] int,
     [AppObject] nvarchar(255),
-    [Value2] decimal(18, 2),
+    [Code] nvarchar(255),
+    [PYear] int,
+    [Period] int,
     [Value1] decimal(18, 2),
-    [Value4] decimal(18, 2),
+    [Value2] decimal(18, 2),
     [Value3] decimal(18, 2),
-    [Value6] decimal(18, 2),
+    [Value4] decimal(18, 2),
     [Value5] decimal(18, 2),
+    [Value6] decimal(18, 2),
     [Value7] decimal(18, 2),
     [Value8] decimal(18, 2),
-    [BillingBudgetTY] decimal(18, 2),
-    [BillingBudgetNY] decimal(18, 2),
-    [InitialBudget] decimal(18, 2),
-    [RevisedBudget] decimal(18, 2),
-    [NYearBudget] decimal(18, 2),
-    [Value10] decimal(18, 2),
-    [Value9] decimal(18, 2)
+    [Value9] decimal(18, 2),
+    [Value10] decimal(18, 2)
 )
 GO
 CREATE TABLE [dbo].[PurchaseLedger] (
@@ -1212,6 +1209,7 @@ FROM [dbo].[SalesLedger] b
 GO
 CREATE VIEW [dbo].[CostSpecifics_V] AS
 SELECT b.[Code],
+    b.[ID],
     b.[Description],
     b.[WorkType],
     b.[csl_Company],

@@ -1450,13 +1450,14 @@ Public Class TpWinApp
         If RemittanceDialogResult = Windows.Forms.DialogResult.OK Then
 
             'Print Remittance Advices
-            Dim ArgEmailAddresses As String() = Nothing
+            Dim ArgEmailAddresses(Codes.GetUpperBound(0)) As String
             ' Remittance advices are shown for all codes through the private preview. PaymentPrint
             ' is not one of the viewer types, so this opens the e-mail editor.
             PreviewStandardDocument(Source:="P", Type:=StandardDocument.StandardDocumentTypes.Remittance _
                                                  , Numbers:=Codes, DocumentID:=10, Name:="" _
                                                  , EmailAddresses:=ArgEmailAddresses _
                                                  , RecipientType:="")
+            Return True
         Else
             Return False
         End If

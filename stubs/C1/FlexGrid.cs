@@ -420,6 +420,8 @@ namespace C1.Win.C1FlexGrid
             float y = m.Top;
             var font = Font;
             float lh = font.GetHeight(e.Graphics) + 2;
+            // Mono's printer graphics clip away text drawn in a rectangle; trimming keeps it in its column.
+            var cell = new StringFormat(StringFormatFlags.NoWrap | StringFormatFlags.NoClip) { Trimming = StringTrimming.EllipsisCharacter };
             if (!string.IsNullOrEmpty(header)) e.Graphics.DrawString(header.Replace("\t", "   "), font, Brushes.Black, m.Left, m.Top - lh * 1.5f);
             while (_printRow < RowList.Count && y + lh <= m.Bottom)
             {
@@ -429,7 +431,7 @@ namespace C1.Win.C1FlexGrid
                 {
                     float w = (c.Width > 0 ? c.Width : 100) * scale;
                     var st = row.Styles.TryGetValue(c.Index, out var s) ? s : null;
-                    e.Graphics.DrawString(Convert.ToString(row[c.Index]), st?.Font ?? font, Brushes.Black, new RectangleF(x, y, w, lh));
+                    e.Graphics.DrawString(Convert.ToString(row[c.Index]), st?.Font ?? font, Brushes.Black, new RectangleF(x, y, w, lh), cell);
                     if (st != null && st.Border.Direction == BorderDirEnum.Horizontal) e.Graphics.DrawLine(Pens.Black, x, y + lh - 1, x + w, y + lh - 1);
                     x += w;
                 }

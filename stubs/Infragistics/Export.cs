@@ -37,6 +37,8 @@ namespace Infragistics.Win.UltraWinGrid
         {
             base.OnPrintPage(e);
             var g = e.Graphics; var m = e.MarginBounds;
+            // Mono's printer graphics clip away text drawn in a rectangle; trimming keeps it in its column.
+            var cell = new StringFormat(StringFormatFlags.NoWrap | StringFormatFlags.NoClip) { Trimming = StringTrimming.EllipsisCharacter };
             var cols = Grid == null || Grid.DisplayLayout.Bands.Count == 0 ? new List<UltraGridColumn>() : Grid.DisplayLayout.Bands[0].Columns.List.Where(c => !c.Hidden).ToList();
             using (var font = new Font(Grid?.Font ?? SystemFonts.DefaultFont, FontStyle.Regular))
             using (var bold = new Font(font, FontStyle.Bold))
@@ -45,13 +47,13 @@ namespace Infragistics.Win.UltraWinGrid
                 if (!string.IsNullOrEmpty(info.PageHeader)) { g.DrawString(info.PageHeader, bold, Brushes.Black, m.Left, y); y += lh * 2; }
                 float total = Math.Max(1, cols.Sum(c => c.Width)), scale = m.Width / total;
                 float x = m.Left;
-                foreach (var c in cols) { g.DrawString(c.Header.Caption, bold, Brushes.Black, new RectangleF(x, y, c.Width * scale, lh)); x += c.Width * scale; }
+                foreach (var c in cols) { g.DrawString(c.Header.Caption, bold, Brushes.Black, new RectangleF(x, y, c.Width * scale, lh), cell); x += c.Width * scale; }
                 y += lh; g.DrawLine(Pens.Black, m.Left, y, m.Right, y); y += 2;
                 float bottom = m.Bottom - (string.IsNullOrEmpty(info.PageFooter) ? 0 : lh * 2);
                 while (next < rows.Count && y + lh <= bottom)
                 {
                     x = m.Left;
-                    foreach (var c in cols) { g.DrawString(rows[next].Cells[c].Text, font, Brushes.Black, new RectangleF(x, y, c.Width * scale, lh)); x += c.Width * scale; }
+                    foreach (var c in cols) { g.DrawString(rows[next].Cells[c].Text, font, Brushes.Black, new RectangleF(x, y, c.Width * scale, lh), cell); x += c.Width * scale; }
                     y += lh; next++;
                 }
                 if (!string.IsNullOrEmpty(info.PageFooter)) g.DrawString(info.PageFooter.Replace("[Page #]", "").Trim(), font, Brushes.Black, m.Left, m.Bottom - lh);
@@ -75,7 +77,12 @@ namespace Infragistics.Win.Printing
         public DialogResult ShowDialog(IWin32Window owner)
         {
             using (var d = new PrintPreviewDialog { Document = Document, WindowState = FormWindowState.Maximized })
+            {
+                // Mono's preview Print button prints nothing, and its preview leaves its own print controller on the document.
+                var bar = d.Controls.OfType<ToolBar>().FirstOrDefault();
+                if (bar != null) bar.ButtonClick += (s, e) => { if (e.Button == bar.Buttons[0]) { Document.PrintController = new StandardPrintController(); Document.Print(); } };
                 return d.ShowDialog(owner);
+            }
         }
     }
 }

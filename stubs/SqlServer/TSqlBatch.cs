@@ -387,6 +387,7 @@ namespace SqlServer
                 for (int k = 1; table.Columns.Contains(unique); k++) unique = name + k;
                 Type type = null;
                 try { type = string.IsNullOrEmpty(reader.GetDataTypeName(i)) ? null : reader.GetFieldType(i); } catch { }
+                if (reader.GetDataTypeName(i) == "DECIMAL_REAL") { type = typeof(decimal); foreach (var r in rows) if (r[i] is double d) r[i] = (decimal)d; }
                 var values = rows.Select(r => r[i]).Where(v => v != null && !(v is DBNull)).ToList();
                 if (type == null || type == typeof(object))
                 {

@@ -125,7 +125,7 @@ namespace SqlServer
         [SqliteFunction(Name = "CONVERT", Arguments = -1, FuncType = FunctionType.Scalar)]
         public class ConvertFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) => ConvertTo(Convert.ToString(a[0]), a[1], a.Length > 2 && !(a[2] is DBNull) ? Convert.ToInt32(a[2]) : 0);
+            public override object Invoke(object[] a) => ConvertTo(Convert.ToString(a[0]), a.Length > 3 && !(a[1] is DBNull) ? Convert.ToDecimal(a[1], CultureInfo.InvariantCulture).ToString("F" + a[3], CultureInfo.InvariantCulture) : a[1], a.Length > 2 && !(a[2] is DBNull) ? Convert.ToInt32(a[2]) : 0);
         }
 
         [SqliteFunction(Name = "DATEADD", Arguments = 3, FuncType = FunctionType.Scalar)]

@@ -21,7 +21,7 @@ namespace SqlServer
         static readonly HashSet<string> DateParts = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "DATEADD", "DATEDIFF", "DATEPART" };
 
-        static readonly Regex DateLiteral = new Regex(@"^'(\d{1,2}) ([A-Za-z]{3,9}) (\d{4})( \d{1,2}:\d{2}(:\d{2})?)?'$");
+        static readonly Regex DateLiteral = new Regex(@"^'(?:[A-Za-z]{3,9},? )?(\d{1,2}) ([A-Za-z]{3,9}) (\d{4})( \d{1,2}:\d{2}(:\d{2})?)?'$");
 
         public static List<Token> Significant(IEnumerable<Token> tokens) => tokens.Where(t => t.Kind != TokenKind.Space).ToList();
 
@@ -127,6 +127,14 @@ namespace SqlServer
                         // CONVERT(type[(n[,m])], expr[, style]) -> CONVERT('type', expr[, style])
                         int j = i + 2;
                         string type = ReadType(t, ref j);
+                        if (IsTextType(type) && j + 2 < t.Count && (t[j + 1].Is("CAST") || t[j + 1].Is("CONVERT")) && t[j + 2].Kind == TokenKind.Open)
+                        {
+                            // text of a decimal(p,s) keeps its s places: the scale goes on as a fourth argument
+                            int close = Match(t, j + 2), at = t[j + 1].Is("CAST") ? t.FindLastIndex(close, x => x.Is("AS")) + 1 : j + 3;
+                            string inner = ReadType(t, ref at);
+                            if (close + 1 < t.Count && t[close + 1].Kind == TokenKind.Close && (BaseType(inner) == "decimal" || BaseType(inner) == "numeric") && inner.Contains(","))
+                                t.InsertRange(close + 1, new[] { new Token(TokenKind.Comma, ","), new Token(TokenKind.Number, "0"), new Token(TokenKind.Comma, ","), new Token(TokenKind.Number, inner.Substring(inner.IndexOf(',') + 1).TrimEnd(')')) });
+                        }
                         Sep(sb).Append("CONVERT('").Append(type).Append("'");
                         depth++;
                         i = j - 1;
@@ -207,6 +215,7 @@ namespace SqlServer
                     if (j == 0 || t[j - 1].Kind != TokenKind.Word) return false;
                     string f = t[j - 1].Text.ToUpperInvariant();
                     if (f == "LEFT" || f == "RIGHT" || f == "SUBSTRING" || f == "UPPER" || f == "LOWER" || f == "LTRIM" || f == "RTRIM" || f == "REPLACE") return true;
+                    if (f == "ISNULL" || f == "COALESCE") return IsText(t, i - 1);
                     if (f == "CONVERT" && j + 1 < t.Count) return IsTextType(t[j + 1].Text);
                     if (f == "CONVERT" || f == "CAST")
                     {
@@ -266,7 +275,7 @@ namespace SqlServer
             {
                 case "int": case "bigint": case "smallint": case "tinyint": return b.ToUpperInvariant();
                 case "bit": return "BIT";
-                case "decimal": case "numeric": case "money": case "smallmoney": return "DECIMAL";
+                case "decimal": case "numeric": case "money": case "smallmoney": return "DECIMAL_REAL"; // REAL affinity keeps 100.0 a real, so SUM/MAX over it stay decimal
                 case "float": case "real": return "REAL";
                 case "datetime": case "smalldatetime": case "datetime2": case "date": return "DATETIME";
                 case "image": case "varbinary": case "binary": return "BLOB";

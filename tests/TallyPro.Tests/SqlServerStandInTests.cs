@@ -93,5 +93,41 @@ namespace TallyPro.Tests
             Assert.Equal("", Scalar("EXEC [dbo].[IsLinkedUserValid] 1, 1, 1"));
             Assert.NotEqual("", Scalar("EXEC [dbo].[IsLinkedUserValid] 1, 2, 1"));
         }
+
+        [Fact]
+        public void DecimalAggregatesStayDecimal()
+        {
+            // Accounting.Remittance unboxes SUM(tValue5) as decimal; whole amounts too.
+            Scalar("INSERT INTO TransactionsLive (csl_Company, tLedger, tSource, tMainCode, tPeriod, tValue5) VALUES (1, 'P', 'PI', 'SUP1', 3, 100)");
+            Assert.Equal(100m, Scalar("SELECT SUM(tValue5) FROM TransactionsLive WHERE csl_Company = 1 AND tLedger = 'P' AND tSource = 'PI' AND tMainCode = 'SUP1'"));
+            Assert.Equal(3, Scalar("SELECT SUM(tPeriod) FROM TransactionsLive WHERE csl_Company = 1"));
+            Assert.Equal(1, Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE csl_Company = 1"));
+        }
+
+        [Fact]
+        public void DecimalTextKeepsItsScale()
+        {
+            // Statement.cs filters the document view on ValueBalance <> '0.00'.
+            Scalar("INSERT INTO TransactionsLive (csl_Company, tLedger, tMainCode, tValue1, tValue3) VALUES (1, 'S', 'C1', 50, 50)");
+            Scalar("INSERT INTO TransactionsLive (csl_Company, tLedger, tMainCode, tValue1, tValue3) VALUES (1, 'S', 'C1', 80, 0)");
+            Assert.Equal("80.00", Scalar("SELECT ValueBalance FROM [TransSales_StandardDocument_V] WHERE csl_Company = 1 AND tLedger = 'S' AND tMainCode = 'C1' AND ValueBalance <> '0.00' "));
+        }
+
+        [Fact]
+        public void LongDateLiteralsCompareAsDates()
+        {
+            // TpApp.cs puts ToLongDateString() dates into tDate BETWEEN '...' AND '...'.
+            Scalar("INSERT INTO TransactionsLive (csl_Company, tMainCode, tDate) VALUES (1, 'J1', '2024-01-09 00:00:00')");
+            Assert.Equal(1, Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE csl_Company = 1 AND (tDate BETWEEN 'Monday, 01 January 2024' AND 'Wednesday, 31 January 2024')"));
+        }
+
+        [Fact]
+        public void PlusJoinsTextOperandsAndAddsNumbers()
+        {
+            // APExpenseClaimExport.vb builds Name_Formatted so; Employee.cs adds ISNULL(HoursN, 0).
+            Scalar("INSERT INTO [dbo].[Employees] ([csl_Company], [Number], [FirstName], [LastName]) VALUES (1, 7, N'Ann', N'Lee')");
+            Assert.Equal("7ALee", Scalar("SELECT CONVERT(nvarchar(20), Number) + ISNULL(SUBSTRING(FirstName, 1, 1), '') + ISNULL(LastName, '') AS [Name_Formatted] FROM Employees WHERE csl_Company = 1"));
+            Assert.Equal(8, Scalar("SELECT ISNULL(Number, 0) + ISNULL(csl_Company, 0) FROM Employees WHERE csl_Company = 1"));
+        }
     }
 }

@@ -372,6 +372,64 @@ Partial Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Accounting link "PeriodYearEnd" in the last period: the year rolls over, the profit and loss balances close
+    ''' into the chosen nominal, balances are brought forward and the nominal budgets move (the default) to the new year.
+    ''' </summary>
+    <Fact>
+    Public Sub YearEndClosesTheYearAndMovesBudgets()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_Config SET [Data] = (SELECT MaxPeriods FROM Years WHERE csl_Company = 1 AND PYear = 1) WHERE csl_Company = 1 AND [Code] = 'ZPCP'")
+            s.Execute("UPDATE csl_Config SET [Data] = 'true' WHERE csl_Company = 1 AND [Code] = 'AALK'")
+            Arrange(s)
+            s.Execute("UPDATE NominalLedger SET Balance = -300 WHERE Code = '4000'")
+            s.Execute("UPDATE NominalLedger SET Balance = 300 WHERE Code = '1200'")
+            s.Execute("INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value1, Value2, Value3, Value4, Value5, Value6, Value7, Value8, Value9, Value10) VALUES (1, 'N', '4000', 1, 3, 0, -300, 0, 0, 0, -500, 0, 0, 0, 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim form As Form = OpenLink(s.Main, "PeriodYearEnd")
+            CObj(form.Controls.Find("ddlNominal", True)(0)).Value = "1200"
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(
+                Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)}))
+            Assert.Equal(2, shown.Count)
+            Assert.Equal({"2", "1"}, {"ZPCY", "ZPCP"}.Select(Function(c) CStr(s.Scalar("SELECT [Data] FROM csl_Config WHERE csl_Company = 1 AND [Code] = '" & c & "'"))))
+            Assert.Equal({0D, 0D, 0D}, {"4000", "1200"}.Select(Function(c) CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '" & c & "'"))).Append(CDec(s.Scalar("SELECT BalanceBF FROM NominalLedger WHERE Code = '1200'"))))
+            Assert.Equal({-300D, -500D}, {"Value1", "Value4"}.Select(Function(v) CDec(s.Scalar("SELECT " & v & " FROM PeriodValues WHERE PYear = 2 AND Code = '4000' AND Period = 3"))))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Suppliers grid, toolbar "SendRemittanceAdvice": the marked payment is processed from the bank (Remittance)
+    ''' with the cheque number typed, the grid refreshed, then the remittance advice opens in the e-mail editor
+    ''' (unmerged: the code has no merge data for suppliers).
+    ''' </summary>
+    <Fact>
+    Public Sub SuppliersPaidAndRemittanceAdviceOpened()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tMainCode, tDate, tValue1, tValue3, tValue5) VALUES (1, 9001, 1, 1, 1, 1, 'PI', 'P', '2100', 'S1', GETDATE(), -60, 0, 60)")
+            s.Execute("UPDATE PurchaseLedger SET Balance = 60 WHERE Code = 'S1'")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 10, 'Remittance advice', '8', 'P')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim suppliers As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Suppliers")
+            suppliers.grdData.Rows(0).Selected = True
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Answer(Of Remittance)(
+                Sub(f)
+                    CObj(f.Controls.Find("numCheque", True)(0)).Value = 100
+                    CObj(f.Controls.Find("chkProcess", True)(0)).Checked = True
+                    Click(f, "btnAccept")
+                End Sub).Run(Sub() suppliers.ProcessToolbarClick("SendRemittanceAdvice", ""))
+            Assert.Equal("Continue with remittance advice production?", shown(0))
+            Assert.Equal(0D, CDec(suppliers.grdData.Rows(0).Cells("ToPay").Value))
+            Assert.Equal({0D, 60D}, {"Balance", "Payment"}.Select(Function(c) CDec(s.Scalar("SELECT " & c & " FROM PurchaseLedger WHERE Code = 'S1'"))))
+            Assert.Equal("100", CStr(s.Scalar("SELECT ChequeNumber FROM PurchaseLedger WHERE Code = 'S1'")))
+            Assert.Equal(-60D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
+            Dim mail = CType(s.Main.ActiveMdiChild, EmailEditor)
+            Assert.Equal("Remittance advice", mail.Subject)
+        End Using
+    End Sub
+
     ''' <summary>Company control accounts, ledgers and a tax rate the accounting jobs post to.</summary>
     Private Shared Sub Arrange(s As TpWinSession)
         For Each n In {"1100|Debtors|B", "2100|Creditors|B", "2200|VAT|B", "1200|Bank|B", "4000|Fees|P", "7000|Rent|P"}

@@ -100,7 +100,7 @@ Public Class BriteZoScreenTests
         g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
     End Sub
 
-    Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+    Friend Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c
             For Each inner In AllControls(c)

@@ -54,7 +54,7 @@ Public Class BriteZoScreenTests3
         End Using
     End Sub
 
-    ''' <summary>Reports group "Report views": no status is refused; the typed status is saved as a named set and loaded back; the report lists the clients with it, refreshes and goes to Excel (print preview needs a printer, which this machine lacks).</summary>
+    ''' <summary>Reports group "Report views": no status is refused; the typed status is saved as a named set and loaded back; the report lists the clients with it, refreshes and goes to Excel (printing: PrintJobTests).</summary>
     <Fact>
     Public Sub ReportViewRunsWithItsSavedParameterSet()
         Using s As New TpWinSession()
@@ -248,15 +248,10 @@ Public Class BriteZoScreenTests3
             End Using
             Dim mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(folder).Except(before).Single(Function(f) IO.File.ReadAllText(f).Contains("To: admin@example.com")))
             Dim password = Text.RegularExpressions.Regex.Match(mail, "Your new password is: (\S+)").Groups(1).Value
-            Assert.True(LogsIn(password))
-            Assert.False(LogsIn("admin"))
+            Assert.True(PasswordTests.LogsIn(password))
+            Assert.False(PasswordTests.LogsIn("admin"))
         End Using
     End Sub
-
-    ''' <summary>The server's answer to a login as the login form sends it: right credentials meet the licence check.</summary>
-    Private Shared Function LogsIn(password As String) As Boolean
-        Return fenmeVex.talvilixLoginResponse.FromXml(CStr(fenmeVex.talvilixWs.Authenticate("DEMO", "ADMIN", password, False, 1, "", "", "", "", ""))).CompanyNotRegistered
-    End Function
 
     ''' <summary>Types the file name into the next save dialog and presses Save, as the user does.</summary>
     Private Shared Function SaveDialogAnswer(file As String) As Timer
@@ -264,8 +259,8 @@ Public Class BriteZoScreenTests3
         AddHandler watch.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.GetType().Name = "DialogForm").ToList()
                                        watch.Stop()
-                                       AllControls(f).OfType(Of ComboBox)().Single(Function(c) c.Text = "" AndAlso c.GetType() Is GetType(ComboBox)).Text = file
-                                       AllControls(f).OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                                       BriteZoScreenTests.AllControls(f).OfType(Of ComboBox)().Single(Function(c) c.Text = "" AndAlso c.GetType() Is GetType(ComboBox)).Text = file
+                                       BriteZoScreenTests.AllControls(f).OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
                                    Next
                                End Sub
         watch.Start()
@@ -282,16 +277,7 @@ Public Class BriteZoScreenTests3
 
     ''' <summary>The control of the name, or with no name the first control of the type, anywhere on the form.</summary>
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
-        If name = "" Then Return AllControls(f).OfType(Of T)().First()
+        If name = "" Then Return BriteZoScreenTests.AllControls(f).OfType(Of T)().First()
         Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
-        For Each c As Control In parent.Controls
-            Yield c
-            For Each inner In AllControls(c)
-                Yield inner
-            Next
-        Next
     End Function
 End Class

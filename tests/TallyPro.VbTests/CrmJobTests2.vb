@@ -87,16 +87,7 @@ Public Class CrmJobTests2
             ' "MergeData" in the main window's navigation: ACME2 merged into ACME, confirmed.
             ClickLink(s.Main, "Clients and jobs", "MergeData")
             Dim f As TallyProWin.WinForms.MergeData = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
-            Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboFrom").Value = "ACME2"
-            ' The kept client picked from the "to" box's list.
-            Dim toBox As ComboBox = Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboTo").Controls.OfType(Of ComboBox)().Single()
-            toBox.DroppedDown = True
-            toBox.SelectedIndex = toBox.FindStringExact("ACME")
-            toBox.DroppedDown = False
-            Dim log As New Dialogs()
-            log.Reply(DialogResult.Yes)
-            log.Run(Sub() Ctl(Of Button)(f, "btnProceed").PerformClick())
-            Assert.Equal({"Merge client [ACME2 - Acme Limited] into [ACME - Acme Ltd]? [ACME2 - Acme Limited] will be removed.", "The change has been made."}, log.Messages)
+            Assert.Equal({"Merge client [ACME2 - Acme Limited] into [ACME - Acme Ltd]? [ACME2 - Acme Limited] will be removed.", "The change has been made."}, Merge(f, "ACME2", "ACME"))
             Assert.Equal("ACME", s.Scalar("SELECT SalesCode FROM ClientContacts WHERE Number = 1"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME2'")))
             Assert.Equal(150D, CDec(s.Scalar("SELECT Balance FROM SalesLedger WHERE Code = 'ACME'")))
@@ -112,7 +103,20 @@ Public Class CrmJobTests2
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+    ''' <summary>On the MergeData screen: the code merged, the kept one picked from the "to" box's list, "Proceed" confirmed; returns the messages shown.</summary>
+    Friend Shared Function Merge(f As TallyProWin.WinForms.MergeData, merged As String, kept As String) As List(Of String)
+        Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboFrom").Value = merged
+        Dim toBox As ComboBox = Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboTo").Controls.OfType(Of ComboBox)().Single()
+        toBox.DroppedDown = True
+        toBox.SelectedIndex = toBox.FindStringExact(kept)
+        toBox.DroppedDown = False
+        Dim log As New Dialogs()
+        log.Reply(DialogResult.Yes)
+        log.Run(Sub() Ctl(Of Button)(f, "btnProceed").PerformClick())
+        Return log.Messages
+    End Function
+
+    Friend Shared Function Descendants(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
 

@@ -182,15 +182,7 @@ Public Class CrmJobTests3
             CrmJobTests2.ClickLink(s.Main, "Clients and jobs", "MergeData")
             Dim f = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
             Ctl(Of RadioButton)(f, "rbnJobs").Checked = True
-            Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboFrom").Value = "ACME02"
-            Dim toBox As ComboBox = Ctl(Of Infragistics.Win.UltraWinGrid.UltraCombo)(f, "cboTo").Controls.OfType(Of ComboBox)().Single()
-            toBox.DroppedDown = True
-            toBox.SelectedIndex = toBox.FindStringExact("ACME01")
-            toBox.DroppedDown = False
-            Dim log As New Dialogs()
-            log.Reply(DialogResult.Yes)
-            log.Run(Sub() Ctl(Of Button)(f, "btnProceed").PerformClick())
-            Assert.Equal({"Merge job [ACME02 - Year end again] into [ACME01 - Year end]? [ACME02 - Year end again] will be removed.", "The change has been made."}, log.Messages)
+            Assert.Equal({"Merge job [ACME02 - Year end again] into [ACME01 - Year end]? [ACME02 - Year end again] will be removed.", "The change has been made."}, CrmJobTests2.Merge(f, "ACME02", "ACME01"))
             Assert.Equal("ACME01", s.Scalar("SELECT tMainCode FROM TransactionsLive WHERE tID = 1"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM CostLedger WHERE Code = 'ACME02'")))
         End Using
@@ -205,14 +197,7 @@ Public Class CrmJobTests3
 
             ' Workflows grid, toolbar "WorkflowDesigner": one phase whose e-mail and action cells open their dialogs.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Workflows")
-            grid.grdData.ActiveRow = grid.grdData.Rows.Single()
-            Dim log As New Dialogs()
-            log.Reply(DialogResult.Yes)
-            log.Answer(Of TallyProWin.WinForms.AddRows)(
-                Sub(f)
-                    Ctl(Of NumericUpDown)(f, "nudRows").Value = 1
-                    Ctl(Of Button)(f, "btnAccept").PerformClick()
-                End Sub)
+            Dim log As Dialogs = WorkflowJobTests.AddingRows(grid, 1)
             log.Answer(Of TallyProWin.WinForms.WorkflowEmails)(
                 Sub(f)
                     Ctl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "opsOptions").CheckedIndex = 0
@@ -249,7 +234,7 @@ Public Class CrmJobTests3
 
     ''' <summary>Clicks a cell of the flex grid as the mouse does (its cell button for "..." columns).</summary>
     Private Shared Sub ClickCell(g As C1.Win.C1FlexGrid.C1FlexGrid, row As Integer, col As Integer)
-        Dim view As DataGridView = Descendants(g).OfType(Of DataGridView)().First()
+        Dim view As DataGridView = CrmJobTests2.Descendants(g).OfType(Of DataGridView)().First()
         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DataGridViewCellEventArgs(col - g.Cols.Fixed, row - g.Rows.Fixed)})
     End Sub
 
@@ -376,15 +361,11 @@ Public Class CrmJobTests3
     Private Shared Function DocumentsTab(s As TpWinSession) As talvilixDataGrid
         Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
         clients.ProcessToolbarClick("talvilix_ViewDetails", "")
-        Return Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
+        Return CrmJobTests2.Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
     End Function
 
     Private Shared Function MenuItem(f As Form, menu As String, name As String) As ToolStripItem
         Return CType(f.MainMenuStrip.Items(menu), ToolStripMenuItem).DropDownItems(name)
-    End Function
-
-    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T

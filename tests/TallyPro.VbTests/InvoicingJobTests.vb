@@ -122,7 +122,7 @@ Public Class InvoicingJobTests
     End Function
 
     ''' <summary>Closes a drop-down as the user does after picking an item (its AfterCloseUp runs).</summary>
-    Private Shared Sub CloseUp(c As Control)
+    Friend Shared Sub CloseUp(c As Control)
         Dim box As ComboBox = If(TypeOf c Is ComboBox, CType(c, ComboBox), c.Controls.OfType(Of ComboBox)().First())
         GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
     End Sub

@@ -15,16 +15,7 @@ Public Class InvoicingJobTests2
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Standard invoice', '3', 'I')")
             s.Execute("INSERT INTO Invoices (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, InvoiceMemo, DocumentID, NetValue, Tax1, Tax2, TaxCode, Exported) VALUES (1, 7, 1, '7', '2026-01-31', 'ACME', 'January work', 1, 350, 70, 0, 'S', 0)")
             s.Execute("INSERT INTO InvoiceLines (csl_Company, ID, InvoiceID, LineOrder, Memo, NetValue, Tax1, Tax2, TaxCode) VALUES (1, 1, 7, 1, 'Audit', 350, 70, 0, 'S')")
-            ' The template, as the document designer stores it: text with the invoice's merge fields.
-            Dim template As New TXTextControl.TextControl()
-            template.Text = "Invoice , total "
-            template.Selection.Start = 8
-            template.TextFields.Add(New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"})
-            template.Selection.Start = template.Text.Length
-            template.TextFields.Add(New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
-            Dim content() As Byte = Nothing
-            template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
-            Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
+            SaveInvoiceTemplate()
             s.Main.Show()
             Application.DoEvents()
 
@@ -58,18 +49,7 @@ Public Class InvoicingJobTests2
             d.Answer(Of TallyProWin.WinForms.Invoice)(
                 Sub(f)
                     Try
-                        Dim clients As talvilixComboBox = Prop(f, "cboClients")
-                        clients.Value = "ACME"
-                        CloseUp(clients)
-                        Prop(f, "ddlDocument").Value = 1
-                        Prop(f, "ddlNominal").Text = "4000"
-                        Prop(f, "ddlVAT").Text = "20"
-                        Prop(f, "btnNext").PerformClick()
-                        Prop(f, "opsOptions").Value = "3"
-                        For Each r As UltraGridRow In CType(Prop(f, "grdCosts"), UltraGrid).Rows
-                            r.Cells("Select").Value = True
-                        Next
-                        Prop(f, "btnNext").PerformClick()
+                        InvoicingJobTests3.AllocateAllOfAcme(f, Nothing)
                         Prop(f, "btnNext").PerformClick()
                         Prop(f, "btnNext").PerformClick()
                     Catch ex As Exception
@@ -104,14 +84,21 @@ Public Class InvoicingJobTests2
     End Sub
 
     ''' <summary>A control of a form by its field name, as the user sees it.</summary>
-    Private Shared Function Prop(f As Form, name As String) As Object
+    Friend Shared Function Prop(f As Form, name As String) As Object
         Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f)
     End Function
 
-    ''' <summary>Closes a drop-down as the user does after picking an item (its AfterCloseUp runs).</summary>
-    Private Shared Sub CloseUp(c As Control)
-        Dim box As ComboBox = If(TypeOf c Is ComboBox, CType(c, ComboBox), c.Controls.OfType(Of ComboBox)().First())
-        GetType(ComboBox).GetMethod("OnDropDownClosed", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
+    ''' <summary>Saves standard document 1 as the document designer stores it: text with the invoice's number and total merge fields.</summary>
+    Friend Shared Sub SaveInvoiceTemplate()
+        Dim template As New TXTextControl.TextControl()
+        template.Text = "Invoice , total "
+        template.Selection.Start = 8
+        template.TextFields.Add(New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"})
+        template.Selection.Start = template.Text.Length
+        template.TextFields.Add(New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
+        Dim content() As Byte = Nothing
+        template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
+        Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T

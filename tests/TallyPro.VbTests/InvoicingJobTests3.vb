@@ -1,6 +1,7 @@
 Imports briteZo
 Imports briteZo.talvilixUserControls
 Imports Infragistics.Win.UltraWinGrid
+Imports TallyPro.VbTests.InvoicingJobTests2
 Imports Xunit
 
 ''' <summary>
@@ -204,15 +205,7 @@ Public Class InvoicingJobTests3
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Address1, PostTown) VALUES (1, 'ACME', 'Acme Ltd', 0, '1 High St', 'Leeds')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tMemo, tValue5, tValue1, tConsolidation) VALUES (1, 1, 'TS', 'ACME', '2026-01-05', 'Audit', 2, 200, 0)")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Standard invoice', '3', 'I')")
-            Dim template As New TXTextControl.TextControl()
-            template.Text = "Invoice , total "
-            template.Selection.Start = 8
-            template.TextFields.Add(New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"})
-            template.Selection.Start = template.Text.Length
-            template.TextFields.Add(New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
-            Dim content() As Byte = Nothing
-            template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
-            Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
+            InvoicingJobTests2.SaveInvoiceTemplate()
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
@@ -256,10 +249,10 @@ Public Class InvoicingJobTests3
     End Sub
 
     ''' <summary>The wizard's first steps as InvoicingJobTests walks them: client ACME, document 1, nominal 4000, VAT 20, all its costs allocated to phase 1.</summary>
-    Private Shared Sub AllocateAllOfAcme(f As Form, onFirstStep As Action)
+    Friend Shared Sub AllocateAllOfAcme(f As Form, onFirstStep As Action)
         Dim clients As talvilixComboBox = Prop(f, "cboClients")
         clients.Value = "ACME"
-        CloseUp(clients)
+        InvoicingJobTests.CloseUp(clients)
         Prop(f, "ddlDocument").Value = 1
         Prop(f, "ddlNominal").Text = "4000"
         Prop(f, "ddlVAT").Text = "20"
@@ -270,16 +263,5 @@ Public Class InvoicingJobTests3
             r.Cells("Select").Value = True
         Next
         Prop(f, "btnNext").PerformClick()
-    End Sub
-
-    ''' <summary>A control of a form by its field name, as the user sees it.</summary>
-    Private Shared Function Prop(f As Form, name As String) As Object
-        Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f)
-    End Function
-
-    ''' <summary>Closes a drop-down as the user does after picking an item (its AfterCloseUp runs).</summary>
-    Private Shared Sub CloseUp(c As Control)
-        Dim box As ComboBox = If(TypeOf c Is ComboBox, CType(c, ComboBox), c.Controls.OfType(Of ComboBox)().First())
-        GetType(ComboBox).GetMethod("OnDropDownClosed", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
     End Sub
 End Class

@@ -34,7 +34,7 @@ Public Class PasswordTests
     End Sub
 
     ''' <summary>The server's answer to a login as the login form sends it: right credentials meet the licence check.</summary>
-    Private Shared Function LogsIn(password As String) As Boolean
+    Friend Shared Function LogsIn(password As String) As Boolean
         Return fenmeVex.talvilixLoginResponse.FromXml(CStr(fenmeVex.talvilixWs.Authenticate("DEMO", "ADMIN", password, False, 1, "", "", "", "", ""))).CompanyNotRegistered
     End Function
 

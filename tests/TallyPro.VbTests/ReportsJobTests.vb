@@ -65,7 +65,7 @@ Public Class ReportsJobTests
                     Member(w, "btnNext").PerformClick()
                     Member(w, "txtReportName").Text = "Hours by employee"
                     Member(w, "btnNext").PerformClick()
-                End Sub)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+                End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
             Assert.Null(_Failure)
             Assert.Equal({"No Report Name Specified"}, messages)
             Dim built As briteZo.talvilixUserControls.talvilixDataGrid = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
@@ -75,7 +75,7 @@ Public Class ReportsJobTests
             ' The saved report, run again from the Reports view, over a row added since.
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 5, 'TS', 6, 'J1', '2026-03-05 00:00:00', 1.25)")
             reports.grdData.ActiveRow = reports.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells("ReportName").Value) = "Hours by employee")
-            messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(Sub(w) Drive(w, Sub() Member(w, "btnNext").PerformClick())).Run(Sub() reports.ProcessToolbarClick("RunReport", ""))
+            messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(Sub(w) Drive(w, Sub() Member(w, "btnNext").PerformClick(), _Failure)).Run(Sub() reports.ProcessToolbarClick("RunReport", ""))
             Assert.Null(_Failure)
             Assert.Empty(messages)
             built = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
@@ -165,7 +165,7 @@ Public Class ReportsJobTests
                     Dim client As Object = CType(Member(p, "GroupBox2"), Control).Controls.Cast(Of Control)().Single(Function(c) CStr(c.Tag) = "Client:prvClients|Name")
                     client.Value = "C1"
                     Member(p, "btnAccept").PerformClick()
-                End Sub)).Run(Sub() Member(f, "btnOk").PerformClick())
+                End Sub, _Failure)).Run(Sub() Member(f, "btnOk").PerformClick())
             Assert.Null(_Failure)
             Assert.Empty(messages)
             Dim report = Member(f, "C1Report1")
@@ -194,27 +194,27 @@ Public Class ReportsJobTests
     End Function
 
     ''' <summary>Runs the steps inside a modal dialog; a failed step closes the dialog and is kept for the test to check.</summary>
-    Private Sub Drive(dialog As Form, steps As Action)
+    Friend Shared Sub Drive(dialog As Form, steps As Action, ByRef failure As Exception)
         Try
             steps()
         Catch ex As Exception
             dialog.Close()
-            _Failure = ex
+            failure = ex
         End Try
     End Sub
 
-    Private Shared Function Member(owner As Object, name As String) As Object
+    Friend Shared Function Member(owner As Object, name As String) As Object
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
         Dim p = owner.GetType().GetProperty(name, flags)
         If p IsNot Nothing Then Return p.GetValue(owner)
         Return owner.GetType().GetField("_" & name, flags).GetValue(owner)
     End Function
 
-    Private Shared Sub ClickLink(link As LinkLabel)
+    Friend Shared Sub ClickLink(link As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
     End Sub
 
-    Private Shared Function Find(parent As Control, name As String) As Object
+    Friend Shared Function Find(parent As Control, name As String) As Object
         Return parent.Controls.Find(name, True).Single()
     End Function
 End Class

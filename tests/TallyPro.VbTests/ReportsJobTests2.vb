@@ -1,3 +1,4 @@
+Imports TallyPro.VbTests.ReportsJobTests
 Imports Xunit
 
 ''' <summary>
@@ -18,7 +19,7 @@ Public Class ReportsJobTests2
                     Member(w, "txtReportName").Text = "Hours"
                     ClickLink(Member(w, "lnkPageSetup"))
                     Member(w, "btnNext").PerformClick()
-                End Sub)).Answer(Of TallyProWin.WinForms.Publish)(
+                End Sub, _Failure)).Answer(Of TallyProWin.WinForms.Publish)(
                 Sub(p) Drive(p,
                 Sub()
                     AcceptNextCommonDialog()
@@ -26,7 +27,7 @@ Public Class ReportsJobTests2
                     chosen = Member(p, "FontDialog1").Font
                     Assert.Equal(chosen.Name, Member(p, "txtFontName").Text)
                     Member(p, "btnAccept").PerformClick()
-                End Sub)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+                End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
             Assert.Null(_Failure)
             Assert.Empty(messages)
             Assert.NotEqual("Arial", chosen.Name)
@@ -48,7 +49,7 @@ Public Class ReportsJobTests2
                     Member(w, "ddlFormat").SelectedIndex = 2
                     Member(w, "txtFileName").Text = file
                     Member(w, "btnNext").PerformClick()
-                End Sub)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+                End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
             ' The export then opens the file in the desktop's viewer for PDF, which this machine may lack.
             Assert.True(_Failure Is Nothing OrElse TypeOf _Failure Is ComponentModel.Win32Exception, CStr(_Failure?.ToString()))
             Assert.Empty(messages)
@@ -84,7 +85,7 @@ Public Class ReportsJobTests2
                     Member(w, "ddlSave").Text = "Everyone"
                     Member(w, "txtReportName").Text = "Hours chart"
                     Member(w, "btnNext").PerformClick()
-                End Sub)).Run(Sub() graphs.ProcessToolbarClick("CreateGraph", ""))
+                End Sub, _Failure)).Run(Sub() graphs.ProcessToolbarClick("CreateGraph", ""))
             Assert.Null(_Failure)
             Assert.Empty(messages)
             Assert.IsType(Of TallyProWin.WinForms.Charts)(s.Main.ActiveMdiChild)
@@ -161,29 +162,4 @@ Public Class ReportsJobTests2
             End Sub
         watch.Start()
     End Sub
-
-    ''' <summary>Runs the steps inside a modal dialog; a failed step closes the dialog and is kept for the test to check.</summary>
-    Private Sub Drive(dialog As Form, steps As Action)
-        Try
-            steps()
-        Catch ex As Exception
-            dialog.Close()
-            _Failure = ex
-        End Try
-    End Sub
-
-    Private Shared Function Member(owner As Object, name As String) As Object
-        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
-        Dim p = owner.GetType().GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(owner)
-        Return owner.GetType().GetField("_" & name, flags).GetValue(owner)
-    End Function
-
-    Private Shared Sub ClickLink(link As LinkLabel)
-        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
-    End Sub
-
-    Private Shared Function Find(parent As Control, name As String) As Object
-        Return parent.Controls.Find(name, True).Single()
-    End Function
 End Class

@@ -48,11 +48,7 @@ Public Class TimeJobTests
             Assert.Equal("12.45", SummaryText(review, "Smry_TTL"))
 
             ' Rejected with a reason: the review closes; the timesheet, opened again, still holds its hours.
-            d.Answer(Of TallyProWin.WinForms.PostingRejection)(Sub(f)
-                                                                   CType(f.Controls.Find("txtReason", True).Single(), TextBox).Text = "Wrong client"
-                                                                   CType(f.Controls.Find("btnAccept", True).Single(), Button).PerformClick()
-                                                               End Sub)
-            d.Run(Sub() review.ProcessToolbarClick("Post_Reject", ""))
+            Reject(d, review, "Wrong client")
             Assert.Contains("has been notified that their Postings have been rejected", d.Messages.Last())
             Assert.DoesNotContain(s.Main.MdiChildren, Function(f) f.Controls.Find("ctlDataGrid", True).Length > 0)
             grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
@@ -86,10 +82,19 @@ Public Class TimeJobTests
     End Function
 
     ''' <summary>The grid of the open child form showing the data view.</summary>
-    Private Shared Function OpenGrid(s As TpWinSession, dataViewId As String) As talvilixDataGrid
+    Friend Shared Function OpenGrid(s As TpWinSession, dataViewId As String) As talvilixDataGrid
         Application.DoEvents()
         Return s.Main.MdiChildren.SelectMany(Function(f) f.Controls.Find("ctlDataGrid", True)).Cast(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = dataViewId)
     End Function
+
+    ''' <summary>Presses "Post_Reject" on the review grid, giving the reason in PostingRejection.</summary>
+    Friend Shared Sub Reject(d As Dialogs, review As talvilixDataGrid, reason As String)
+        d.Answer(Of TallyProWin.WinForms.PostingRejection)(Sub(f)
+                                                               CType(f.Controls.Find("txtReason", True).Single(), TextBox).Text = reason
+                                                               CType(f.Controls.Find("btnAccept", True).Single(), Button).PerformClick()
+                                                           End Sub)
+        d.Run(Sub() review.ProcessToolbarClick("Post_Reject", ""))
+    End Sub
 
     Private Shared Function SummaryText(grid As talvilixDataGrid, key As String) As String
         Dim ug As UltraGrid = CType(grid.Controls.Find("grdData", True)(0), UltraGrid)

@@ -21,19 +21,11 @@ Public Class TimeJobTests2
         Using s As New TpWinSession()
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
             s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ADV', 'Advice', 1, 0, 1)")
-            Dim file As String = Path.Combine(Path.GetTempPath(), "billings_" & Guid.NewGuid().ToString("N") & ".xlsx")
-            Dim book As New Workbook()
-            Dim sheet As Worksheet = book.Worksheets.Add("Billings")
             Dim rows As Object()() = {
                 New Object() {"Date", "Client", "Job", "Memo", "Amount"},
                 New Object() {"2024-01-08", "C001", "ADV", "Retainer", 250.5},
                 New Object() {"2024-01-09", "C001", "ADV", "Extra advice", 99.5}}
-            For r = 0 To rows.Length - 1
-                For c = 0 To 4
-                    sheet.Rows(r).Cells(c).Value = rows(r)(c)
-                Next
-            Next
-            book.Save(file)
+            Dim file As String = SaveWorkbook("billings_", "Billings", rows)
             s.Main.Show()
             Application.DoEvents()
             Dim d As New Dialogs()
@@ -41,18 +33,7 @@ Public Class TimeJobTests2
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings BL")
             d.Run(Sub() grid.ProcessToolbarClick("LoadBillings", ""))
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.LoadBillings)
-            form.Controls.Find("txtFileName", True).Single().Text = file
-            Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
-            d.Run(Sub()
-                      GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
-                      Dim until As Date = Now.AddSeconds(20)
-                      Do While messages.Text = "" AndAlso Now < until
-                          Application.DoEvents()
-                          Threading.Thread.Sleep(20)
-                      Loop
-                  End Sub)
-            IO.File.Delete(file)
-            Assert.Equal("Data imported successfully.", messages.Text)
+            Assert.Equal("Data imported successfully.", Proceed(d, form, file))
             Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tMainCode = 'C001'")))
             ' Billings post as negative charges (the billed value taken off the work in progress).
             Assert.Equal(-350D, CDec(s.Scalar("SELECT SUM(tValue1) FROM TransactionsLive WHERE tSource = 'BL'")))
@@ -96,6 +77,36 @@ Public Class TimeJobTests2
             form.Close()
         End Using
     End Sub
+
+    ''' <summary>Saves the rows as the tester's one-sheet workbook in a new temporary file and returns its path.</summary>
+    Friend Shared Function SaveWorkbook(prefix As String, sheetName As String, ParamArray rows As Object()()) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim book As New Workbook()
+        Dim sheet As Worksheet = book.Worksheets.Add(sheetName)
+        For r = 0 To rows.Length - 1
+            For c = 0 To rows(r).Length - 1
+                sheet.Rows(r).Cells(c).Value = rows(r)(c)
+            Next
+        Next
+        book.Save(file)
+        Return file
+    End Function
+
+    ''' <summary>Proceeds with the file on the import form, as its "Proceed" link does, deletes the file and returns the form's message once it shows.</summary>
+    Friend Shared Function Proceed(d As Dialogs, form As Form, file As String) As String
+        form.Controls.Find("txtFileName", True).Single().Text = file
+        Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
+        d.Run(Sub()
+                  GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
+                  Dim until As Date = Now.AddSeconds(20)
+                  Do While messages.Text = "" AndAlso Now < until
+                      Application.DoEvents()
+                      Threading.Thread.Sleep(20)
+                  Loop
+              End Sub)
+        IO.File.Delete(file)
+        Return messages.Text
+    End Function
 
     Private Shared Function OpenScheduler(s As TpWinSession) As TallyProWin.WinForms.Scheduler
         ' As MainWindowTests.OpenFromNavigation, for a form that is no grid.

@@ -1,5 +1,6 @@
 Imports briteZo
 Imports briteZo.talvilixUserControls
+Imports TallyPro.VbTests.TimeJobTests
 Imports Xunit
 
 ''' <summary>
@@ -27,11 +28,7 @@ Public Class TimeJobTests3
             Assert.Equal(2, review.RowCount)
 
             ' Rejected with a reason: the postings stay unposted and come back to the ad hoc grid.
-            d.Answer(Of TallyProWin.WinForms.PostingRejection)(Sub(f)
-                                                                   CType(f.Controls.Find("txtReason", True).Single(), TextBox).Text = "Wrong job"
-                                                                   CType(f.Controls.Find("btnAccept", True).Single(), Button).PerformClick()
-                                                               End Sub)
-            d.Run(Sub() review.ProcessToolbarClick("Post_Reject", ""))
+            Reject(d, review, "Wrong job")
             Assert.Contains("has been notified that their Postings have been rejected", d.Messages.Last())
             grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
             Assert.Equal(2, grid.RowCount)
@@ -123,10 +120,7 @@ Public Class TimeJobTests3
             Arrange(s)
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'ADV', '2026-01-10', 2, 200, 1, 1, 1, 0, 'Advice')")
             Dim d As New Dialogs()
-            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past postings")
-            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
-            showAll.Checked = True
-            Go(showAll.Parent)
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past postings")
             grid.grdData.Rows(0).Selected = True
             Dim periods As Integer
             d.Answer(Of TallyProWin.WinForms.NegateTransaction)(Sub(f)
@@ -153,10 +147,7 @@ Public Class TimeJobTests3
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'C001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
             s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 4, 1)")
             Dim d As New Dialogs()
-            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past expenses")
-            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
-            showAll.Checked = True
-            Go(showAll.Parent)
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past expenses")
             grid.grdData.ActiveRow = grid.grdData.Rows(0)
             d.Answer(Of TallyProWin.WinForms.SplitExpense)(Sub(f)
                                                                CType(f.Controls.Find("numGrossAmount2", True)(0), Object).Value = 48D
@@ -188,10 +179,7 @@ Public Class TimeJobTests3
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'C001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
             s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 7, 1)")
             Dim d As New Dialogs()
-            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past expenses")
-            Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
-            showAll.Checked = True
-            Go(showAll.Parent)
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past expenses")
             grid.grdData.ActiveRow = grid.grdData.Rows(0)
             d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("MarkAsApproved", ""))
             Assert.Equal(4L, CLng(s.Scalar("SELECT StatusID FROM TransStatuses_V WHERE EntryID = 5")))
@@ -300,34 +288,15 @@ Public Class TimeJobTests3
             Arrange(s)
             s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Support 2024')")
             s.Execute("INSERT INTO CostSpecifics (csl_Company, MainCode, Code, ID, Description) VALUES (1, 'J001', 'SD01', 1, 'Service desk')")
-            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "servicedesk_" & Guid.NewGuid().ToString("N") & ".xlsx")
-            Dim book As New Infragistics.Documents.Excel.Workbook()
-            Dim sheet = book.Worksheets.Add("TimesheetImport")
             Dim rows As Object()() = {
                 New Object() {"Employee Number", "Date", "Customer Code", "Project Code", "Memo", "Hours quantity", "Activity Code"},
                 New Object() {1, "2024-01-03", "C001", "SD01", "Password resets", 2.5, "ADV"},
                 New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
-            For r = 0 To rows.Length - 1
-                For c = 0 To 6
-                    sheet.Rows(r).Cells(c).Value = rows(r)(c)
-                Next
-            Next
-            book.Save(file)
+            Dim file As String = TimeJobTests2.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
             Dim d As New Dialogs()
             OpenLink(s, "elvifen_ServiceDeskTimesheetImport")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
-            form.Controls.Find("txtFileName", True).Single().Text = file
-            Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
-            d.Run(Sub()
-                      GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
-                      Dim until As Date = Now.AddSeconds(20)
-                      Do While messages.Text = "" AndAlso Now < until
-                          Application.DoEvents()
-                          Threading.Thread.Sleep(20)
-                      Loop
-                  End Sub)
-            IO.File.Delete(file)
-            Assert.Equal("Data imported successfully.", messages.Text)
+            Assert.Equal("Data imported successfully.", TimeJobTests2.Proceed(d, form, file))
             ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
             Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))
             Assert.Equal(3.75D, CDec(s.Scalar("SELECT SUM(tValue) FROM TransactionsTemp")))
@@ -360,15 +329,7 @@ Public Class TimeJobTests3
 
     ''' <summary>Saves the rows as the tester's one-sheet workbook, proceeds with it and returns the form's message.</summary>
     Private Shared Function ImportWorkbook(form As Form, ParamArray rows As Object()()) As String
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "incidents_" & Guid.NewGuid().ToString("N") & ".xlsx")
-        Dim book As New Infragistics.Documents.Excel.Workbook()
-        Dim sheet = book.Worksheets.Add("Incidents")
-        For r = 0 To rows.Length - 1
-            For c = 0 To rows(r).Length - 1
-                sheet.Rows(r).Cells(c).Value = rows(r)(c)
-            Next
-        Next
-        book.Save(file)
+        Dim file As String = TimeJobTests2.SaveWorkbook("incidents_", "Incidents", rows)
         form.Controls.Find("txtFileName", True).Single().Text = file
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
         IO.File.Delete(file)
@@ -489,6 +450,15 @@ Public Class TimeJobTests3
         Application.DoEvents()
     End Sub
 
+    ''' <summary>The navigation link's grid with "Show all" ticked and applied.</summary>
+    Private Shared Function ShowingAll(s As TpWinSession, link As String) As talvilixDataGrid
+        Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", link)
+        Dim showAll As CheckBox = CType(grid.Controls.Find("chkShowAll", True)(0), CheckBox)
+        showAll.Checked = True
+        Go(showAll.Parent)
+        Return grid
+    End Function
+
     Private Shared Sub Go(panel As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel.Controls.Find("btnGo", True)(0), {EventArgs.Empty})
         Application.DoEvents()
@@ -514,9 +484,4 @@ Public Class TimeJobTests3
         r("Memo") = memo
         rows.Rows.Add(r)
     End Sub
-
-    Private Shared Function OpenGrid(s As TpWinSession, dataViewId As String) As talvilixDataGrid
-        Application.DoEvents()
-        Return s.Main.MdiChildren.SelectMany(Function(f) f.Controls.Find("ctlDataGrid", True)).Cast(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = dataViewId)
-    End Function
 End Class

@@ -21,19 +21,11 @@ Public Class WinWholeTests
             s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Name, PayrollNumber, StdHours, Status) VALUES (1, 7, 'Ann', 'Lee', 'Ann Lee', '1001', 35, 0)")
             s.Execute("INSERT INTO Categories (csl_Company, Code, Description, AppObject) VALUES (1, 'PERM', 'Permanent', 'E')")
             s.Execute("INSERT INTO Departments (csl_Company, Code, Name, DepStatus) VALUES (1, 'AUD', 'Audit', 0)")
-            Dim file As String = Path.Combine(Path.GetTempPath(), "welnetix_" & Guid.NewGuid().ToString("N") & ".xlsx")
-            Dim book As New Workbook()
-            Dim sheet As Worksheet = book.Worksheets.Add("Staff")
             Dim rows As Object()() = {
                 New Object() {"PayrollNumber", "FirstName", "LastName", "ContractedHours", "Manager", "EmploymentType", "Job"},
                 New Object() {1001, "Ann", "Lee", 37.5, 1, "PERM", "XYZ"},
                 New Object() {1002, "Bob", "Day", 20, 1, "PERM", "AUD"}}
-            For r = 0 To rows.Length - 1
-                For c = 0 To 6
-                    sheet.Rows(r).Cells(c).Value = rows(r)(c)
-                Next
-            Next
-            book.Save(file)
+            Dim file As String = TimeJobTests2.SaveWorkbook("welnetix_", "Staff", rows)
             Assert.True(TallyProCommon.TpApp.ImportWelnetixData(IO.File.ReadAllBytes(file), Nothing))
             IO.File.Delete(file)
             s.Main.Show()

@@ -14,14 +14,7 @@ Public Class WorkflowJobTests
 
             ' Documents and actions, Workflows: toolbar "WorkflowDesigner"; two rows added, filled and saved.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Workflows")
-            grid.grdData.ActiveRow = grid.grdData.Rows.Single()
-            Dim log As New Dialogs()
-            log.Reply(DialogResult.Yes)
-            log.Answer(Of TallyProWin.WinForms.AddRows)(
-                Sub(f)
-                    Ctl(Of NumericUpDown)(f, "nudRows").Value = 2
-                    Ctl(Of Button)(f, "btnAccept").PerformClick()
-                End Sub)
+            Dim log As Dialogs = AddingRows(grid, 2)
             log.Answer(Of TallyProWin.WinForms.WorkflowDesigner)(
                 Sub(f)
                     Dim g = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "flgWorkflow")
@@ -69,6 +62,19 @@ Public Class WorkflowJobTests
             Assert.Equal({"Cannot Both Accept And Reject"}, log.Messages)
         End Using
     End Sub
+
+    ''' <summary>The grid's one workflow made active, and a dialog log that confirms saving and adds the rows to the designer.</summary>
+    Friend Shared Function AddingRows(grid As talvilixDataGrid, rows As Integer) As Dialogs
+        grid.grdData.ActiveRow = grid.grdData.Rows.Single()
+        Dim log As New Dialogs()
+        log.Reply(DialogResult.Yes)
+        log.Answer(Of TallyProWin.WinForms.AddRows)(
+            Sub(f)
+                Ctl(Of NumericUpDown)(f, "nudRows").Value = rows
+                Ctl(Of Button)(f, "btnAccept").PerformClick()
+            End Sub)
+        Return log
+    End Function
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
