@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' Master data on TallyPro's data forms (issue 16, continued), behind the licence check: work types,
 ''' cost defaults, departments, contacts, the grids' status and favourite targets, the commercial status
-''' rules, the Free licence limit, department mapping of new jobs and the new user and employee wizard.
+''' rules, the Free licence limit, department mapping of new jobs, the new user and employee wizard, cost specifics,
+''' the apportionment screen, the client form's apportionment rules and the desktop-access role check.
 ''' </summary>
 Public Class MasterDataJobTests3
     <Fact>
@@ -341,6 +342,121 @@ Public Class MasterDataJobTests3
             Assert.True(fenmeVex.talvilixLoginResponse.FromXml(CStr(fenmeVex.talvilixWs.Authenticate("DEMO", "EVE", "Secret12", False, 1, "", "", "", "", ""))).CompanyNotRegistered)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CostSpecificAddedOnTheJobsTabUnderItsRulesAndEdited()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, '41', 'Audit', 'ACME', 0)")
+            s.Execute("INSERT INTO CostSpecifics (csl_Company, ID, MainCode, Code, Description, Status) VALUES (1, 1, '41', 'TRV', 'Travel', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim jobs As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
+            SelectRow(jobs, "Code", "41")
+            Dim log As New Dialogs()
+            log.Run(Sub() jobs.ProcessToolbarClick("talvilix_ViewDetails", ""))
+            Dim costs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single()
+            Assert.Equal(1, costs.RowCount)
+            Dim tabs = CType(s.Main.ActiveMdiChild.Controls.Find("tabMain", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+            tabs.SelectedTab = tabs.Tabs("Costs")
+            log.Run(Sub() costs.ProcessToolbarClick("talvilix_AddNew", ""))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Code", "TRV")
+            MasterDataJobTests.SetText(detail, "Description", "Mileage")
+            CType(detail.DataEntryInst.DataFormInst.GetControl("Restricted").Control, talvilixCheckBox).Checked = True
+            Dim shown As List(Of String) = MasterDataJobTests.Save(detail, log)
+            Assert.Contains(shown, Function(m) m.Contains("Code") AndAlso m.Contains("exists"))
+            Assert.Contains(shown, Function(m) m.Contains("Please select a Department to restrict by."))
+            MasterDataJobTests.SetText(detail, "Code", "MIL")
+            MasterDataJobTests.SetText(detail, "Department", "TAX")
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Equal("41|2|TAX", CStr(s.Scalar("SELECT MainCode || '|' || ID || '|' || Department FROM CostSpecifics WHERE Code = 'MIL'")))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Description", "Mileage 45p")
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Equal("Mileage 45p", s.Scalar("SELECT Description FROM CostSpecifics WHERE ID = 2"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApportionmentStaysOpenUntilItsAllocationIsWholeAndTakesTheRoundingHit()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Apportionments (csl_Company, Code, Description, Status) VALUES (1, 'PARENT', 'Shared', 0)")
+            s.Execute("INSERT INTO ApportionmentLinks (csl_Company, ID, Apportionment, MainCode, Value, AcceptRoundingHit) VALUES (1, 1, 'PARENT', 'CHILD1', 60, 1)")
+            s.Execute("INSERT INTO ApportionmentLinks (csl_Company, ID, Apportionment, MainCode, Value, AcceptRoundingHit) VALUES (1, 2, 'PARENT', 'CHILD2', 30, 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Apportionments")
+            SelectRow(grid, "Code", "PARENT")
+            Dim log As New Dialogs()
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_ViewDetails", ""))
+            Dim detail As Form = s.Main.ActiveMdiChild
+            Dim links As talvilixDataGrid = Descendants(detail).OfType(Of talvilixDataGrid)().Single()
+            SelectRow(links, "ID", "2")
+            Assert.Empty(log.Run(Sub() links.ProcessToolbarClick("AcceptRoundingHit", "")))
+            Assert.Equal("1:0,2:1", CStr(s.Scalar("SELECT group_concat(ID || ':' || AcceptRoundingHit) FROM (SELECT ID, AcceptRoundingHit FROM ApportionmentLinks ORDER BY ID)")))
+
+            Assert.Contains(New Dialogs().Run(Sub() detail.Close()), Function(m) m.Contains("is 90%"))
+            Assert.False(detail.IsDisposed)
+            s.Execute("UPDATE ApportionmentLinks SET Value = 40 WHERE ID = 2")
+            Assert.Empty(New Dialogs().Run(Sub() detail.Close()))
+            Assert.True(detail.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientApportionmentRulesWhenTheCompanyApportionsTime()
+        Using s As New TpWinSession()
+            s.Execute("DELETE FROM csl_Config WHERE csl_Company = 1 AND Code = 'APTI'")
+            s.Execute("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (1, 'APTI', 'True')")
+            TallyProCommon.TpApp.RefreshTallyProData()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Apportionment, PreventChargeableTime, PreventNonChargeableTime) VALUES (1, 'PARENT', 'Shared', 0, 1, 1, 0)")
+            s.Execute("INSERT INTO Apportionments (csl_Company, Code, Description, Status) VALUES (1, 'PARENT', 'Shared', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim log As New Dialogs()
+            Dim tick = Sub(d As talvilixDetailViewForm, field As String, value As Boolean) CType(d.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixCheckBox).Checked = value
+
+            ' A client an apportionment profile uses keeps its apportionment.
+            SelectRow(grid, "Code", "PARENT")
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_ViewDetails", ""))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            tick(detail, "Apportionment", False)
+            Assert.Contains(MasterDataJobTests.Save(detail, log), Function(m) m.Contains("Cannot turn off Apportionment because this record is currently being used by an Apportionment profile."))
+            Assert.True(CBool(s.Scalar("SELECT Apportionment FROM SalesLedger WHERE Code = 'PARENT'")))
+
+            ' A new client turned on for apportionment needs one prevent flag.
+            log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
+            tick(detail, "Apportionment", True)
+            Assert.Contains(MasterDataJobTests.Save(detail, log), Function(m) m.Contains("When turning on Apportionment, either 'Prevent Chargeable' or 'Prevent Non Chargeable' must also be ticked."))
+            tick(detail, "PreventNonChargeableTime", True)
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Equal("1|1", CStr(s.Scalar("SELECT Apportionment || '|' || PreventNonChargeableTime FROM SalesLedger WHERE Code = 'ACME'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DesktopAccessIsRefusedToAUserWithoutTheDesktopRole()
+        Using s As New TpWinSession()
+            s.Execute("DELETE FROM csl_Config WHERE csl_Company = 1 AND Code = 'DUAR'")
+            s.Execute("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (1, 'DUAR', '11')")
+            Assert.Contains(New Dialogs().Run(Sub() s.App.GetFullData()), Function(m) m.Contains("You don't have permission to use the desktop version of this application."))
+            s.Execute("UPDATE csl_Config SET Data = '11,10' WHERE csl_Company = 1 AND Code = 'DUAR'")
+            Assert.Empty(New Dialogs().Run(Sub() s.App.GetFullData()))
+        End Using
+    End Sub
+
+    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each d In Descendants(c)
+                Yield d
+            Next
+        Next
+    End Function
 
     ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
     Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
