@@ -11,12 +11,8 @@ Public Class MasterDataJobTests
     <Fact>
     Public Sub ClientAddedAndTheSamePostcodeRuleCancelsASecondClientsSave()
         Using s As New TpWinSession()
-            s.Main.Show()
-            Application.DoEvents()
-            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
-            Dim log As New Dialogs()
-            log.Run(Sub() grid.ProcessToolbarClick("talvilix_AddNew", ""))
-            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = AddNew(s, "Clients and jobs", "Clients", grid, log)
             SetText(detail, "Code", "ACME")
             SetText(detail, "Title", "Acme Ltd")
             SetText(detail, "Postcode", "AB1 2CD")
@@ -57,6 +53,16 @@ Public Class MasterDataJobTests
             Assert.Equal("Accounts 2024", s.Scalar("SELECT Title FROM CostLedger WHERE Code = '42'"))
         End Using
     End Sub
+
+    ''' <summary>Shows the main window, opens the navigation link's grid and adds a record from its toolbar; returns the detail form.</summary>
+    Friend Shared Function AddNew(s As TpWinSession, group As String, link As String, ByRef grid As talvilixDataGrid, log As Dialogs) As talvilixDetailViewForm
+        s.Main.Show()
+        Application.DoEvents()
+        grid = MainWindowTests.OpenFromNavigation(s.Main, group, link)
+        Dim g As talvilixDataGrid = grid
+        log.Run(Sub() g.ProcessToolbarClick("talvilix_AddNew", ""))
+        Return CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+    End Function
 
     Friend Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
