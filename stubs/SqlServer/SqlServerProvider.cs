@@ -225,7 +225,6 @@ namespace SqlServer
         public override int Count => _items.Count;
         public override object SyncRoot => _items;
         public override int Add(object value) { _items.Add(Convert(value)); return _items.Count - 1; }
-        public SqlServerParameter AddWithValue(string name, object value) { var p = new SqlServerParameter(name, value); _items.Add(p); return p; }
         public override void AddRange(Array values) { foreach (var v in values) Add(v); }
         public override void Clear() => _items.Clear();
         public override bool Contains(object value) => _items.Contains(value as SqlServerParameter);
@@ -260,7 +259,6 @@ namespace SqlServer
         SqlServerConnection _connection;
 
         public SqlServerCommand() { }
-        public SqlServerCommand(string commandText, SqlServerConnection connection = null) { CommandText = commandText; _connection = connection; }
 
         public override string CommandText { get; set; } = "";
         public override int CommandTimeout { get; set; } = 30;
@@ -317,6 +315,5 @@ namespace SqlServer
     public sealed class SqlServerDataAdapter : DbDataAdapter
     {
         public SqlServerDataAdapter() { }
-        public SqlServerDataAdapter(SqlServerCommand selectCommand) { SelectCommand = selectCommand; }
     }
 }

@@ -1,6 +1,6 @@
 // Stands in for the TallyPro REST API that fenmeVex's WebApiServiceBase and TallyProCommon's WebApiService call:
 // auth/Authenticate and auth/RefreshToken (a plain sign-in: the user's credentials checked against csl_Users, bearer and
-// refresh tokens issued), session/GetSessionExtras, test/connect, and the client and employee calls, whose work is done
+// refresh tokens issued), and the client and employee calls, whose work is done
 // by TallyProCore's ClientService and EmployeeService on the stand-in database, for the signed-in user's company.
 using System;
 using System.Collections.Concurrent;
@@ -16,7 +16,6 @@ using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using SqlServer;
 using TallyProCore.Services;
-using Tools.CslCore.Models;
 using Tools.CslCore.Models.Authentication;
 using Tools.DataIO.Sql;
 
@@ -112,10 +111,6 @@ namespace TallyProApi
             string answer;
             switch (call)
             {
-                case "test/connect":
-                    return "Connected";
-                case "session/getsessionextras":
-                    return JsonConvert.SerializeObject(new SessionExtras());
                 case "client/getclient":
                     return JsonConvert.SerializeObject(new ClientService(_Connection).GetClient(session.Company, JsonConvert.DeserializeObject<string>(body)));
                 case "client/getifclienthasjobs":

@@ -23,12 +23,7 @@ Public Class AccountingJobTests
 
             Dim firstTry As List(Of String) = Nothing
             Dim d As New Dialogs()
-            d.Reply(DialogResult.Yes).Answer(Of NewPostingBatch)(
-                Sub(f)
-                    Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
-                    ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "NJ")
-                    Click(f, "btnAccept")
-                End Sub)
+            d.Reply(DialogResult.Yes).Answer(Of NewPostingBatch)(Sub(f) Choose(f, "NJ"))
             WhenReady(Of SimplePostings)(
                 Function(f) Rows(f) IsNot Nothing,
                 Sub(f)
@@ -72,12 +67,7 @@ Public Class AccountingJobTests
             For Each answer In {DialogResult.Yes, DialogResult.No}
                 Dim reply As DialogResult = answer
                 Dim d As New Dialogs()
-                d.Reply(reply).Answer(Of NewPostingBatch)(
-                    Sub(f)
-                        Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
-                        ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "NJ")
-                        Click(f, "btnAccept")
-                    End Sub)
+                d.Reply(reply).Answer(Of NewPostingBatch)(Sub(f) Choose(f, "NJ"))
                 WhenReady(Of SimplePostings)(
                     Function(f) Rows(f) IsNot Nothing,
                     Sub(f)
@@ -258,6 +248,13 @@ Public Class AccountingJobTests
         If g.DataSource Is Nothing OrElse Application.OpenForms.OfType(Of NewPostingBatch)().Any() Then Return Nothing
         Return g
     End Function
+
+    ''' <summary>Checks the dialog's option of the value and accepts, as the user does.</summary>
+    Friend Shared Sub Choose(f As Form, value As String)
+        Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
+        ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = value)
+        Click(f, "btnAccept")
+    End Sub
 
     Private Shared Sub Click(f As Form, button As String)
         CType(f.Controls.Find(button, True)(0), Button).PerformClick()

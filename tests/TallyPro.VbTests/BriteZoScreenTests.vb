@@ -22,7 +22,7 @@ Public Class BriteZoScreenTests
             clients.ProcessToolbarClick("talvilix_ViewDetails", "")
             Dim detail As Form = s.Main.ActiveMdiChild
             Dim grid As talvilixDataGrid = AllControls(detail).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst IsNot Nothing AndAlso g.DataViewInst.ID = "Documents")
-            SelectRow(grid, "Title", "Letter")
+            CrmJobTests.SelectRow(grid, "Title", "Letter")
 
             Dim shown As String = Nothing
             Dim log As New Dialogs()
@@ -45,7 +45,7 @@ Public Class BriteZoScreenTests
 
             ' The copy, opened the same way, shows the saved edit.
             grid.GetData()
-            SelectRow(grid, "Title", "Letter v2")
+            CrmJobTests.SelectRow(grid, "Title", "Letter v2")
             log = New Dialogs()
             log.Answer(Of TallyProWin.WinForms.CopyDocument)(Sub(f) f.DialogResult = DialogResult.OK)
             log.Answer(Of TallyProWin.WinForms.DocumentEditor)(
@@ -68,7 +68,7 @@ Public Class BriteZoScreenTests
             s.Main.Show()
             Application.DoEvents()
             Dim templates As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Standard documents")
-            SelectRow(templates, "Name", "Welcome letter")
+            CrmJobTests.SelectRow(templates, "Name", "Welcome letter")
             Dim log As New Dialogs()
             log.Answer(Of TallyProWin.WinForms.DocumentDesigner)(
                 Sub(f)
@@ -92,12 +92,6 @@ Public Class BriteZoScreenTests
             Dim viewer = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.DocumentViewer)().Single()
             Assert.Contains("Dear Acme Ltd", Ctl(Of TXTextControl.TextControl)(viewer, "txcDoc").Text)
         End Using
-    End Sub
-
-    ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
-    Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
-        Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
-        g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
     End Sub
 
     Friend Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)

@@ -20,12 +20,12 @@ Public Class ClientStatusJobTests
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
 
-            SelectRow(grid, "Code", "ACME")
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "ChangeStatusDormant"))
             Assert.Contains(shown, Function(m) m.Contains("(1,234.50)"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT Status FROM SalesLedger WHERE Code = 'ACME'")))
 
-            SelectRow(grid, "Code", "BETA")
+            CrmJobTests.SelectRow(grid, "Code", "BETA")
             shown = New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "ChangeStatusDormant"))
             Assert.Equal(8L, CLng(s.Scalar("SELECT Status FROM SalesLedger WHERE Code = 'BETA'")))
         End Using
@@ -36,11 +36,5 @@ Public Class ClientStatusJobTests
         Dim manager As UltraToolbarsManager = CType(GetType(talvilixMain).GetProperty("tlbManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main), UltraToolbarsManager)
         Dim shownBar As UltraToolbar = manager.Toolbars.Cast(Of UltraToolbar)().Single(Function(t) t.Visible AndAlso t.Key = "TLB_DTV_Clients")
         main.ProcessToolbarLink(shownBar.Tools.Cast(Of ToolBase)().Single(Function(t) t.Key = "tlb_" & itemId))
-    End Sub
-
-    ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
-    Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
-        Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
-        g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
     End Sub
 End Class

@@ -59,7 +59,7 @@ Public Class CrmJobTests
     End Sub
 
     ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
-    Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
+    Friend Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
         Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
         g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
     End Sub

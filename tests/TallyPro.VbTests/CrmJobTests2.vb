@@ -13,22 +13,14 @@ Public Class CrmJobTests2
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Address1, Status) VALUES (1, 'ACME', 'Acme Ltd', '1 High Street', 0)")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Welcome letter', '0', 'S')")
             ' The template, as the document designer stores it: text with the client's merge fields.
-            Dim template As New TXTextControl.TextControl()
-            template.Text = "Dear , of "
-            template.Selection.Start = 5
-            template.TextFields.Add(New TXTextControl.TextField("Title") With {.Name = "Clients|Clients|Title|Title|False"})
-            template.Selection.Start = template.Text.Length
-            template.TextFields.Add(New TXTextControl.TextField("Address1") With {.Name = "Clients|Clients|Address1|Address1|True"})
-            Dim content() As Byte = Nothing
-            template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
-            Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
+            SaveTemplate("1", "Dear , of ", 5, New TXTextControl.TextField("Title") With {.Name = "Clients|Clients|Title|Title|False"}, New TXTextControl.TextField("Address1") With {.Name = "Clients|Clients|Address1|Address1|True"})
             s.Main.Show()
             Application.DoEvents()
 
             ' The client's detail view, its Documents tab, toolbar "AddDocument": built from the template, titled.
             Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
             clients.ProcessToolbarClick("talvilix_ViewDetails", "")
-            Dim docs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
+            Dim docs As talvilixDataGrid = BriteZoScreenTests.AllControls(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
             Dim log As New Dialogs()
             log.Answer(Of TallyProWin.WinForms.NewDocument)(
                 Sub(f)
@@ -116,9 +108,18 @@ Public Class CrmJobTests2
         Return log.Messages
     End Function
 
-    Friend Shared Function Descendants(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
-    End Function
+    ''' <summary>Saves standard document id as the document designer stores it: the text with one merge field at the position and one at its end.</summary>
+    Friend Shared Sub SaveTemplate(id As String, text As String, at As Integer, field As TXTextControl.TextField, lastField As TXTextControl.TextField)
+        Dim template As New TXTextControl.TextControl()
+        template.Text = text
+        template.Selection.Start = at
+        template.TextFields.Add(field)
+        template.Selection.Start = template.Text.Length
+        template.TextFields.Add(lastField)
+        Dim content() As Byte = Nothing
+        template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
+        Assert.True(New TallyProCommon.StandardDocument With {.Id = id}.SaveDocument(content))
+    End Sub
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)

@@ -234,7 +234,7 @@ Public Class CrmJobTests3
 
     ''' <summary>Clicks a cell of the flex grid as the mouse does (its cell button for "..." columns).</summary>
     Private Shared Sub ClickCell(g As C1.Win.C1FlexGrid.C1FlexGrid, row As Integer, col As Integer)
-        Dim view As DataGridView = CrmJobTests2.Descendants(g).OfType(Of DataGridView)().First()
+        Dim view As DataGridView = BriteZoScreenTests.AllControls(g).OfType(Of DataGridView)().First()
         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DataGridViewCellEventArgs(col - g.Cols.Fixed, row - g.Rows.Fixed)})
     End Sub
 
@@ -361,7 +361,7 @@ Public Class CrmJobTests3
     Private Shared Function DocumentsTab(s As TpWinSession) As talvilixDataGrid
         Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
         clients.ProcessToolbarClick("talvilix_ViewDetails", "")
-        Return CrmJobTests2.Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
+        Return BriteZoScreenTests.AllControls(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single(Function(g) g.DataViewInst.ID = "Documents")
     End Function
 
     Private Shared Function MenuItem(f As Form, menu As String, name As String) As ToolStripItem

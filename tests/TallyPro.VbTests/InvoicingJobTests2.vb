@@ -90,15 +90,7 @@ Public Class InvoicingJobTests2
 
     ''' <summary>Saves standard document 1 as the document designer stores it: text with the invoice's number and total merge fields.</summary>
     Friend Shared Sub SaveInvoiceTemplate()
-        Dim template As New TXTextControl.TextControl()
-        template.Text = "Invoice , total "
-        template.Selection.Start = 8
-        template.TextFields.Add(New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"})
-        template.Selection.Start = template.Text.Length
-        template.TextFields.Add(New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
-        Dim content() As Byte = Nothing
-        template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
-        Assert.True(New TallyProCommon.StandardDocument With {.Id = "1"}.SaveDocument(content))
+        CrmJobTests2.SaveTemplate("1", "Invoice , total ", 8, New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"}, New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T

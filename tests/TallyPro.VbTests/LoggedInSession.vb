@@ -10,7 +10,7 @@ Imports Xunit
 ''' a session for the seeded user (company 1, user 1) is opened in its session store, and the token
 ''' goes to the client as talvilixLogin hands it on after a successful answer.
 ''' </summary>
-Friend NotInheritable Class LoggedInSession
+Friend Class LoggedInSession
     Implements IDisposable
 
     Public ReadOnly Host As TpServerHost
@@ -19,12 +19,18 @@ Friend NotInheritable Class LoggedInSession
     Private ReadOnly _DbFile As String = Path.Combine(Path.GetTempPath(), "TallyProVbTests_" & Guid.NewGuid().ToString("N") & ".db")
 
     Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    ''' <summary>With an entry assembly, the framework caches it first, as a start from that exe does.</summary>
+    Protected Sub New(entryAssembly As Reflection.Assembly)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
         Host = TpServerHost.StartInNewDomain(port, _DbFile)
 
+        If entryAssembly IsNot Nothing Then fenmeVex.talvilixAppVars.EntryAssembly = entryAssembly
         App = New StartUpTests.TestApp(_Folder)
         talvilixAppVars.ThisApp = App
         Assert.True(App.GetInitialData())
@@ -42,7 +48,7 @@ Friend NotInheritable Class LoggedInSession
         App.Override.AfterLogin(False)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         talvilixAppVars.MainFormRef?.Dispose()
         talvilixAppVars.MainFormRef = Nothing
         talvilixAppVars.ThisApp = Nothing

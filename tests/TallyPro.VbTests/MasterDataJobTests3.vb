@@ -25,7 +25,7 @@ Public Class MasterDataJobTests3
             Assert.Equal(2L, CLng(s.Scalar("SELECT Band FROM WorkTypes WHERE Code = 'AUD'")))
 
             Application.DoEvents()
-            SelectRow(grid, "Code", "AUD")
+            CrmJobTests.SelectRow(grid, "Code", "AUD")
             Assert.Empty(log.Run(Sub() grid.ProcessToolbarClick("AddMyWorkTypes", "")))
             Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM FavouritesByAppObject WHERE Code = 'AUD' AND AppObject = 'W' AND Employee = 1")))
             log.Run(Sub() grid.ProcessToolbarClick("ChangeStatus", ""))
@@ -42,10 +42,10 @@ Public Class MasterDataJobTests3
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Departments")
-            SelectRow(grid, "Code", "TAX")
+            CrmJobTests.SelectRow(grid, "Code", "TAX")
             Assert.Contains(New Dialogs().Run(Sub() grid.ProcessToolbarClick("ChangeStatus", "")), Function(m) m.Contains("There are live employees assigned to this"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT DepStatus FROM Departments WHERE Code = 'TAX'")))
-            SelectRow(grid, "Code", "AUD")
+            CrmJobTests.SelectRow(grid, "Code", "AUD")
             Call New Dialogs().Run(Sub() grid.ProcessToolbarClick("ChangeStatus", ""))
             Assert.Equal(9L, CLng(s.Scalar("SELECT DepStatus FROM Departments WHERE Code = 'AUD'")))
         End Using
@@ -63,7 +63,7 @@ Public Class MasterDataJobTests3
             Dim jobs As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
 
             ' A job is made live only while its client is live.
-            SelectRow(jobs, "Code", "41")
+            CrmJobTests.SelectRow(jobs, "Code", "41")
             Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() jobs.ProcessToolbarClick("ChangeStatus", "0")), Function(m) m.Contains("must be Live to make the associated Jobs live"))
             Assert.Equal(8L, CLng(s.Scalar("SELECT Status FROM CostLedger WHERE Code = '41'")))
             s.Execute("UPDATE SalesLedger SET Status = 0 WHERE Code = 'ACME'")
@@ -72,7 +72,7 @@ Public Class MasterDataJobTests3
 
             ' A client with a live job stays live.
             Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
-            SelectRow(clients, "Code", "ACME")
+            CrmJobTests.SelectRow(clients, "Code", "ACME")
             Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() clients.ProcessToolbarClick("ChangeStatus", "8")), Function(m) m.Contains("has Live Jobs stored in the system"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT Status FROM SalesLedger WHERE Code = 'ACME'")))
 
@@ -91,7 +91,7 @@ Public Class MasterDataJobTests3
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Employees")
-            SelectRow(grid, "Number", "2")
+            CrmJobTests.SelectRow(grid, "Number", "2")
             Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("ChangeStatus", "0")), Function(m) m.Contains("This Employee was linked to a deleted department."))
             Assert.Equal("0|", CStr(s.Scalar("SELECT Status || '|' || IFNULL(Department, '') FROM Employees WHERE Number = 2")))
         End Using
@@ -140,15 +140,15 @@ Public Class MasterDataJobTests3
             Assert.Equal("Travel", s.Scalar("SELECT Description FROM CostDefaults WHERE Code = 'TRV'"))
 
             Application.DoEvents()
-            SelectRow(grid, "Code", "TRV")
+            CrmJobTests.SelectRow(grid, "Code", "TRV")
             Assert.Empty(log.Run(Sub() grid.ProcessToolbarClick("AddMyDefaults", "")))
             Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM FavouritesByAppObject WHERE Code = 'TRV' AND AppObject = 'X' AND Employee = 1")))
             Application.DoEvents()
-            SelectRow(grid, "Code", "TRV")
+            CrmJobTests.SelectRow(grid, "Code", "TRV")
             Assert.Empty(log.Run(Sub() grid.ProcessToolbarClick("Remove", "")))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM FavouritesByAppObject WHERE Code = 'TRV'")))
             Application.DoEvents()
-            SelectRow(grid, "Code", "TRV")
+            CrmJobTests.SelectRow(grid, "Code", "TRV")
             log.Run(Sub() grid.ProcessToolbarClick("ChangeStatus", ""))
             Assert.Equal(9L, CLng(s.Scalar("SELECT Status FROM CostDefaults WHERE Code = 'TRV'")))
         End Using
@@ -323,10 +323,10 @@ Public Class MasterDataJobTests3
             s.Main.Show()
             Application.DoEvents()
             Dim jobs As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
-            SelectRow(jobs, "Code", "41")
+            CrmJobTests.SelectRow(jobs, "Code", "41")
             Dim log As New Dialogs()
             log.Run(Sub() jobs.ProcessToolbarClick("talvilix_ViewDetails", ""))
-            Dim costs As talvilixDataGrid = Descendants(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single()
+            Dim costs As talvilixDataGrid = BriteZoScreenTests.AllControls(s.Main.ActiveMdiChild).OfType(Of talvilixDataGrid)().Single()
             Assert.Equal(1, costs.RowCount)
             Dim tabs = CType(s.Main.ActiveMdiChild.Controls.Find("tabMain", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl)
             tabs.SelectedTab = tabs.Tabs("Costs")
@@ -358,12 +358,12 @@ Public Class MasterDataJobTests3
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Apportionments")
-            SelectRow(grid, "Code", "PARENT")
+            CrmJobTests.SelectRow(grid, "Code", "PARENT")
             Dim log As New Dialogs()
             log.Run(Sub() grid.ProcessToolbarClick("talvilix_ViewDetails", ""))
             Dim detail As Form = s.Main.ActiveMdiChild
-            Dim links As talvilixDataGrid = Descendants(detail).OfType(Of talvilixDataGrid)().Single()
-            SelectRow(links, "ID", "2")
+            Dim links As talvilixDataGrid = BriteZoScreenTests.AllControls(detail).OfType(Of talvilixDataGrid)().Single()
+            CrmJobTests.SelectRow(links, "ID", "2")
             Assert.Empty(log.Run(Sub() links.ProcessToolbarClick("AcceptRoundingHit", "")))
             Assert.Equal("1:0,2:1", CStr(s.Scalar("SELECT group_concat(ID || ':' || AcceptRoundingHit) FROM (SELECT ID, AcceptRoundingHit FROM ApportionmentLinks ORDER BY ID)")))
 
@@ -390,7 +390,7 @@ Public Class MasterDataJobTests3
             Dim tick = Sub(d As talvilixDetailViewForm, field As String, value As Boolean) CType(d.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixCheckBox).Checked = value
 
             ' A client an apportionment profile uses keeps its apportionment.
-            SelectRow(grid, "Code", "PARENT")
+            CrmJobTests.SelectRow(grid, "Code", "PARENT")
             log.Run(Sub() grid.ProcessToolbarClick("talvilix_ViewDetails", ""))
             Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
             tick(detail, "Apportionment", False)
@@ -413,26 +413,12 @@ Public Class MasterDataJobTests3
     <Fact>
     Public Sub DesktopAccessIsRefusedToAUserWithoutTheDesktopRole()
         Using s As New TpWinSession()
+            s.Execute("UPDATE csl_AppStructure SET Data = '<UserAccessSecurityModel>1</UserAccessSecurityModel>' WHERE Section = 'Settings'")
             s.Execute("DELETE FROM csl_Config WHERE csl_Company = 1 AND Code = 'DUAR'")
             s.Execute("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (1, 'DUAR', '11')")
             Assert.Contains(New Dialogs().Run(Sub() s.App.GetFullData()), Function(m) m.Contains("You don't have permission to use the desktop version of this application."))
             s.Execute("UPDATE csl_Config SET Data = '11,10' WHERE csl_Company = 1 AND Code = 'DUAR'")
             Assert.Empty(New Dialogs().Run(Sub() s.App.GetFullData()))
         End Using
-    End Sub
-
-    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
-        For Each c As Control In parent.Controls
-            Yield c
-            For Each d In Descendants(c)
-                Yield d
-            Next
-        Next
-    End Function
-
-    ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
-    Private Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
-        Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
-        g.ActiveRow = g.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells(column).Value) = CStr(value))
     End Sub
 End Class

@@ -81,12 +81,7 @@ Public Class PrintJobTests
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
             Dim lines As List(Of String) = Nothing
             Dim d As New Dialogs()
-            d.Reply(DialogResult.No).Answer(Of TallyProWin.WinForms.NewPostingBatch)(
-                Sub(f)
-                    Dim ops = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
-                    ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "NJ")
-                    CType(f.Controls.Find("btnAccept", True)(0), Button).PerformClick()
-                End Sub)
+            d.Reply(DialogResult.No).Answer(Of TallyProWin.WinForms.NewPostingBatch)(Sub(f) AccountingJobTests.Choose(f, "NJ"))
             d.Answer(Of TallyProWin.WinForms.PostingOptions)(
                 Sub(f)
                     CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet).CheckedIndex = 2

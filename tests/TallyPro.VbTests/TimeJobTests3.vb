@@ -262,8 +262,8 @@ Public Class TimeJobTests3
                                        Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().FullName.Contains("DialogForm"))
                                        If box Is Nothing Then Return
                                        watch.Stop()
-                                       AllControls(box).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = file
-                                       AllControls(box).OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                                       BriteZoScreenTests.AllControls(box).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = file
+                                       BriteZoScreenTests.AllControls(box).OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
                                    End Sub
             watch.Start()
             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("btnExport", True)(0), {EventArgs.Empty})
@@ -430,10 +430,6 @@ Public Class TimeJobTests3
         OpenLink(s, "WeeklyTime")
         Dim form As TallyProWin.WinForms.WeeklyTime = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
         Return CType(GetType(TallyProWin.WinForms.WeeklyTime).GetProperty("ultraCalendarInfo1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Infragistics.Win.UltraWinSchedule.UltraCalendarInfo)
-    End Function
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
 
     Private Shared Function OpenClaims(s As TpWinSession) As DataTable

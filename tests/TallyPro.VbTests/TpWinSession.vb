@@ -1,9 +1,5 @@
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports briteZo
 Imports briteZo.briteZoForms
-Imports TpServer
 Imports Xunit
 
 ''' <summary>
@@ -13,36 +9,12 @@ Imports Xunit
 ''' find TallyProWin.WinForms.* forms; TallyPro's after-login hooks run; the main window is created.
 ''' </summary>
 Friend NotInheritable Class TpWinSession
-    Implements IDisposable
-
-    Public ReadOnly Host As TpServerHost
-    Public ReadOnly App As StartUpTests.TestApp
-    Private ReadOnly _Folder As String = Path.Combine(Path.GetTempPath(), "TallyProVbTests_" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
-    Private ReadOnly _DbFile As String = Path.Combine(Path.GetTempPath(), "TallyProVbTests_" & Guid.NewGuid().ToString("N") & ".db")
+    Inherits LoggedInSession
 
     Public Sub New()
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Host = TpServerHost.StartInNewDomain(port, _DbFile)
-
         ' Run(Nothing, Nothing, Nothing) from TallyProWin.exe: the entry assembly the framework caches is TallyProWin.
-        fenmeVex.talvilixAppVars.EntryAssembly = GetType(TallyProWin.EventOverride).Assembly
-        App = New StartUpTests.TestApp(_Folder)
-        talvilixAppVars.ThisApp = App
-        Assert.True(App.GetInitialData())
-        App.OnlineWebServiceUrl = "http://127.0.0.1:" & port & "/talvilixAppServices.asmx"
-        App.OnlineWebServiceUrlFailover = App.OnlineWebServiceUrl
-
-        ' talvilixLogin.TestLogin after the server's answer, then Start's last step: the main window.
-        Dim user As New fenmeVex.talvilixUser("DEMO", "ADMIN") With {.IsMultiCompany = App.IsMultiCompany}
-        user.AuthenticationToken = Host.OpenForTest(1, 1)
-        App.SetTalvilixServerWs("1", "1", user.AuthenticationToken)
-        Assert.True(user.GetData())
-        App.CurrentUser = user
-        Assert.True(App.GetFullData())
-        App.Override.AfterLogin(False)
+        MyBase.New(GetType(TallyProWin.EventOverride).Assembly)
+        ' Start's last step: the main window.
         talvilixAppVars.MainFormRef = New talvilixMain
     End Sub
 
@@ -77,15 +49,10 @@ Friend NotInheritable Class TpWinSession
         Return fenmeVex.talvilixWsHelper.GetScalarValue(sql)
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         TpWinApp?.StopAutoSaveTimer()
-        talvilixAppVars.MainFormRef?.Dispose()
-        talvilixAppVars.MainFormRef = Nothing
-        talvilixAppVars.ThisApp = Nothing
+        MyBase.Dispose()
         fenmeVex.talvilixAppVars.EntryAssembly = Nothing
         TallyProCommon.Classes.AppVars.ThisTpApp = Nothing
-        Host.Stop()
-        If Directory.Exists(_Folder) Then Directory.Delete(_Folder, True)
-        File.Delete(_DbFile)
     End Sub
 End Class

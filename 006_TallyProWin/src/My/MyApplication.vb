@@ -100,7 +100,7 @@ Namespace My
 
         End Sub
 
-        Private Shared Sub Application_ThreadException(sender As Object, e As ThreadExceptionEventArgs)
+        Friend Shared Sub Application_ThreadException(sender As Object, e As ThreadExceptionEventArgs)
 
             'We have received an exception in an UI thread
 
