@@ -676,7 +676,7 @@ CREATE TABLE [dbo].[PurchaseLedger] (
     [Balance] decimal(18, 2),
     [Title] nvarchar(255),
     [ChequeNumber] nvarchar(255),
-    [Payment] int,
+    [Payment] decimal(18, 2),
     [PaymentDate] datetime,
     [BalanceBF] decimal(18, 2),
     PRIMARY KEY ([csl_Company], [Code])

@@ -30,6 +30,8 @@ Public Class Document
                                                                     .ToInvoiceDate = AppVars.GenDte(1), _
                                                                     .StatementDate = AppVars.GenDte(2)}
                 Return Statement.GetMergeData(Errors)
+            Case "P" ' Supplier
+                Return TallyProCommon.Models.Accounting.GetSupplierMergeData(Number, Errors)
             ' Unknown source codes return Nothing and leave Errors untouched.
             Case Else
                 Return Nothing

@@ -59,10 +59,10 @@ Partial Public Class AccountingJobTests
 
     ''' <summary>
     ''' An integrated journal posts to a customer through its control account; a recurring (standard) journal
-    ''' is posted, kept, and offered again re-dated by the next batch of its type.
+    ''' is posted, kept, and offered again re-dated by the next batch of its type; a reversing journal posts once, into the current period.
     ''' </summary>
     <Fact>
-    Public Sub IntegratedAndRecurringJournalsPosted()
+    Public Sub IntegratedRecurringAndReversingJournalsPosted()
         Using s As New TpWinSession()
             Arrange(s)
             s.Main.Show()
@@ -88,6 +88,18 @@ Partial Public Class AccountingJobTests
             Dim offered As Integer = 0
             PostBatch(grid, "SJ", Sub(g) offered = g.Rows.Count, 0)
             Assert.Equal(3, offered)
+
+            ' A reversing journal posts as a nominal one into the current period; nothing in the code reverses it later.
+            shown = PostBatch(grid, "RJ",
+                Sub(g)
+                    TypeCells(g, 0, "Code", "7000", "Title", "Rent", "Reference", "RJ1", "Gross", 25D)
+                    TypeCells(g, 1, "Code", "4000", "Title", "Fees", "Reference", "RJ1", "VAT", 25D)
+                End Sub)
+            Assert.Contains(shown, Function(m) m.Contains("New Batch Succesfully Posted"))
+            Dim period As String = CStr(s.Scalar("SELECT [Data] FROM csl_Config WHERE csl_Company = 1 AND [Code] = 'ZPCP'"))
+            Assert.Equal(2, CInt(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tSource = 'RJ'")))
+            Assert.Equal({25D, -25D}, {"7000", "4000"}.Select(Function(c) CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'RJ' AND tLedger = 'N' AND tNomCode = '" & c & "' AND tPeriod = " & period))))
+            Assert.Equal(35D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '7000'")))
         End Using
     End Sub
 
@@ -401,32 +413,82 @@ Partial Public Class AccountingJobTests
     ''' <summary>
     ''' Suppliers grid, toolbar "SendRemittanceAdvice": the marked payment is processed from the bank (Remittance)
     ''' with the cheque number typed, the grid refreshed, then the remittance advice opens in the e-mail editor
-    ''' (unmerged: the code has no merge data for suppliers).
+    ''' merged with the supplier's name and the payment recorded; a supplier with nothing to pay gets the code's message;
+    ''' toolbar "StandardRemittance" opens the chosen remittance merged the same way.
     ''' </summary>
     <Fact>
     Public Sub SuppliersPaidAndRemittanceAdviceOpened()
         Using s As New TpWinSession()
             Arrange(s)
-            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tMainCode, tDate, tValue1, tValue3, tValue5) VALUES (1, 9001, 1, 1, 1, 1, 'PI', 'P', '2100', 'S1', GETDATE(), -60, 0, 60)")
-            s.Execute("UPDATE PurchaseLedger SET Balance = 60 WHERE Code = 'S1'")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tMainCode, tDate, tValue1, tValue3, tValue5) VALUES (1, 9001, 1, 1, 1, 1, 'PI', 'P', '2100', 'S1', GETDATE(), -60.5, 0, 60.5)")
+            s.Execute("UPDATE PurchaseLedger SET Balance = 60.5 WHERE Code = 'S1'")
+            s.Execute("INSERT INTO PurchaseLedger (csl_Company, Code, Title, Balance) VALUES (1, 'A1', 'Another supplier', 0)")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 10, 'Remittance advice', '8', 'P')")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 11, 'Remittance', '5', 'P')")
+            Dim template As New TXTextControl.TextControl With {.Text = "To : paid , cheque "}
+            For Each field In {"19|ChequeNumber", "10|Payment", "3|Title"}
+                template.Selection.Start = CInt(field.Split("|"c)(0))
+                template.TextFields.Add(New TXTextControl.TextField(field.Split("|"c)(1)) With {.Name = "Supplier|Supplier|" & field.Split("|"c)(1) & "|" & field.Split("|"c)(1) & "|False"})
+            Next
+            Dim content() As Byte = Nothing
+            template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
+            Assert.True(New TallyProCommon.StandardDocument With {.Id = "10"}.SaveDocument(content) And New TallyProCommon.StandardDocument With {.Id = "11"}.SaveDocument(content))
             s.Main.Show()
             Application.DoEvents()
             Dim suppliers As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Suppliers")
-            suppliers.grdData.Rows(0).Selected = True
+            Dim s1 = Function() suppliers.grdData.Rows.Cast(Of UltraGridRow)().First(Function(r) CStr(r.Cells("Code").Value) = "S1")
+            suppliers.grdData.Selected.Rows.Clear()
+            s1().Selected = True
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Answer(Of Remittance)(
                 Sub(f)
                     CObj(f.Controls.Find("numCheque", True)(0)).Value = 100
                     CObj(f.Controls.Find("chkProcess", True)(0)).Checked = True
                     Click(f, "btnAccept")
                 End Sub).Run(Sub() suppliers.ProcessToolbarClick("SendRemittanceAdvice", ""))
-            Assert.Equal("Continue with remittance advice production?", shown(0))
-            Assert.Equal(0D, CDec(suppliers.grdData.Rows(0).Cells("ToPay").Value))
-            Assert.Equal({0D, 60D}, {"Balance", "Payment"}.Select(Function(c) CDec(s.Scalar("SELECT " & c & " FROM PurchaseLedger WHERE Code = 'S1'"))))
+            Assert.Equal({"Continue with remittance advice production?"}, shown)
+            Assert.Equal(0D, CDec(s1().Cells("ToPay").Value))
+            Assert.Equal({0D, 60.5D}, {"Balance", "Payment"}.Select(Function(c) CDec(s.Scalar("SELECT " & c & " FROM PurchaseLedger WHERE Code = 'S1'"))))
             Assert.Equal("100", CStr(s.Scalar("SELECT ChequeNumber FROM PurchaseLedger WHERE Code = 'S1'")))
-            Assert.Equal(-60D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
+            Assert.Equal(-60.5D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
             Dim mail = CType(s.Main.ActiveMdiChild, EmailEditor)
             Assert.Equal("Remittance advice", mail.Subject)
+            Assert.Equal("To Supplier one: paid 60.5, cheque 100", CType(mail.Controls.Find("txcBody", True)(0), TXTextControl.TextControl).Text)
+            ' Paid, the supplier has nothing left to pay: the code's own message.
+            suppliers.grdData.Selected.Rows.Clear()
+            s1().Selected = True
+            Assert.Equal({"S1 - Nothing To Pay"}, New Dialogs().Run(Sub() suppliers.ProcessToolbarClick("SendRemittanceAdvice", "")))
+            ' Toolbar "StandardRemittance": the remittance chosen in SelectDocument opens merged the same way.
+            Assert.Empty(New Dialogs().Answer(Of SelectDocument)(Sub(f) Click(f, "btnAccept")).Run(Sub() suppliers.ProcessToolbarClick("StandardRemittance", "")))
+            mail = CType(s.Main.ActiveMdiChild, EmailEditor)
+            Assert.Equal({"Remittance", "To Supplier one: paid 60.5, cheque 100"}, {mail.Subject, CType(mail.Controls.Find("txcBody", True)(0), TXTextControl.TextControl).Text})
+        End Using
+    End Sub
+
+    ''' <summary>A new sales invoice batch, "Options" then Excel (PostingOptions): the file named in the save dialog holds the batch's rows.</summary>
+    <Fact>
+    Public Sub BatchExportedToExcel()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Batch_" & Guid.NewGuid().ToString("N") & ".xls")
+            Dim d As New Dialogs()
+            d.Answer(Of PostingOptions)(Sub(f) Choose(f, "Excel"))
+            Dim shown As List(Of String) = PostBatch(grid, "SI",
+                Sub(g)
+                    TypeCells(g, 0, "Code", "C1", "Title", "Client one", "Reference", "INV3", "Gross", 120D, "VAT", 20D, "NominalCode", "4000")
+                    Using BriteZoScreenTests3.SaveDialogAnswer(file)
+                        Click(g.FindForm(), "btnOptions")
+                    End Using
+                End Sub, 0, d)
+            Assert.Equal({"Save Postings (No = Delete Saved Postings)?"}, shown)
+            Using book As New ClosedXML.Excel.XLWorkbook(IO.File.OpenRead(file))
+                Dim rows = book.Worksheet(1).RowsUsed().Select(Function(r) String.Join("|", r.CellsUsed().Skip(1).Select(Function(c) c.GetString()))).ToList()
+                Assert.Equal("Code|Title|Reference|Memo|Gross|VAT|Net|NominalCode", rows(0))
+                Assert.Equal("C1|Client one|INV3|120|20|100|4000", rows(1))
+            End Using
+            IO.File.Delete(file)
         End Using
     End Sub
 

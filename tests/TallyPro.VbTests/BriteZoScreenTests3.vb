@@ -254,7 +254,7 @@ Public Class BriteZoScreenTests3
     End Sub
 
     ''' <summary>Types the file name into the next save dialog and presses Save, as the user does.</summary>
-    Private Shared Function SaveDialogAnswer(file As String) As Timer
+    Friend Shared Function SaveDialogAnswer(file As String) As Timer
         Dim watch As New Timer With {.Interval = 100}
         AddHandler watch.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.GetType().Name = "DialogForm").ToList()

@@ -230,6 +230,15 @@ namespace TallyProCommon.Models {
             return cslWsHelper.GetDataSet("SELECT Code, Title, Balance FROM PurchaseLedger WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber + " ORDER BY Code", ref Errors);
         }
 
+        public static DataSet GetSupplierMergeData(string Code, ref bool Errors) {
+            DataSet Data = cslWsHelper.GetDataSet("SELECT Code, Title, Balance, ChequeNumber, Payment, PaymentDate FROM PurchaseLedger WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber, ref Errors);
+            // The supplier is picked here rather than in the SQL text: the client data channel takes no parameters.
+            if (Data != null && Data.Tables.Count > 0)
+                foreach (DataRow Row in Data.Tables[0].Select())
+                    if (Convert.ToString(Row["Code"]) != Code) Data.Tables[0].Rows.Remove(Row);
+            return Data;
+        }
+
         public static DataSet GetBankAccounts() {
             var Errors = false;
 
