@@ -21,13 +21,8 @@ namespace fenmeVex
             try
             {
                 using (DbConnection con = OpenConnection())
-                using (DbCommand cmd = CreateCommand(con, command.CommandText))
-                {
-                    cmd.CommandType = command.CommandType;
-                    foreach (DbParameter source in command.Parameters)
-                        AddParameter(cmd, source.ParameterName, source.Value);
+                using (DbCommand cmd = CarryCommand(con, command))
                     return cmd.ExecuteScalar();
-                }
             }
             catch (Exception ex)
             {

@@ -407,17 +407,8 @@ namespace fenmeVex
             try
             {
                 using (DbConnection con = OpenConnection())
-                using (DbCommand cmd = CreateCommand(con, command.CommandText))
+                using (DbCommand cmd = CarryCommand(con, command))
                 {
-                    cmd.CommandType = command.CommandType;
-                    foreach (DbParameter source in command.Parameters)
-                    {
-                        DbParameter p = cmd.CreateParameter();
-                        p.ParameterName = source.ParameterName;
-                        p.Value = source.Value ?? DBNull.Value;
-                        p.Direction = source.Direction;
-                        cmd.Parameters.Add(p);
-                    }
                     cmd.ExecuteNonQuery();
                     for (int i = 0; i < cmd.Parameters.Count; i++)
                         if (cmd.Parameters[i].Direction != ParameterDirection.Input)
@@ -429,6 +420,15 @@ namespace fenmeVex
                 errors = true;
                 LogDbError(ex, command?.CommandText, "ExecuteCommand");
             }
+        }
+
+        private DbCommand CarryCommand(DbConnection con, DbCommand command)
+        {
+            DbCommand cmd = CreateCommand(con, command.CommandText);
+            cmd.CommandType = command.CommandType;
+            foreach (DbParameter source in command.Parameters)
+                AddParameter(cmd, source.ParameterName, source.Value).Direction = source.Direction;
+            return cmd;
         }
 
         #endregion
@@ -471,12 +471,13 @@ namespace fenmeVex
             }
         }
 
-        private static void AddParameter(DbCommand cmd, string name, object value)
+        private static DbParameter AddParameter(DbCommand cmd, string name, object value)
         {
             DbParameter p = cmd.CreateParameter();
             p.ParameterName = name;
             p.Value = value ?? DBNull.Value;
             cmd.Parameters.Add(p);
+            return p;
         }
 
         #endregion

@@ -1,4 +1,4 @@
-// Common part of menu items, toolbar items and navigation links, each read from one XML node of the app structure.
+// Common part of menus, menu items, toolbar items and navigation links, each read from one XML node of the app structure.
 using System;
 using System.Collections;
 using System.Xml;
@@ -107,50 +107,21 @@ namespace fenmeVex
         }
     }
 
-    public class talvilixMenu : IComparable
+    public class talvilixMenu : talvilixMenuItemBase, IComparable
     {
-        private XmlNode _Xml;
-
-        public string ID { get; private set; }
-        public string[] Roles { get; private set; }
-        public byte AccessLevel { get; private set; }
-        public bool NotForCurrentClientType { get; private set; }
         public bool IsMainMenu { get; private set; }
         public talvilixMenuItemCollection MenuItems { get; private set; }
 
-        public talvilixMenu(XmlNode Xml)
-        {
-            _Xml = Xml;
-        }
+        public talvilixMenu(XmlNode Xml) : base(Xml) { }
 
-        public bool GetData()
+        protected override bool SetOtherValue(XmlNode ChildNode)
         {
-            try
+            switch (ChildNode.Name)
             {
-                foreach (XmlNode ChildNode in _Xml.ChildNodes)
-                {
-                    if (!talvilixUIGeneral.AllowNode(ChildNode)) continue;
-                    switch (ChildNode.Name)
-                    {
-                        case "ID": ID = ChildNode.InnerText; break;
-                        case "IsMainMenu": IsMainMenu = talvilixGeneral.GetBoolean(ChildNode.InnerText); break;
-                        case "RestrictClients": NotForCurrentClientType = talvilixUIGeneral.TestClientType(ChildNode.InnerText); break;
-                        case "AccessLevel":
-                            if (!string.IsNullOrEmpty(ChildNode.InnerText)) AccessLevel = byte.Parse(ChildNode.InnerText);
-                            break;
-                        case "Roles":
-                            if (!string.IsNullOrEmpty(ChildNode.InnerText)) Roles = ChildNode.InnerText.Replace(" ", "").Split(',');
-                            break;
-                        case "MenuItems":
-                            MenuItems = new talvilixMenuItemCollection(ChildNode);
-                            if (!MenuItems.GetData()) return false;
-                            break;
-                    }
-                }
-            }
-            catch (Exception)
-            {
-                return false;
+                case "IsMainMenu": IsMainMenu = talvilixGeneral.GetBoolean(ChildNode.InnerText); break;
+                case "MenuItems":
+                    MenuItems = new talvilixMenuItemCollection(ChildNode);
+                    return MenuItems.GetData();
             }
             return true;
         }

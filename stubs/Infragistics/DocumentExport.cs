@@ -121,20 +121,6 @@ namespace Infragistics.Win.UltraWinGrid.DocumentExport
 
         static string F(float v) => v.ToString("0.##", CultureInfo.InvariantCulture);
 
-        static string PdfString(string s)
-        {
-            var sb = new StringBuilder("(");
-            foreach (char c in s)
-            {
-                if (c == '(' || c == ')' || c == '\\') sb.Append('\\').Append(c);
-                else if (c < 32) sb.Append(' ');
-                else if (c > 255) sb.Append('?');
-                else if (c > 126) sb.Append('\\').Append(Convert.ToString(c, 8).PadLeft(3, '0'));
-                else sb.Append(c);
-            }
-            return sb.Append(')').ToString();
-        }
-
         static byte[] Pdf(List<List<Run>> pages, float w, float h)
         {
             var objs = new List<string>
@@ -148,21 +134,11 @@ namespace Infragistics.Win.UltraWinGrid.DocumentExport
             {
                 var sb = new StringBuilder();
                 foreach (var r in page.Where(r => !string.IsNullOrEmpty(r.Text)))
-                    sb.Append("BT /").Append(r.Bold ? "F2 " : "F1 ").Append(F(FontSize)).Append(" Tf ").Append(F(r.X)).Append(' ').Append(F(h - r.Y - FontSize)).Append(" Td ").Append(PdfString(r.Text)).Append(" Tj ET\n");
+                    sb.Append("BT /").Append(r.Bold ? "F2 " : "F1 ").Append(F(FontSize)).Append(" Tf ").Append(F(r.X)).Append(' ').Append(F(h - r.Y - FontSize)).Append(" Td ").Append(PdfFile.Text(r.Text)).Append(" Tj ET\n");
                 objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 " + F(w) + " " + F(h) + "] /Resources << /Font << /F1 3 0 R /F2 4 0 R >> >> /Contents " + (objs.Count + 2) + " 0 R >>");
                 objs.Add("<< /Length " + sb.Length + " >>\nstream\n" + sb + "endstream");
             }
-            var enc = Encoding.GetEncoding(28591);
-            var ms = new MemoryStream();
-            void Write(string s) { var b = enc.GetBytes(s); ms.Write(b, 0, b.Length); }
-            Write("%PDF-1.4\n");
-            var offsets = new List<long>();
-            for (int i = 0; i < objs.Count; i++) { offsets.Add(ms.Position); Write((i + 1) + " 0 obj\n" + objs[i] + "\nendobj\n"); }
-            long xref = ms.Position;
-            Write("xref\n0 " + (objs.Count + 1) + "\n0000000000 65535 f \n");
-            foreach (var o in offsets) Write(o.ToString("D10") + " 00000 n \n");
-            Write("trailer\n<< /Size " + (objs.Count + 1) + " /Root 1 0 R >>\nstartxref\n" + xref + "\n%%EOF\n");
-            return ms.ToArray();
+            return PdfFile.Write(objs);
         }
 
         /// <summary>A TrueType font of the machine, embedded in the XPS package for its glyphs.</summary>

@@ -62,8 +62,6 @@ namespace Infragistics.Win.UltraWinExplorerBar
     {
         readonly UltraExplorerBar owner;
         internal UltraExplorerBarGroupsCollection(UltraExplorerBar owner) { this.owner = owner; Changed += (s, e) => owner.RebuildLater(); }
-        public new UltraExplorerBarGroup this[int index] => base[index];
-        public new UltraExplorerBarGroup this[string key] => base[key];
         protected override void Added(UltraExplorerBarGroup item) { item.Owner = owner; }
         public UltraExplorerBarGroup Add(string key, string text) { var g = new UltraExplorerBarGroup(key) { Text = text }; Add(g); return g; }
         public UltraExplorerBarGroup Add(string key) => Add(key, key);

@@ -152,8 +152,6 @@ namespace Infragistics.Win.UltraWinToolbars
     {
         readonly UltraToolbarsManager manager;
         internal ToolbarsCollection(UltraToolbarsManager manager) { this.manager = manager; Changed += (s, e) => manager.Invalidate(); }
-        public new UltraToolbar this[int index] => base[index];
-        public new UltraToolbar this[string key] => base[key];
         protected override void Added(UltraToolbar item) { item.Manager = manager; }
         public UltraToolbar AddToolbar(string key) { var t = new UltraToolbar(key); Add(t); return t; }
     }

@@ -346,20 +346,6 @@ namespace TXTextControl
             return result.ToArray();
         }
 
-        private static string PdfString(string s)
-        {
-            var sb = new StringBuilder("(");
-            foreach (char c in s)
-            {
-                if (c == '(' || c == ')' || c == '\\') sb.Append('\\').Append(c);
-                else if (c < 32) sb.Append(' ');
-                else if (c > 255) sb.Append('?');
-                else if (c > 126) sb.Append('\\').Append(Convert.ToString(c, 8).PadLeft(3, '0'));
-                else sb.Append(c);
-            }
-            return sb.Append(')').ToString();
-        }
-
         /// <summary>Writes the document as a PDF: Helvetica text, wrapped lines, header and footer on each page.</summary>
         private static byte[] Pdf(TextControl tc)
         {
@@ -376,19 +362,19 @@ namespace TXTextControl
                 var hdr = tc.HeadersAndFooters.GetItem(n == 1 && tc.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageHeader) != null ? HeaderFooterType.FirstPageHeader : HeaderFooterType.Header);
                 var ftr = tc.HeadersAndFooters.GetItem(n == 1 && tc.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageFooter) != null ? HeaderFooterType.FirstPageFooter : HeaderFooterType.Footer);
                 sb.Append(F(left)).Append(' ').Append(F(top)).Append(" Td\n");
-                if (hdr != null) foreach (var l in hdr.Part.Text.Split('\n')) sb.Append(PdfString(l)).Append(" Tj T*\n");
+                if (hdr != null) foreach (var l in hdr.Part.Text.Split('\n')) sb.Append(PdfFile.Text(l)).Append(" Tj T*\n");
                 for (int k = 0; k < perPage && li < lines.Length; k++)
                 {
                     string l = lines[li++];
                     if (l.StartsWith("\f")) break;
-                    sb.Append(PdfString(l)).Append(" Tj T*\n");
+                    sb.Append(PdfFile.Text(l)).Append(" Tj T*\n");
                 }
                 sb.Append("ET\n");
                 if (ftr != null)
                 {
                     var fl = ftr.Part.Text.Split('\n');
                     sb.Append("BT /F1 10 Tf 14 TL ").Append(F(left)).Append(' ').Append(F(bottom + 14 * (fl.Length - 1))).Append(" Td\n");
-                    foreach (var l in fl) sb.Append(PdfString(l)).Append(" Tj T*\n");
+                    foreach (var l in fl) sb.Append(PdfFile.Text(l)).Append(" Tj T*\n");
                     sb.Append("ET\n");
                 }
                 pages.Add(sb.ToString());
@@ -406,17 +392,7 @@ namespace TXTextControl
                 var content = Encoding.GetEncoding(28591).GetBytes(pages[i]);
                 objs.Add("<< /Length " + content.Length + " >>\nstream\n" + pages[i] + "endstream");
             }
-            var enc = Encoding.GetEncoding(28591);
-            var ms = new MemoryStream();
-            void Write(string s) { var b = enc.GetBytes(s); ms.Write(b, 0, b.Length); }
-            Write("%PDF-1.4\n");
-            var offsets = new List<long>();
-            for (int i = 0; i < objs.Count; i++) { offsets.Add(ms.Position); Write((i + 1) + " 0 obj\n" + objs[i] + "\nendobj\n"); }
-            long xref = ms.Position;
-            Write("xref\n0 " + (objs.Count + 1) + "\n0000000000 65535 f \n");
-            foreach (var o in offsets) Write(o.ToString("D10") + " 00000 n \n");
-            Write("trailer\n<< /Size " + (objs.Count + 1) + " /Root 1 0 R >>\nstartxref\n" + xref + "\n%%EOF\n");
-            return ms.ToArray();
+            return PdfFile.Write(objs);
         }
 
         private static string F(float v) => v.ToString("0.##", CultureInfo.InvariantCulture);

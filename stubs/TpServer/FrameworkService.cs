@@ -131,31 +131,6 @@ namespace TpServer
 
         public bool g(string g1, ref bool g2) { return Dc.GetExists(g1, ref g2); }
 
-        public DataSet RetrieveCustomReports(string selectSql, ref bool errors) { return Dc.GetDataSet(selectSql, ref errors); }
-
-        public object RetrieveScalarValue(string selectSql, ref bool errors) { return Wire(Dc.GetScalarValue(selectSql, ref errors)); }
-
-        /// <summary>Each entry one procedure call ("EXEC name @p = v, ..." or "name p1, p2"); one result table each.</summary>
-        public DataSet RetrieveDataFromStoredProc(string[] procsAndParameters, ref bool errors)
-        {
-            return Dc.GetMultiTableDataSet((procsAndParameters ?? new string[0])
-                .Select(p => p.TrimStart().StartsWith("EXEC", StringComparison.OrdinalIgnoreCase) ? p : "EXEC " + p).ToArray(), ref errors);
-        }
-
-        /// <summary>An event of the session's user in csl_EventLog; newId returns its ID.</summary>
-        public bool RecordLogging(string programName, string description, string details, ref int newId)
-        {
-            Session session = CurrentSession;
-            object max = ServerDatabase.Query("SELECT MAX(ID) FROM csl_EventLog WHERE csl_Company = @company", "@company", session.CompanyNumber).Rows[0][0];
-            newId = (max is DBNull ? 0 : Convert.ToInt32(max)) + 1;
-            ServerDatabase.Execute("INSERT INTO csl_EventLog (csl_Company, ID, UserNumber, Description, Timestamp, StartingPoint) VALUES (@company, @id, @user, @description, @timestamp, @program)",
-                "@company", session.CompanyNumber, "@id", newId, "@user", session.UserNumber,
-                "@description", string.IsNullOrEmpty(details) ? description : description + ": " + details, "@timestamp", DateTime.Now, "@program", programName);
-            return true;
-        }
-
-        public bool RecordLogging(string[] sqls) { return Dc.ExecuteTransactionBatch(sqls); }
-
         /// <summary>An untyped value as the wire carries it (no DBNull).</summary>
         private static object Wire(object value) { return value is DBNull ? null : value; }
 
@@ -165,7 +140,7 @@ namespace TpServer
 
         /// <summary>
         /// The app structure for the session's company: root Application with UIStrings, Config and one element per
-        /// collection, filled from csl_AppStructure (Section, Data: one XML element a row) where the schema has it.
+        /// collection, filled from csl_AppStructure (Section, Data: one XML element a row), its Settings section included.
         /// </summary>
         public string GetApplicationData(ref bool errors)
         {
@@ -176,21 +151,19 @@ namespace TpServer
                 XmlElement root = doc.CreateElement("Application");
                 doc.AppendChild(root);
                 XmlElement strings = Section(root, "UIStrings");
-                if (ServerDatabase.TableExists("csl_UIStrings"))
-                    foreach (DataRow row in ServerDatabase.Query("SELECT Code, Text FROM csl_UIStrings").Rows)
-                        Item(strings, "String", row["Code"], row["Text"]);
+                foreach (DataRow row in ServerDatabase.Query("SELECT Code, Text FROM csl_UIStrings").Rows)
+                    Item(strings, "String", row["Code"], row["Text"]);
                 XmlElement config = Section(root, "Config");
                 foreach (DataRow row in ServerDatabase.Query("SELECT Code, Data FROM csl_Config WHERE csl_Company = @company", "@company", company).Rows)
                     Item(config, "Item", row["Code"], row["Data"]);
                 foreach (string name in new[] { "ChildForms", "DataViews", "DataForms", "DetailViews", "Reports", "Searches", "ConfigurationForms", "Menus", "Toolbars", "NavigationLinks" })
                     Section(root, name);
-                if (ServerDatabase.TableExists("csl_AppStructure"))
-                    foreach (DataRow row in ServerDatabase.Query("SELECT Section, Data FROM csl_AppStructure WHERE csl_Company = @company OR csl_Company IS NULL", "@company", company).Rows)
-                    {
-                        XmlDocumentFragment fragment = doc.CreateDocumentFragment();
-                        fragment.InnerXml = Convert.ToString(row["Data"]);
-                        Section(root, Convert.ToString(row["Section"])).AppendChild(fragment);
-                    }
+                foreach (DataRow row in ServerDatabase.Query("SELECT Section, Data FROM csl_AppStructure WHERE csl_Company = @company OR csl_Company IS NULL", "@company", company).Rows)
+                {
+                    XmlDocumentFragment fragment = doc.CreateDocumentFragment();
+                    fragment.InnerXml = Convert.ToString(row["Data"]);
+                    Section(root, Convert.ToString(row["Section"])).AppendChild(fragment);
+                }
                 return doc.OuterXml;
             }
             catch (Exception ex)
@@ -252,7 +225,8 @@ namespace TpServer
 
         public bool StartDataExport(string exportTitle, string exportId, int[] tableNames, string password, string userEmailAddress, string smtpServer)
         {
-            string folder = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(ServerDatabase.FilePath), "Exports");
+            string download = System.Configuration.ConfigurationManager.AppSettings["ExportDownload"];
+            string folder = string.IsNullOrEmpty(download) ? System.IO.Path.Combine(System.IO.Path.GetDirectoryName(ServerDatabase.FilePath), "Exports") : new Uri(download).LocalPath.TrimEnd(System.IO.Path.DirectorySeparatorChar);
             System.IO.Directory.CreateDirectory(folder);
             new talvilixDataExport(Dc).Start_Server(exportTitle, exportId, tableNames, folder + System.IO.Path.DirectorySeparatorChar, password, userEmailAddress, SmtpServer(smtpServer));
             return true;
@@ -301,23 +275,44 @@ namespace TpServer
             return string.IsNullOrEmpty(key) ? null : new PostcodeLookupApiData { ApiKey = key, BaseUrl = System.Configuration.ConfigurationManager.AppSettings["PostcodeLookupBaseUrl"] };
         }
 
-        /// <summary>No version information file is published beside this server: no update is offered.</summary>
+        /// <summary>The version information file published beside the database (Updates/VersionInfo.txt: minimum, latest and full-update version, one a line).</summary>
         public string[] GetLatestProgramVersion(ref bool versionInfoFileExists, ref bool errors)
         {
-            versionInfoFileExists = false;
-            return new string[0];
+            string file = System.IO.Path.Combine(UpdatesFolder, "VersionInfo.txt");
+            versionInfoFileExists = System.IO.File.Exists(file);
+            return versionInfoFileExists ? System.IO.File.ReadAllLines(file) : new string[0];
         }
 
-        public XmlNode GetLatestProgramUpdate(string calledFrom, string userAccessLevel, string versionCurrent, ref bool errors) { return null; }
+        /// <summary>From the same version information: UpgradeType Required below the minimum version, Optional below the latest (also for a client whose session has ended).</summary>
+        [NoSession]
+        public XmlNode GetLatestProgramUpdate(string calledFrom, string userAccessLevel, string versionCurrent, ref bool errors)
+        {
+            bool exists = false;
+            string[] versions = GetLatestProgramVersion(ref exists, ref errors);
+            if (versions.Length < 2 || !Version.TryParse(versionCurrent, out Version current)) return null;
+            string type = current < Version.Parse(versions[0]) ? "Required" : current < Version.Parse(versions[1]) ? "Optional" : null;
+            if (type == null) return null;
+            XmlDocument doc = new XmlDocument();
+            doc.LoadXml("<ProgramUpdate><UpgradeType /><VersionLatest /></ProgramUpdate>");
+            doc.DocumentElement["UpgradeType"].InnerText = type;
+            doc.DocumentElement["VersionLatest"].InnerText = versions[1];
+            return doc.DocumentElement;
+        }
 
-        public byte[] GetUpdateInstaller(bool fullUpdateRequired, ref string fileExtension, ref bool errors) { return null; }
+        /// <summary>The installer published beside the version information: Updates/Update.* (FullUpdate.* for a full update).</summary>
+        public byte[] GetUpdateInstaller(bool fullUpdateRequired, ref string fileExtension, ref bool errors)
+        {
+            string file = System.IO.Directory.Exists(UpdatesFolder) ? System.IO.Directory.GetFiles(UpdatesFolder, (fullUpdateRequired ? "FullUpdate" : "Update") + ".*").FirstOrDefault() : null;
+            errors = file == null;
+            fileExtension = System.IO.Path.GetExtension(file);
+            return errors ? null : System.IO.File.ReadAllBytes(file);
+        }
+
+        private static string UpdatesFolder { get { return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(ServerDatabase.FilePath), "Updates"); } }
 
         /// <summary>No custom splash, style or icon is held for the company.</summary>
         [NoSession]
         public talvilixCustomResourceDownload DownloadCustomResources() { return new talvilixCustomResourceDownload(); }
-
-        [NoSession]
-        public string TestResponse() { return "TpServer " + DateTime.Now.ToString("s"); }
 
         #endregion
     }

@@ -75,11 +75,6 @@ namespace TpServer
                 return command.ExecuteNonQuery();
         }
 
-        public static bool TableExists(string table)
-        {
-            return Query("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @table", "@table", table).Rows.Count > 0;
-        }
-
         private static DbConnection OpenConnection()
         {
             DbConnection connection = SqlServerFactory.Instance.CreateConnection();

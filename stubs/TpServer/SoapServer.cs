@@ -21,10 +21,10 @@ namespace TpServer
     [AttributeUsage(AttributeTargets.Method)]
     public sealed class NoSessionAttribute : Attribute { }
 
-    /// <summary>The SOAP header every proxy sends: {ApplicationID, ProgramCode, CompanyNumber, UserNumber, AuthenticationToken}.</summary>
+    /// <summary>The fields of the SOAP header every proxy sends that the session check reads.</summary>
     public sealed class SoapHeaderValues
     {
-        public string ApplicationID, ProgramCode, CompanyNumber, UserNumber, AuthenticationToken;
+        public string CompanyNumber, UserNumber, AuthenticationToken;
 
         internal static SoapHeaderValues Read(XmlElement header)
         {
@@ -35,8 +35,6 @@ namespace TpServer
             {
                 switch (field.LocalName)
                 {
-                    case "ApplicationID": values.ApplicationID = field.InnerText; break;
-                    case "ProgramCode": values.ProgramCode = field.InnerText; break;
                     case "CompanyNumber": values.CompanyNumber = field.InnerText; break;
                     case "UserNumber": values.UserNumber = field.InnerText; break;
                     case "AuthenticationToken": values.AuthenticationToken = field.InnerText; break;
@@ -54,12 +52,6 @@ namespace TpServer
 
         public SoapHeaderValues Header { get; internal set; }
         public Session Session { get; internal set; }
-    }
-
-    /// <summary>Thrown by a handler to answer 401 (no valid session).</summary>
-    public sealed class SoapUnauthorizedException : Exception
-    {
-        public SoapUnauthorizedException(string message) : base(message) { }
     }
 
     internal sealed class SoapOperation
@@ -239,10 +231,6 @@ namespace TpServer
                     object result = op.Handler.Invoke(service.Implementation, arguments);
                     object[] responseValues = op.ResponseParameters.Select(i => i < 0 ? result : arguments[i]).ToArray();
                     WriteResponse(context.Response, op, responseValues);
-                }
-                catch (TargetInvocationException ex) when (ex.InnerException is SoapUnauthorizedException)
-                {
-                    Write(context.Response, 401, "text/plain; charset=utf-8", Encoding.UTF8.GetBytes(ex.InnerException.Message));
                 }
                 catch (TargetInvocationException ex)
                 {

@@ -3,7 +3,8 @@
 // for the session's company and user, and runs its server path with CalledFrom set to the origin that object's switch
 // sends to the SQL on dc. Not served (no server path in the project's code, the SOAP fault names them):
 // ChangeSubCodeWorkTypeFilterMapping_BySubCode (the apportionment operations are in TallyProService.Apportionment.cs,
-// the sub-code mappings in .Master2.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2).
+// the sub-code mappings in .Master2.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2);
+// ConfigureNewCompany(Extended) and the web and mobile clients' _External operations have no caller in this program.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -265,16 +266,7 @@ namespace TpServer
 
         #endregion
 
-        #region Before login (no header): company set-up
-
-        /// <summary>Sets up a company not yet configured through TpCompany.ConfigureNew, as the server (see ConfigureCompany).</summary>
-        [NoSession]
-        public bool ConfigureNewCompany(string programCode, string companyNumber, byte costingType, string initialUserFirstName, string initialUserLastName, byte periodUsage, byte periodType, byte numberOfPeriods, byte currentPeriod, DateTime periodStart, bool useWorkTypes, byte subCodeUsage)
-        { string info = null; return ConfigureNewCompanyExtended(programCode, companyNumber, costingType, initialUserFirstName, initialUserLastName, null, null, periodUsage, periodType, numberOfPeriods, currentPeriod, periodStart, useWorkTypes, subCodeUsage, ref info); }
-
-        [NoSession]
-        public bool ConfigureNewCompanyExtended(string programCode, string companyNumber, byte costingType, string initialUserFirstName, string initialUserLastName, string initialUserInitials, string initialUserEmail, byte periodUsage, byte periodType, byte numberOfPeriods, byte currentPeriod, DateTime periodStart, bool useWorkTypes, byte subCodeUsage, ref string returnInfo)
-        { return ConfigureCompany(short.Parse(companyNumber), costingType, initialUserFirstName, initialUserLastName, initialUserInitials, initialUserEmail, periodUsage, periodType, numberOfPeriods, currentPeriod, periodStart, useWorkTypes, subCodeUsage, ref returnInfo); }
+        #region At start: company set-up
 
         private const string AlreadyConfigured = "The company is not there or is configured already";
 
@@ -291,9 +283,8 @@ namespace TpServer
                     (TpCompany.PeriodTypes)periodType, numberOfPeriods, currentPeriod, periodStart, useWorkTypes, (TpCompany.SubCodesUsageEnum)subCodeUsage, ref returnInfo);
         }
 
-        #endregion
-
-        static partial void SetUpCompanyOne()
+        /// <summary>At each start: the seed's company 1, while not yet configured, set up through TpCompany.ConfigureNew.</summary>
+        internal static void SetUpSeededCompany()
         {
             string info = null;
             try
@@ -304,6 +295,8 @@ namespace TpServer
             catch (Exception ex) { info = ex.ToString(); }
             Console.Error.WriteLine("TpServer: company 1 was not configured: " + info);
         }
+
+        #endregion
 
         #region Helpers
 

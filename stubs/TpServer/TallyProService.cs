@@ -13,11 +13,6 @@ namespace TpServer
         protected static BusinessCall As(cslEnum.CallOriginEnum origin) { return new BusinessCall(origin, SoapCallContext.Current?.Session); }
 
         internal static BusinessCall As(cslEnum.CallOriginEnum origin, Session session) { return new BusinessCall(origin, session); }
-
-        /// <summary>At each start: the seed's company 1, while not yet configured, set up through TpCompany.ConfigureNew.</summary>
-        internal static void SetUpSeededCompany() { SetUpCompanyOne(); }
-
-        static partial void SetUpCompanyOne();
     }
 
     /// <summary>

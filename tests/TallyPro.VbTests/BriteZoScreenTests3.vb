@@ -39,10 +39,10 @@ Public Class BriteZoScreenTests3
             Assert.Equal(1, CInt(s.Scalar("SELECT Status FROM csl_DataExports")))
             Assert.StartsWith("1_Yearend_", title)
 
-            ' The download link is mailed to the user with the password; the zip lies in the server's export folder.
+            ' The download link is mailed to the user with the password; it opens the zip in the server's export folder.
             Dim mail = IO.Directory.GetFiles("/tmp/TallyPro/Mail").Select(Function(f) IO.File.ReadAllText(f)).Single(Function(m) m.Contains(title & ".zip"))
             Assert.Contains("s3cret", mail)
-            Dim zipPath = IO.Path.Combine(IO.Path.GetTempPath(), "Exports", title & ".zip")
+            Dim zipPath = New Uri(Text.RegularExpressions.Regex.Match(mail, "href=""([^""]+)""").Groups(1).Value).LocalPath
             Using zip = Ionic.Zip.ZipFile.Read(zipPath)
                 Dim entry = zip.Entries.Single()
                 Assert.Throws(Of Ionic.Zip.BadPasswordException)(Sub() entry.Extract(New IO.MemoryStream()))
@@ -250,6 +250,66 @@ Public Class BriteZoScreenTests3
             Dim password = Text.RegularExpressions.Regex.Match(mail, "Your new password is: (\S+)").Groups(1).Value
             Assert.True(PasswordTests.LogsIn(password))
             Assert.False(PasswordTests.LogsIn("admin"))
+        End Using
+    End Sub
+
+    ''' <summary>The login's version check, called as the login calls it after the licence check: a newer version published beside the server shows the new-version message, whose Install downloads the installer; with the company's BPVC setting on, the check refuses access with its own message.</summary>
+    <Fact>
+    Public Sub ANewerVersionOnTheServerOffersItsInstaller()
+        Using s As New TpWinSession()
+            Dim updates = IO.Path.Combine(IO.Path.GetTempPath(), "Updates")
+            IO.Directory.CreateDirectory(updates)
+            Try
+                IO.File.WriteAllLines(IO.Path.Combine(updates, "VersionInfo.txt"), {"0.0.0", "99.0.0", "0.0.0"})
+                IO.File.WriteAllText(IO.Path.Combine(updates, "Update.msi"), "installer")
+                Dim prompt As String = Nothing
+                Dim updating, errors As Boolean
+                Dim shown = New Dialogs().Answer(Of talvilixNewVersionMessage)(
+                    Sub(f)
+                        prompt = Ctl(Of Control)(f, "lblPrompt").Text
+                        PasswordTests.Click(f, "btnInstall")
+                        f.Close()
+                    End Sub).Run(Sub() s.App.TestVersionNumber("DEMO", "", updating, errors))
+                Assert.Contains("you can optionally download and install version 99.0.0", prompt)
+                Assert.Equal("installer", IO.File.ReadAllText(IO.Path.Combine(s.App.UpdateTemporaryFileFolder, "Update.msi")))
+                ' Nothing on this machine opens an .msi: the installer is downloaded but cannot be started.
+                Assert.Equal({"Error loading file updater application."}, shown)
+                Assert.False(updating)
+
+                s.Execute("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (1, 'BPVC', 'True')")
+                errors = False
+                shown = New Dialogs().Run(Sub() s.App.TestVersionNumber("DEMO", "", updating, errors))
+                Assert.StartsWith("A newer version of the program is available and must be installed", shown.Single())
+                Assert.True(errors)
+            Finally
+                IO.Directory.Delete(updates, True)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Change password (main menu) and the e-mail editor's recipient dialog each refuse their one empty required field with its own message.</summary>
+    <Fact>
+    Public Sub ChangePasswordAndRecipientNameTheirEmptyField()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim shown = New Dialogs().Answer(Of talvilixChangePassword)(
+                Sub(f)
+                    PasswordTests.Type(f, "txtCurrent", "admin")
+                    PasswordTests.Click(f, "btnAccept")
+                    f.Close()
+                End Sub).Run(Sub() s.Main.OpenLinkTarget(New fenmeVex.talvilixLink("0#talvilix_ChangePassword")))
+            Assert.Equal({"New password must be entered."}, shown)
+
+            s.Main.OpenLinkTarget(New fenmeVex.talvilixLink("0#talvilix_SendEmail"))
+            Dim editor = s.Main.MdiChildren.OfType(Of talvilixEmailEditor)().Single()
+            shown = New Dialogs().Answer(Of talvilixEmailRecipient)(
+                Sub(f)
+                    Ctl(Of Control)(f, "txtDisplayName").Text = "Jane Smith"
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                    f.Close()
+                End Sub).Run(Sub() Ctl(Of Button)(editor, "btnTo").PerformClick())
+            Assert.Equal({"Address must be entered."}, shown)
         End Using
     End Sub
 

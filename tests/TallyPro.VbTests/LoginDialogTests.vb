@@ -52,4 +52,60 @@ Public Class LoginDialogTests
             Assert.True(errors)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ARequiredUpdateOnTheServerLeavesTheReAuthenticationOnlyItsClose()
+        Using s As New TpWinSession()
+            ' A newer minimum version published beside the server: the re-authentication a 401 opens offers no login.
+            Dim updates = IO.Path.Combine(IO.Path.GetTempPath(), "Updates")
+            IO.Directory.CreateDirectory(updates)
+            Try
+                IO.File.WriteAllLines(IO.Path.Combine(updates, "VersionInfo.txt"), {"99.0.0", "99.0.0", "99.0.0"})
+                fenmeVex.talvilixWs.CloseAuthenticatedSession()
+                Dim header As String = Nothing, password As String = Nothing, canAccept As Boolean = True
+                Dim errors As Boolean = False
+                Call New Dialogs().Answer(Of talvilixLoginInternal)(
+                    Sub(f)
+                        header = f.Controls.Find("lblHeader", True)(0).Text
+                        password = f.Controls.Find("txtPassword", True)(0).Text
+                        canAccept = f.Controls.Find("btnAccept", True)(0).Visible
+                        PasswordTests.Click(f, "btnClose")
+                    End Sub).Run(Sub() fenmeVex.talvilixWsHelper.GetScalarValue("SELECT COUNT(*) FROM csl_Users", errors))
+                Assert.Equal("Required update is needed.", header)
+                Assert.Equal("Please exit the application and re-load to update.", password)
+                Assert.False(canAccept)
+            Finally
+                IO.Directory.Delete(updates, True)
+            End Try
+        End Using
+    End Sub
+End Class
+
+''' <summary>
+''' The session takeover prompt (issue 9): the login counts the processes named after the entry assembly,
+''' which the runner's test application domain lacks, so this class runs with -appdomains denied.
+''' </summary>
+Public Class LoginTakeoverTests
+    <Fact>
+    Public Sub LoginNeedsThePasswordAndAsksToDisconnectTheUsersOtherSession()
+        Using s As New TpWinSession()
+            ' No password is refused; then the session's user logs in again: No cancels, Yes goes on to the licence check.
+            Using login As New talvilixLogin()
+                login.Show()
+                Application.DoEvents()
+                PasswordTests.Type(login, "txtCompanyCode", "DEMO")
+                PasswordTests.Type(login, "txtUserName", "ADMIN")
+                Assert.Equal({"{Err_LoginInv}"}, New Dialogs().Run(Sub() PasswordTests.Click(login, "btnAccept")))
+                PasswordTests.Type(login, "txtPassword", "admin")
+                Dim cancelled = New Dialogs().Reply(DialogResult.No).Run(Sub() PasswordTests.Click(login, "btnAccept"))
+                Assert.Equal(2, cancelled.Count)
+                Assert.StartsWith("An existing session has been detected", cancelled(0))
+                Assert.Equal("Login attempt cancelled!", cancelled(1))
+                Dim refused = New Dialogs().Reply(DialogResult.Yes).Run(Sub() PasswordTests.Click(login, "btnAccept"))
+                Assert.Equal(2, refused.Count)
+                Assert.StartsWith("An existing session has been detected", refused(0))
+                Assert.Equal("{Msg_CompNotReg}", refused(1))
+            End Using
+        End Using
+    End Sub
 End Class

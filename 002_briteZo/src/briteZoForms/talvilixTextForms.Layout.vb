@@ -1,0 +1,222 @@
+' The layout the document editor and the template designer share: menu, tool bar, context menus
+' and the text control with its button bar, rulers and status bar. Menu texts follow the item names.
+Namespace briteZoForms
+    Friend Class talvilixTextFormLayout
+        Private ReadOnly Form As Form
+        Private ReadOnly ButtonTexts As String()
+
+        Private Sub New(form As Form, buttonTexts As String())
+            Me.Form = form
+            Me.ButtonTexts = buttonTexts
+        End Sub
+
+        ''' <summary>
+        ''' Each control goes to the form's member of the same name as it is made (a WithEvents member
+        ''' through its property, so the form's Handles clauses are wired). buttonTexts holds the texts
+        ''' of tool bar buttons from 3 on (a button past its end shows its name); mergeFields adds that menu.
+        ''' </summary>
+        Friend Shared Sub Build(form As Form, components As System.ComponentModel.IContainer, buttonTexts As String(), mergeFields As Boolean)
+            Call New talvilixTextFormLayout(form, buttonTexts).Lay(components, mergeFields)
+        End Sub
+
+        Private Sub Lay(components As System.ComponentModel.IContainer, mergeFields As Boolean)
+            Dim toolStripContainer1 = Add("toolStripContainer1", New System.Windows.Forms.ToolStripContainer With {.Name = "toolStripContainer1"})
+            Dim menuStrip1 = Add("menuStrip1", New System.Windows.Forms.MenuStrip With {.Name = "menuStrip1"})
+            Dim mnuFile = NewItem(Of ToolStripMenuItem)("mnuFile", "&File")
+            Dim mnuFile_Save = NewItem(Of ToolStripMenuItem)("mnuFile_Save", "Save")
+            Dim mnuFile_SaveClose = NewItem(Of ToolStripMenuItem)("mnuFile_SaveClose", "Save Close")
+            Dim menuItem6 = NewItem(Of ToolStripSeparator)("menuItem6", "")
+            Dim mnuFile_PageSetup = NewItem(Of ToolStripMenuItem)("mnuFile_PageSetup", "Page Setup")
+            Dim mnuFile_PrintPreview = NewItem(Of ToolStripMenuItem)("mnuFile_PrintPreview", "Print Preview")
+            Dim mnuFile_Print = NewItem(Of ToolStripMenuItem)("mnuFile_Print", "Print")
+            Dim menuItem10 = NewItem(Of ToolStripSeparator)("menuItem10", "")
+            Dim mnuEdit = NewItem(Of ToolStripMenuItem)("mnuEdit", "&Edit")
+            Dim mnuEdit_Undo = NewItem(Of ToolStripMenuItem)("mnuEdit_Undo", "Undo")
+            Dim mnuEdit_Redo = NewItem(Of ToolStripMenuItem)("mnuEdit_Redo", "Redo")
+            Dim menuItem4 = NewItem(Of ToolStripSeparator)("menuItem4", "")
+            Dim mnuEdit_Cut = NewItem(Of ToolStripMenuItem)("mnuEdit_Cut", "Cut")
+            Dim mnuEdit_Copy = NewItem(Of ToolStripMenuItem)("mnuEdit_Copy", "Copy")
+            Dim mnuEdit_Paste = NewItem(Of ToolStripMenuItem)("mnuEdit_Paste", "Paste")
+            Dim menuItem9 = NewItem(Of ToolStripSeparator)("menuItem9", "")
+            Dim mnuEdit_Delete = NewItem(Of ToolStripMenuItem)("mnuEdit_Delete", "Delete")
+            Dim mnuEdit_SelectAll = NewItem(Of ToolStripMenuItem)("mnuEdit_SelectAll", "Select All")
+            Dim menuItem13 = NewItem(Of ToolStripSeparator)("menuItem13", "")
+            Dim mnuEdit_Find = NewItem(Of ToolStripMenuItem)("mnuEdit_Find", "Find")
+            Dim mnuEdit_Replace = NewItem(Of ToolStripMenuItem)("mnuEdit_Replace", "Replace")
+            Dim mnuView = NewItem(Of ToolStripMenuItem)("mnuView", "&View")
+            Dim mnuView_Normal = NewItem(Of ToolStripMenuItem)("mnuView_Normal", "Normal")
+            Dim mnuView_PageLayout = NewItem(Of ToolStripMenuItem)("mnuView_PageLayout", "Page Layout")
+            Dim menuItem8 = NewItem(Of ToolStripSeparator)("menuItem8", "")
+            Dim mnuView_HeadersAndFooters = NewItem(Of ToolStripMenuItem)("mnuView_HeadersAndFooters", "Headers and Footers")
+            Dim menuItem12 = NewItem(Of ToolStripSeparator)("menuItem12", "")
+            Dim mnuView_Toolbar = NewItem(Of ToolStripMenuItem)("mnuView_Toolbar", "Toolbar")
+            Dim mnuView_ButtonBar = NewItem(Of ToolStripMenuItem)("mnuView_ButtonBar", "Button Bar")
+            Dim mnuView_StatusBar = NewItem(Of ToolStripMenuItem)("mnuView_StatusBar", "Status Bar")
+            Dim mnuView_HorizontalRuler = NewItem(Of ToolStripMenuItem)("mnuView_HorizontalRuler", "Horizontal Ruler")
+            Dim mnuView_VerticalRuler = NewItem(Of ToolStripMenuItem)("mnuView_VerticalRuler", "Vertical Ruler")
+            Dim menuItem19 = NewItem(Of ToolStripSeparator)("menuItem19", "")
+            Dim mnuView_Zoom = NewItem(Of ToolStripMenuItem)("mnuView_Zoom", "Zoom")
+            Dim mnuView_Zoom_25 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_25", "25%")
+            Dim mnuView_Zoom_50 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_50", "50%")
+            Dim mnuView_Zoom_75 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_75", "75%")
+            Dim mnuView_Zoom_100 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_100", "100%")
+            Dim mnuView_Zoom_150 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_150", "150%")
+            Dim mnuView_Zoom_200 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_200", "200%")
+            Dim mnuView_Zoom_300 = NewItem(Of ToolStripMenuItem)("mnuView_Zoom_300", "300%")
+            Dim mnuInsert = NewItem(Of ToolStripMenuItem)("mnuInsert", "&Insert")
+            Dim mnuInsert_File = NewItem(Of ToolStripMenuItem)("mnuInsert_File", "File")
+            Dim menuItem3 = NewItem(Of ToolStripSeparator)("menuItem3", "")
+            Dim mnuInsert_Image = NewItem(Of ToolStripMenuItem)("mnuInsert_Image", "Image")
+            Dim mnuInsert_TextFrame = NewItem(Of ToolStripMenuItem)("mnuInsert_TextFrame", "Text Frame")
+            Dim menuItem11 = NewItem(Of ToolStripSeparator)("menuItem11", "")
+            Dim mnuInsert_PageBreak = NewItem(Of ToolStripMenuItem)("mnuInsert_PageBreak", "Page Break")
+            Dim mnuFormat = NewItem(Of ToolStripMenuItem)("mnuFormat", "&Format")
+            Dim mnuFormat_Character = NewItem(Of ToolStripMenuItem)("mnuFormat_Character", "Character")
+            Dim mnuFormat_Paragraph = NewItem(Of ToolStripMenuItem)("mnuFormat_Paragraph", "Paragraph")
+            Dim mnuFormat_Tabs = NewItem(Of ToolStripMenuItem)("mnuFormat_Tabs", "Tabs")
+            Dim mnuFormat_BulletsAndNumbering = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering", "Bullets and Numbering")
+            Dim mnuFormat_BulletsAndNumbering_Attributes = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_Attributes", "Attributes")
+            Dim mnuFormat_BulletsAndNumbering_IncreaseLevel = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_IncreaseLevel", "Increase Level")
+            Dim mnuFormat_BulletsAndNumbering_DecreaseLevel = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_DecreaseLevel", "Decrease Level")
+            Dim mnuFormat_BulletsAndNumbering_ArabicNumbers = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_ArabicNumbers", "Arabic Numbers")
+            Dim mnuFormat_BulletsAndNumbering_CapitalLetters = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_CapitalLetters", "Capital Letters")
+            Dim mnuFormat_BulletsAndNumbering_Letters = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_Letters", "Letters")
+            Dim mnuFormat_BulletsAndNumbering_RomanNumbers = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_RomanNumbers", "Roman Numbers")
+            Dim mnuFormat_BulletsAndNumbering_SmallRomanNumbers = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_SmallRomanNumbers", "Small Roman Numbers")
+            Dim mnuFormat_BulletsAndNumbering_Bullets = NewItem(Of ToolStripMenuItem)("mnuFormat_BulletsAndNumbering_Bullets", "Bullets")
+            Dim mnuFormat_Styles = NewItem(Of ToolStripMenuItem)("mnuFormat_Styles", "Styles")
+            Dim mnuFormat_HeadersAndFooters = NewItem(Of ToolStripMenuItem)("mnuFormat_HeadersAndFooters", "Headers and Footers")
+            Dim mnuFormat_Image = NewItem(Of ToolStripMenuItem)("mnuFormat_Image", "Image")
+            Dim mnuFormat_TextFrame = NewItem(Of ToolStripMenuItem)("mnuFormat_TextFrame", "Text Frame")
+            Dim mnuFormat_TextFrameMarkerLines = NewItem(Of ToolStripMenuItem)("mnuFormat_TextFrameMarkerLines", "Text Frame Marker Lines")
+            Dim menuItem20 = NewItem(Of ToolStripSeparator)("menuItem20", "")
+            Dim mnuFormat_TextColor = NewItem(Of ToolStripMenuItem)("mnuFormat_TextColor", "Text Color")
+            Dim mnuFormat_TextbackgroundColor = NewItem(Of ToolStripMenuItem)("mnuFormat_TextbackgroundColor", "Textbackground Color")
+            Dim mnuFormat_DocumentBackgroundColor = NewItem(Of ToolStripMenuItem)("mnuFormat_DocumentBackgroundColor", "Document Background Color")
+            Dim mnuTable = NewItem(Of ToolStripMenuItem)("mnuTable", "&Table")
+            Dim mnuTable_Insert = NewItem(Of ToolStripMenuItem)("mnuTable_Insert", "Insert")
+            Dim mnuTable_Insert_Table = NewItem(Of ToolStripMenuItem)("mnuTable_Insert_Table", "Table")
+            Dim mnuTable_Insert_ColumnToTheLeft = NewItem(Of ToolStripMenuItem)("mnuTable_Insert_ColumnToTheLeft", "Column To The Left")
+            Dim mnuTable_Insert_ColumnToTheRight = NewItem(Of ToolStripMenuItem)("mnuTable_Insert_ColumnToTheRight", "Column To The Right")
+            Dim mnuTable_Insert_RowAbove = NewItem(Of ToolStripMenuItem)("mnuTable_Insert_RowAbove", "Row Above")
+            Dim mnuTable_Insert_RowBelow = NewItem(Of ToolStripMenuItem)("mnuTable_Insert_RowBelow", "Row Below")
+            Dim mnuTable_Delete = NewItem(Of ToolStripMenuItem)("mnuTable_Delete", "Delete")
+            Dim mnuTable_Delete_Table = NewItem(Of ToolStripMenuItem)("mnuTable_Delete_Table", "Table")
+            Dim mnuTable_Delete_Column = NewItem(Of ToolStripMenuItem)("mnuTable_Delete_Column", "Column")
+            Dim mnuTable_Delete_Rows = NewItem(Of ToolStripMenuItem)("mnuTable_Delete_Rows", "Rows")
+            Dim mnuTable_Split = NewItem(Of ToolStripMenuItem)("mnuTable_Split", "Split")
+            Dim mnuTable_Split_Above = NewItem(Of ToolStripMenuItem)("mnuTable_Split_Above", "Above")
+            Dim mnuTable_Split_Below = NewItem(Of ToolStripMenuItem)("mnuTable_Split_Below", "Below")
+            Dim mnuTable_Select = NewItem(Of ToolStripMenuItem)("mnuTable_Select", "Select")
+            Dim mnuTable_Select_Table = NewItem(Of ToolStripMenuItem)("mnuTable_Select_Table", "Table")
+            Dim mnuTable_Select_Row = NewItem(Of ToolStripMenuItem)("mnuTable_Select_Row", "Row")
+            Dim mnuTable_Select_Cell = NewItem(Of ToolStripMenuItem)("mnuTable_Select_Cell", "Cell")
+            Dim mnuTable_GridLines = NewItem(Of ToolStripMenuItem)("mnuTable_GridLines", "Grid Lines")
+            Dim mnuTable_Properties = NewItem(Of ToolStripMenuItem)("mnuTable_Properties", "Properties")
+            Dim mnuHelp = NewItem(Of ToolStripMenuItem)("mnuHelp", "&Help")
+            Dim mnuHelp_AboutTXTextControlWords = NewItem(Of ToolStripMenuItem)("mnuHelp_AboutTXTextControlWords", "About")
+            Dim mnuFile_Exit = NewItem(Of ToolStripMenuItem)("mnuFile_Exit", "Exit")
+            Dim toolStrip1 = Add("toolStrip1", New System.Windows.Forms.ToolStrip With {.Name = "toolStrip1"})
+            Dim toolStripButton3 = NewItem(Of ToolStripButton)("toolStripButton3", ButtonText(3))
+            Dim toolStripSeparator1 = NewItem(Of ToolStripSeparator)("toolStripSeparator1", "")
+            Dim statusBar1 = Add("statusBar1", New TXTextControl.StatusBar With {.Name = "statusBar1"})
+            Dim rulerBar2 = Add("rulerBar2", New TXTextControl.RulerBar With {.Name = "rulerBar2"})
+            Dim rulerBar1 = Add("rulerBar1", New TXTextControl.RulerBar With {.Name = "rulerBar1"})
+            Dim textControl1 = Add("textControl1", New TXTextControl.TextControl With {.Name = "textControl1"})
+            Dim buttonBar1 = Add("buttonBar1", New TXTextControl.ButtonBar With {.Name = "buttonBar1"})
+            Dim toolStripButton4 = NewItem(Of ToolStripButton)("toolStripButton4", ButtonText(4))
+            Dim toolStripButton5 = NewItem(Of ToolStripButton)("toolStripButton5", ButtonText(5))
+            Dim toolStripSeparator2 = NewItem(Of ToolStripSeparator)("toolStripSeparator2", "")
+            Dim toolStripButton6 = NewItem(Of ToolStripButton)("toolStripButton6", ButtonText(6))
+            Dim toolStripButton7 = NewItem(Of ToolStripButton)("toolStripButton7", ButtonText(7))
+            Dim toolStripButton8 = NewItem(Of ToolStripButton)("toolStripButton8", ButtonText(8))
+            Dim toolStripButton9 = NewItem(Of ToolStripButton)("toolStripButton9", ButtonText(9))
+            Dim toolStripSeparator3 = NewItem(Of ToolStripSeparator)("toolStripSeparator3", "")
+            Dim toolStripButton10 = NewItem(Of ToolStripButton)("toolStripButton10", ButtonText(10))
+            Dim toolStripButton11 = NewItem(Of ToolStripButton)("toolStripButton11", ButtonText(11))
+            Dim toolStripButton12 = NewItem(Of ToolStripButton)("toolStripButton12", ButtonText(12))
+            Dim menuItem28 = NewItem(Of ToolStripSeparator)("menuItem28", "")
+            Dim menuItem21 = NewItem(Of ToolStripSeparator)("menuItem21", "")
+            Dim menuItem24 = NewItem(Of ToolStripSeparator)("menuItem24", "")
+            Dim toolStripSeparator4 = NewItem(Of ToolStripSeparator)("toolStripSeparator4", "")
+            Dim toolStripButton13 = NewItem(Of ToolStripButton)("toolStripButton13", ButtonText(13))
+            Dim toolStripButton14 = NewItem(Of ToolStripButton)("toolStripButton14", ButtonText(14))
+            Dim toolStripButton15 = NewItem(Of ToolStripButton)("toolStripButton15", ButtonText(15))
+            Dim toolStripButton16 = NewItem(Of ToolStripButton)("toolStripButton16", ButtonText(16))
+            Dim ContextMenu_TextFrames = Add("ContextMenu_TextFrames", New System.Windows.Forms.ContextMenuStrip(components) With {.Name = "ContextMenu_TextFrames"})
+            Dim ContextMenu_TextFrames_Cut = NewItem(Of ToolStripMenuItem)("ContextMenu_TextFrames_Cut", "Cut")
+            Dim ContextMenu_TextFrames_Copy = NewItem(Of ToolStripMenuItem)("ContextMenu_TextFrames_Copy", "Copy")
+            Dim ContextMenu_TextFrames_Paste = NewItem(Of ToolStripMenuItem)("ContextMenu_TextFrames_Paste", "Paste")
+            Dim ContextMenu_TextFrames_FormatTextFrame = NewItem(Of ToolStripMenuItem)("ContextMenu_TextFrames_FormatTextFrame", "Format Text Frame")
+            Dim ContextMenu_Images = Add("ContextMenu_Images", New System.Windows.Forms.ContextMenuStrip(components) With {.Name = "ContextMenu_Images"})
+            Dim ContextMenu_Images_Cut = NewItem(Of ToolStripMenuItem)("ContextMenu_Images_Cut", "Cut")
+            Dim ContextMenu_Images_Copy = NewItem(Of ToolStripMenuItem)("ContextMenu_Images_Copy", "Copy")
+            Dim ContextMenu_Images_Paste = NewItem(Of ToolStripMenuItem)("ContextMenu_Images_Paste", "Paste")
+            Dim menuItem2 = NewItem(Of ToolStripSeparator)("menuItem2", "")
+            Dim ContextMenu_Images_FormatImage = NewItem(Of ToolStripMenuItem)("ContextMenu_Images_FormatImage", "Format Image")
+            Dim ContextMenu_Text = Add("ContextMenu_Text", New System.Windows.Forms.ContextMenuStrip(components) With {.Name = "ContextMenu_Text"})
+            Dim ContextMenu_Text_Cut = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_Cut", "Cut")
+            Dim ContextMenu_Text_Copy = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_Copy", "Copy")
+            Dim ContextMenu_Text_Paste = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_Paste", "Paste")
+            Dim ContextMenu_Text_Character = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_Character", "Character")
+            Dim ContextMenu_Text_Paragraph = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_Paragraph", "Paragraph")
+            Dim ContextMenu_Text_BulletsAndNumbering = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_BulletsAndNumbering", "Bullets and Numbering")
+            Dim menuItem1 = NewItem(Of ToolStripSeparator)("menuItem1", "")
+            Dim ContextMenu_Text_InsertTable = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_InsertTable", "Insert Table")
+            Dim ContextMenu_Text_TableProperties = NewItem(Of ToolStripMenuItem)("ContextMenu_Text_TableProperties", "Table Properties")
+            Dim ColorDialog1 = Add("ColorDialog1", New System.Windows.Forms.ColorDialog)
+            menuStrip1.Items.AddRange(New ToolStripItem() {mnuFile, mnuEdit, mnuView, mnuInsert, mnuFormat, mnuTable, mnuHelp})
+            If mergeFields Then menuStrip1.Items.Add(NewItem(Of ToolStripMenuItem)("mnuMergeFields", "&Merge Fields"))
+            mnuFile.DropDownItems.AddRange(New ToolStripItem() {mnuFile_Save, mnuFile_SaveClose, menuItem6, mnuFile_PageSetup, mnuFile_PrintPreview, mnuFile_Print, mnuFile_Exit})
+            mnuEdit.DropDownItems.AddRange(New ToolStripItem() {mnuEdit_Undo, mnuEdit_Redo, menuItem4, mnuEdit_Cut, mnuEdit_Copy, mnuEdit_Paste, menuItem9, mnuEdit_Delete, mnuEdit_SelectAll, menuItem13, mnuEdit_Find, mnuEdit_Replace})
+            mnuView.DropDownItems.AddRange(New ToolStripItem() {mnuView_Normal, mnuView_PageLayout, menuItem8, mnuView_HeadersAndFooters, menuItem12, mnuView_Toolbar, mnuView_ButtonBar, mnuView_StatusBar, mnuView_HorizontalRuler, mnuView_VerticalRuler, menuItem19, mnuView_Zoom})
+            mnuView_Zoom.DropDownItems.AddRange(New ToolStripItem() {mnuView_Zoom_25, mnuView_Zoom_50, mnuView_Zoom_75, mnuView_Zoom_100, mnuView_Zoom_150, mnuView_Zoom_200, mnuView_Zoom_300})
+            mnuInsert.DropDownItems.AddRange(New ToolStripItem() {mnuInsert_File, menuItem3, mnuInsert_Image, mnuInsert_TextFrame, menuItem11, mnuInsert_PageBreak})
+            mnuFormat.DropDownItems.AddRange(New ToolStripItem() {mnuFormat_Character, mnuFormat_Paragraph, mnuFormat_Tabs, mnuFormat_BulletsAndNumbering, mnuFormat_Styles, mnuFormat_HeadersAndFooters, mnuFormat_Image, mnuFormat_TextFrame, mnuFormat_TextFrameMarkerLines, menuItem20, mnuFormat_TextColor, mnuFormat_TextbackgroundColor, mnuFormat_DocumentBackgroundColor})
+            mnuFormat_BulletsAndNumbering.DropDownItems.AddRange(New ToolStripItem() {mnuFormat_BulletsAndNumbering_Attributes, mnuFormat_BulletsAndNumbering_IncreaseLevel, mnuFormat_BulletsAndNumbering_DecreaseLevel, mnuFormat_BulletsAndNumbering_ArabicNumbers, mnuFormat_BulletsAndNumbering_CapitalLetters, mnuFormat_BulletsAndNumbering_Letters, mnuFormat_BulletsAndNumbering_RomanNumbers, mnuFormat_BulletsAndNumbering_SmallRomanNumbers, mnuFormat_BulletsAndNumbering_Bullets})
+            mnuTable.DropDownItems.AddRange(New ToolStripItem() {mnuTable_Insert, mnuTable_Delete, mnuTable_Split, mnuTable_Select, mnuTable_GridLines, mnuTable_Properties})
+            mnuTable_Insert.DropDownItems.AddRange(New ToolStripItem() {mnuTable_Insert_Table, mnuTable_Insert_ColumnToTheLeft, mnuTable_Insert_ColumnToTheRight, mnuTable_Insert_RowAbove, mnuTable_Insert_RowBelow})
+            mnuTable_Delete.DropDownItems.AddRange(New ToolStripItem() {mnuTable_Delete_Table, mnuTable_Delete_Column, mnuTable_Delete_Rows})
+            mnuTable_Split.DropDownItems.AddRange(New ToolStripItem() {mnuTable_Split_Above, mnuTable_Split_Below})
+            mnuTable_Select.DropDownItems.AddRange(New ToolStripItem() {mnuTable_Select_Table, mnuTable_Select_Row, mnuTable_Select_Cell})
+            mnuHelp.DropDownItems.AddRange(New ToolStripItem() {mnuHelp_AboutTXTextControlWords})
+            toolStrip1.Items.AddRange(New ToolStripItem() {toolStripButton3, toolStripSeparator1, toolStripButton4, toolStripButton5, toolStripSeparator2, toolStripButton6, toolStripButton7, toolStripButton8, toolStripButton9, toolStripSeparator3, toolStripButton10, toolStripButton11, toolStripButton12, toolStripSeparator4, toolStripButton13, toolStripButton14, toolStripButton15, toolStripButton16})
+            ContextMenu_TextFrames.Items.AddRange(New ToolStripItem() {ContextMenu_TextFrames_Cut, ContextMenu_TextFrames_Copy, ContextMenu_TextFrames_Paste, ContextMenu_TextFrames_FormatTextFrame})
+            ContextMenu_Images.Items.AddRange(New ToolStripItem() {ContextMenu_Images_Cut, ContextMenu_Images_Copy, ContextMenu_Images_Paste, menuItem2, ContextMenu_Images_FormatImage})
+            ContextMenu_Text.Items.AddRange(New ToolStripItem() {ContextMenu_Text_Cut, ContextMenu_Text_Copy, ContextMenu_Text_Paste, ContextMenu_Text_Character, ContextMenu_Text_Paragraph, ContextMenu_Text_BulletsAndNumbering, menuItem1, ContextMenu_Text_InsertTable, ContextMenu_Text_TableProperties})
+            rulerBar1.Dock = DockStyle.Top
+            buttonBar1.Dock = DockStyle.Top
+            rulerBar2.Dock = DockStyle.Left
+            statusBar1.Dock = DockStyle.Bottom
+            textControl1.Dock = DockStyle.Fill
+            toolStripContainer1.Dock = DockStyle.Fill
+            toolStripContainer1.ContentPanel.Controls.AddRange(New Control() {textControl1, rulerBar2, rulerBar1, buttonBar1, statusBar1})
+            toolStripContainer1.TopToolStripPanel.Controls.Add(toolStrip1)
+            toolStripContainer1.TopToolStripPanel.Controls.Add(menuStrip1)
+            Form.Controls.Add(toolStripContainer1)
+            Form.MainMenuStrip = menuStrip1
+            Form.ClientSize = New Size(900, 650)
+            Form.StartPosition = FormStartPosition.CenterScreen
+        End Sub
+
+        Private Function ButtonText(number As Integer) As String
+            Return If(number - 3 < ButtonTexts.Length, ButtonTexts(number - 3), "toolStripButton" & number)
+        End Function
+
+        Private Function NewItem(Of T As {ToolStripItem, New})(name As String, text As String) As T
+            Return Add(name, New T With {.Name = name, .Text = text, .DisplayStyle = ToolStripItemDisplayStyle.Text})
+        End Function
+
+        Private Function Add(Of T)(name As String, value As T) As T
+            Const Flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly Or Reflection.BindingFlags.IgnoreCase
+            Dim type = Form.GetType()
+            Do
+                Dim member = type.GetProperty(name, Flags)
+                If member IsNot Nothing Then member.SetValue(Form, value) : Return value
+                Dim field = type.GetField(name, Flags)
+                If field IsNot Nothing Then field.SetValue(Form, value) : Return value
+                type = type.BaseType
+            Loop
+        End Function
+    End Class
+End Namespace
