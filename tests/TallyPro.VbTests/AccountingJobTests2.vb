@@ -167,12 +167,7 @@ Partial Public Class AccountingJobTests
                     Next
                     Click(f, "btnAccept")
                 End Sub)
-            d.Answer(Of PostingOptions)(
-                Sub(f)
-                    Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsOptions", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
-                    ops.CheckedIndex = ops.Items.Cast(Of Infragistics.Win.ValueListItem)().ToList().FindIndex(Function(i) CStr(i.DataValue) = "Save")
-                    Click(f, "btnAccept")
-                End Sub)
+            d.Answer(Of PostingOptions)(Sub(f) Choose(f, "Save"))
             Dim shown As List(Of String) = PostBatch(grid, "SI",
                 Sub(g)
                     TypeCells(g, 0, "Code", "C1", "Title", "Client one", "Reference", "INV2", "Gross", 120D)
