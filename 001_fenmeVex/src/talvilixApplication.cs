@@ -184,6 +184,7 @@ namespace fenmeVex
                     }
                     errors = false;
                 }
+                UpdateUiStrings();
                 return true;
             }
             catch (Exception ex)
@@ -495,12 +496,17 @@ namespace fenmeVex
         }
 
         /// <summary>
-        /// Server side: reloads the UI texts from the csl_UIStrings table.
+        /// Reloads the UI texts from the csl_UIStrings table: the server reads it, the client asks the server, which needs
+        /// no session, so the login window has its texts.
         /// </summary>
         public virtual void UpdateUiStrings()
         {
             bool errors = false;
-            System.Data.DataTable dt = new talvilixData().GetDataTable("SELECT Code, Text FROM csl_UIStrings", ref errors);
+            System.Data.DataTable dt;
+            if (talvilixAppVars.CalledFrom == talvilixEnum.CallOriginEnum.FromServer)
+                dt = new talvilixData().GetDataTable("SELECT Code, Text FROM csl_UIStrings", ref errors);
+            else
+                try { dt = GetTalvilixServerWs().GetUiStrings(); } catch (Exception ex) { talvilixLogger.talvilixFile.LogError(ex, "UpdateUiStrings"); return; }
             if (errors || dt == null) return;
             foreach (System.Data.DataRow row in dt.Rows) _UiStrings[Convert.ToString(row["Code"])] = Convert.ToString(row["Text"]);
         }

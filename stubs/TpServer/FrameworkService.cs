@@ -310,6 +310,15 @@ namespace TpServer
 
         private static string UpdatesFolder { get { return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(ServerDatabase.FilePath), "Updates"); } }
 
+        /// <summary>The UI texts (csl_UIStrings), asked for before login.</summary>
+        [NoSession]
+        public DataTable GetUiStrings()
+        {
+            DataTable strings = ServerDatabase.Query("SELECT Code, Text FROM csl_UIStrings");
+            strings.TableName = "UiStrings";
+            return strings;
+        }
+
         /// <summary>No custom splash, style or icon is held for the company.</summary>
         [NoSession]
         public talvilixCustomResourceDownload DownloadCustomResources() { return new talvilixCustomResourceDownload(); }

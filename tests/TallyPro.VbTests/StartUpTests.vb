@@ -59,4 +59,24 @@ Public Class StartUpTests
             If Directory.Exists(folder) Then Directory.Delete(folder, True)
         End Try
     End Sub
+
+    ''' <summary>The start asks the server for the UI texts, which needs no login, so the login window shows its texts.</summary>
+    <Fact>
+    Public Sub StartLoadsTheTextsTheLoginWindowShows()
+        Using s As New LoggedInSession()
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "TallyProVbTests_" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+            Try
+                Assert.True(Start(folder).WriteUserSettings(New Hashtable From {{"OnlineWebServiceUrl", s.App.OnlineWebServiceUrl}}, ""))
+                Start(folder)
+                Using login As New briteZoForms.talvilixLogin()
+                    login.Show()
+                    Application.DoEvents()
+                    Assert.Equal("Connection settings", login.Controls.Find("hplConnSettings", True)(0).Text)
+                End Using
+            Finally
+                talvilixAppVars.ThisApp = s.App
+                Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
 End Class

@@ -248,6 +248,12 @@ namespace fenmeVex.talvilixServer
             return (string)results[0];
         }
 
+        [SoapDocumentMethod("http://cysarel.co.uk/GetUiStrings", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=SoapBindingUse.Literal, ParameterStyle=SoapParameterStyle.Wrapped)]
+        public System.Data.DataTable GetUiStrings() {
+            object[] results = this.Invoke("GetUiStrings", new object[] {});
+            return (System.Data.DataTable)results[0];
+        }
+
         [SoapHeader("talvilixSoapHeaderValue")]
         [SoapDocumentMethod("http://cysarel.co.uk/ForgottenPassword_External", RequestNamespace="http://cysarel.co.uk/", ResponseNamespace="http://cysarel.co.uk/", Use=SoapBindingUse.Literal, ParameterStyle=SoapParameterStyle.Wrapped)]
         public bool ForgottenPassword_External(string companyCode, string logCode, bool isMultiCompany) {
