@@ -284,7 +284,7 @@ namespace Infragistics.Documents.Excel
         public WorksheetCollection Worksheets { get; }
         public static Workbook Load(string fileName) => new Workbook(new ClosedXML.Excel.XLWorkbook(fileName));
         public static Workbook Load(System.IO.Stream stream) => new Workbook(new ClosedXML.Excel.XLWorkbook(stream));
-        public void Save(string fileName) { if (Book.Worksheets.Count == 0) Book.Worksheets.Add("Sheet1"); using (var file = System.IO.File.Create(fileName)) Book.SaveAs(file); } // through a stream: ClosedXML refuses the .xls name the programs' save dialogs offer
+        public void Save(string fileName) { using (var file = System.IO.File.Create(fileName)) Save(file); } // through a stream: ClosedXML refuses the .xls name the programs' save dialogs offer
         public void Save(System.IO.Stream stream) { if (Book.Worksheets.Count == 0) Book.Worksheets.Add("Sheet1"); Book.SaveAs(stream); }
     }
 }

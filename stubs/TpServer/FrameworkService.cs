@@ -151,7 +151,7 @@ namespace TpServer
                 XmlElement root = doc.CreateElement("Application");
                 doc.AppendChild(root);
                 XmlElement strings = Section(root, "UIStrings");
-                foreach (DataRow row in ServerDatabase.Query("SELECT Code, Text FROM csl_UIStrings").Rows)
+                foreach (DataRow row in GetUiStrings().Rows)
                     Item(strings, "String", row["Code"], row["Text"]);
                 XmlElement config = Section(root, "Config");
                 foreach (DataRow row in ServerDatabase.Query("SELECT Code, Data FROM csl_Config WHERE csl_Company = @company", "@company", company).Rows)
