@@ -31,5 +31,30 @@ namespace fenmeVex
                 return null;
             }
         }
+
+        /// <summary>
+        /// Runs a command built by the caller (of any provider) on this connection and returns the rows it selects.
+        /// </summary>
+        public DataTable GetDataTable(ref DbCommand command, ref bool errors)
+        {
+            try
+            {
+                using (DbConnection con = OpenConnection())
+                using (DbCommand cmd = CarryCommand(con, command))
+                using (DbDataAdapter da = _Factory.CreateDataAdapter())
+                {
+                    DataTable table = new DataTable();
+                    da.SelectCommand = cmd;
+                    da.Fill(table);
+                    return table;
+                }
+            }
+            catch (Exception ex)
+            {
+                errors = true;
+                LogDbError(ex, command?.CommandText, "GetDataTable");
+                return null;
+            }
+        }
     }
 }

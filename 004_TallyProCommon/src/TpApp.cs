@@ -1630,7 +1630,7 @@ namespace TallyProCommon
             return Tools.ObjectExtensions.CNullInt32(cslWsHelper.GetScalarValue("SELECT TOP 1 tID FROM TransactionsLive WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND tLedger = " + CslData.MakeStr(Ledger) + " AND tMainCode = " + CslData.MakeStr(Code) + " ORDER BY tID DESC", ref errors));
         }
 
-        public static bool RunQUARIZOStaffUtilisationReport(DateTime runDate, out cslErrorCollection errors)
+        public static bool RunQUARIZOStaffUtilisationReport(DateTime runDate, out cslErrorCollection errors, cslData dc = null)
         {
             errors = null;
             if (cslAppVars.CalledFrom == cslEnum.CallOriginEnum.ClientApplication)
@@ -1647,6 +1647,31 @@ namespace TallyProCommon
                 }
 
                 return true;
+            }
+
+            if (cslAppVars.CalledFrom == cslEnum.CallOriginEnum.ServerApplication)
+            {
+                if (dc == null)
+                {
+                    throw new ArgumentNullException("dc");
+                }
+
+                try
+                {
+                    var report = new QUARIZOStaffUtilisationReport(runDate, dc).Run();
+                    if (report.Success)
+                    {
+                        return true;
+                    }
+
+                    errors = new cslErrorCollection();
+                    errors.Add(report.ErrorDetails);
+                }
+                catch (Exception ex)
+                {
+                    errors = cslErrorCollection.GetGeneralErrorCollection();
+                    dc.LogGeneralError(ex, "An unexpected error occurred whilst generating the staff utilisation report");
+                }
             }
 
             return false;

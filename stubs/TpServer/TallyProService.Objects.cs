@@ -3,7 +3,7 @@
 // for the session's company and user, and runs its server path with CalledFrom set to the origin that object's switch
 // sends to the SQL on dc. Not served (no server path in the project's code, the SOAP fault names them):
 // ChangeSubCodeWorkTypeFilterMapping_BySubCode (the apportionment operations are in TallyProService.Apportionment.cs,
-// the sub-code mappings in .Master2.cs), RunQUARIZOStaffUtilisationReport, RegisterInital/InitialCompanyDetails(2);
+// the sub-code mappings in .Master2.cs), RegisterInital/InitialCompanyDetails(2);
 // ConfigureNewCompany(Extended) and the web and mobile clients' _External operations have no caller in this program.
 using System;
 using System.Collections.Generic;
@@ -254,6 +254,7 @@ namespace TpServer
         public bool GenerateExpenseClaimReport(int exportID, bool sendSummaryEmails, ref string errorDetails) { using (var s = As(O.ServerApplication)) return TpApp.GenerateExpenseClaimReport(s.Dc, exportID, sendSummaryEmails, ref errorDetails); }
         public bool ProcessExpenseClaims(ref string errorDetails) { using (var s = As(O.ServerApplication)) return TpApp.ProcessExpenseClaims(s.Dc, ref errorDetails); }
         public bool ImportWelnetixData(byte[] excelFileData) { using (var s = As(O.ServerApplication)) return TpApp.ImportWelnetixData(excelFileData, s.Dc); }
+        public bool RunQUARIZOStaffUtilisationReport(DateTime runDate, ref string errorList) { using (var s = As(O.ServerApplication)) { cslErrorCollection e; bool ok = TpApp.RunQUARIZOStaffUtilisationReport(runDate, out e, s.Dc); errorList = e?.ToXml(); return ok; } }
 
         public Wire.AssociatedEmployeeData QUARIZOEmployeeAudit_GetEmployeeData(int employeeNumber) { using (var s = As(O.Server)) return ToWire(s.Bo<QUARIZOEmployeeAudit>().GetEmployeeData(employeeNumber)); }
         public Wire.AssociatedEmployeeData[] QUARIZOEmployeeAudit_GetEmployeesForDepartment(string depCode) { using (var s = As(O.Server)) return ToWire(s.Bo<QUARIZOEmployeeAudit>().GetEmployeesForDepartment(depCode)); }
