@@ -999,8 +999,8 @@ Public Class TpWinApp
     End Function
 
     Private Shared Function SelectStandardDocument(ByVal Type As StandardDocument.StandardDocumentTypes, ByVal Source As String, ByVal Numbers() As String, ByVal Name As String, ByVal EmailAddresses() As String, ByVal RecipientType As String) As Boolean
-        ' An empty selection returns False. A selection that is Nothing throws here.
-        If Numbers.Length = 0 Then Return False
+        ' An empty selection (Nothing from a grid with no row selected) returns False.
+        If Numbers Is Nothing OrElse Numbers.Length = 0 Then Return False
 
         Dim AppObject As String = ""
         Select Case Source

@@ -1,0 +1,32 @@
+Imports briteZo.talvilixUserControls
+Imports Infragistics.Win.UltraWinGrid
+Imports TallyPro.VbTests.ReportsJobTests
+Imports Xunit
+
+''' <summary>
+''' Issue 25: job paths that stopped on a fault, behind the licence check, from the buttons the program shows.
+''' </summary>
+Public Class JobPathFaultTests
+    Private _Failure As Exception
+
+    ''' <summary>Clients grid with no row selected, toolbar "StandardLetter": no document is asked for and nothing fails.</summary>
+    <Fact>
+    Public Sub StandardLetterWithNoRowSelectedDoesNothing()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            grid.grdData.Selected.Rows.Clear()
+            Dim asked As Form = Nothing
+            Dim d As New Dialogs()
+            d.Answer(Of TallyProWin.WinForms.SelectDocument)(
+                Sub(f)
+                    asked = f
+                    f.Close()
+                End Sub)
+            Assert.Empty(d.Run(Sub() grid.ProcessToolbarClick("StandardLetter", "")))
+            Assert.Null(asked)
+        End Using
+    End Sub
+End Class
