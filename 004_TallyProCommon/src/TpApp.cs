@@ -316,6 +316,9 @@ namespace TallyProCommon
                     break;
             }
 
+            // A column with no lookup has no values to offer.
+            if (query == "") return null;
+
             ExportedDataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
             if (errors) return null;
 

@@ -29,4 +29,30 @@ Public Class JobPathFaultTests
             Assert.Null(asked)
         End Using
     End Sub
+
+    ''' <summary>Report wizard, columns page: clicking a text column with no lookup (Code) shows its filter page with no values.</summary>
+    <Fact>
+    Public Sub WizardTextColumnWithNoLookupShowsAnEmptyFilter()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Reports")
+            Dim label As String = Nothing
+            Dim values As Integer = -1
+            Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(
+                Sub(w) Drive(w,
+                Sub()
+                    Member(w, "ddlDataViews").Value = "zzzPR_0_TimeL"
+                    Member(w, "btnNext").PerformClick()
+                    CType(Member(w, "ulvAvailableColumns").Controls(0), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text.Trim() = "Code").Selected = True
+                    label = Member(w, "lblData").Text
+                    values = Member(w, "ulvFields2").Items.Count
+                    w.Close()
+                End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+            Assert.Null(_Failure)
+            Assert.Empty(messages)
+            Assert.Equal("Code", label)
+            Assert.Equal(0, values)
+        End Using
+    End Sub
 End Class
