@@ -164,9 +164,10 @@ Partial Public Class EventOverride
             Case "DTF_Job"
 
                 ' DirectCast throws InvalidCastException unless the parent is a
-                ' talvilixDetailViewForm with an owner grid. The same precondition applies to
-                ' the job role, job level and client cases.
-                Me._PrevJobParentForm = DirectCast(parentChildForm, talvilixDetailViewForm).OwnerGrid.DataViewInst.ID
+                ' talvilixDetailViewForm. The same precondition applies to the job role, job level
+                ' and client cases. A detail opened from a link (the to-do list's ViewSource) has
+                ' no owner grid, and leaves no previous grid.
+                Me._PrevJobParentForm = DirectCast(parentChildForm, talvilixDetailViewForm).OwnerGrid?.DataViewInst.ID
 
                 'Check StaticValues for predefined sales code.  StaticValues is only set if we are adding a new 
                 'Job from the DiaryEvents/BlockScheduler form.
@@ -222,7 +223,7 @@ Partial Public Class EventOverride
 
             Case "DTF_Client", "DTF_Client_Zenlator"
 
-                Me._PrevClientParentForm = DirectCast(parentChildForm, talvilixDetailViewForm).OwnerGrid.DataViewInst.ID
+                Me._PrevClientParentForm = DirectCast(parentChildForm, talvilixDetailViewForm).OwnerGrid?.DataViewInst.ID
 
             Case "DTF_ExpensesTypes"
 

@@ -55,4 +55,20 @@ Public Class JobPathFaultTests
             Assert.Equal(0, values)
         End Using
     End Sub
+
+    ''' <summary>To-do list, toolbar "ViewSource" on a client's action: the client's detail opens.</summary>
+    <Fact>
+    Public Sub ViewSourceOpensTheClientOfAnAction()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Actions (csl_Company, ToDo, UserNumber, Number, Description, AppObject, ObjectCode) VALUES (1, 1, 1, 1, 'Call', 'S', 'ACME')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim todo As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "To do")
+            CrmJobTests.SelectRow(todo, "Number", 1)
+            Assert.Empty(New Dialogs().Run(Sub() todo.ProcessToolbarClick("ViewSource", "")))
+            Dim detail = Assert.IsType(Of briteZo.briteZoForms.talvilixDetailViewForm)(s.Main.ActiveMdiChild)
+            Assert.Equal("ACME", detail.KeyFieldData)
+        End Using
+    End Sub
 End Class
