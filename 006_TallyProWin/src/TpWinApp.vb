@@ -1446,6 +1446,7 @@ Public Class TpWinApp
                     , TpApp.GetStandardDocuments("P", CStr(8)) _
                     )
         RemittanceDialogResult = Form.ShowDialog
+        Dim DocumentID As Integer = Form.DocumentDropDown.Value
         Form.Dispose()
         If RemittanceDialogResult = Windows.Forms.DialogResult.OK Then
 
@@ -1454,7 +1455,7 @@ Public Class TpWinApp
             ' Remittance advices are shown for all codes through the private preview. PaymentPrint
             ' is not one of the viewer types, so this opens the e-mail editor.
             PreviewStandardDocument(Source:="P", Type:=StandardDocument.StandardDocumentTypes.Remittance _
-                                                 , Numbers:=Codes, DocumentID:=10, Name:="" _
+                                                 , Numbers:=Codes, DocumentID:=DocumentID, Name:="" _
                                                  , EmailAddresses:=ArgEmailAddresses _
                                                  , RecipientType:="")
             Return True

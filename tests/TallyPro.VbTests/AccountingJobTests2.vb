@@ -418,7 +418,7 @@ Partial Public Class AccountingJobTests
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tMainCode, tDate, tValue1, tValue3, tValue5) VALUES (1, 9001, 1, 1, 1, 1, 'PI', 'P', '2100', 'S1', GETDATE(), -60.5, 0, 60.5)")
             s.Execute("UPDATE PurchaseLedger SET Balance = 60.5 WHERE Code = 'S1'")
             s.Execute("INSERT INTO PurchaseLedger (csl_Company, Code, Title, Balance) VALUES (1, 'A1', 'Another supplier', 0)")
-            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 10, 'Remittance advice', '8', 'P')")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 12, 'Remittance advice', '8', 'P')")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 11, 'Remittance', '5', 'P')")
             Dim template As New TXTextControl.TextControl With {.Text = "To : paid , cheque "}
             For Each field In {"19|ChequeNumber", "10|Payment", "3|Title"}
@@ -427,7 +427,7 @@ Partial Public Class AccountingJobTests
             Next
             Dim content() As Byte = Nothing
             template.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
-            Assert.True(New TallyProCommon.StandardDocument With {.Id = "10"}.SaveDocument(content) And New TallyProCommon.StandardDocument With {.Id = "11"}.SaveDocument(content))
+            Assert.True(New TallyProCommon.StandardDocument With {.Id = "12"}.SaveDocument(content) And New TallyProCommon.StandardDocument With {.Id = "11"}.SaveDocument(content))
             s.Main.Show()
             Application.DoEvents()
             Dim suppliers As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Suppliers")
