@@ -962,7 +962,19 @@ namespace TallyProCommon
                 }
             }
 
-            return false;
+            // Each ticked step is saved as the UpdateWorkflow dialog saves one: by the current user, today.
+            foreach (DataRow row in dt.Rows)
+            {
+                bool accept = row["Accept"].CNullBool();
+                if (row["Type"].ToString() == "Accept/Reject" && (accept || row["Reject"].CNullBool())
+                    && !Workflow.UpdateWorkflowActual(row["ActualsKey"].ToString(), Convert.ToInt16(cslAppVars.ThisApp.CurrentUser.UserNumber), DateTime.Today, 2, accept ? "Accepted" : "Rejected"))
+                {
+                    errs.Add("Error In Updating Workflow Actual");
+                    return false;
+                }
+            }
+
+            return true;
         }
 
         public static bool HasApportionmentMainCodes(DataTable data, TpCompany.CostingTypes type, ref string apportList)

@@ -71,4 +71,19 @@ Public Class JobPathFaultTests
             Assert.Equal("ACME", detail.KeyFieldData)
         End Using
     End Sub
+
+    ''' <summary>Overdue workflow steps, an Accept ticked, toolbar "Submit": the step is saved as done and leaves the list.</summary>
+    <Fact>
+    Public Sub SubmitSavesTheTickedOverdueStep()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO WorkflowActuals (csl_Company, ActualsKey, AppObject, ObjectKey, WorkflowCode, ActualUser, Phase, Description, DateDue, AnticipatedAction) VALUES (1, 1, 'C', 'J1', 'WF', 1, 1, 'Sign off', '2026-01-05 00:00:00', '2'), (1, 2, 'C', 'J1', 'WF', 1, 2, 'Bill', '2026-01-06 00:00:00', '2')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Overdue workflow steps")
+            grid.grdData.Rows.Cast(Of UltraGridRow)().Single(Function(r) CInt(r.Cells("ActualsKey").Value) = 1).Cells("Accept").Value = True
+            Assert.Empty(New Dialogs().Run(Sub() grid.ProcessToolbarClick("Submit", "")))
+            Assert.Equal("2|Accepted|1", CStr(s.Scalar("SELECT Action || '|' || Comments || '|' || ActualUser FROM WorkflowActuals WHERE ActualsKey = 1 AND ActualDate IS NOT NULL")))
+            Assert.Equal({"Bill"}, grid.GetAllDisplay())
+        End Using
+    End Sub
 End Class
