@@ -355,6 +355,8 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
         public DateTime DateTime { get => base.Value; set => Value = value; }
+        /// <summary>No value gives no text (the picker itself shows a blank format).</summary>
+        public override string Text { get => isNull ? "" : base.Text; set => base.Text = value; }
         protected override void OnCloseUp(EventArgs e) { if (isNull) { isNull = false; ApplyFormat(); OnValueChanged(e); } base.OnCloseUp(e); }
         public void BeginInit() { }
         public void EndInit() { Appearance.ApplyTo(this); }

@@ -86,4 +86,32 @@ Public Class JobPathFaultTests
             Assert.Equal({"Bill"}, grid.GetAllDisplay())
         End Using
     End Sub
+
+    ''' <summary>Report viewer, the report's parameters with the date cleared: the code's message, and the dialog stays open.</summary>
+    <Fact>
+    Public Sub ReportParametersRefuseAClearedDate()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = Nothing
+            Assert.Empty(New Dialogs().Run(Sub() f = OpenLink(s.Main, "Reports", "ReportViewer")))
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", "")
+            Dim reportsList = Member(f, "ulvReports")
+            CType(reportsList.Controls(0), ListView).Items(0).Selected = True
+            reportsList.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reportsList, {EventArgs.Empty})
+            Dim stayedOpen As Boolean = False
+            Dim d As New Dialogs()
+            Dim messages = d.Answer(Of TallyProWin.WinForms.Parameters)(
+                Sub(p) Drive(p,
+                Sub()
+                    CObj(CType(Member(p, "GroupBox2"), Control).Controls.Cast(Of Control)().Single(Function(c) CStr(c.Tag) = "From Date")).Value = Nothing
+                    Member(p, "btnAccept").PerformClick()
+                    stayedOpen = p.Visible
+                    p.Close()
+                End Sub, _Failure)).Run(Sub() Member(f, "btnOk").PerformClick())
+            Assert.Null(_Failure)
+            Assert.Equal({"'From Date' is a required field. Please enter a date."}, messages)
+            Assert.True(stayedOpen)
+        End Using
+    End Sub
 End Class

@@ -177,7 +177,7 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
-    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String) As Form
+    Friend Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String) As Form
         Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = main.Controls.Find("expNav", True)(0)
         Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
         Dim links As Infragistics.Win.UltraWinTree.UltraTree = grp.Container.Controls.OfType(Of briteZo.talvilixUserControls.talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0)
