@@ -209,11 +209,10 @@ Public Class BriteZoScreenTests3
         End Using
     End Sub
 
-    ''' <summary>Reports group "Server reports": the report's parameter screen hands the company and the typed status to the report server viewer, at the report server the settings name.</summary>
+    ''' <summary>Reports group "Server reports": the report's parameter screen hands the company and the typed status to the report server viewer, at the report server the program's Config.xml names.</summary>
     <Fact>
     Public Sub ServerReportGetsItsParametersFromTheParameterScreen()
         Using s As New TpWinSession()
-            s.App.ReportServerUrl = "http://127.0.0.1/ReportServer"
             s.Main.Show()
             Application.DoEvents()
             Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Server reports")
