@@ -999,8 +999,8 @@ Public Class TpWinApp
     End Function
 
     Private Shared Function SelectStandardDocument(ByVal Type As StandardDocument.StandardDocumentTypes, ByVal Source As String, ByVal Numbers() As String, ByVal Name As String, ByVal EmailAddresses() As String, ByVal RecipientType As String) As Boolean
-        ' An empty selection returns False. A selection that is Nothing throws here.
-        If Numbers.Length = 0 Then Return False
+        ' An empty selection (Nothing from a grid with no row selected) returns False.
+        If Numbers Is Nothing OrElse Numbers.Length = 0 Then Return False
 
         Dim AppObject As String = ""
         Select Case Source
@@ -1446,6 +1446,7 @@ Public Class TpWinApp
                     , TpApp.GetStandardDocuments("P", CStr(8)) _
                     )
         RemittanceDialogResult = Form.ShowDialog
+        Dim DocumentID As Integer = Form.DocumentDropDown.Value
         Form.Dispose()
         If RemittanceDialogResult = Windows.Forms.DialogResult.OK Then
 
@@ -1454,7 +1455,7 @@ Public Class TpWinApp
             ' Remittance advices are shown for all codes through the private preview. PaymentPrint
             ' is not one of the viewer types, so this opens the e-mail editor.
             PreviewStandardDocument(Source:="P", Type:=StandardDocument.StandardDocumentTypes.Remittance _
-                                                 , Numbers:=Codes, DocumentID:=10, Name:="" _
+                                                 , Numbers:=Codes, DocumentID:=DocumentID, Name:="" _
                                                  , EmailAddresses:=ArgEmailAddresses _
                                                  , RecipientType:="")
             Return True
