@@ -47,7 +47,7 @@ Public Class DetailFormTests
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
     End Sub
 
-    ''' <summary>Saves as the toolbar does; returns the text of the error box the save shows, if any.</summary>
+    ''' <summary>Saves from the form's toolbar button; returns the text of the error box the save shows, if any.</summary>
     Private Shared Function Save(detail As talvilixDetailViewForm) As String
         Dim shown As String = Nothing
         Dim watch As New Timer With {.Interval = 50}
@@ -58,7 +58,7 @@ Public Class DetailFormTests
                                    Next
                                End Sub
         watch.Start()
-        detail.ProcessToolbarClick("talvilix_Save", "0")
+        GridToolbarJobTests.ClickTool(CType(detail.MdiParent, talvilixMain), "talvilix_DataForm", "talvilix_Save")
         watch.Dispose()
         Application.DoEvents()
         Return shown

@@ -68,9 +68,9 @@ Public Class MasterDataJobTests
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
     End Sub
 
-    ''' <summary>Saves as the toolbar does; returns the messages the save shows.</summary>
+    ''' <summary>Saves from the form's toolbar button; returns the messages the save shows.</summary>
     Friend Shared Function Save(detail As talvilixDetailViewForm, log As Dialogs) As List(Of String)
         log.Messages.Clear()
-        Return log.Run(Sub() detail.ProcessToolbarClick("talvilix_Save", "0"))
+        Return log.Run(Sub() GridToolbarJobTests.ClickTool(CType(detail.MdiParent, talvilixMain), "talvilix_DataForm", "talvilix_Save"))
     End Function
 End Class

@@ -1,0 +1,57 @@
+Imports briteZo
+Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' Grid views and detail forms (issue 22), behind the licence check: the Clients grid and the
+''' client detail form driven through the toolbar buttons the main window shows, as the user clicks them.
+''' </summary>
+Public Class GridToolbarJobTests
+    <Fact>
+    Public Sub ClientSavedSavedAndNewSavedAndClosedFromTheFormsToolbar()
+        Using s As New TpWinSession()
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
+            MasterDataJobTests.SetText(detail, "Postcode", "AB1 2CD")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_Save")))
+            Assert.Equal("Acme Ltd", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
+
+            ' Save and new: saved, and the form is empty for the next client.
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Title", "Acme Limited")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveNext")))
+            Assert.Equal("Acme Limited", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            Assert.Equal("", CType(detail.DataEntryInst.DataFormInst.GetControl("Code").Control, talvilixTextBox).Text)
+
+            ' Save and close: the second client is saved and its form closed.
+            MasterDataJobTests.SetText(detail, "Code", "BETA")
+            MasterDataJobTests.SetText(detail, "Title", "Beta plc")
+            MasterDataJobTests.SetText(detail, "Postcode", "BT1 1AA")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveClose")))
+            Assert.Equal("Beta plc", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'BETA'"))
+            Assert.True(detail.IsDisposed)
+            Assert.Equal({"Acme Limited", "Beta plc"}, grid.GetAllDisplay())
+
+            ' Details of the first client, then Next and Previous move the form through the grid's rows.
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails")
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            ClickTool(s.Main, "talvilix_DataForm", "talvilix_NextRec")
+            Assert.Equal("Beta plc", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+            ClickTool(s.Main, "talvilix_DataForm", "talvilix_PrevRec")
+            Assert.Equal("Acme Limited", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+        End Using
+    End Sub
+
+    ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
+    Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
+        Application.DoEvents()
+        Dim strip As ToolStrip = CType(main.Controls.Find(toolbar, True).Single(), ToolStrip)
+        strip.Items("tlb_" & item).PerformClick()
+        Application.DoEvents()
+    End Sub
+End Class
