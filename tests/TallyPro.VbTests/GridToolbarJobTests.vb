@@ -47,6 +47,25 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientClonedFromTheGridsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, PostTown, Postcode) VALUES (1, 'ACME', 'Acme Ltd', 0, 'Leeds', 'LS1 1AA')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            Dim log As New Dialogs()
+            log.Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Clone"))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Code", "ACME2")
+            MasterDataJobTests.SetText(detail, "Postcode", "LS2 2BB")
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Equal("Acme Ltd|Leeds", s.Scalar("SELECT Title + '|' + PostTown FROM SalesLedger WHERE Code = 'ACME2'"))
+            Assert.Equal({"Acme Ltd", "Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
