@@ -66,6 +66,22 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientDeletedFromTheGridsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'BETA', 'Beta plc', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(grid, "Code", "BETA")
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete"))
+            Assert.Single(shown)
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'BETA'")))
+            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
