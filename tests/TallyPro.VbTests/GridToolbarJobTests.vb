@@ -24,6 +24,9 @@ Public Class GridToolbarJobTests
             MasterDataJobTests.SetText(detail, "Title", "Acme Limited")
             Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveNext")))
             Assert.Equal("Acme Limited", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
+            ' The audit log: the add and the edit, each with its changed fields.
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM csl_ChangeLog WHERE AppObject = 'S' AND AppObjectCode = 'ACME' AND ChangeType = 1")))
+            Assert.Equal("Acme Ltd>Acme Limited", s.Scalar("SELECT d.OldValue + '>' + d.NewValue FROM csl_ChangeLogDetail d JOIN csl_ChangeLog h ON h.ID = d.ChangeLogID WHERE h.ChangeType = 2 AND h.AppObjectCode = 'ACME' AND d.Field = 'Title'"))
             detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
             Assert.Equal("", CType(detail.DataEntryInst.DataFormInst.GetControl("Code").Control, talvilixTextBox).Text)
 
