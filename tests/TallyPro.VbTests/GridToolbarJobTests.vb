@@ -85,6 +85,27 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientsGridPrintedAndExportedFromItsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim lines = PrintJobTests.PrintedLines(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Print"))
+            Assert.Contains(lines, Function(l) l.Contains("Acme Ltd"))
+
+            Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "Clients_" & Guid.NewGuid().ToString("N") & ".xlsx")
+            Using BriteZoScreenTests3.SaveDialogAnswer(file)
+                Assert.Empty(New Dialogs().Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ExportExcel")))
+            End Using
+            Using book As New ClosedXML.Excel.XLWorkbook(file)
+                Assert.Equal("Acme Ltd", book.Worksheet(1).Cell(2, 2).GetString())
+            End Using
+            IO.File.Delete(file)
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()

@@ -117,7 +117,7 @@ Public Class PrintJobTests
     ''' dialog's OK, the preview's Print button), and returns the texts that reached the printer, one per
     ''' run of text drawn (a row's neighbouring cells may share one).
     ''' </summary>
-    Private Shared Function PrintedLines(job As Action, Optional watermark As String = "") As List(Of String)
+    Friend Shared Function PrintedLines(job As Action, Optional watermark As String = "") As List(Of String)
         IO.File.Delete(Printed)
         Dim watch As New Timer With {.Interval = 50}
         AddHandler watch.Tick,
