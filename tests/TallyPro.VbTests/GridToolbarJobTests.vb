@@ -106,6 +106,34 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientsGridNarrowedBySearchAndByTagFromItsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'BETA', 'Beta plc', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+
+            ' Search: the criterion typed into the search panel narrows the grid; Level down widens it again.
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearch")
+            Dim criteria = CType(grid.AdvancedSearch.Controls.Find("grdCriteria_KeyWords", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            criteria(1, 0) = "Title"
+            criteria(1, 2) = "Beta plc"
+            Assert.Empty(New Dialogs().Run(Sub() CType(grid.AdvancedSearch.Controls.Find("btnSearch_KeyWords", True)(0), Button).PerformClick()))
+            Assert.Equal({"Beta plc"}, grid.GetAllDisplay())
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearchLevelDown")
+            Assert.Equal({"Acme Ltd", "Beta plc"}, grid.GetAllDisplay())
+
+            ' Tag: the selected client is tagged, and showing the tagged ones narrows the grid to it.
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearchTag")
+            CType(grid.AdvancedSearch.Controls.Find("ddlTagged", True)(0), talvilixDropDownList).SelectedIndex = 1
+            Application.DoEvents()
+            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
