@@ -87,6 +87,13 @@ namespace Infragistics.Win.UltraWinToolbars
         public LabelTool(string key) : base(key) { }
     }
 
+    /// <summary>A tool that shows a control of the form on its toolbar, for example a pane docked at one side.</summary>
+    public class ControlContainerTool : ToolBase
+    {
+        public ControlContainerTool(string key) : base(key) { }
+        public Control Control { get; set; }
+    }
+
     public class PopupMenuTool : ToolBase
     {
         public PopupMenuTool(string key) : base(key) { Tools = new ToolsCollection(this); }
@@ -290,11 +297,19 @@ namespace Infragistics.Win.UltraWinToolbars
         internal void Build(IEnumerable<UltraToolbar> toolbars)
         {
             SuspendLayout();
-            foreach (Control c in Controls.Cast<Control>().ToList()) { Controls.Remove(c); c.Dispose(); }
+            // A container tool's control belongs to the form: it is taken off, never disposed.
+            var hosted = manager.Tools.OfType<ControlContainerTool>().Select(t => t.Control).ToList();
+            foreach (Control c in Controls.Cast<Control>().ToList()) { Controls.Remove(c); if (!hosted.Contains(c)) c.Dispose(); }
             bool vertical = position == DockedPosition.Left || position == DockedPosition.Right;
-            var strips = new List<ToolStrip>();
+            var strips = new List<Control>();
             foreach (var tb in toolbars.Where(t => t.Visible))
             {
+                var containers = tb.Tools.Select(t => t.UnderlyingTool ?? t).OfType<ControlContainerTool>().Where(t => t.Control != null).ToList();
+                if (containers.Count > 0 && containers.Count == tb.Tools.Count)
+                {
+                    foreach (var cc in containers) { cc.Control.Dock = vertical ? DockStyle.Left : DockStyle.Top; strips.Add(cc.Control); }
+                    continue;
+                }
                 ToolStrip strip = tb.IsMainMenuBar ? new MenuStrip() : new ToolStrip();
                 strip.Name = tb.Key;
                 strip.GripStyle = ToolStripGripStyle.Hidden;
@@ -309,8 +324,8 @@ namespace Infragistics.Win.UltraWinToolbars
             }
             // Docked controls stack in reverse order of adding.
             for (int i = strips.Count - 1; i >= 0; i--) Controls.Add(strips[i]);
-            if (vertical) Width = strips.Sum(s => s.PreferredSize.Width);
-            else Height = strips.Sum(s => s.PreferredSize.Height);
+            if (vertical) Width = strips.Sum(s => s is ToolStrip ? s.PreferredSize.Width : s.Width);
+            else Height = strips.Sum(s => s is ToolStrip ? s.PreferredSize.Height : s.Height);
             ResumeLayout();
         }
     }

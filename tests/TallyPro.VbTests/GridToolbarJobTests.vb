@@ -134,6 +134,23 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NavigationPaneHiddenFromTheToolbarAndShownFromTheViewMenu()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim pane As Control = s.Main.Controls.Find("pnlNavContainer", True).Single()
+            ClickTool(s.Main, "talvilix_Main", "talvilix_ToggleNavBar")
+            Assert.False(pane.Visible AndAlso s.Main.Contains(pane))
+
+            Dim menuBar As MenuStrip = CType(s.Main.Controls.Find("talvilix_MenuBar", True).Single(), MenuStrip)
+            Dim view As ToolStripMenuItem = menuBar.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "View")
+            view.DropDownItems("mnu_talvilix_ToggleNavBar").PerformClick()
+            Application.DoEvents()
+            Assert.True(pane.Visible AndAlso s.Main.Contains(pane))
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()

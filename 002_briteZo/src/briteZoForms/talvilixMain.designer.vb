@@ -26,6 +26,8 @@ Partial Class talvilixMain
         Dim UltraExplorerBarGroup3 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup()
         Dim Appearance4 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim UltraToolbar1 As Infragistics.Win.UltraWinToolbars.UltraToolbar = New Infragistics.Win.UltraWinToolbars.UltraToolbar("talvilix_MenuBar")
+        Dim UltraToolbar2 As Infragistics.Win.UltraWinToolbars.UltraToolbar = New Infragistics.Win.UltraWinToolbars.UltraToolbar("talvilix_NavBar")
+        Dim ControlContainerTool1 As Infragistics.Win.UltraWinToolbars.ControlContainerTool = New Infragistics.Win.UltraWinToolbars.ControlContainerTool("talvilix_NavPane")
         Dim UltraStatusPanel1 As Infragistics.Win.UltraWinStatusBar.UltraStatusPanel = New Infragistics.Win.UltraWinStatusBar.UltraStatusPanel()
         Dim Appearance6 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim UltraStatusPanel2 As Infragistics.Win.UltraWinStatusBar.UltraStatusPanel = New Infragistics.Win.UltraWinStatusBar.UltraStatusPanel()
@@ -101,7 +103,17 @@ Partial Class talvilixMain
         UltraToolbar1.Settings.AllowCustomize = Infragistics.Win.DefaultableBoolean.[False]
         UltraToolbar1.ShowInToolbarList = False
         UltraToolbar1.Text = "Main Menu"
-        Me.tlbManager.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {UltraToolbar1})
+        UltraToolbar2.DockedColumn = 0
+        UltraToolbar2.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        UltraToolbar2.DockedRow = 0
+        UltraToolbar2.Settings.AllowCustomize = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar2.ShowInToolbarList = False
+        UltraToolbar2.Text = "Navigation"
+        Me.tlbManager.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {UltraToolbar1, UltraToolbar2})
+        ControlContainerTool1.Control = Me.pnlNavContainer
+        ControlContainerTool1.SharedPropsInternal.Caption = "Navigation"
+        Me.tlbManager.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ControlContainerTool1})
+        UltraToolbar2.Tools.AddTool("talvilix_NavPane")
         Me.tlbManager.ToolbarSettings.AllowCustomize = Infragistics.Win.DefaultableBoolean.[False]
         '
         '_talvilixMain_Toolbars_Dock_Area_Left
