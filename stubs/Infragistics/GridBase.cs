@@ -305,6 +305,7 @@ namespace Infragistics.Win.UltraWinGrid
             dgv.MouseDown += (s, e) => OnMouseDown(new MouseEventArgs(e.Button, e.Clicks, e.X + dgv.Left, e.Y + dgv.Top, e.Delta));
             dgv.MouseUp += (s, e) => OnMouseUp(new MouseEventArgs(e.Button, e.Clicks, e.X + dgv.Left, e.Y + dgv.Top, e.Delta));
             dgv.KeyDown += (s, e) => OnKeyDown(e);
+            dgv.KeyUp += (s, e) => OnKeyUp(e);
             dgv.DoubleClick += (s, e) => OnDoubleClick(e);
         }
 

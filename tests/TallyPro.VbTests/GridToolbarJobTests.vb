@@ -151,6 +151,32 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WeeklyTimesheetEditedInTheGridAndSavedWithCtrlS()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, 'C001', 1)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            d.Run(Sub() ClickTool(s.Main, "TLB_TsWeekly", "PopulateTs"))
+            d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
+            Assert.Equal({"C001"}, grid.GetAll("MainCode"))
+
+            ' The user types the hours into Monday's cell and presses Ctrl+S.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            table.CurrentCell = table.Rows(0).Cells("Hours1")
+            Assert.True(table.BeginEdit(True))
+            table.EditingControl.Text = "5"
+            Dim keys As New KeyEventArgs(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
+            Assert.Empty(d.Run(Sub() GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table, {keys})))
+            Assert.Equal(5D, CDec(s.Scalar("SELECT Hours1 FROM TransactionsWeekly WHERE csl_Company = 1 AND Employee = 1 AND MainCode = 'C001'")))
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
