@@ -284,6 +284,7 @@ namespace Infragistics.Win.UltraWinGrid
             Selected = new Selected(this);
             ActiveRowScrollRegion = new RowScrollRegion(this);
             dgv.CellFormatting += OnCellFormatting;
+            dgv.CellPainting += OnCellPainting;
             dgv.CellParsing += OnCellParsing;
             dgv.CellBeginEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); var a = new CancelEventArgs(); if (c != null && (ActivationOf(c) != UltraWinGrid.Activation.AllowEdit)) a.Cancel = true; BeforeEnterEditMode?.Invoke(this, a); e.Cancel = a.Cancel; };
             dgv.CellValidating += OnCellValidating;
@@ -412,6 +413,21 @@ namespace Infragistics.Win.UltraWinGrid
             if (!r.Appearance.BackColor.IsEmpty) gr.DefaultCellStyle.BackColor = r.Appearance.BackColor;
             if (!r.Appearance.ForeColor.IsEmpty) gr.DefaultCellStyle.ForeColor = r.Appearance.ForeColor;
             if (r.ToolTipText != null) gr.HeaderCell.ToolTipText = r.ToolTipText;
+        }
+
+        /// <summary>A cell's text is drawn as it reads: an "&" is a character, not a mnemonic prefix.</summary>
+        void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
+        {
+            if (e.RowIndex < 0 || !(e.FormattedValue is string text) || text.IndexOf('&') < 0) return;
+            e.Paint(e.CellBounds, DataGridViewPaintParts.All & ~DataGridViewPaintParts.ContentForeground);
+            var style = e.CellStyle;
+            string align = style.Alignment.ToString();
+            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.SingleLine
+                | (align.EndsWith("Right") ? TextFormatFlags.Right : align.EndsWith("Center") ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            bool selected = (e.State & DataGridViewElementStates.Selected) != 0;
+            var bounds = new Rectangle(e.CellBounds.X + style.Padding.Left + 2, e.CellBounds.Y + style.Padding.Top, e.CellBounds.Width - style.Padding.Horizontal - 4, e.CellBounds.Height - style.Padding.Vertical - 1);
+            TextRenderer.DrawText(e.Graphics, text, style.Font, bounds, selected ? style.SelectionForeColor : style.ForeColor, flags);
+            e.Handled = true;
         }
 
         void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
