@@ -13,40 +13,41 @@ Public Class GridToolbarJobTests
         Using s As New TpWinSession()
             Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
             Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+
+            ' Save and new: saved, and the form is empty for the next client.
             MasterDataJobTests.SetText(detail, "Code", "ACME")
             MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
             MasterDataJobTests.SetText(detail, "Postcode", "AB1 2CD")
-            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_Save")))
-            Assert.Equal("Acme Ltd", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
-
-            ' Save and new: saved, and the form is empty for the next client.
-            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
-            MasterDataJobTests.SetText(detail, "Title", "Acme Limited")
             Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveNext")))
-            Assert.Equal("Acme Limited", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
-            ' The audit log: the add and the edit, each with its changed fields.
-            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM csl_ChangeLog WHERE AppObject = 'S' AND AppObjectCode = 'ACME' AND ChangeType = 1")))
-            Assert.Equal("Acme Ltd>Acme Limited", s.Scalar("SELECT d.OldValue + '>' + d.NewValue FROM csl_ChangeLogDetail d JOIN csl_ChangeLog h ON h.ID = d.ChangeLogID WHERE h.ChangeType = 2 AND h.AppObjectCode = 'ACME' AND d.Field = 'Title'"))
+            Assert.Equal("Acme Ltd", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
             detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
             Assert.Equal("", CType(detail.DataEntryInst.DataFormInst.GetControl("Code").Control, talvilixTextBox).Text)
 
-            ' Save and close: the second client is saved and its form closed.
+            ' Save: the second client is saved and the form stays open on it; an edit is then saved and the form closed.
             MasterDataJobTests.SetText(detail, "Code", "BETA")
             MasterDataJobTests.SetText(detail, "Title", "Beta plc")
             MasterDataJobTests.SetText(detail, "Postcode", "BT1 1AA")
-            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveClose")))
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_Save")))
             Assert.Equal("Beta plc", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'BETA'"))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Title", "Beta Limited")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveClose")))
+            Assert.Equal("Beta Limited", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'BETA'"))
             Assert.True(detail.IsDisposed)
-            Assert.Equal({"Acme Limited", "Beta plc"}, grid.GetAllDisplay())
+            Assert.Equal({"Acme Ltd", "Beta Limited"}, grid.GetAllDisplay())
+
+            ' The audit log: the adds and the edit, the edit with its changed field.
+            Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM csl_ChangeLog WHERE AppObject = 'S' AND ChangeType = 1")))
+            Assert.Equal("Beta plc>Beta Limited", s.Scalar("SELECT d.OldValue + '>' + d.NewValue FROM csl_ChangeLogDetail d JOIN csl_ChangeLog h ON h.ID = d.ChangeLogID WHERE h.ChangeType = 2 AND h.AppObjectCode = 'BETA' AND d.Field = 'Title'"))
 
             ' Details of the first client, then Next and Previous move the form through the grid's rows.
             CrmJobTests.SelectRow(grid, "Code", "ACME")
             ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails")
             detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
             ClickTool(s.Main, "talvilix_DataForm", "talvilix_NextRec")
-            Assert.Equal("Beta plc", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+            Assert.Equal("Beta Limited", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
             ClickTool(s.Main, "talvilix_DataForm", "talvilix_PrevRec")
-            Assert.Equal("Acme Limited", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+            Assert.Equal("Acme Ltd", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
         End Using
     End Sub
 
@@ -177,11 +178,13 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
-    ''' <summary>Clicks the button of the main window's toolbar as the user does.</summary>
+    ''' <summary>Clicks the button of the main window's toolbar as the user does; a hidden or disabled button cannot be clicked.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
         Dim strip As ToolStrip = CType(main.Controls.Find(toolbar, True).Single(), ToolStrip)
-        strip.Items("tlb_" & item).PerformClick()
+        Dim tool As ToolStripItem = strip.Items("tlb_" & item)
+        Assert.True(tool.Available AndAlso tool.Enabled, item & " is not shown")
+        tool.PerformClick()
         Application.DoEvents()
     End Sub
 End Class
