@@ -1,0 +1,190 @@
+Imports briteZo
+Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
+Imports Xunit
+
+''' <summary>
+''' Grid views and detail forms (issue 22), behind the licence check: the Clients grid and the
+''' client detail form driven through the toolbar buttons the main window shows, as the user clicks them.
+''' </summary>
+Public Class GridToolbarJobTests
+    <Fact>
+    Public Sub ClientSavedSavedAndNewSavedAndClosedFromTheFormsToolbar()
+        Using s As New TpWinSession()
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+
+            ' Save and new: saved, and the form is empty for the next client.
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
+            MasterDataJobTests.SetText(detail, "Postcode", "AB1 2CD")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveNext")))
+            Assert.Equal("Acme Ltd", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'ACME'"))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            Assert.Equal("", CType(detail.DataEntryInst.DataFormInst.GetControl("Code").Control, talvilixTextBox).Text)
+
+            ' Save: the second client is saved and the form stays open on it; an edit is then saved and the form closed.
+            MasterDataJobTests.SetText(detail, "Code", "BETA")
+            MasterDataJobTests.SetText(detail, "Title", "Beta plc")
+            MasterDataJobTests.SetText(detail, "Postcode", "BT1 1AA")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_Save")))
+            Assert.Equal("Beta plc", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'BETA'"))
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Title", "Beta Limited")
+            Assert.Empty(log.Run(Sub() ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveClose")))
+            Assert.Equal("Beta Limited", s.Scalar("SELECT Title FROM SalesLedger WHERE Code = 'BETA'"))
+            Assert.True(detail.IsDisposed)
+            Assert.Equal({"Acme Ltd", "Beta Limited"}, grid.GetAllDisplay())
+
+            ' The audit log: the adds and the edit, the edit with its changed field.
+            Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM csl_ChangeLog WHERE AppObject = 'S' AND ChangeType = 1")))
+            Assert.Equal("Beta plc>Beta Limited", s.Scalar("SELECT d.OldValue + '>' + d.NewValue FROM csl_ChangeLogDetail d JOIN csl_ChangeLog h ON h.ID = d.ChangeLogID WHERE h.ChangeType = 2 AND h.AppObjectCode = 'BETA' AND d.Field = 'Title'"))
+
+            ' Details of the first client, then Next and Previous move the form through the grid's rows.
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails")
+            detail = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            ClickTool(s.Main, "talvilix_DataForm", "talvilix_NextRec")
+            Assert.Equal("Beta Limited", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+            ClickTool(s.Main, "talvilix_DataForm", "talvilix_PrevRec")
+            Assert.Equal("Acme Ltd", CType(detail.DataEntryInst.DataFormInst.GetControl("Title").Control, talvilixTextBox).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientClonedFromTheGridsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, PostTown, Postcode) VALUES (1, 'ACME', 'Acme Ltd', 0, 'Leeds', 'LS1 1AA')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            Dim log As New Dialogs()
+            log.Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Clone"))
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "Code", "ACME2")
+            MasterDataJobTests.SetText(detail, "Postcode", "LS2 2BB")
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Equal("Acme Ltd|Leeds", s.Scalar("SELECT Title + '|' + PostTown FROM SalesLedger WHERE Code = 'ACME2'"))
+            Assert.Equal({"Acme Ltd", "Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientDeletedFromTheGridsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'BETA', 'Beta plc', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(grid, "Code", "BETA")
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete"))
+            Assert.Single(shown)
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'BETA'")))
+            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientsGridPrintedAndExportedFromItsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim lines = PrintJobTests.PrintedLines(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Print"))
+            Assert.Contains(lines, Function(l) l.Contains("Acme Ltd"))
+
+            Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "Clients_" & Guid.NewGuid().ToString("N") & ".xlsx")
+            Using BriteZoScreenTests3.SaveDialogAnswer(file)
+                Assert.Empty(New Dialogs().Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ExportExcel")))
+            End Using
+            Using book As New ClosedXML.Excel.XLWorkbook(file)
+                Assert.Equal("Acme Ltd", book.Worksheet(1).Cell(2, 2).GetString())
+            End Using
+            IO.File.Delete(file)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientsGridNarrowedBySearchAndByTagFromItsToolbar()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'BETA', 'Beta plc', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+
+            ' Search: the criterion typed into the search panel narrows the grid; Level down widens it again.
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearch")
+            Dim criteria = CType(grid.AdvancedSearch.Controls.Find("grdCriteria_KeyWords", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            criteria(1, 0) = "Title"
+            criteria(1, 2) = "Beta plc"
+            Assert.Empty(New Dialogs().Run(Sub() CType(grid.AdvancedSearch.Controls.Find("btnSearch_KeyWords", True)(0), Button).PerformClick()))
+            Assert.Equal({"Beta plc"}, grid.GetAllDisplay())
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearchLevelDown")
+            Assert.Equal({"Acme Ltd", "Beta plc"}, grid.GetAllDisplay())
+
+            ' Tag: the selected client is tagged, and showing the tagged ones narrows the grid to it.
+            CrmJobTests.SelectRow(grid, "Code", "ACME")
+            ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AdvSearchTag")
+            CType(grid.AdvancedSearch.Controls.Find("ddlTagged", True)(0), talvilixDropDownList).SelectedIndex = 1
+            Application.DoEvents()
+            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NavigationPaneHiddenFromTheToolbarAndShownFromTheViewMenu()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim pane As Control = s.Main.Controls.Find("pnlNavContainer", True).Single()
+            ClickTool(s.Main, "talvilix_Main", "talvilix_ToggleNavBar")
+            Assert.False(pane.Visible AndAlso s.Main.Contains(pane))
+
+            Dim menuBar As MenuStrip = CType(s.Main.Controls.Find("talvilix_MenuBar", True).Single(), MenuStrip)
+            Dim view As ToolStripMenuItem = menuBar.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "View")
+            view.DropDownItems("mnu_talvilix_ToggleNavBar").PerformClick()
+            Application.DoEvents()
+            Assert.True(pane.Visible AndAlso s.Main.Contains(pane))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WeeklyTimesheetEditedInTheGridAndSavedWithCtrlS()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, 'C001', 1)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            d.Run(Sub() ClickTool(s.Main, "TLB_TsWeekly", "PopulateTs"))
+            d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
+            Assert.Equal({"C001"}, grid.GetAll("MainCode"))
+
+            ' The user types the hours into Monday's cell and presses Ctrl+S.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            table.CurrentCell = table.Rows(0).Cells("Hours1")
+            Assert.True(table.BeginEdit(True))
+            table.EditingControl.Text = "5"
+            Dim keys As New KeyEventArgs(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
+            Assert.Empty(d.Run(Sub() GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table, {keys})))
+            Assert.Equal(5D, CDec(s.Scalar("SELECT Hours1 FROM TransactionsWeekly WHERE csl_Company = 1 AND Employee = 1 AND MainCode = 'C001'")))
+        End Using
+    End Sub
+
+    ''' <summary>Clicks the button of the main window's toolbar as the user does; a hidden or disabled button cannot be clicked.</summary>
+    Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
+        Application.DoEvents()
+        Dim strip As ToolStrip = CType(main.Controls.Find(toolbar, True).Single(), ToolStrip)
+        Dim tool As ToolStripItem = strip.Items("tlb_" & item)
+        Assert.True(tool.Available AndAlso tool.Enabled, item & " is not shown")
+        tool.PerformClick()
+        Application.DoEvents()
+    End Sub
+End Class
