@@ -821,6 +821,13 @@ CREATE TABLE [dbo].[TransactionsArchive] (
     [tMainCode] nvarchar(255)
 )
 GO
+-- The target period the user picked for each negated posting (JournalID): the journal's rows are saved again without it.
+CREATE TABLE [dbo].[TransactionsJournalPeriods] (
+    [csl_Company] smallint NOT NULL,
+    [JournalID] int,
+    [Period] int
+)
+GO
 CREATE TABLE [dbo].[TransactionsJournal] (
     [csl_Company] smallint NOT NULL,
     [EmployeeOrUser] int,
@@ -854,7 +861,7 @@ CREATE TABLE [dbo].[TransactionsLive] (
     [tYear] int,
     [tMainCode] nvarchar(255),
     [tID] int,
-    [tLedger] int,
+    [tLedger] nvarchar(1),
     [tBatch] int,
     [tPost] int,
     [tValue5] decimal(18, 2),
@@ -1203,6 +1210,7 @@ SELECT b.[Code],
     b.[csl_Company],
     NULL AS [SalesCode],
     b.[Status],
+    b.[Email],
     NULL AS [Apportionment],
     CASE WHEN EXISTS (SELECT 1 FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[SalesCode] = b.[Code] AND j.[Status] = 0) THEN 'True' ELSE 'False' END AS [HasLiveJobs]
 FROM [dbo].[SalesLedger] b
@@ -1318,6 +1326,21 @@ SELECT b.[csl_Company], b.[InvoiceNumber], CASE WHEN b.[Type] = 2 THEN 'Credit N
     b.[OrderReference], b.[Exported], b.[ExportedTimeStamp]
 FROM [dbo].[Invoices] b
 GO
+-- Invoice exports, multi line: one row per invoice line, with its invoice's header.
+CREATE VIEW [dbo].[Invoices_L_V] AS
+SELECT b.[csl_Company], b.[Type], CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType], b.[InvoiceNumber], b.[InvoiceDate], b.[SalesCode], b.[CostCode],
+    b.[OrderReference], b.[PaymentTerms], b.[DateProduced], b.[ProducedBy], b.[InvoiceName], b.[InvoiceContact], b.[Address1], b.[Address2], b.[Address3], b.[PostTown],
+    b.[County], b.[Postcode], b.[Country], b.[TaxNumber], ISNULL(l.[TaxCode], b.[TaxCode]) AS [TaxCode], l.[Tax1], l.[Tax2], l.[NetValue], b.[Accounts_SalesCode],
+    ISNULL(l.[Accounts_Nominal], b.[Accounts_Nominal]) AS [Accounts_Nominal], NULL AS [Department], l.[Memo] AS [InvoiceMemo], l.[LineOrder]
+FROM [dbo].[Invoices] b JOIN [dbo].[InvoiceLines] l ON l.[csl_Company] = b.[csl_Company] AND l.[InvoiceID] = b.[ID]
+GO
+CREATE VIEW [dbo].[Invoices_Export_KashFlow_ML_V] AS
+SELECT b.[csl_Company], b.[InvoiceNumber], CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType], b.[InvoiceDate], b.[SalesCode],
+    (SELECT s.[Title] FROM [SalesLedger] s WHERE s.[csl_Company] = b.[csl_Company] AND s.[Code] = b.[SalesCode]) AS [SalesTitle], l.[Memo] AS [InvoiceMemo], l.[NetValue],
+    l.[NetValue] AS [LineRate], 1 AS [LineQuantity], l.[Tax1] AS [LineVatAmount], l.[NetValue] + l.[Tax1] AS [GrossValue], ISNULL(l.[Accounts_Nominal], b.[Accounts_Nominal]) AS [Accounts_Nominal],
+    ISNULL(l.[TaxCode], b.[TaxCode]) AS [TaxCode], b.[OrderReference], b.[Exported], b.[ExportedTimeStamp]
+FROM [dbo].[Invoices] b JOIN [dbo].[InvoiceLines] l ON l.[csl_Company] = b.[csl_Company] AND l.[InvoiceID] = b.[ID]
+GO
 CREATE VIEW [dbo].[Jobs_V] AS
 SELECT b.[Title],
     b.[Text4],
@@ -1414,7 +1437,7 @@ SELECT b.[tSource] AS [Source],
     b.[tID] AS [ID],
     b.[tID], b.[tSource], b.[tDate], b.[tYear], b.[tPeriod], b.[tBatch], b.[tBatch] AS [Batch], b.[tBool], b.[aID], b.[tReference], b.[tLedger], b.[tMainCode], b.[tSubCode], b.[tNomCode], b.[tMemo], b.[tUser], b.[tLevel1], b.[tLevel2], b.[tValue1], b.[tValue2], b.[tValue3], b.[tValue5], CAST((ISNULL(b.[tValue1], 0) - ISNULL(b.[tValue3], 0)) * CASE WHEN b.[tLedger] = 'P' THEN -1 ELSE 1 END AS decimal(18, 2)) AS [ValueBalance], CAST(b.[tValue1] * -1 AS decimal(18, 2)) AS [tValue1_Rev], CAST(b.[tValue2] * -1 AS decimal(18, 2)) AS [tValue2_Rev], CAST(CASE WHEN b.[tValue1] > 0 THEN b.[tValue1] ELSE 0 END AS decimal(18, 2)) AS [Nom_Debit], CAST(CASE WHEN b.[tValue1] < 0 THEN b.[tValue1] * -1 ELSE 0 END AS decimal(18, 2)) AS [Nom_Credit],
     b.[tLedger] AS [Ledger],
-    b.[tValue2] AS [Cost],
+    CASE WHEN b.[tLedger] = 'C' THEN b.[tValue2] ELSE 0 END AS [Cost],
     b.[tValue3] AS [WriteOff],
     NULL AS [SalesLedger],
     NULL AS [JobClientTitle],
@@ -1466,13 +1489,14 @@ WHERE l.[ID] = (SELECT MAX(x.[ID]) FROM [dbo].[TransactionsStatusChangeLog] x WH
 GO
 CREATE VIEW [dbo].[TransJournal_V] AS
 SELECT b.[ID], b.[tDate], b.[MainCode], b.[WorkType], b.[SubCode], b.[Memo], b.[tValue], b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Hours], b.[Category], b.[tCostPrice],
-    b.[JournalID], b.[IsBase], b.[Charge], b.[tBand], b.[Period], p.[Period] AS [PeriodNumber], p.[PYear], ISNULL(p.[Locked], 0) AS [PeriodIsLocked],
+    b.[JournalID], b.[IsBase], b.[Charge], b.[tBand], p.[ID] AS [Period], p.[Period] AS [PeriodNumber], p.[PYear], ISNULL(p.[Locked], 0) AS [PeriodIsLocked],
     0 AS [ApportionmentC], 0 AS [ApportionmentS], b.[csl_Company], b.[EmployeeOrUser], b.[UserPosting], b.[Source],
     (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [Employees] e WHERE e.[csl_Company] = b.[csl_Company] AND e.[Number] = b.[EmployeeOrUser]) AS [EmployeeName],
     CASE WHEN b.[tDate] IS NULL THEN 0 ELSE 1 END AS [HasDate],
     CASE WHEN ISNULL(b.[MainCode], '') = '' THEN 0 ELSE 1 END AS [HasJob],
     CASE WHEN ISNULL(b.[tValue], 0) = 0 AND ISNULL(b.[Hours], 0) = 0 THEN 0 ELSE 1 END AS [HasValue]
-FROM [dbo].[TransactionsJournal] b LEFT JOIN [dbo].[Periods] p ON p.[csl_Company] = b.[csl_Company] AND p.[ID] = b.[Period]
+FROM [dbo].[TransactionsJournal] b LEFT JOIN [dbo].[Periods] p ON p.[csl_Company] = b.[csl_Company]
+    AND p.[ID] = ISNULL(b.[Period], (SELECT MAX(x.[Period]) FROM [dbo].[TransactionsJournalPeriods] x WHERE x.[csl_Company] = b.[csl_Company] AND x.[JournalID] = b.[JournalID]))
 GO
 CREATE VIEW [dbo].[TransTemp_V] AS
 SELECT b.[ID],
@@ -1612,7 +1636,7 @@ GO
 CREATE PROCEDURE [dbo].[GetClientsWithSamePostCode] @Company int, @PostCode nvarchar(50), @ClientCode nvarchar(50) AS
 BEGIN
     SELECT [Code] + N' - ' + ISNULL([Title], N'') FROM [dbo].[SalesLedger]
-    WHERE [csl_Company] = @Company AND REPLACE([Postcode], N' ', N'') = REPLACE(@PostCode, N' ', N'') AND [Code] <> ISNULL(@ClientCode, N'')
+    WHERE [csl_Company] = @Company AND REPLACE([Postcode], N' ', N'') = NULLIF(REPLACE(@PostCode, N' ', N''), N'') AND [Code] <> ISNULL(@ClientCode, N'')
     ORDER BY [Code]
 END
 GO
@@ -1657,6 +1681,10 @@ BEGIN
     SELECT l.[csl_Company], @Employee, @Id + (SELECT COUNT(*) FROM [dbo].[TransactionsLive] x WHERE x.[csl_Company] = @Company AND x.[tID] <= l.[tID] AND CHARINDEX(N',' + CAST(x.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0),
         @User, l.[tSource], l.[tDate], l.[tMainCode], l.[tText2], l.[tSubCode], l.[tMemo], -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue1], 0), l.[tCategory], l.[tID], 1, @Period
     FROM [dbo].[TransactionsLive] l
+    WHERE l.[csl_Company] = @Company AND CHARINDEX(N',' + CAST(l.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
+    DELETE FROM [dbo].[TransactionsJournalPeriods] WHERE [csl_Company] = @Company AND CHARINDEX(N',' + CAST([JournalID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
+    INSERT INTO [dbo].[TransactionsJournalPeriods] ([csl_Company], [JournalID], [Period])
+    SELECT l.[csl_Company], l.[tID], @Period FROM [dbo].[TransactionsLive] l
     WHERE l.[csl_Company] = @Company AND CHARINDEX(N',' + CAST(l.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
 END
 GO

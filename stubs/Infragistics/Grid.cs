@@ -631,8 +631,8 @@ namespace Infragistics.Win.UltraWinGrid
             set => Grid?.SelectRow(this, value);
         }
 
-        /// <summary>Child rows of every child band, as one collection.</summary>
-        public object ChildBands => ChildRows;
+        /// <summary>The row's child bands (here one, holding the child rows of every child band), each with its Rows.</summary>
+        public UltraGridChildBand[] ChildBands => ChildRows == null ? new UltraGridChildBand[0] : new[] { new UltraGridChildBand(ChildRows) };
         public bool HasChild() => ChildRows != null && ChildRows.Count > 0;
         public bool HasChild(bool includeHidden) => HasChild();
         public UltraGridRow GetChild(ChildRow which) => !HasChild() ? null : which == ChildRow.First ? ChildRows[0] : ChildRows[ChildRows.Count - 1];
@@ -663,6 +663,13 @@ namespace Infragistics.Win.UltraWinGrid
         public bool Delete() => Delete(true);
         public bool Delete(bool displayPrompt) => Grid?.DeleteRows(new[] { this }, displayPrompt) ?? false;
         public void Refresh() => Grid?.LayoutChanged();
+    }
+
+    /// <summary>A child band of a row: its rows.</summary>
+    public class UltraGridChildBand
+    {
+        internal UltraGridChildBand(RowsCollection rows) { Rows = rows; }
+        public RowsCollection Rows { get; }
     }
 
     /// <summary>A row standing for the data rows that share a value of a group-by column.</summary>

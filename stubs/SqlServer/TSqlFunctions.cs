@@ -245,6 +245,23 @@ namespace SqlServer
             public override object Invoke(object[] a) => a[0] is DBNull ? (object)DBNull.Value : Math.Ceiling(Convert.ToDouble(a[0], CultureInfo.InvariantCulture));
         }
 
+        /// <summary>SUM as SQL Server sums decimal columns: exactly, each value taken as the decimal it stands for; whole numbers stay whole.</summary>
+        [SqliteFunction(Name = "SUM", Arguments = 1, FuncType = FunctionType.Aggregate)]
+        public class SumFunction : SqliteFunction
+        {
+            sealed class Total { public decimal Sum; public bool Real; }
+
+            public override void Step(object[] a, int stepNumber, ref object contextData)
+            {
+                if (a[0] is DBNull) return;
+                var t = (Total)(contextData = contextData ?? new Total());
+                t.Real |= !(a[0] is long);
+                t.Sum += a[0] is double d ? (decimal)d : decimal.TryParse(Str(a[0]), NumberStyles.Any, CultureInfo.InvariantCulture, out var m) ? m : 0m;
+            }
+
+            public override object Final(object contextData) => !(contextData is Total t) ? DBNull.Value : t.Real ? (object)(double)t.Sum : (long)t.Sum;
+        }
+
         static string Str(object v) => v is DateTime d ? Format(d) : Convert.ToString(v, CultureInfo.InvariantCulture);
     }
 }

@@ -33,6 +33,8 @@ namespace SqlServer
             bool createTable = t.Count > 1 && t[0].Is("CREATE") && t[1].Is("TABLE");
             var sb = new StringBuilder();
             var limits = new Stack<KeyValuePair<int, string>>(); // paren depth of a SELECT TOP -> its LIMIT
+            var collate = new Stack<int>(); // paren depth inside a call whose text result compares case-insensitively
+            var decimals = new List<string>(); // a new table's decimal columns, rounded to their scale as stored
             int depth = 0;
             for (int i = 0; i < t.Count; i++)
             {
@@ -55,6 +57,9 @@ namespace SqlServer
                     while (limits.Count > 0 && limits.Peek().Key == depth) sb.Append(" LIMIT ").Append(limits.Pop().Value);
                     depth--;
                     sb.Append(')');
+                    // SQL Server's default collation compares text case-insensitively; SQLite gives that (NOCASE) to the
+                    // text columns, and here to the text functions' results, which would otherwise compare as BINARY.
+                    if (collate.Count > 0 && collate.Peek() == depth + 1) { collate.Pop(); sb.Append(" COLLATE NOCASE"); }
                     continue;
                 }
                 if (k.Kind == TokenKind.Open) { depth++; sb.Append('('); continue; }
@@ -111,6 +116,7 @@ namespace SqlServer
                 }
                 if (call)
                 {
+                    if (TextFunctions.Contains(w)) collate.Push(depth + 1);
                     if (w == "ISNULL") { Sep(sb).Append("IFNULL"); continue; }
                     if (w == "GETDATE" || w == "SYSDATETIME" || w == "CURRENT_TIMESTAMP") { Sep(sb).Append("datetime('now','localtime')"); i += 2; continue; }
                     if (w == "SUBSTRING") { Sep(sb).Append("substr"); continue; }
@@ -137,6 +143,7 @@ namespace SqlServer
                         }
                         Sep(sb).Append("CONVERT('").Append(type).Append("'");
                         depth++;
+                        if (IsTextType(type)) collate.Push(depth);
                         i = j - 1;
                         continue;
                     }
@@ -181,6 +188,9 @@ namespace SqlServer
                     {
                         Sep(sb).Append(SqliteType(type));
                         if (IsTextType(type)) sb.Append(" COLLATE NOCASE");
+                        string b = BaseType(type);
+                        if (b == "decimal" || b == "numeric" || b == "money" || b == "smallmoney")
+                            decimals.Add("\"" + prev.Name + "\" = round(\"" + prev.Name + "\", " + (type.Contains(",") ? type.Substring(type.IndexOf(',') + 1).TrimEnd(')') : b.EndsWith("money") ? "4" : "0") + ")");
                     }
                     i = j - 1;
                     continue;
@@ -188,6 +198,13 @@ namespace SqlServer
                 Sep(sb).Append(k.Text);
             }
             while (limits.Count > 0) sb.Append(" LIMIT ").Append(limits.Pop().Value);
+            if (decimals.Count > 0)
+            {
+                // A decimal(p,s) column holds its value rounded to s places, as SQL Server stores it.
+                string table = "\"" + t[t.FindIndex(2, x => x.Kind == TokenKind.Open) - 1].Name + "\"", set = " BEGIN UPDATE " + table + " SET " + string.Join(", ", decimals) + " WHERE rowid = NEW.rowid; END";
+                sb.Append("; CREATE TRIGGER ").Append(table.Insert(table.Length - 1, "_round_i")).Append(" AFTER INSERT ON ").Append(table).Append(set);
+                sb.Append("; CREATE TRIGGER ").Append(table.Insert(table.Length - 1, "_round_u")).Append(" AFTER UPDATE ON ").Append(table).Append(set);
+            }
             return sb.ToString().Trim();
         }
 
@@ -251,6 +268,9 @@ namespace SqlServer
             }
             return type;
         }
+
+        static readonly HashSet<string> TextFunctions = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        { "REPLACE", "UPPER", "LOWER", "LTRIM", "RTRIM", "SUBSTRING", "LEFT", "RIGHT", "ISNULL", "COALESCE" };
 
         static readonly string[] TypeWords = { "INT", "BIGINT", "SMALLINT", "TINYINT", "BIT", "DECIMAL", "NUMERIC", "MONEY", "SMALLMONEY", "FLOAT", "REAL", "NVARCHAR", "VARCHAR", "NCHAR", "CHAR", "NTEXT", "TEXT", "DATETIME", "SMALLDATETIME", "DATETIME2", "DATE", "TIME", "UNIQUEIDENTIFIER", "IMAGE", "VARBINARY", "BINARY", "XML" };
         static bool IsTypeWord(string upper) => Array.IndexOf(TypeWords, upper) >= 0;

@@ -182,6 +182,20 @@ Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>ConsolidateCosts: the cost total is the cost ledger's cost, not a supplier invoice's gross on the purchase ledger.</summary>
+    <Fact>
+    Public Sub ConsolidationCostIsTheCostLedgersCost()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9001, 1, 1, 0, 1, 'TS', 'C', 'J1', DATEADD(day, -1, GETDATE()), 3, 150, 0, 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9002, 1, 1, 0, 1, 'PI', 'P', 'S1', DATEADD(day, -1, GETDATE()), 0, 120, -120, 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim form As Form = OpenLink(s.Main, "ConsolidateCosts", "Clients and jobs")
+            Click(form, "btnCalculate")
+            Assert.Equal({"150.00", "150.00"}, {"lblCost", "lblNet"}.Select(Function(n) form.Controls.Find(n, True)(0).Text))
+        End Using
+    End Sub
+
     ''' <summary>Cash book, toolbar "BankReconciliation": the statement balance typed in, the unreconciled postings and the difference the report works out.</summary>
     <Fact>
     Public Sub BankReconciliationReport()

@@ -141,6 +141,32 @@ Partial Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>Posting batches, toolbar "Validation", control accounts: balanced books with pence in their balances are in order.</summary>
+    <Fact>
+    Public Sub ControlAccountsOfBalancedBooksAreOk()
+        Using s As New TpWinSession()
+            Arrange(s)
+            For Each b In {"1100|10.1", "4000|20.2", "7000|-30.3"}
+                s.Execute("UPDATE NominalLedger SET Balance = " & b.Split("|"c)(1) & " WHERE Code = '" & b.Split("|"c)(0) & "'")
+            Next
+            s.Execute("UPDATE SalesLedger SET Balance = 10.1 WHERE Code = 'C1'")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim result As String = Nothing
+            Call New Dialogs().Answer(Of Validation)(
+                Sub(f)
+                    CType(f.Controls.Find("opsValidations", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet).CheckedIndex = 4
+                    Click(f, "btnValidate")
+                    Dim flg As C1.Win.C1FlexGrid.C1FlexGrid = CType(f.Controls.Find("flgResults", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+                    result = String.Join("|", Enumerable.Range(3, Math.Max(0, flg.Rows.Count - 3)).Select(Function(r) CStr(flg(r, 1))))
+                    Click(f, "btnClose")
+                End Sub).Run(Sub() grid.ProcessToolbarClick("Validation", ""))
+            Assert.Contains("Control Accounts Ok", result)
+            Assert.DoesNotContain("Current Balances", result)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A sales invoice row's VAT set through "UpdateRow" (RowUpdate) at the default rate, its net split over two
     ''' nominal codes with F5 (PostingAnalysis), the batch saved through "Options" (PostingOptions), then posted.

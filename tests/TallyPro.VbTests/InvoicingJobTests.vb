@@ -116,6 +116,48 @@ Public Class InvoicingJobTests
         End Using
     End Sub
 
+    ''' <summary>Multi line exports (Generic, Sage, KashFlow): one row per invoice line, with the line's net, tax and nominal.</summary>
+    <Fact>
+    Public Sub MultiLineExportWritesARowPerInvoiceLine()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Invoices (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, InvoiceMemo, NetValue, Tax1, Tax2, TaxCode, Accounts_SalesCode, Accounts_Nominal, Exported) VALUES (1, 7, 1, '7', '2026-01-31', 'ACME', 'January work', 350, 70, 0, 'S', 'ACME', '4000', 0)")
+            s.Execute("INSERT INTO InvoiceLines (csl_Company, ID, InvoiceID, LineOrder, Memo, NetValue, Tax1, Tax2, Accounts_Nominal, TaxCode) VALUES (1, 1, 7, 1, 'Audit', 200, 40, 0, '4000', 'S')")
+            s.Execute("INSERT INTO InvoiceLines (csl_Company, ID, InvoiceID, LineOrder, Memo, NetValue, Tax1, Tax2, Accounts_Nominal, TaxCode) VALUES (1, 2, 7, 2, 'Tax return', 150, 30, 0, '4010', 'S')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            InvoicingJobTests3.ShowAll(grid)
+            Dim file As String = IO.Path.GetTempFileName()
+            Try
+                Dim expected As New Dictionary(Of String, String()) From {
+                    {"Exp_Generic", {"S,40,0,200,ACME,4000", "S,30,0,150,ACME,4010"}},
+                    {"Exp_SageLine50", {"SI,ACME,4000,,31/01/2026,7,Audit,200,S,40,", "SI,ACME,4010,,31/01/2026,7,Tax return,150,S,30,"}},
+                    {"Exp_KashFlow", {"7,Invoice,31/01/2026,ACME,Acme Ltd,Audit,200,200,1,40,240,4000,S,", "7,Invoice,31/01/2026,ACME,Acme Ltd,Tax return,150,150,1,30,180,4010,S,"}}}
+                For Each exportType In expected.Keys
+                    CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
+                    Dim d As New Dialogs()
+                    d.Reply(DialogResult.Yes)
+                    d.Answer(Of TallyProWin.WinForms.ExportInvoice)(
+                        Sub(f)
+                            Ctl(f, "rblSelect").CheckedIndex = 1
+                            Ctl(f, "txtFileName").Text = file
+                            Ctl(f, "btnAccept").PerformClick()
+                        End Sub)
+                    d.Run(Sub() grid.ProcessToolbarClick(exportType, ""))
+                    Assert.Equal("Export File [" & file & "] Created", d.Messages.Last())
+                    Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains(",ACME,")).ToArray()
+                    Assert.Equal(2, lines.Length)
+                    For Each line In expected(exportType)
+                        Assert.Contains(lines, Function(l) l.Contains(line))
+                    Next
+                Next
+            Finally
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>A control of a form by its field name, as the user sees it.</summary>
     Private Shared Function Ctl(f As Form, name As String) As Object
         Return f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(f)

@@ -60,7 +60,7 @@ Public Class MasterDataJobTests3
             s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, '41', 'Audit', 'ACME', 8)")
             s.Main.Show()
             Application.DoEvents()
-            Dim jobs As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
+            Dim jobs As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Dormant jobs")
 
             ' A job is made live only while its client is live.
             CrmJobTests.SelectRow(jobs, "Code", "41")
@@ -90,7 +90,7 @@ Public Class MasterDataJobTests3
             s.Execute("INSERT INTO Employees (csl_Company, Number, Name, Status, Department) VALUES (1, 2, 'Ann Smith', 9, 'OLD')")
             s.Main.Show()
             Application.DoEvents()
-            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Employees")
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Deleted employees")
             CrmJobTests.SelectRow(grid, "Number", "2")
             Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("ChangeStatus", "0")), Function(m) m.Contains("This Employee was linked to a deleted department."))
             Assert.Equal("0|", CStr(s.Scalar("SELECT Status || '|' || IFNULL(Department, '') FROM Employees WHERE Number = 2")))
@@ -191,6 +191,48 @@ Public Class MasterDataJobTests3
         End Using
         lookup.Close()
     End Sub
+
+    ''' <summary>A new client's postcode is compared with the others' as SQL Server compares text: without regard to case; no postcode matches none.</summary>
+    <Fact>
+    Public Sub NewClientIsAskedAboutAClientWithTheSamePostcodeInAnyCase()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Postcode) VALUES (1, 'HGATE', 'Harrogate Ltd', 0, 'HG4 1AA')")
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
+            MasterDataJobTests.SetText(detail, "Postcode", "hg4 1aa")
+            Dim asked As List(Of String) = AnswerNo(log)
+            MasterDataJobTests.Save(detail, log)
+            Assert.Contains("HGATE - Harrogate Ltd", asked.Single())
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewClientWithoutAPostcodeIsNotAskedAboutOthersWithout()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Postcode) VALUES (1, 'NOPC', 'No postcode Ltd', 0, '')")
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Title", "Acme Ltd")
+            Dim asked As List(Of String) = AnswerNo(log)
+            Assert.Empty(MasterDataJobTests.Save(detail, log))
+            Assert.Empty(asked)
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME'")))
+        End Using
+    End Sub
+
+    ''' <summary>Answers the same-postcode question No; the list gets the questions asked.</summary>
+    Private Shared Function AnswerNo(log As Dialogs) As List(Of String)
+        Dim asked As New List(Of String)
+        log.Answer(Of talvilixErrorDialog)(Sub(f)
+                                               asked.Add(f.Message)
+                                               CType(f.Controls.Find("btnNo", True)(0), Object).PerformClick()
+                                           End Sub)
+        Return asked
+    End Function
 
     <Fact>
     Public Sub NewJobIsMappedToEveryDepartmentWhenTheCompanyMapsDepartments()

@@ -136,6 +136,30 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
+    ''' A negation journal reviewed ("Post_Review" on the journal) and submitted ("Post_Submit" on the review, which
+    ''' lists each negated posting with its journal's rows): the negating posting is made and the journal emptied.
+    ''' </summary>
+    <Fact>
+    Public Sub NegationJournalIsReviewedAndSubmitted()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'ADV', '2024-01-05', 2, 200, 1, 1, 1, 0, 'Advice')")
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past postings")
+            grid.grdData.Rows(0).Selected = True
+            d.Answer(Of TallyProWin.WinForms.NegateTransaction)(Sub(f) CType(f.Controls.Find("btnAccept", True)(0), Object).PerformClick())
+            d.Reply(DialogResult.Yes, DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("NegateTransaction", ""))
+            d.Messages.Clear()
+            d.Run(Sub() OpenGrid(s, "Adhoc_JR").ProcessToolbarClick("Post_Review", ""))
+            Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_JR_Review")
+            Assert.Equal(1, review.RowCount)
+            d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
+            Assert.Equal(-200D, CDec(s.Scalar("SELECT SUM(tValue1) FROM TransactionsLive WHERE tID <> 7 AND tMainCode = 'C001' AND tValue5 = -2")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsJournal")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An approved expense claim (120.00 with 20.00 VAT) split from "Past expenses": 48.00 with 8.00 VAT
     ''' typed in SplitExpense becomes a new entry and the rest stays on the claim; the new entry
     ''' cannot be split again.
@@ -243,8 +267,8 @@ Public Class TimeJobTests3
             s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title, Department) VALUES (1, 'J001', 'C001', 0, 'Audit 2024', 'AUD')")
             s.Execute("UPDATE Employees SET Department = 'TAX', Text1 = 'SUP01' WHERE csl_Company = 1 AND Number = 1")
             s.Execute("INSERT INTO TaxLedger (csl_Company, Code, Title, Rate) VALUES (1, 'T1', 'Standard', 20)")
-            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
-            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'C', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'C', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
             Dim d As New Dialogs()
             OpenLink(s, "APExpenseClaimExport")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaimExport)
