@@ -73,6 +73,22 @@ Public Class DataViewJobTests
     End Sub
 
     <Fact>
+    Public Sub TaxTransactionsListTheTaxControlAccountsPostings()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO csl_Config (csl_Company, Code, Data) VALUES (1, 'ATLC', '2200')")
+            Dim period As Integer = TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.PeriodNumber
+            For Each r In {"1|SI|2200|VAT on invoice", "2|SI|4000|Fees", "3|BR|2200|VAT on receipt"}
+                Dim p() As String = r.Split("|"c)
+                s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tDate, tMemo, tValue1) VALUES (1, " & p(0) & ", 1, " & period & ", 1, 1, '" & p(1) & "', 'N', '" & p(2) & "', GETDATE(), '" & p(3) & "', -20)")
+            Next
+            s.Main.Show()
+            Application.DoEvents()
+            ' The periods panel starts on the current period and standard accounting.
+            Assert.Equal({"VAT on invoice"}, MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Tax transactions").GetAllDisplay())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EmailFromTheClientsGridIsAddressedToTheClient()
         Using s As New TpWinSession()
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Email) VALUES (1, 'ACME', 'Acme Ltd', 0, 'office@acme.example')")
