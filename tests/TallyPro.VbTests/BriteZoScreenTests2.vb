@@ -24,7 +24,7 @@ Public Class BriteZoScreenTests2
             Dim log As New Dialogs()
             log.Run(Sub() editor.ProcessToolbarClick("talvilixSendEmail", ""))
             Assert.Single(log.Messages)
-            Assert.DoesNotContain("{Msg_EmailSent}", log.Messages)
+            Assert.DoesNotContain("The e-mail has been sent.", log.Messages)
 
             log = New Dialogs()
             log.Answer(Of talvilixEmailRecipient)(
@@ -37,7 +37,7 @@ Public Class BriteZoScreenTests2
             Ctl(Of Control)(editor, "txtSubject").Text = "Year end"
             Ctl(Of TXTextControl.TextControl)(editor, "txcBody").Text = "Your accounts are ready."
             log.Run(Sub() editor.ProcessToolbarClick("talvilixSendEmail", ""))
-            Assert.Equal({"{Msg_EmailSent}"}, log.Messages)
+            Assert.Equal({"The e-mail has been sent."}, log.Messages)
 
             Dim mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(folder).Except(before).Single())
             Assert.Contains("To: jane@example.com", mail)

@@ -29,7 +29,7 @@ Public Class BriteZoScreenTests3
             Ctl(Of Control)(export, "txtTitle").Text = "Year end!"
             log = New Dialogs()
             log.Run(Sub() ClickLink(export))
-            Assert.Equal({"{Prmpt_ExportStrt}"}, log.Messages)
+            Assert.Equal({"The export has started. You will be e-mailed a link to the file when it is ready."}, log.Messages)
             Dim waited = Stopwatch.StartNew()
             Do While CInt(If(s.Scalar("SELECT Status FROM csl_DataExports"), 0)) = 0 AndAlso waited.ElapsedMilliseconds < 10000
                 Threading.Thread.Sleep(100)
@@ -149,7 +149,7 @@ Public Class BriteZoScreenTests3
             name.Text = ""
             Assert.Single(New Dialogs().Run(Sub() config.ProcessToolbarClick("talvilix_Save", "")))
             name.Text = "Acme Partners"
-            Assert.Equal({"{Msg_Cfg_Rstrt}"}, New Dialogs().Run(Sub() config.ProcessToolbarClick("talvilix_Save", "")))
+            Assert.Equal({"The settings have been saved. Please restart the program for them to take effect."}, New Dialogs().Run(Sub() config.ProcessToolbarClick("talvilix_Save", "")))
             Assert.Equal("Acme Partners", s.Scalar("SELECT Name FROM csl_Companies WHERE csl_Company = 1"))
         End Using
     End Sub
@@ -172,7 +172,7 @@ Public Class BriteZoScreenTests3
                                                 f.Close()
                                             End Sub)
             log.Run(Sub() s.Main.OpenLinkTarget(New fenmeVex.talvilixLink("0#talvilix_About")))
-            Assert.Equal(s.App.Name & " {Vers} " & s.App.GetVersionNumber(), shown)
+            Assert.Equal(s.App.Name & " Version " & s.App.GetVersionNumber(), shown)
         End Using
     End Sub
 

@@ -36,7 +36,20 @@ Namespace briteZoForms
                 Return lblHeader.Text
             End Get
             Set(value As String)
-                lblHeader.Text = value
+                ' Translated as the child forms' header is.
+                lblHeader.Text = If(talvilixAppVars.ThisApp Is Nothing, value, talvilixAppVars.ThisApp.TranslateText(value))
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The window title, translated as the header is.
+        ''' </summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                MyBase.Text = If(talvilixAppVars.ThisApp Is Nothing, value, talvilixAppVars.ThisApp.TranslateText(value))
             End Set
         End Property
 
