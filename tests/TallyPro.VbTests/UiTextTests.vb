@@ -1,3 +1,4 @@
+Imports briteZo.briteZoForms
 Imports briteZo.talvilixUserControls
 Imports Xunit
 
@@ -21,6 +22,27 @@ Public Class UiTextTests
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Years")
             Assert.Equal({"Create the next year?"}, New Dialogs().Reply(DialogResult.No).Run(Sub() grid.ProcessToolbarClick("CreateYear", "")))
             Assert.Equal(1, grid.RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>The small dialogs translate their header and title: File, Connection settings, and its Test.</summary>
+    <Fact>
+    Public Sub DialogHeadersReadTheirTexts()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim headers As New List(Of String)
+            Call New Dialogs().Answer(Of talvilixConnectionSettings)(
+                Sub(f)
+                    headers.Add(f.Header)
+                    PasswordTests.Click(f, "btnTest")
+                    f.Close()
+                End Sub).Answer(Of talvilixConnectionTest)(
+                Sub(f)
+                    headers.Add(f.Text & " / " & f.Header)
+                    f.Close()
+                End Sub).Run(Sub() s.Main.OpenLinkTarget(New fenmeVex.talvilixLink("0#talvilix_ConnSetting")))
+            Assert.Equal({"Connection settings", "Connection test / Connection test"}, headers)
         End Using
     End Sub
 
