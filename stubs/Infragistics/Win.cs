@@ -163,7 +163,8 @@ namespace Infragistics.Win
         public ValueListItem(object dataValue, string displayText) { DataValue = dataValue; DisplayText = displayText; }
         public object DataValue { get; set; }
         string displayText;
-        public string DisplayText { get => displayText ?? Convert.ToString(DataValue); set => displayText = value; }
+        internal event EventHandler DisplayTextChanged;
+        public string DisplayText { get => displayText ?? Convert.ToString(DataValue); set { displayText = value; DisplayTextChanged?.Invoke(this, EventArgs.Empty); } }
         public CheckState CheckState { get; set; }
         public Appearance Appearance { get; set; } = new Appearance();
         public object Tag { get; set; }
@@ -185,13 +186,16 @@ namespace Infragistics.Win
         readonly List<ValueListItem> items = new List<ValueListItem>();
         internal event EventHandler Changed;
         void OnChanged() => Changed?.Invoke(this, EventArgs.Empty);
+        // A changed text is shown as an added item is.
+        ValueListItem Watch(ValueListItem item) { item.DisplayTextChanged -= ItemChanged; item.DisplayTextChanged += ItemChanged; return item; }
+        void ItemChanged(object sender, EventArgs e) { if (items.Contains((ValueListItem)sender)) OnChanged(); }
         public int Count => items.Count;
         public ValueListItem this[int index] => items[index];
-        public ValueListItem Add(ValueListItem item) { items.Add(item); OnChanged(); return item; }
+        public ValueListItem Add(ValueListItem item) { items.Add(Watch(item)); OnChanged(); return item; }
         public ValueListItem Add(object dataValue) => Add(new ValueListItem(dataValue));
         public ValueListItem Add(object dataValue, string displayText) => Add(new ValueListItem(dataValue, displayText));
-        public void AddRange(ValueListItem[] range) { items.AddRange(range); OnChanged(); }
-        public void Insert(int index, ValueListItem item) { items.Insert(index, item); OnChanged(); }
+        public void AddRange(ValueListItem[] range) { foreach (var i in range) items.Add(Watch(i)); OnChanged(); }
+        public void Insert(int index, ValueListItem item) { items.Insert(index, Watch(item)); OnChanged(); }
         public void Remove(ValueListItem item) { items.Remove(item); OnChanged(); }
         public void RemoveAt(int index) { items.RemoveAt(index); OnChanged(); }
         public void Clear() { items.Clear(); OnChanged(); }

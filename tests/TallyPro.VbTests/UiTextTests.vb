@@ -46,6 +46,28 @@ Public Class UiTextTests
         End Using
     End Sub
 
+    ''' <summary>Weekly timesheet, toolbar "PopulateTs": the populate assistant reads its header and options.</summary>
+    <Fact>
+    Public Sub PopulateAssistantReadsItsOptions()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            Dim d As New Dialogs()
+            d.Run(Sub() grid.ProcessToolbarClick("PopulateTs", ""))
+            Dim shown As New List(Of String)
+            Dim assistant As Control = s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single()
+            Do Until TypeOf assistant Is TallyProWin.UserControls.PopulateTimesheet
+                assistant = assistant.Parent
+            Loop
+            AddTexts(assistant, shown)
+            Assert.Empty(d.Messages)
+            Assert.Contains("Populate timesheet", shown)
+            Assert.Contains("Load from the previous week", shown)
+            Assert.Empty(shown.Where(Function(t) t.Contains("{")))
+        End Using
+    End Sub
+
     Private Shared Sub AddTexts(c As Control, shown As List(Of String))
         If c.Visible AndAlso c.Text <> "" Then shown.Add(c.Text)
         For Each child As Control In c.Controls
