@@ -25,7 +25,7 @@ Public Class UiTextTests
         End Using
     End Sub
 
-    ''' <summary>The small dialogs translate their header and title: File, Connection settings, and its Test.</summary>
+    ''' <summary>The small dialogs translate their header and title: the menu's Connection settings and its Test.</summary>
     <Fact>
     Public Sub DialogHeadersReadTheirTexts()
         Using s As New TpWinSession()
