@@ -104,28 +104,7 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 message.Attachments.Add(new Attachment(financeHeaderAttachmentData, String.Format("QUARIZOExpenses{0}_FHE_V{1}.csv", reportDate.ToString("yyyyMMdd"), version)));
                 message.Attachments.Add(new Attachment(financeDetailAttachmentData, String.Format("QUARIZOExpenses{0}_FDE_V{1}.csv", reportDate.ToString("yyyyMMdd"), version)));
 
-                SmtpClient smtpClient = new SmtpClient();
-                // When a pickup folder is configured, mail is written to that folder and never
-                // sent over SMTP.
-                if (!String.IsNullOrWhiteSpace(ConfigurationManager.AppSettings["saveEmailsToFolder"]))
-                {
-                    Directory.CreateDirectory(ConfigurationManager.AppSettings["saveEmailsToFolder"]);
-
-                    smtpClient.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
-                    smtpClient.PickupDirectoryLocation = ConfigurationManager.AppSettings["saveEmailsToFolder"];
-                }
-                else
-                {
-                    cslEnum.SmtpServerUsage mailer = cslEnum.SmtpServerUsage.Unknown;
-                    Enum.TryParse(ConfigurationManager.AppSettings.Get("SmtpServerUsage"), out mailer);
-                    if (mailer == cslEnum.SmtpServerUsage.SendGrid)
-                    {
-                        cslGeneral.SetUpSendGrid(ref smtpClient);
-                    }
-                }
-
-                smtpClient.Send(message);
-                smtpClient.Dispose();
+                Send(message);
             }
             catch (Exception e)
             {
@@ -138,6 +117,33 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 financeDetailAttachmentData.Dispose();
             }
             return true;
+        }
+
+        /// <summary>Sends a report's mail: into the pickup folder where one is configured, else over SMTP.</summary>
+        internal static void Send(MailMessage message)
+        {
+            SmtpClient smtpClient = new SmtpClient();
+            // When a pickup folder is configured, mail is written to that folder and never
+            // sent over SMTP.
+            if (!String.IsNullOrWhiteSpace(ConfigurationManager.AppSettings["saveEmailsToFolder"]))
+            {
+                Directory.CreateDirectory(ConfigurationManager.AppSettings["saveEmailsToFolder"]);
+
+                smtpClient.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
+                smtpClient.PickupDirectoryLocation = ConfigurationManager.AppSettings["saveEmailsToFolder"];
+            }
+            else
+            {
+                cslEnum.SmtpServerUsage mailer = cslEnum.SmtpServerUsage.Unknown;
+                Enum.TryParse(ConfigurationManager.AppSettings.Get("SmtpServerUsage"), out mailer);
+                if (mailer == cslEnum.SmtpServerUsage.SendGrid)
+                {
+                    cslGeneral.SetUpSendGrid(ref smtpClient);
+                }
+            }
+
+            smtpClient.Send(message);
+            smtpClient.Dispose();
         }
 
         private bool SendSummaryEmailsToEmployees()

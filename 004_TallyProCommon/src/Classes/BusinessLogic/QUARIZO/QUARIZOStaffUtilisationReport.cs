@@ -88,28 +88,7 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 new Tools.FileIO.CsvWriter().WriteCsv(report, attachmentData, null, true);
                 message.Attachments.Add(new Attachment(attachmentData, String.Format("QUARIZOStaffUtilisation{0}.csv", RunDate.ToString("yyyyMMdd"))));
 
-                SmtpClient smtpClient = new SmtpClient();
-                // When a pickup folder is configured, mail is written to that folder and never
-                // sent over SMTP.
-                if (!String.IsNullOrWhiteSpace(ConfigurationManager.AppSettings["saveEmailsToFolder"]))
-                {
-                    Directory.CreateDirectory(ConfigurationManager.AppSettings["saveEmailsToFolder"]);
-
-                    smtpClient.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
-                    smtpClient.PickupDirectoryLocation = ConfigurationManager.AppSettings["saveEmailsToFolder"];
-                }
-                else
-                {
-                    cslEnum.SmtpServerUsage mailer = cslEnum.SmtpServerUsage.Unknown;
-                    Enum.TryParse(ConfigurationManager.AppSettings.Get("SmtpServerUsage"), out mailer);
-                    if (mailer == cslEnum.SmtpServerUsage.SendGrid)
-                    {
-                        cslGeneral.SetUpSendGrid(ref smtpClient);
-                    }
-                }
-
-                smtpClient.Send(message);
-                smtpClient.Dispose();
+                QUARIZOExpenseClaimReport.Send(message);
             }
 
             return new QUARIZOExpenseClaimReportResult { Success = true };
