@@ -87,7 +87,7 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
-    ''' Accounting link "PeriodYearEnd": the period end with "lock current period" moves the company to the
+    ''' Accounting link "Period end": the period end with "lock current period" moves the company to the
     ''' next period and locks the closed one, which a new posting batch then no longer offers.
     ''' </summary>
     <Fact>
@@ -95,7 +95,7 @@ Public Class AccountingJobTests
         Using s As New TpWinSession()
             s.Main.Show()
             Application.DoEvents()
-            Dim form As Form = OpenLink(s.Main, "PeriodYearEnd")
+            Dim form As Form = MainWindowTests.OpenLink(s.Main, "Accounting", "Period end")
             Assert.Equal("1", CType(form.Controls.Find("txtCurrentPeriod", True)(0), Control).Text)
             CType(form.Controls.Find("chkLockCurrent", True)(0), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = True
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(
@@ -162,7 +162,7 @@ Public Class AccountingJobTests
         Return result
     End Function
 
-    ''' <summary>Clients and jobs link "ConsolidateCosts" (all main codes): the totals it calculates, then the consolidation.</summary>
+    ''' <summary>Clients and jobs link "Consolidate costs" (all main codes): the totals it calculates, then the consolidation.</summary>
     <Fact>
     Public Sub ConsolidateAllCosts()
         Using s As New TpWinSession()
@@ -170,7 +170,7 @@ Public Class AccountingJobTests
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9002, 1, 1, 0, 1, 'BL', 'C', 'J1', DATEADD(day, -1, GETDATE()), 0, 0, 100, 0)")
             s.Main.Show()
             Application.DoEvents()
-            Dim form As Form = OpenLink(s.Main, "ConsolidateCosts", "Clients and jobs")
+            Dim form As Form = MainWindowTests.OpenLink(s.Main, "Clients and jobs", "Consolidate costs")
             Click(form, "btnCalculate")
             Assert.Equal({"3.00", "150.00", "100.00", "50.00"}, {"lblHours", "lblCost", "lblBilling", "lblNet"}.Select(Function(n) form.Controls.Find(n, True)(0).Text))
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() Click(form, "btnProceed"))
@@ -190,7 +190,7 @@ Public Class AccountingJobTests
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9002, 1, 1, 0, 1, 'PI', 'P', 'S1', DATEADD(day, -1, GETDATE()), 0, 120, -120, 0)")
             s.Main.Show()
             Application.DoEvents()
-            Dim form As Form = OpenLink(s.Main, "ConsolidateCosts", "Clients and jobs")
+            Dim form As Form = MainWindowTests.OpenLink(s.Main, "Clients and jobs", "Consolidate costs")
             Click(form, "btnCalculate")
             Assert.Equal({"150.00", "150.00"}, {"lblCost", "lblNet"}.Select(Function(n) form.Controls.Find(n, True)(0).Text))
         End Using
@@ -229,16 +229,6 @@ Public Class AccountingJobTests
 
     Private Shared Function FindAll(Of T As Control)(parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, Enumerable.Empty(Of T)()).Concat(FindAll(Of T)(c)))
-    End Function
-
-    ''' <summary>Clicks a link of a navigation group (Accounting unless named) and returns the form it opens.</summary>
-    Private Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, link As String, Optional group As String = "Accounting") As Form
-        Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
-        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
-        Dim links As Infragistics.Win.UltraWinTree.UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
-        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
-        Application.DoEvents()
-        Return main.ActiveMdiChild
     End Function
 
     ''' <summary>Runs the action once a dialog of type T is open and ready, from a timer tick inside its modal loop.</summary>

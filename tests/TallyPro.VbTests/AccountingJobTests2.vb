@@ -306,7 +306,7 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
-    ''' Accounting link "AccountsProduction": the profit and loss account and balance sheet for the current period,
+    ''' Accounting link "Accounts production": the profit and loss account and balance sheet for the current period,
     ''' from the nominal chart, the accounts' chart lines and their period values.
     ''' </summary>
     <Fact>
@@ -322,7 +322,7 @@ Partial Public Class AccountingJobTests
             s.Execute("INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value2) VALUES (1, 'N', '1200', 1, 1, 250)")
             s.Main.Show()
             Application.DoEvents()
-            Dim form As Form = OpenLink(s.Main, "AccountsProduction")
+            Dim form As Form = MainWindowTests.OpenLink(s.Main, "Accounting", "Accounts production")
             CObj(form).ProcessToolbarClick("AccountsProductionOptions", "")
             Dim shown As List(Of String) = New Dialogs().Run(Sub() Click(form, "btnOk"))
             Dim flg As C1.Win.C1FlexGrid.C1FlexGrid = CType(form.Controls.Find("flg", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
@@ -406,7 +406,7 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
-    ''' Accounting link "PeriodYearEnd" in the last period: the year rolls over, the profit and loss balances close
+    ''' Accounting link "Period end" in the last period: the year rolls over, the profit and loss balances close
     ''' into the chosen nominal, balances are brought forward and the nominal budgets move (the default) to the new year.
     ''' </summary>
     <Fact>
@@ -420,7 +420,7 @@ Partial Public Class AccountingJobTests
             s.Execute("INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value1, Value2, Value3, Value4, Value5, Value6, Value7, Value8, Value9, Value10) VALUES (1, 'N', '4000', 1, 3, 0, -300, 0, 0, 0, -500, 0, 0, 0, 0)")
             s.Main.Show()
             Application.DoEvents()
-            Dim form As Form = OpenLink(s.Main, "PeriodYearEnd")
+            Dim form As Form = MainWindowTests.OpenLink(s.Main, "Accounting", "Period end")
             CObj(form.Controls.Find("ddlNominal", True)(0)).Value = "1200"
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(
                 Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)}))

@@ -76,23 +76,14 @@ Public Class CrmJobTests2
             s.Main.Show()
             Application.DoEvents()
 
-            ' "MergeData" in the main window's navigation: ACME2 merged into ACME, confirmed.
-            ClickLink(s.Main, "Clients and jobs", "MergeData")
+            ' "Merge data" in the main window's navigation: ACME2 merged into ACME, confirmed.
+            MainWindowTests.OpenLink(s.Main, "Clients and jobs", "Merge data")
             Dim f As TallyProWin.WinForms.MergeData = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
             Assert.Equal({"Merge client [ACME2 - Acme Limited] into [ACME - Acme Ltd]? [ACME2 - Acme Limited] will be removed.", "The change has been made."}, Merge(f, "ACME2", "ACME"))
             Assert.Equal("ACME", s.Scalar("SELECT SalesCode FROM ClientContacts WHERE Number = 1"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME2'")))
             Assert.Equal(150D, CDec(s.Scalar("SELECT Balance FROM SalesLedger WHERE Code = 'ACME'")))
         End Using
-    End Sub
-
-    ''' <summary>Clicks a navigation link as MainWindowTests.OpenFromNavigation does, for links that open no grid.</summary>
-    Friend Shared Sub ClickLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String)
-        Dim nav = CType(main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
-        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
-        Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
-        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
-        Application.DoEvents()
     End Sub
 
     ''' <summary>On the MergeData screen: the code merged, the kept one picked from the "to" box's list, "Proceed" confirmed; returns the messages shown.</summary>

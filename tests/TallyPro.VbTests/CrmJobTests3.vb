@@ -178,8 +178,8 @@ Public Class CrmJobTests3
             s.Main.Show()
             Application.DoEvents()
 
-            ' "MergeData", jobs: ACME02 merged into ACME01, confirmed.
-            CrmJobTests2.ClickLink(s.Main, "Clients and jobs", "MergeData")
+            ' "Merge data", jobs: ACME02 merged into ACME01, confirmed.
+            MainWindowTests.OpenLink(s.Main, "Clients and jobs", "Merge data")
             Dim f = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
             Ctl(Of RadioButton)(f, "rbnJobs").Checked = True
             Assert.Equal({"Merge job [ACME02 - Year end again] into [ACME01 - Year end]? [ACME02 - Year end again] will be removed.", "The change has been made."}, CrmJobTests2.Merge(f, "ACME02", "ACME01"))

@@ -94,7 +94,7 @@ Public Class JobPathFaultTests
             s.Main.Show()
             Application.DoEvents()
             Dim f As Form = Nothing
-            Assert.Empty(New Dialogs().Run(Sub() f = OpenLink(s.Main, "Reports", "ReportViewer")))
+            Assert.Empty(New Dialogs().Run(Sub() f = MainWindowTests.OpenLink(s.Main, "Reports", "Report viewer")))
             CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", "")
             Dim reportsList = Member(f, "ulvReports")
             CType(reportsList.Controls(0), ListView).Items(0).Selected = True

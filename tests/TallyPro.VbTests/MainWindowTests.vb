@@ -35,11 +35,16 @@ Public Class MainWindowTests
 
     ''' <summary>Clicks a link of a navigation group as the user does and returns the grid of the view it opens.</summary>
     Friend Shared Function OpenFromNavigation(main As talvilixMain, group As String, link As String) As talvilixDataGrid
+        Return CType(OpenLink(main, group, link).Controls.Find("ctlDataGrid", True)(0), talvilixDataGrid)
+    End Function
+
+    ''' <summary>Clicks a link of a navigation group as the user does and returns the form it opens.</summary>
+    Friend Shared Function OpenLink(main As talvilixMain, group As String, link As String) As Form
         Dim nav As UltraExplorerBar = CType(main.Controls.Find("expNav", True)(0), UltraExplorerBar)
         Dim grp As UltraExplorerBarGroup = nav.Groups.Cast(Of UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
         Dim links As UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
         main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
         Application.DoEvents()
-        Return CType(main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0), talvilixDataGrid)
+        Return main.ActiveMdiChild
     End Function
 End Class

@@ -90,7 +90,7 @@ Public Class ReportsJobTests
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Acme', 0)")
             s.Main.Show()
             Application.DoEvents()
-            Dim f As Form = OpenLink(s.Main, "Accounting", "Forecast")
+            Dim f As Form = MainWindowTests.OpenLink(s.Main, "Accounting", "Forecast")
             Assert.IsType(Of TallyProWin.WinForms.Forecast)(f)
             CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("LoadForecast", "")
             Application.DoEvents()
@@ -118,7 +118,7 @@ Public Class ReportsJobTests
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'J1', '2026-03-02 00:00:00', 7.5), (1, 2, 'TS', 6, 'J2', '2026-03-03 00:00:00', 4), (1, 3, 'TS', 5, 'J2', '2026-03-04 00:00:00', 2), (1, 4, 'EX', 5, 'J1', '2026-03-04 00:00:00', 9)")
             s.Main.Show()
             Application.DoEvents()
-            Dim f As Form = OpenLink(s.Main, "Reports", "Charts")
+            Dim f As Form = MainWindowTests.OpenLink(s.Main, "Reports", "Charts")
             Assert.IsType(Of TallyProWin.WinForms.Charts)(f)
             CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
             Application.DoEvents()
@@ -147,7 +147,7 @@ Public Class ReportsJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim f As Form = Nothing
-            Assert.Empty(New Dialogs().Run(Sub() f = OpenLink(s.Main, "Reports", "ReportViewer")))
+            Assert.Empty(New Dialogs().Run(Sub() f = MainWindowTests.OpenLink(s.Main, "Reports", "Report viewer")))
             Assert.IsType(Of TallyProWin.WinForms.ReportViewer)(f)
             Dim messages = New Dialogs().Run(Sub() CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", ""))
             Assert.Empty(messages)
@@ -176,15 +176,6 @@ Public Class ReportsJobTests
             Assert.Same(report, Member(f, "ppvReport").Document)
         End Using
     End Sub
-
-    Friend Shared Function OpenLink(main As briteZo.briteZoForms.talvilixMain, group As String, link As String) As Form
-        Dim nav As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar = main.Controls.Find("expNav", True)(0)
-        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = group)
-        Dim links As Infragistics.Win.UltraWinTree.UltraTree = grp.Container.Controls.OfType(Of briteZo.talvilixUserControls.talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0)
-        main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = link).Tag)))
-        Application.DoEvents()
-        Return main.ActiveMdiChild
-    End Function
 
     Private _Failure As Exception
 

@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Reports > SUROptions, the staff utilisation report (issue 26), behind the licence check.
+''' Reports > Staff utilisation report (SUROptions, issue 26), behind the licence check.
 ''' </summary>
 Public Class StaffUtilisationReportTests
     ''' <summary>
@@ -53,12 +53,8 @@ Public Class StaffUtilisationReportTests
             d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
             Assert.Equal(20D, CDec(s.Scalar("SELECT SUM(tValue5) FROM TransactionsLive WHERE tEmployee = 1 AND tSource = 'TS' AND tID NOT IN (901, 902)")))
 
-            ' Reports > SUROptions, the Monday of that week, Accept: first with no address to mail to.
-            Dim nav = CType(s.Main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
-            Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = "Reports")
-            Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
-            s.Main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = "SUROptions").Tag)))
-            Application.DoEvents()
+            ' Reports > Staff utilisation report, the Monday of that week, Accept: first with no address to mail to.
+            MainWindowTests.OpenLink(s.Main, "Reports", "Staff utilisation report")
             Dim form As Form = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.SUROptions)().Single()
             CType(form.Controls.Find("dtpRunDate", True)(0), Object).Value = week
             Dim accept As Button = CType(form.Controls.Find("btnAccept", True)(0), Button)

@@ -109,12 +109,7 @@ Public Class TimeJobTests2
     End Function
 
     Private Shared Function OpenScheduler(s As TpWinSession) As TallyProWin.WinForms.Scheduler
-        ' As MainWindowTests.OpenFromNavigation, for a form that is no grid.
-        Dim nav As UltraExplorerBar = CType(s.Main.Controls.Find("expNav", True)(0), UltraExplorerBar)
-        Dim grp As UltraExplorerBarGroup = nav.Groups.Cast(Of UltraExplorerBarGroup)().Single(Function(g) g.Text = "Time and expenses")
-        Dim links As UltraTree = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), UltraTree)
-        s.Main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = "Scheduler").Tag)))
-        Application.DoEvents()
+        MainWindowTests.OpenLink(s.Main, "Time and expenses", "Scheduler")
         Return s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.Scheduler)().Single()
     End Function
 

@@ -270,7 +270,7 @@ Public Class TimeJobTests3
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'C', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'C', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
             Dim d As New Dialogs()
-            OpenLink(s, "APExpenseClaimExport")
+            MainWindowTests.OpenLink(s.Main, "Time and expenses", "Expense claim export")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaimExport)
             CType(form.Controls.Find("chkAllEmployees", True)(0), Object).Checked = True
             Dim rate As Object = form.Controls.Find("ddlTaxRate", True)(0)
@@ -318,7 +318,7 @@ Public Class TimeJobTests3
                 New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
             Dim file As String = TimeJobTests2.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
             Dim d As New Dialogs()
-            OpenLink(s, "elvifen_ServiceDeskTimesheetImport")
+            MainWindowTests.OpenLink(s.Main, "Time and expenses", "elvifen service desk import")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
             Assert.Equal("Data imported successfully.", TimeJobTests2.Proceed(d, form, file))
             ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
@@ -339,7 +339,7 @@ Public Class TimeJobTests3
             s.Execute("UPDATE Employees SET PayrollNumber = 'P100' WHERE csl_Company = 1 AND Number = 1")
             Dim header As Object() = {"Calendar_Year", "Calendar_Month_Number", "Date", "Submitter", "First_Name", "Last_Name", "Email_Address", "Payroll_ID", "Company", "Count_Total_Incidents", "Count_Sev_1_3", "Count_Sev_4_5", "Total_Time", "Time_Sev_1_3", "Time_Sev_4_5"}
             Dim row As Object() = {2024, 1, "2024-01-05", "desk", "System", "Administrator", "admin@example.com", "P100", "DEMO", 4, 1, 3, 3, 1, 2}
-            OpenLink(s, "pelsafen_ServiceDeskTimesheetImport")
+            MainWindowTests.OpenLink(s.Main, "Time and expenses", "pelsafen service desk import")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.pelsafen_ServiceDeskTimesheetImport)
             Dim messages As TextBox = CType(form.Controls.Find("tbMessages", True).Single(), TextBox)
 
@@ -369,7 +369,7 @@ Public Class TimeJobTests3
         Using s As New TpWinSession()
             Arrange(s)
             Dim d As New Dialogs()
-            OpenLink(s, "UpdateTimesheetDate")
+            MainWindowTests.OpenLink(s.Main, "Time and expenses", "Update timesheet date")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.UpdateTimesheetDate)
             Dim day As Object = form.Controls.Find("dteTs", True)(0)
             Assert.Equal(New Date(2024, 1, 8), CDate(day.Value))
@@ -451,24 +451,16 @@ Public Class TimeJobTests3
     End Sub
 
     Private Shared Function OpenWeeklyTime(s As TpWinSession) As Infragistics.Win.UltraWinSchedule.UltraCalendarInfo
-        OpenLink(s, "WeeklyTime")
+        MainWindowTests.OpenLink(s.Main, "Time and expenses", "Weekly time")
         Dim form As TallyProWin.WinForms.WeeklyTime = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
         Return CType(GetType(TallyProWin.WinForms.WeeklyTime).GetProperty("ultraCalendarInfo1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Infragistics.Win.UltraWinSchedule.UltraCalendarInfo)
     End Function
 
     Private Shared Function OpenClaims(s As TpWinSession) As DataTable
-        OpenLink(s, "APExpenseClaims")
+        MainWindowTests.OpenLink(s.Main, "Time and expenses", "Expense claims")
         Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims)
         Return CType(CType(form.Controls.Find("grdData", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).DataSource, DataTable)
     End Function
-
-    Private Shared Sub OpenLink(s As TpWinSession, text As String)
-        Dim nav = CType(s.Main.Controls.Find("expNav", True)(0), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
-        Dim grp = nav.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)().Single(Function(g) g.Text = "Time and expenses")
-        Dim links = CType(grp.Container.Controls.OfType(Of talvilixLinkGroup)().Single().Controls.Find("treeLinks", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
-        s.Main.OpenLinkTarget(New fenmeVex.talvilixLink(CStr(links.Nodes.Single(Function(n) n.Text = text).Tag)))
-        Application.DoEvents()
-    End Sub
 
     ''' <summary>The navigation link's grid with "Show all" ticked and applied.</summary>
     Private Shared Function ShowingAll(s As TpWinSession, link As String) As talvilixDataGrid
