@@ -94,19 +94,9 @@ Public Class InvoicingJobTests
                     {"Exp_SageLine50", "SI,ACME,4000,,31/01/2026,7,January work,350,S,70,1,,Tally"},
                     {"Exp_KashFlow", "Invoice Number,Invoice Type,"}}
                 For Each exportType In expected.Keys
-                    CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
-                    Dim d As New Dialogs()
-                    d.Reply(DialogResult.Yes)
-                    d.Answer(Of TallyProWin.WinForms.ExportInvoice)(
-                        Sub(f)
-                            Ctl(f, "rblSelect").CheckedIndex = 0
-                            Ctl(f, "txtFileName").Text = file
-                            Ctl(f, "btnAccept").PerformClick()
-                        End Sub)
-                    d.Run(Sub() grid.ProcessToolbarClick(exportType, ""))
-                    Assert.Equal("Export File [" & file & "] Created", d.Messages.Last())
+                    Dim messages As List(Of String) = Export(grid, exportType, file, 0)
                     Assert.StartsWith(expected(exportType), IO.File.ReadAllText(file))
-                    If exportType <> "Exp_Generic" Then Assert.Equal("Selected invoice(s) was/were exported before. Do you want to export the invoice(s) again?", d.Messages.First())
+                    If exportType <> "Exp_Generic" Then Assert.Equal("Selected invoice(s) was/were exported before. Do you want to export the invoice(s) again?", messages.First())
                 Next
             Finally
                 IO.File.Delete(file)
@@ -135,17 +125,7 @@ Public Class InvoicingJobTests
                     {"Exp_SageLine50", {"SI,ACME,4000,,31/01/2026,7,Audit,200,S,40,", "SI,ACME,4010,,31/01/2026,7,Tax return,150,S,30,"}},
                     {"Exp_KashFlow", {"7,Invoice,31/01/2026,ACME,Acme Ltd,Audit,200,200,1,40,240,4000,S,", "7,Invoice,31/01/2026,ACME,Acme Ltd,Tax return,150,150,1,30,180,4010,S,"}}}
                 For Each exportType In expected.Keys
-                    CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
-                    Dim d As New Dialogs()
-                    d.Reply(DialogResult.Yes)
-                    d.Answer(Of TallyProWin.WinForms.ExportInvoice)(
-                        Sub(f)
-                            Ctl(f, "rblSelect").CheckedIndex = 1
-                            Ctl(f, "txtFileName").Text = file
-                            Ctl(f, "btnAccept").PerformClick()
-                        End Sub)
-                    d.Run(Sub() grid.ProcessToolbarClick(exportType, ""))
-                    Assert.Equal("Export File [" & file & "] Created", d.Messages.Last())
+                    Export(grid, exportType, file, 1)
                     Dim lines As String() = IO.File.ReadAllLines(file).Where(Function(l) l.Contains(",ACME,")).ToArray()
                     Assert.Equal(2, lines.Length)
                     For Each line In expected(exportType)
@@ -157,6 +137,26 @@ Public Class InvoicingJobTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The first invoice selected and the toolbar's export clicked, ExportInvoice answered with its choice (0 a line
+    ''' per invoice, 1 a line per invoice line) and the file, every question with Yes: the file is reported created.
+    ''' Returns the messages shown.
+    ''' </summary>
+    Private Shared Function Export(grid As talvilixDataGrid, exportType As String, file As String, choice As Integer) As List(Of String)
+        CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
+        Dim d As New Dialogs()
+        d.Reply(DialogResult.Yes)
+        d.Answer(Of TallyProWin.WinForms.ExportInvoice)(
+            Sub(f)
+                Ctl(f, "rblSelect").CheckedIndex = choice
+                Ctl(f, "txtFileName").Text = file
+                Ctl(f, "btnAccept").PerformClick()
+            End Sub)
+        d.Run(Sub() grid.ProcessToolbarClick(exportType, ""))
+        Assert.Equal("Export File [" & file & "] Created", d.Messages.Last())
+        Return d.Messages
+    End Function
 
     ''' <summary>A control of a form by its field name, as the user sees it.</summary>
     Private Shared Function Ctl(f As Form, name As String) As Object
