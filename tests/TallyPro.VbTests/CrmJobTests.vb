@@ -58,6 +58,38 @@ Public Class CrmJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' To do, from its link: no Add new; Details, Clone and a double-click on the action throw nothing and the
+    ''' screen keeps its toolbars; toolbar "UpdateAction" edits the action.
+    ''' </summary>
+    <Fact>
+    Public Sub ToDoEditsTheActionThroughUpdateActionAndItsOtherButtonsThrowNothing()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO ActionTypes (csl_Company, Id, Description, Source) VALUES (1, 1, 'Phone call', 'S')")
+            s.Execute("INSERT INTO Actions (csl_Company, ToDo, UserNumber, Number, Description, AppObject, ObjectCode, ActionDateTime, Type) VALUES (1, 1, 1, 1, 'Call', 'S', 'ACME', '2026-01-05', 1)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim todo As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "To do")
+            SelectRow(todo, "Number", 1)
+            Assert.False(CType(s.Main.Controls.Find("talvilix_DetailGrid", True).Single(), ToolStrip).Items("tlb_talvilix_AddNew").Available)
+            Dim cells As DataGridView = todo.grdData.Controls.OfType(Of DataGridView)().Single()
+            Dim log As New Dialogs()
+            log.Run(Sub()
+                        GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails")
+                        GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Clone")
+                        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cells, {New DataGridViewCellEventArgs(0, 0)})
+                    End Sub)
+            Assert.Empty(log.Messages)
+            log.Answer(Of TallyProWin.WinForms.Action)(
+                Sub(f)
+                    Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called Acme"
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                End Sub)
+            log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_ToDo", "UpdateAction"))
+            Assert.Equal("Called Acme", s.Scalar("SELECT Description FROM Actions WHERE Number = 1"))
+        End Using
+    End Sub
+
     ''' <summary>Makes the grid row whose column holds the value the active row, as a click on it does.</summary>
     Friend Shared Sub SelectRow(grid As talvilixDataGrid, column As String, value As Object)
         Dim g As Infragistics.Win.UltraWinGrid.UltraGrid = grid.grdData
