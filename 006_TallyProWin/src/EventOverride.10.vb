@@ -174,6 +174,17 @@ Partial Public Class EventOverride
                         End If
                 End Select
 
+            Case "Invoicing"
+                Select Case Target
+                    Case "talvilix_ViewDetails"
+                        ' A draft is not in Invoices, which the detail view reads: its details, as a
+                        ' double-click, open it in the invoice wizard.
+                        If OwnerDataGrid.HasRowSelected Then DataView_BeforeRowDoubleClick(Nothing, DataViewInst, ControlRef, AbortToolbarClick)
+                    Case "talvilix_Clone"
+                        ' Invoices are made by New invoice; the invoice form has no fields to clone.
+                        AbortToolbarClick = True
+                End Select
+
             Case "DTV_ExpensesTypes"
                 Select Case Target
                     Case "talvilix_Delete"

@@ -275,7 +275,7 @@ Partial Public Class EventOverride
                 ' which can set cancel.
                 AppVars.ThisTpApp.CheckEditExpenseClaims(theGrid, cancel)
             Case "Invoicing"
-                Dim draft As Boolean = CNullB(theGrid.GetSelected("Draft"))
+                Dim draft As Boolean = CBool(theGrid.GetSelected("Draft"))
                 If draft Then
                     If TpWinApp.OpenDraftInvoice(theGrid.GetSelectedKey) Then
                         theGrid.GetData()

@@ -1787,6 +1787,7 @@ Thank you.")
                     Case "ViewDetails"
 
                         _InvExported = CBool(DataGrid.GetSelected("Exported")) 'Tpass 157
+                        DataGrid.ProcessToolbarClick("talvilix_ViewDetails", "")
 
                     Case "NewInvoice"
 

@@ -83,6 +83,43 @@ Public Class InvoicingJobTests2
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Invoices, toolbar "Details" (the grid's and the view's own): the posted invoice opens in its form; a draft's
+    ''' details open it in the invoice wizard, as a double-click does.
+    ''' </summary>
+    <Fact>
+    Public Sub DetailsOpenThePostedInvoiceAndADraftInTheWizard()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Invoices (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, NetValue, Exported) VALUES (1, 7, 1, '7', '2026-01-31', 'ACME', 350, 0)")
+            s.Execute("INSERT INTO Invoices_Draft (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, Exported) VALUES (1, -1, 1, 'D-1', '2026-01-31', 'ACME', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            InvoicingJobTests3.ShowAll(grid)
+            For Each tool In {"talvilix_DetailGrid|talvilix_ViewDetails", "TLB_Invoicing|ViewDetails"}
+                grid.ParentForm.Activate()
+                CrmJobTests.SelectRow(grid, "ID", 7)
+                GridToolbarJobTests.ClickTool(s.Main, tool.Split("|"c)(0), tool.Split("|"c)(1))
+                Dim detail = CType(s.Main.ActiveMdiChild, briteZo.briteZoForms.talvilixDetailViewForm)
+                Assert.Equal("7", CType(detail.DataEntryInst.DataFormInst.GetControl("InvoiceNumber").Control, talvilixTextBox).Text)
+                detail.Close()
+            Next
+
+            grid.ParentForm.Activate()
+            CrmJobTests.SelectRow(grid, "ID", -1)
+            Dim client As Object = Nothing
+            Dim d As New Dialogs()
+            d.Answer(Of TallyProWin.WinForms.Invoice)(
+                Sub(f)
+                    client = Prop(f, "cboClients").Value
+                    f.Close()
+                End Sub)
+            d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails"))
+            Assert.Equal("ACME", client)
+        End Using
+    End Sub
+
     ''' <summary>A control of a form by its field name, as the user sees it.</summary>
     Friend Shared Function Prop(f As Form, name As String) As Object
         Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f)
