@@ -79,8 +79,12 @@ Public Class GridToolbarJobTests
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
             CrmJobTests.SelectRow(grid, "Code", "BETA")
-            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete"))
-            Assert.Single(shown)
+            ' The question answered No, then closed: the client stays; answered Yes: it goes.
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.No).Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete"))
+            shown.AddRange(New Dialogs().Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete")))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'BETA'")))
+            shown.AddRange(New Dialogs().Reply(DialogResult.Yes).Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete")))
+            Assert.Equal({"Delete the selected items?", "Delete the selected items?", "Delete the selected items?"}, shown)
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'BETA'")))
             Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
         End Using

@@ -44,9 +44,8 @@ Namespace talvilixUserControls
                     msgToShow = "Are you sure you wish to mark the selected item(s) as deleted?"
                 End If
 
-                ' Only an explicit No cancels. Any other dialog result goes ahead with the delete
-                ' or restore.
-                If briteZoGeneral.talvilixMsg(msgToShow) <> DialogResult.No Then
+                ' Only Yes goes ahead with the delete or restore; No or closing the box keeps the row.
+                If briteZoGeneral.talvilixMsg(msgToShow, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     ' The row is captured once, so both validation paths get the row the user
                     ' confirmed.
                     Dim deleteRow As UltraWinGrid.UltraGridRow = grdData.ActiveRow
