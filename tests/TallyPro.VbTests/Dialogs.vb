@@ -2,7 +2,7 @@ Imports briteZo.briteZoForms
 
 ''' <summary>
 ''' Answers the modal dialogs a job opens, as the user would: each dialog of a type the test
-''' names gets its answer once; message and error boxes are closed and their texts kept.
+''' names gets its answer once; message and error boxes are closed and the texts they show kept.
 ''' </summary>
 Friend NotInheritable Class Dialogs
     Private ReadOnly _Answers As New Dictionary(Of Type, Action(Of Form))
@@ -40,7 +40,7 @@ Friend NotInheritable Class Dialogs
     Private Sub Tick(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is talvilixErrorBox Then
-                Messages.Add(CType(f, talvilixErrorBox).Message)
+                Messages.Add(f.Controls.Find("lblError", True)(0).Text)
                 f.Close()
             ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)).Trim())

@@ -95,7 +95,7 @@ Public Class LoginTakeoverTests
                 Application.DoEvents()
                 PasswordTests.Type(login, "txtCompanyCode", "DEMO")
                 PasswordTests.Type(login, "txtUserName", "ADMIN")
-                Assert.Equal({"{Err_LoginInv}"}, New Dialogs().Run(Sub() PasswordTests.Click(login, "btnAccept")))
+                Assert.Equal({"Please enter your login details."}, New Dialogs().Run(Sub() PasswordTests.Click(login, "btnAccept")))
                 PasswordTests.Type(login, "txtPassword", "admin")
                 Dim cancelled = New Dialogs().Reply(DialogResult.No).Run(Sub() PasswordTests.Click(login, "btnAccept"))
                 Assert.Equal(2, cancelled.Count)
@@ -104,7 +104,7 @@ Public Class LoginTakeoverTests
                 Dim refused = New Dialogs().Reply(DialogResult.Yes).Run(Sub() PasswordTests.Click(login, "btnAccept"))
                 Assert.Equal(2, refused.Count)
                 Assert.StartsWith("An existing session has been detected", refused(0))
-                Assert.Equal("{Msg_CompNotReg}", refused(1))
+                Assert.Equal("Your company is not registered.", refused(1))
             End Using
         End Using
     End Sub

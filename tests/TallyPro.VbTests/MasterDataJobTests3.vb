@@ -78,7 +78,7 @@ Public Class MasterDataJobTests3
 
             ' Only a dormant job: the server's rule keeps a client with jobs from becoming prospective.
             s.Execute("UPDATE CostLedger SET Status = 8 WHERE Code = '41'")
-            Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() clients.ProcessToolbarClick("ChangeStatus", "3")), Function(m) m.Contains("{Val_ClientHasJobs}"))
+            Assert.Contains(New Dialogs().Reply(DialogResult.Yes).Run(Sub() clients.ProcessToolbarClick("ChangeStatus", "3")), Function(m) m.Contains("The client cannot be made prospective while it has jobs."))
             Assert.Equal(0L, CLng(s.Scalar("SELECT Status FROM SalesLedger WHERE Code = 'ACME'")))
         End Using
     End Sub

@@ -75,7 +75,7 @@ Public Class TimeJobTests3
             Dim firstDay As Integer = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek
             If Today.AddDays(-((Today.DayOfWeek - firstDay + 7) Mod 7)) <> monday.AddDays(-((monday.DayOfWeek - firstDay + 7) Mod 7)) Then
                 ' A Sunday where weeks begin on Sunday: the timesheet week is not this week.
-                Assert.Equal("{Errors_Stp_CurrWkPost}", d.Messages.Single())
+                Assert.Equal("Stopwatch entries can only be posted while your timesheet is on the current week.", d.Messages.Single())
                 Return
             End If
             Assert.Equal(1, grid.RowCount)
@@ -376,7 +376,7 @@ Public Class TimeJobTests3
             Dim update As Action = Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplUpdate", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
             day.Value = New Date(2024, 1, 16)
             d.Run(update)
-            Assert.Single(d.Messages)
+            Assert.Equal({"The date must be a Monday."}, d.Messages)
             Assert.Equal(New Date(2024, 1, 7), CDate(s.Scalar("SELECT LastTimeSheet FROM Employees WHERE csl_Company = 1 AND Number = 1")))
             day.Value = New Date(2024, 1, 15)
             d.Reply(DialogResult.Yes).Run(update)
