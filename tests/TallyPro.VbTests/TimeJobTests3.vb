@@ -118,7 +118,7 @@ Public Class TimeJobTests3
     Public Sub NegateTransactionOpensAJournal()
         Using s As New TpWinSession()
             Arrange(s)
-            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'ADV', '2026-01-10', 2, 200, 1, 1, 1, 0, 'Advice')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tText3, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'SA', 'ADV', '2026-01-10', 2, 200, 1, 1, 1, 0, 'Advice')")
             Dim d As New Dialogs()
             Dim grid As talvilixDataGrid = ShowingAll(s, "Past postings")
             grid.grdData.Rows(0).Selected = True
@@ -137,15 +137,17 @@ Public Class TimeJobTests3
 
     ''' <summary>
     ''' A negation journal reviewed ("Post_Review" on the journal) and submitted ("Post_Submit" on the review, which
-    ''' lists each negated posting with its journal's rows): the negating posting is made and the journal emptied.
+    ''' lists each negated posting with its journal's rows): the negating posting is made with the posting's work type
+    ''' (tText3; tText2 holds the employee's initials) and the journal emptied.
     ''' </summary>
     <Fact>
     Public Sub NegationJournalIsReviewedAndSubmitted()
         Using s As New TpWinSession()
             Arrange(s)
-            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'ADV', '2024-01-05', 2, 200, 1, 1, 1, 0, 'Advice')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tText2, tText3, tDate, tValue5, tValue1, tEmployee, tYear, tPeriod, tConsolidation, tMemo) VALUES (1, 7, 'TS', 'C001', 'SA', 'ADV', '2024-01-05', 2, 200, 1, 1, 1, 0, 'Advice')")
             Dim d As New Dialogs()
             Dim grid As talvilixDataGrid = ShowingAll(s, "Past postings")
+            Assert.Equal("ADV", grid.GetCellValue(0, "WorkType"))
             grid.grdData.Rows(0).Selected = True
             d.Answer(Of TallyProWin.WinForms.NegateTransaction)(Sub(f) CType(f.Controls.Find("btnAccept", True)(0), Object).PerformClick())
             d.Reply(DialogResult.Yes, DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("NegateTransaction", ""))
@@ -155,6 +157,7 @@ Public Class TimeJobTests3
             Assert.Equal(1, review.RowCount)
             d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
             Assert.Equal(-200D, CDec(s.Scalar("SELECT SUM(tValue1) FROM TransactionsLive WHERE tID <> 7 AND tMainCode = 'C001' AND tValue5 = -2")))
+            Assert.Equal("ADV", s.Scalar("SELECT tText3 FROM TransactionsLive WHERE tID <> 7 AND tValue5 = -2"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsJournal")))
         End Using
     End Sub
