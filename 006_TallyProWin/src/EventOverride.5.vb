@@ -314,7 +314,7 @@ Partial Public Class EventOverride
                         objResponse = Nothing
                         Dim blnFault As Boolean = False
 
-                        If enuSource = LiveTransaction.TransSourceEnum.Timesheet Or enuSource = LiveTransaction.TransSourceEnum.OtherCost Or enuSource = LiveTransaction.TransSourceEnum.ExpenseClaim Then 'Is the current transaction classed as 'on behalf' ie there a different responsible party?
+                        If enuSource = LiveTransaction.TransSourceEnum.Timesheet Or enuSource = LiveTransaction.TransSourceEnum.OtherCost Or enuSource = LiveTransaction.TransSourceEnum.ExpenseClaim Or enuSource = LiveTransaction.TransSourceEnum.NewExpenseClaim Then 'Is the current transaction classed as 'on behalf' ie there a different responsible party?
                             If strSource = "JR" Then
                                 Dim intJournalEntry As Integer = 0 'Need to get the responsible party from the journal entry
                                 For Each drw As Infragistics.Win.UltraWinGrid.UltraGridRow In DataGrid.grdData.Rows
@@ -461,7 +461,7 @@ Partial Public Class EventOverride
 
                                 End If
 
-                            Case LiveTransaction.TransSourceEnum.ExpenseClaim
+                            Case LiveTransaction.TransSourceEnum.ExpenseClaim, LiveTransaction.TransSourceEnum.NewExpenseClaim
 
                                 Dim aryEntries As New List(Of String)
 

@@ -111,6 +111,32 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
+    ''' Ad hoc expenses (EX): one item at 120.00 with 20.00 VAT typed in (the claim amount is worked out as 120.00 and
+    ''' the value as 100.00), reviewed and submitted as a live posting of 100.00 net cost and 20.00 VAT.
+    ''' </summary>
+    <Fact>
+    Public Sub AdhocExpensesReviewedAndSubmitted()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings EX")
+            AddRow(grid, New Date(2024, 1, 10), 0D, "Hotel")
+            For Each typed In {("Category", CObj("1")), ("Hours", CObj(1D)), ("tItemPrice", CObj(120D)), ("tVATAmount", CObj(20D))}
+                grid.grdData.ActiveCell = grid.grdData.Rows(0).Cells(typed.Item1)
+                grid.grdData.ActiveCell.Value = typed.Item2
+            Next
+            Assert.Equal({"120", "100"}, {grid.GetCellValue(0, "tCostPrice"), grid.GetCellValue(0, "tValue")})
+            d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
+            Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_EX_Review")
+            Assert.Equal(1, review.RowCount)
+            d.Reply(DialogResult.Yes).Run(Sub() review.ProcessToolbarClick("Post_Submit", ""))
+            Assert.Equal("The postings have been submitted.", d.Messages.Last())
+            Assert.Equal(100D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'EX' AND tEmployee = 1 AND tMainCode = 'C001' AND tValue2 = 20 AND tCostPrice = 100 AND tValue5 = 1")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A past posting negated from "Past postings": the period picked in NegateTransaction, the
     ''' negating journal entry made and the journal opened with it.
     ''' </summary>
