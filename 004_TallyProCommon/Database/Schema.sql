@@ -1286,7 +1286,7 @@ GO
 CREATE VIEW [dbo].[ExpenseTypes_V] AS
 SELECT b.[Code],
     b.[Expenses],
-    NULL AS [Description],
+    b.[Expenses] AS [Description],
     b.[csl_Company]
 FROM [dbo].[ExpenseTypes] b
 GO
@@ -1424,8 +1424,8 @@ GO
 CREATE VIEW [dbo].[TransLive_V] AS
 SELECT b.[tSource] AS [Source],
     b.[tMainCode] AS [MainCode],
-    b.[tText2] AS [WorkType],
-    (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText2]) AS [WorkTypeDescription],
+    b.[tText3] AS [WorkType],
+    (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText3]) AS [WorkTypeDescription],
     b.[tSubCode] AS [SubCode],
     b.[tMemo] AS [Memo],
     b.[tValue5] AS [Hours],
@@ -1462,7 +1462,7 @@ GO
 CREATE VIEW [dbo].[TransLiveWeekly_V] AS
 SELECT b.[csl_Company], b.[EntryID], b.[tEmployee] AS [Employee], b.[tDate] AS [Date], DATEADD(day, -(DATEDIFF(day, '1900-01-01', b.[tDate]) % 7), b.[tDate]) AS [WeekStart],
     b.[tMainCode] AS [MainCode], (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobTitle], NULL AS [JobClientTitle],
-    b.[tSubCode] AS [SubCode], NULL AS [SubCodeDescription], b.[tText2] AS [WorkType], (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText2]) AS [WorkTypeDescription],
+    b.[tSubCode] AS [SubCode], NULL AS [SubCodeDescription], b.[tText3] AS [WorkType], (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText3]) AS [WorkTypeDescription],
     b.[tMemo] AS [Memo], b.[tValue5] AS [Hours], b.[JournalID],
     (SELECT MAX(j.[JournalID]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [IsSourceForJournal],
     CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1_AsHoursAndMinutes_SubTotals],
@@ -1510,7 +1510,9 @@ SELECT b.[ID],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentC],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentS],
     b.[Hours],
-    b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Category], b.[tCostPrice], b.[DocumentID], b.[EntryID],
+    b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Category], b.[DocumentID], b.[EntryID],
+    -- EX claims are saved with their VAT taken off the claim amount (DataView_SaveGridData_Shared); the claim amount is given back.
+    CASE WHEN b.[Source] = N'EX' AND b.[tVATAmount] > 0 THEN b.[tCostPrice] + b.[tVATAmount] ELSE b.[tCostPrice] END AS [tCostPrice],
     b.[csl_Company],
     b.[EmployeeOrUser],
     b.[Source],
@@ -1661,7 +1663,7 @@ END
 GO
 CREATE PROCEDURE [dbo].[GetTimesheetPrePopulated_PreviousPostings] @Company int, @Employee int, @FromDate datetime, @ToDate datetime AS
 BEGIN
-    SELECT DISTINCT [tMainCode] AS [MainCode], [tSubCode] AS [SubCode], [tText2] AS [WorkType] FROM [dbo].[TransactionsLive]
+    SELECT DISTINCT [tMainCode] AS [MainCode], [tSubCode] AS [SubCode], [tText3] AS [WorkType] FROM [dbo].[TransactionsLive]
     WHERE [csl_Company] = @Company AND [tEmployee] = @Employee AND [tDate] >= @FromDate AND [tDate] <= @ToDate
 END
 GO
@@ -1680,7 +1682,7 @@ BEGIN
     SET @Id = ISNULL((SELECT MAX([ID]) FROM [dbo].[TransactionsJournal] WHERE [csl_Company] = @Company AND [EmployeeOrUser] = @Employee), 0)
     INSERT INTO [dbo].[TransactionsJournal] ([csl_Company], [EmployeeOrUser], [ID], [UserPosting], [Source], [tDate], [MainCode], [WorkType], [SubCode], [Memo], [tValue], [Hours], [Charge], [Category], [JournalID], [IsBase], [Period])
     SELECT l.[csl_Company], @Employee, @Id + (SELECT COUNT(*) FROM [dbo].[TransactionsLive] x WHERE x.[csl_Company] = @Company AND x.[tID] <= l.[tID] AND CHARINDEX(N',' + CAST(x.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0),
-        @User, l.[tSource], l.[tDate], l.[tMainCode], l.[tText2], l.[tSubCode], l.[tMemo], -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue1], 0), l.[tCategory], l.[tID], 1, @Period
+        @User, l.[tSource], l.[tDate], l.[tMainCode], l.[tText3], l.[tSubCode], l.[tMemo], -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue5], 0), -ISNULL(l.[tValue1], 0), l.[tCategory], l.[tID], 1, @Period
     FROM [dbo].[TransactionsLive] l
     WHERE l.[csl_Company] = @Company AND CHARINDEX(N',' + CAST(l.[tID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
     DELETE FROM [dbo].[TransactionsJournalPeriods] WHERE [csl_Company] = @Company AND CHARINDEX(N',' + CAST([JournalID] AS nvarchar(20)) + N',', N',' + @TransactionIDs + N',') > 0
@@ -1752,8 +1754,8 @@ BEGIN
         RETURN
     DECLARE @NewEntryID int
     SET @NewEntryID = dbo.NextTransactionEntryID()
-    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
-    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Gross2, [tValue5], [tText2], @VAT2, [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue5], [tText2], [tText3], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Gross2, [tValue5], [tText2], [tText3], @VAT2, [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
     FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
     UPDATE [dbo].[TransactionsLive] SET [tValue1] = @Gross1, [tVAT] = @VAT1 WHERE [csl_Company] = @Company AND [EntryID] = @EntryID
     INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
@@ -1766,8 +1768,8 @@ GO
 CREATE PROCEDURE [dbo].[CopyExpenseEntry] @Company int, @User int, @EntryID int, @Sign int, @NewEntryID int OUTPUT AS
 BEGIN
     SET @NewEntryID = dbo.NextTransactionEntryID()
-    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue2], [tValue5], [tText2], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
-    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Sign * [tValue1], @Sign * [tValue2], @Sign * [tValue5], [tText2], @Sign * [tVAT], @Sign * [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
+    INSERT INTO [dbo].[TransactionsLive] ([csl_Company], [tID], [tYear], [tPeriod], [tBatch], [tLevel1], [tLevel2], [tPost], [tUser], [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], [tValue1], [tValue2], [tValue5], [tText2], [tText3], [tVAT], [tCostPrice], [tCategory], [EntryID], [ParentEntryID], [tConsolidation])
+    SELECT TOP 1 [csl_Company], (SELECT MAX([tID]) + 1 FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company), [tYear], [tPeriod], [tBatch], 0, 0, [tPost], @User, [tEmployee], [tDate], [tLedger], [tMainCode], [tSubCode], [tSource], [tReference], [tMemo], @Sign * [tValue1], @Sign * [tValue2], @Sign * [tValue5], [tText2], [tText3], @Sign * [tVAT], @Sign * [tCostPrice], [tCategory], @NewEntryID, @EntryID, [tConsolidation]
     FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @EntryID ORDER BY [tID]
     INSERT INTO [dbo].[TransactionsStatusChangeLog] ([csl_Company], [EntryID], [StatusID], [UserNumber]) VALUES (@Company, @NewEntryID, 4, @User)
 END

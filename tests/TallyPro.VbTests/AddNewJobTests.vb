@@ -1,4 +1,5 @@
 Imports briteZo.briteZoForms
+Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
@@ -6,19 +7,28 @@ Imports Xunit
 ''' Add new button as the user clicks it, the form filled and saved from its own toolbar.
 ''' </summary>
 Public Class AddNewJobTests
+    ''' <summary>
+    ''' Expense types (issue 29): the grid names the seeded defaults (codes 1-3); the user's first type
+    ''' gets the next code, 4, and opens again from Details with its name editable.
+    ''' </summary>
     <Fact>
     Public Sub ExpenseTypeAddedWithTheNextCode()
         Using s As New TpWinSession()
-            s.Execute("INSERT INTO ExpenseTypes (csl_Company, Code, Expenses) VALUES (1, '2', 'Travel')")
             s.Main.Show()
             Application.DoEvents()
-            MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Expense types")
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Expense types")
             Dim log As New Dialogs()
             log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_AddNew"))
-            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
-            MasterDataJobTests.SetText(detail, "Expenses", "Meals")
-            Assert.Empty(MasterDataJobTests.Save(detail, log))
-            Assert.Equal("3", s.Scalar("SELECT Code FROM ExpenseTypes WHERE Expenses = 'Meals'"))
+            MasterDataJobTests.SetText(CType(s.Main.ActiveMdiChild, talvilixDetailViewForm), "Expenses", "Meals")
+            Assert.Empty(log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DataForm", "talvilix_SaveClose")))
+            Assert.Equal("4", s.Scalar("SELECT Code FROM ExpenseTypes WHERE Expenses = 'Meals'"))
+            Assert.Equal({"General", "Meals", "Mileage", "Other"}, grid.GetAllDisplay().OrderBy(Function(d) d))
+
+            CrmJobTests.SelectRow(grid, "Code", "4")
+            log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails"))
+            Dim control As Control = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm).DataEntryInst.DataFormInst.GetControl("Expenses").Control
+            Assert.Equal("Meals", control.Text)
+            Assert.True(control.Enabled)
         End Using
     End Sub
 End Class
