@@ -190,6 +190,29 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
+    ''' Past expenses (issue 29): the grid offers no Add new (expenses are entered as ad hoc postings
+    ''' and claims); Details opens the selected claim, its job and sub code as lists.
+    ''' </summary>
+    <Fact>
+    Public Sub PastExpenseOpensFromDetails()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Audit 2024')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'J001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
+            s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 4, 1)")
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past expenses")
+            Assert.False(CType(s.Main.Controls.Find("talvilix_DetailGrid", True).Single(), ToolStrip).Items("tlb_talvilix_AddNew").Available)
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            grid.grdData.ActiveRow.Selected = True
+            Dim d As New Dialogs()
+            d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails"))
+            Dim form As fenmeVex.talvilixDataForm = CType(s.Main.ActiveMdiChild, briteZo.briteZoForms.talvilixDetailViewForm).DataEntryInst.DataFormInst
+            Assert.Equal({"Hotel", "J001", "120"}, {form.GetControl("tMemo").Value, form.GetControl("tMainCode").Value, CDec(form.GetControl("GrossAmount").Value).ToString("0")})
+            Assert.IsAssignableFrom(Of talvilixComboBox)(form.GetControl("tSubCode").Control)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Expense claims: a claim on hold approved from "Past expenses", processed from "Process expense
     ''' claims" (status processed, an export, the report mailed with its three files), and the report
     ''' sent again from "Previous expense claim exports".

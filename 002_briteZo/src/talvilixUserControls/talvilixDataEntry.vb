@@ -305,7 +305,7 @@ Public Class talvilixDataEntry
         Select Case controlInst.ControlType
             Case talvilixDataFormControl.ControlTypes.Text,
               talvilixDataFormControl.ControlTypes.Hyperlink
-                Dim tmp As New talvilixTextBox
+                Dim tmp As New cslUserControls.cslTextBox
                 With tmp
                     .Name = "txt" & controlInst.DataField
 
@@ -458,7 +458,7 @@ Public Class talvilixDataEntry
                 End With
                 Return tmp
             Case fenmeVex.talvilixDataFormControl.ControlTypes.Numeric
-                Dim tmp As New talvilixNumericalInput
+                Dim tmp As New cslNumericalInput
                 With tmp
                     .Name = "num" & controlInst.DataField
                     .Anchor = AnchorStyles.Left Or AnchorStyles.Right
