@@ -191,7 +191,8 @@ Public Class TimeJobTests3
 
     ''' <summary>
     ''' Past expenses (issue 29): the grid offers no Add new (expenses are entered as ad hoc postings
-    ''' and claims); Details opens the selected claim, its job and sub code as lists.
+    ''' and claims) and no second Delete (its own toolbar's deletes the posting); Details opens the
+    ''' selected claim, its job and sub code as lists.
     ''' </summary>
     <Fact>
     Public Sub PastExpenseOpensFromDetails()
@@ -201,7 +202,8 @@ Public Class TimeJobTests3
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'J001', '2026-01-10', 120, 20, 1, 1, 1, 0, 'Hotel', 5)")
             s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 4, 1)")
             Dim grid As talvilixDataGrid = ShowingAll(s, "Past expenses")
-            Assert.False(CType(s.Main.Controls.Find("talvilix_DetailGrid", True).Single(), ToolStrip).Items("tlb_talvilix_AddNew").Available)
+            Dim tools As ToolStrip = CType(s.Main.Controls.Find("talvilix_DetailGrid", True).Single(), ToolStrip)
+            Assert.False(tools.Items("tlb_talvilix_AddNew").Available OrElse tools.Items("tlb_talvilix_Delete").Available)
             grid.grdData.ActiveRow = grid.grdData.Rows(0)
             grid.grdData.ActiveRow.Selected = True
             Dim d As New Dialogs()
