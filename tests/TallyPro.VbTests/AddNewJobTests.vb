@@ -26,7 +26,7 @@ Public Class AddNewJobTests
 
             CrmJobTests.SelectRow(grid, "Code", "4")
             log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails"))
-            Dim control As Control = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm).DataEntryInst.DataFormInst.GetControl("Expenses").Control
+            Dim control As talvilixTextBox = CType(CType(s.Main.ActiveMdiChild, talvilixDetailViewForm).DataEntryInst.DataFormInst.GetControl("Expenses").Control, talvilixTextBox)
             Assert.Equal("Meals", control.Text)
             Assert.True(control.Enabled)
         End Using
