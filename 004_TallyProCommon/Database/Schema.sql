@@ -1286,7 +1286,7 @@ GO
 CREATE VIEW [dbo].[ExpenseTypes_V] AS
 SELECT b.[Code],
     b.[Expenses],
-    NULL AS [Description],
+    b.[Expenses] AS [Description],
     b.[csl_Company]
 FROM [dbo].[ExpenseTypes] b
 GO
@@ -1452,6 +1452,7 @@ SELECT b.[tSource] AS [Source],
     b.[JournalID], b.[tYear] AS [PostYear], b.[tPeriod] AS [PostPeriod],
     b.[EntryID], b.[ParentEntryID], b.[tValue1] AS [GrossAmount], b.[tVAT] AS [VAT],
     (SELECT t.[StatusID] FROM [TransStatuses_V] t WHERE t.[csl_Company] = b.[csl_Company] AND t.[EntryID] = b.[EntryID]) AS [StatusID],
+    (SELECT t.[Status] FROM [TransStatuses_V] t WHERE t.[csl_Company] = b.[csl_Company] AND t.[EntryID] = b.[EntryID]) AS [StatusDesc], b.[tEmployee], b.[tText3],
     (SELECT MAX(j.[JournalID]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [IsSourceForJournal],
     (SELECT MAX(j.[UserPosting]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [JournalInPlaceByUser],
     (SELECT j.[SalesCode] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobClientCode],
