@@ -968,7 +968,7 @@ Public Class TpWinApp
     End Function
 
     Public Shared Function SelectStandardRemittance(ByVal Source As String, ByVal Numbers() As String, ByVal Name As String) As Boolean
-        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Remittance, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=New String(Numbers.GetUpperBound(0)) {}, RecipientType:=String.Empty)
+        SelectStandardDocument(Type:=StandardDocument.StandardDocumentTypes.Remittance, Source:=Source, Numbers:=Numbers, Name:=Name, EmailAddresses:=If(Numbers Is Nothing, Nothing, New String(Numbers.GetUpperBound(0)) {}), RecipientType:=String.Empty)
     End Function
 
     Public Shared Function SelectStandardInvoice(ByVal Numbers() As String) As Boolean

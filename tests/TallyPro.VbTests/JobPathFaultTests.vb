@@ -9,11 +9,12 @@ Imports Xunit
 Public Class JobPathFaultTests
     Private _Failure As Exception
 
-    ''' <summary>Clients grid with no row selected, toolbar "StandardLetter": no document is asked for and nothing fails.</summary>
+    ''' <summary>Clients grid with no row selected, toolbar "StandardLetter", and Suppliers grid, toolbar "StandardRemittance": no document is asked for and nothing fails.</summary>
     <Fact>
-    Public Sub StandardLetterWithNoRowSelectedDoesNothing()
+    Public Sub StandardDocumentsWithNoRowSelectedDoNothing()
         Using s As New TpWinSession()
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO PurchaseLedger (csl_Company, Code, Title, Balance) VALUES (1, 'S1', 'Supplier one', 0)")
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
@@ -26,6 +27,9 @@ Public Class JobPathFaultTests
                     f.Close()
                 End Sub)
             Assert.Empty(d.Run(Sub() grid.ProcessToolbarClick("StandardLetter", "")))
+            Dim suppliers As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Suppliers")
+            suppliers.grdData.Selected.Rows.Clear()
+            Assert.Empty(d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_DTV_PurchaseLedger", "StandardRemittance")))
             Assert.Null(asked)
         End Using
     End Sub
