@@ -514,7 +514,9 @@ namespace Infragistics.Win.UltraWinGrid
                 var g = GridRowOf(value);
                 if (g == null) { if (value == null) dgv.CurrentCell = null; return; }
                 var first = g.Cells.Cast<DataGridViewCell>().FirstOrDefault(c => c.Visible);
-                if (first != null) dgv.CurrentCell = first;
+                // A grid with no room for a row (its tab not the active one) still takes the row: Mono's DataGridView
+                // makes the cell current, then fails scrolling it into view.
+                try { if (first != null) dgv.CurrentCell = first; } catch (ArgumentOutOfRangeException) when (dgv.DisplayedRowCount(false) == 0) { }
             }
         }
 

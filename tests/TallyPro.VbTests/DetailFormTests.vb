@@ -43,6 +43,26 @@ Public Class DetailFormTests
         End Using
     End Sub
 
+    ''' <summary>Client details from the grid, toolbar "Next" and "Previous": the form moves through the grid's rows.</summary>
+    <Fact>
+    Public Sub NextAndPreviousMoveThroughTheGridsRows()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'A1', 'Alpha', 0), (1, 'B1', 'Beta', 0), (1, 'C1', 'Gamma', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(grid, "Code", "A1")
+            grid.ProcessToolbarClick("talvilix_ViewDetails", "")
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            Dim seen As New List(Of String)
+            For Each item In {"talvilix_NextRec", "talvilix_NextRec", "talvilix_PrevRec"}
+                GridToolbarJobTests.ClickTool(s.Main, "talvilix_DataForm", item)
+                seen.Add(detail.KeyFieldData)
+            Next
+            Assert.Equal({"B1", "C1", "B1"}, seen)
+        End Using
+    End Sub
+
     Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
     End Sub
