@@ -332,7 +332,11 @@ Public Class MasterDataJobTests3
             Assert.Equal(userNumber, CLng(s.Scalar("SELECT UserNumber FROM Employees WHERE FirstName = 'Dave' AND LastName = 'Brown' AND Initials = 'DB'")))
             Assert.True(CBool(s.Scalar("SELECT PasswordHashed FROM csl_Users WHERE LogCode = 'DAVE'")))
 
-            Dim mail As String = IO.Directory.GetFiles(folder).Except(before).Select(Function(f) IO.File.ReadAllText(f)).Single(Function(m) m.Contains("Your password has been initially set to "))
+            Dim mails = IO.Directory.GetFiles(folder).Except(before).Select(Function(f) IO.File.ReadAllText(f)).ToList()
+            Dim welcome As String = mails.Single(Function(m) m.Contains("To: dave@example.com") AndAlso m.Contains("Your login details"))
+            Assert.Contains("Subject: Welcome to TallyPro" & vbCrLf, welcome)
+            Assert.Contains("Welcome to TallyPro. Your login details", welcome)
+            Dim mail As String = mails.Single(Function(m) m.Contains("Your password has been initially set to "))
             Assert.Contains("To: dave@example.com", mail)
             Dim password As String = mail.Substring(mail.IndexOf("initially set to ") + 17).Split({vbCr, vbLf}, StringSplitOptions.None)(0).Trim()
             Assert.True(fenmeVex.talvilixLoginResponse.FromXml(CStr(fenmeVex.talvilixWs.Authenticate("DEMO", "DAVE", password, False, 1, "", "", "", "", ""))).CompanyNotRegistered)
