@@ -182,6 +182,38 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    ''' <summary>With work types in use (CLST=2), a work type typed into the Work type cell is saved with Ctrl+S.</summary>
+    <Fact>
+    Public Sub WeeklyTimesheetWorkTypeTypedInItsCellIsSaved()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, 'C001', 1)")
+            s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'BKP', 'Bookkeeping', 1, 0, 1)")
+            s.Execute("UPDATE csl_Config SET Data = '2' WHERE csl_Company = 1 AND Code = 'CLST'")
+            Dim d As New Dialogs()
+            Assert.Empty(d.Run(Sub() s.App.GetFullData()))
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            d.Run(Sub() ClickTool(s.Main, "TLB_TsWeekly", "PopulateTs"))
+            d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
+
+            ' The user types the code into the Work type cell, leaves it for Monday's, types the hours and presses Ctrl+S.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            table.CurrentCell = table.Rows(0).Cells(table.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.Visible AndAlso c.HeaderText = "Work type").Index)
+            Assert.True(table.BeginEdit(True))
+            table.EditingControl.Text = "BKP"
+            table.CurrentCell = table.Rows(0).Cells("Hours1")
+            Assert.True(table.BeginEdit(True))
+            table.EditingControl.Text = "5"
+            Dim keys As New KeyEventArgs(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
+            Assert.Empty(d.Run(Sub() GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table, {keys})))
+            Assert.Equal("BKP", s.Scalar("SELECT WorkType FROM TransactionsWeekly WHERE csl_Company = 1 AND Employee = 1 AND MainCode = 'C001' AND Hours1 = 5"))
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does; a hidden or disabled button cannot be clicked.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
