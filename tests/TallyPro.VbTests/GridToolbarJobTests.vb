@@ -182,7 +182,7 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
-    ''' <summary>With work types in use (CLST=2), a work type typed into the Work type cell is saved with Ctrl+S.</summary>
+    ''' <summary>With work types in use (CLST=2), a work type typed into the Work type cell is saved with Ctrl+S and shown on review.</summary>
     <Fact>
     Public Sub WeeklyTimesheetWorkTypeTypedInItsCellIsSaved()
         Using s As New TpWinSession()
@@ -211,6 +211,8 @@ Public Class GridToolbarJobTests
             Dim keys As New KeyEventArgs(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
             Assert.Empty(d.Run(Sub() GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table, {keys})))
             Assert.Equal("BKP", s.Scalar("SELECT WorkType FROM TransactionsWeekly WHERE csl_Company = 1 AND Employee = 1 AND MainCode = 'C001' AND Hours1 = 5"))
+            Assert.Empty(d.Run(Sub() ClickTool(s.Main, "TLB_TsWeekly", "Post_Review")))
+            Assert.Equal({"BKP"}, TimeJobTests.OpenGrid(s, "TsWeekly_Review").GetAll("filtWorkType"))
         End Using
     End Sub
 
