@@ -1,8 +1,9 @@
 -- TallyPro seed: company 1, its administrator user, the access levels and roles the screens test ("10" administrator,
 -- "9" full access, "5" fee earner), the UI texts the jobs' buttons and messages show, and the app structure.
 -- The administrator (ADMIN, password admin) is stored hashed (PasswordHashed = 1) by Tools' PasswordEncrypter.CreateHash:
--- PBKDF2-SHA1, 10000 iterations, "iterations:base64(salt):base64(hash)". The company's own settings come from TpCompany.ConfigureNew.
+-- PBKDF2-SHA1, 10000 iterations, "iterations:base64(salt):base64(hash)". The company's own settings come from TpCompany.ConfigureNew; the default VAT rate (DVAT), which it does not set, is seeded here.
 INSERT INTO [dbo].[csl_Companies] ([csl_Company], [Code], [Name], [Email], [SmtpServer], [Configured]) VALUES (1, N'DEMO', N'Demo Practice', N'admin@example.com', N'localhost', 0)
+INSERT INTO [dbo].[csl_Config] ([csl_Company], [Code], [Data]) VALUES (1, N'DVAT', N'20')
 GO
 INSERT INTO [dbo].[csl_UserAccessLevels] ([csl_Company], [AccessLevel], [Name], [Roles]) VALUES (1, 1, N'User', NULL)
 INSERT INTO [dbo].[csl_UserAccessLevels] ([csl_Company], [AccessLevel], [Name], [Roles]) VALUES (1, 5, N'Fee Earner', N'5')
@@ -14,6 +15,7 @@ GO
 -- The default expense types: the code keeps codes 1-2 read-only and 1-3 undeletable, sets category 1 on every claim line
 -- under EXXT, and prices category 2 as a mileage claim; a user's own types take the next code.
 INSERT INTO [dbo].[ExpenseTypes] ([csl_Company], [Code], [Expenses]) VALUES (1, N'1', N'General'), (1, N'2', N'Mileage'), (1, N'3', N'Other')
+INSERT INTO [dbo].[TransactionsStatuses] ([csl_Company], [ID], [Source], [Name]) VALUES (1, 4, N'EX', N'Recorded'), (1, 5, N'EX', N'Processed'), (1, 7, N'EX', N'On hold'), (1, 8, N'EX', N'Refused')
 GO
 -- The printed reports the report viewer lists (csl_Company 0: every company's).
 INSERT INTO [dbo].[csl_Reports] ([csl_Company], [ReportKey], [ReportName], [ReportType], [ReportAccesslevel], [ReportXML]) VALUES (0, 1, N'Time', N'P', 0, N'<Reports><Report><Name>Time by client</Name><DataSource><RecordSource>PARAMETERS [CompanyCode] Short, [From Date] DateTime, [Client:prvClients|Name] Text; SELECT e.FirstName + '' '' + e.LastName AS Employee, t.tMainCode AS Job, t.tDate AS Date, t.tValue5 AS Hours FROM TransactionsLive t JOIN CostLedger j ON j.csl_Company = t.csl_Company AND j.Code = t.tMainCode LEFT JOIN Employees e ON e.csl_Company = t.csl_Company AND e.Number = t.tEmployee WHERE t.csl_Company = [CompanyCode] AND t.tSource = ''TS'' AND t.tDate &gt;= [From Date] AND j.SalesCode = [Client:prvClients|Name] ORDER BY t.tDate</RecordSource></DataSource><Fields><Field><Name>Param2</Name><Section>PageHeader</Section><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>Param3</Name><Section>PageHeader</Section><Left>3000</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>fEmployee</Name><Section>Detail</Section><Text>Employee</Text><Calculated>true</Calculated><Left>0</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>fJob</Name><Section>Detail</Section><Text>Job</Text><Calculated>true</Calculated><Left>3000</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field><Field><Name>fHours</Name><Section>Detail</Section><Text>Hours</Text><Calculated>true</Calculated><Left>6000</Left><Top>0</Top><Width>3000</Width><Height>300</Height></Field></Fields></Report></Reports>')

@@ -140,7 +140,7 @@ Partial Public Class EventOverride
                 Dim tid As Decimal = General.CNullDec(dataFormInst.KeyFieldData)
                 ' The limit is the net plus VAT of this transaction's parent entry, read within
                 ' the current company.
-                Dim limit As Decimal = General.CNullDec(talvilixWsHelper.GetScalarValue(String.Format("SELECT TOP 1 [tValue1] + [tValue2] FROM [dbo].[TransactionsLive] WHERE [talvilix_Company] = {0} AND [EntryID] = (SELECT TOP 1 [ParentEntryID] FROM [TransactionsLive] WHERE [talvilix_Company] = {1} AND [tID] = {2})", AppVars.ThisTpApp.CurrentTpCompany.Number, AppVars.ThisTpApp.CurrentTpCompany.Number, tid), errors))
+                Dim limit As Decimal = General.CNullDec(talvilixWsHelper.GetScalarValue(String.Format("SELECT TOP 1 [tValue1] + [tValue2] FROM [dbo].[TransactionsLive] WHERE [csl_Company] = {0} AND [EntryID] = (SELECT TOP 1 [ParentEntryID] FROM [TransactionsLive] WHERE [csl_Company] = {1} AND [tID] = {2})", AppVars.ThisTpApp.CurrentTpCompany.Number, AppVars.ThisTpApp.CurrentTpCompany.Number, tid), errors))
 
                 ' A limit of zero or below is treated as no limit.
                 If limit > 0 AndAlso grossDisplayTotal > limit Then

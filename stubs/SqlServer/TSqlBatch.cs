@@ -286,6 +286,57 @@ namespace SqlServer
             }
         }
 
+        /// <summary>
+        /// UPDATE of a view over one table (no join): SQL Server writes the view's columns that stand for the table's
+        /// own columns into the table; SQLite updates no view, so the statement is turned onto the table.
+        /// </summary>
+        List<Token> ThroughView(List<Token> tokens)
+        {
+            var t = TSqlTranslator.Significant(tokens);
+            int set = t.FindIndex(x => x.Is("SET"));
+            if (set < 2) return tokens;
+            string sql;
+            using (var cmd = _connection.Inner.CreateCommand())
+            {
+                cmd.CommandText = "SELECT sql FROM sqlite_master WHERE type = 'view' AND name = @n COLLATE NOCASE";
+                if (_connection.CurrentTransaction != null) cmd.Transaction = _connection.CurrentTransaction.Inner;
+                cmd.Parameters.Add(new SqliteParameter("@n", t[set - 1].Name));
+                sql = cmd.ExecuteScalar() as string;
+            }
+            if (sql == null) return tokens;
+            var v = TSqlTranslator.Significant(TSqlTokenizer.Tokenize(sql));
+            int depth = 0, from = -1, start = v.FindIndex(x => x.Is("SELECT")) + 1;
+            var map = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+            for (int i = start; i < v.Count; i++)
+            {
+                if (v[i].Kind == TokenKind.Open) depth++;
+                else if (v[i].Kind == TokenKind.Close) depth--;
+                else if (depth == 0 && from < 0 && (v[i].Kind == TokenKind.Comma || v[i].Is("FROM")))
+                {
+                    // a select item "alias.column" or "alias.column AS name"
+                    var item = v.GetRange(start, i - start);
+                    if (item.Count >= 3 && item[1].Kind == TokenKind.Dot && (item.Count == 3 || (item.Count == 5 && item[3].Is("AS"))) && !map.ContainsKey(item[item.Count - 1].Name))
+                        map[item[item.Count - 1].Name] = item[2].Name;
+                    start = i + 1;
+                    if (v[i].Is("FROM")) from = i;
+                }
+                else if (depth == 0 && from >= 0 && (v[i].Is("JOIN") || v[i].Kind == TokenKind.Comma)) return tokens;
+            }
+            if (from < 0) return tokens;
+            var result = new List<Token>(t);
+            int table = set - 1;
+            result[table] = new Token(TokenKind.Quoted, "[" + v[from + 1].Name + "]");
+            if (table > 2 && t[table - 1].Kind == TokenKind.Dot) { result.RemoveRange(1, table - 1); table = 1; }
+            for (int i = table + 1; i < result.Count; i++)
+            {
+                var k = result[i];
+                bool name = (k.Kind == TokenKind.Word || k.Kind == TokenKind.Quoted) && result[i - 1].Kind != TokenKind.Dot
+                    && (i + 1 == result.Count || (result[i + 1].Kind != TokenKind.Dot && result[i + 1].Kind != TokenKind.Open));
+                if (name && map.TryGetValue(k.Name, out var column)) result[i] = new Token(TokenKind.Quoted, "[" + column + "]");
+            }
+            return result;
+        }
+
         SqliteCommand Command(List<Token> tokens, Scope scope)
         {
             var cmd = _connection.Inner.CreateCommand();
@@ -338,6 +389,7 @@ namespace SqlServer
                 }
                 tokens = rebuilt;
             }
+            if (tokens[0].Is("UPDATE")) tokens = ThroughView(tokens);
             using (var cmd = Command(tokens, scope))
             {
                 bool query = tokens[0].Is("SELECT") || tokens[0].Is("WITH") || tokens[0].Kind == TokenKind.Open;

@@ -221,7 +221,7 @@ Public Class TimeJobTests3
     ''' <summary>
     ''' Past expenses (issue 29): the grid offers no Add new (expenses are entered as ad hoc postings
     ''' and claims) and no second Delete (its own toolbar's deletes the posting); Details opens the
-    ''' selected claim, its job and sub code as lists.
+    ''' selected claim, its job and sub code as lists; an edit saved from its toolbar is written to the posting.
     ''' </summary>
     <Fact>
     Public Sub PastExpenseOpensFromDetails()
@@ -238,8 +238,15 @@ Public Class TimeJobTests3
             Dim d As New Dialogs()
             d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ViewDetails"))
             Dim form As fenmeVex.talvilixDataForm = CType(s.Main.ActiveMdiChild, briteZo.briteZoForms.talvilixDetailViewForm).DataEntryInst.DataFormInst
-            Assert.Equal({"Hotel", "J001", "120"}, {form.GetControl("tMemo").Value, form.GetControl("tMainCode").Value, CDec(form.GetControl("GrossAmount").Value).ToString("0")})
+            Assert.Equal({"Hotel", "J001", "120", "Recorded"}, {form.GetControl("tMemo").Value, form.GetControl("tMainCode").Value, CDec(form.GetControl("GrossAmount").Value).ToString("0"), form.GetControl("StatusDesc").Value})
             Assert.IsAssignableFrom(Of talvilixComboBox)(form.GetControl("tSubCode").Control)
+
+            ' Saved from the detail form's toolbar, the edit is written to the posting.
+            Dim detail = CType(s.Main.ActiveMdiChild, briteZo.briteZoForms.talvilixDetailViewForm)
+            MasterDataJobTests.SetText(detail, "tMemo", "Hotel and meals")
+            CType(form.GetControl("tValue1").Control, talvilixNumericalInput).Text = "100"
+            Assert.Empty(MasterDataJobTests.Save(detail, d))
+            Assert.Equal({"Hotel and meals", "100"}, {CStr(s.Scalar("SELECT tMemo FROM TransactionsLive WHERE tID = 3")), CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tID = 3")).ToString("0")})
         End Using
     End Sub
 
