@@ -182,7 +182,7 @@ Partial Public Class EventOverride
                         If (deptCode <> "") Then
                             ' A job is kept only if at least one mapping row links its Code to the
                             ' employee's department for this company, with object type 'C'.
-                            dataViewInst.AddSqlConstraint("DepMapping", "(SELECT COUNT(*) FROM [dbo].[DepartmentFilterMappings] M WHERE M.[talvilix_Company] = [talvilix_Company] AND M.[AppObject] = 'C' AND M.[MainCode] = [Code] AND M.[DepartmentCode] = " & DataIO.TalvilixData.MakeStr(deptCode) & ") > 0")
+                            dataViewInst.AddSqlConstraint("DepMapping", "(SELECT COUNT(*) FROM [dbo].[DepartmentFilterMappings] M WHERE M.[csl_Company] = [csl_Company] AND M.[AppObject] = 'C' AND M.[MainCode] = [Code] AND M.[DepartmentCode] = " & DataIO.TalvilixData.MakeStr(deptCode) & ") > 0")
                         End If
                     End If
                 End If
@@ -220,7 +220,7 @@ Partial Public Class EventOverride
                             dataViewInst.RemoveSqlConstraint("DepMapping")
                             If (deptCode <> "") Then
                                 ' Same mapping rule as for jobs, but with object type 'S'.
-                                dataViewInst.AddSqlConstraint("DepMapping", "(SELECT COUNT(*) FROM [dbo].[DepartmentFilterMappings] M WHERE M.[talvilix_Company] = [talvilix_Company] AND M.[AppObject] = 'S' AND M.[MainCode] = [Code] AND M.[DepartmentCode] = " & DataIO.TalvilixData.MakeStr(deptCode) & ") > 0")
+                                dataViewInst.AddSqlConstraint("DepMapping", "(SELECT COUNT(*) FROM [dbo].[DepartmentFilterMappings] M WHERE M.[csl_Company] = [csl_Company] AND M.[AppObject] = 'S' AND M.[MainCode] = [Code] AND M.[DepartmentCode] = " & DataIO.TalvilixData.MakeStr(deptCode) & ") > 0")
                             End If
                         End If
                     End If
