@@ -1295,11 +1295,23 @@ SELECT b.*, NULL AS [Department]
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[InvoicesAndDrafts_V] AS
-SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], b.[InvoiceDate], 0 AS [Draft]
+SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], b.[InvoiceDate], CAST(0 AS bit) AS [Draft]
 FROM [dbo].[Invoices] b
 UNION ALL
-SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], d.[InvoiceDate], 1 AS [Draft]
+SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], d.[InvoiceDate], CAST(1 AS bit) AS [Draft]
 FROM [dbo].[Invoices_Draft] d
+GO
+-- The to-do list: each action with RefersTo, the title (or name) of the client, job, contact, employee, bank account or supplier it is for.
+CREATE VIEW [dbo].[ToDo_V] AS
+SELECT a.*, CASE a.[AppObject]
+    WHEN N'S' THEN (SELECT s.[Title] FROM [dbo].[SalesLedger] s WHERE s.[csl_Company] = a.[csl_Company] AND s.[Code] = a.[ObjectCode])
+    WHEN N'C' THEN (SELECT c.[Title] FROM [dbo].[CostLedger] c WHERE c.[csl_Company] = a.[csl_Company] AND c.[Code] = a.[ObjectCode])
+    WHEN N'O' THEN (SELECT o.[FirstName] + N' ' + o.[LastName] FROM [dbo].[ClientContacts] o WHERE o.[csl_Company] = a.[csl_Company] AND o.[Number] = a.[ObjectCode])
+    WHEN N'T' THEN (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [dbo].[Employees] e WHERE e.[csl_Company] = a.[csl_Company] AND e.[Number] = a.[ObjectCode])
+    WHEN N'B' THEN (SELECT k.[Title] FROM [dbo].[CashLedger] k WHERE k.[csl_Company] = a.[csl_Company] AND k.[Code] = a.[ObjectCode])
+    WHEN N'P' THEN (SELECT p.[Title] FROM [dbo].[PurchaseLedger] p WHERE p.[csl_Company] = a.[csl_Company] AND p.[Code] = a.[ObjectCode])
+    END AS [RefersTo]
+FROM [dbo].[Actions] a
 GO
 CREATE VIEW [dbo].[Invoices_V2] AS
 SELECT b.*, CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType]
@@ -1765,7 +1777,7 @@ BEGIN
 END
 GO
 -- Reverses a processed entry with a negated entry (ParentEntryID = @EntryID, status 4). Unless @ReverseOnly, a duplicate
--- entry (ParentEntryID = @EntryID, status 4) is added too. Returns the duplicate's EntryID, or the reversal's with @ReverseOnly.
+-- entry (ParentEntryID = @EntryID, status 4) is added too. Returns the duplicate's tID (the key of the Past expense detail it opens in), or the reversal's with @ReverseOnly.
 -- ReverseExpenseEntry's step: a copy of the entry with its amounts times @Sign as a new entry (ParentEntryID = @EntryID, status 4).
 CREATE PROCEDURE [dbo].[CopyExpenseEntry] @Company int, @User int, @EntryID int, @Sign int, @NewEntryID int OUTPUT AS
 BEGIN
@@ -1789,7 +1801,7 @@ BEGIN
         SET @Sign = 1
         EXEC [dbo].[CopyExpenseEntry] @Company, @User, @EntryID, @Sign, @NewEntryID OUTPUT
     END
-    SELECT @NewEntryID
+    SELECT [tID] FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @NewEntryID
 END
 GO
 -- The job's cost centre code when that cost centre is inactive (status other than 0), else nothing.

@@ -251,6 +251,28 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
+    ''' Past expenses (issue 33): a processed claim reversed with Reverse expense, answered Yes (replace it),
+    ''' gets a reversing entry and a duplicate, and OK opens the duplicate in its detail form.
+    ''' </summary>
+    <Fact>
+    Public Sub ReverseExpenseOpensTheDuplicate()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Audit 2024')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 3, 'EC', 'J001', '2026-01-10', 100, 20, 1, 1, 1, 0, 'Hotel', 5)")
+            s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 5, 5, 1)")
+            Dim grid As talvilixDataGrid = ShowingAll(s, "Past expenses")
+            grid.grdData.ActiveRow = grid.grdData.Rows(0)
+            grid.grdData.ActiveRow.Selected = True
+            Dim d As New Dialogs()
+            d.Reply(DialogResult.Yes, DialogResult.OK).Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_ExpPast", "ReverseExpense"))
+            Assert.Equal({"This entry will be reversed. Do you want to replace it with a new row?", "Entry: 5 successfully reversed. Click OK to open the new duplicate entry."}, d.Messages)
+            Dim form As fenmeVex.talvilixDataForm = CType(s.Main.ActiveMdiChild, briteZo.briteZoForms.talvilixDetailViewForm).DataEntryInst.DataFormInst
+            Assert.Equal({"Hotel", "100", "Recorded", "20"}, {form.GetControl("tMemo").Value, CDec(form.GetControl("GrossAmount").Value).ToString("0"), form.GetControl("StatusDesc").Value, CDec(s.Scalar("SELECT tVAT FROM TransactionsLive WHERE ParentEntryID = 5 AND tID = " & form.KeyFieldData)).ToString("0")})
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Expense claims: a claim on hold approved from "Past expenses", processed from "Process expense
     ''' claims" (status processed, an export, the report mailed with its three files), and the report
     ''' sent again from "Previous expense claim exports".
