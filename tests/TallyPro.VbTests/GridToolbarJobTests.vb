@@ -216,6 +216,27 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    ''' <summary>With work types in use (CLST=2), the stopwatch, past time and past postings open without a box and show an entry's work type.</summary>
+    <Fact>
+    Public Sub PostingScreensOpenAndShowTheWorkTypeWhenWorkTypesAreUsed()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET StopwatchDate = " & Format(Now, "\'yyyy-MM-dd HH:mm:ss\'") & " WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO Stopwatch (csl_Company, ID, Employee, StartTime, EndTime, MainCode, WorkType, Hours) VALUES (1, 1, 1, '2024-01-08 09:00', '2024-01-08 10:00', 'C001', 'BKP', 1)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, EntryID, tSource, tLedger, tMainCode, tText3, tEmployee, tDate, tValue5, tConsolidation) VALUES (1, 1, 1, 'TS', 'C', 'C001', 'BKP', 1, " & Format(Today, "\'yyyy-MM-dd\'") & ", 2, 0)")
+            s.Execute("UPDATE csl_Config SET Data = '2' WHERE csl_Company = 1 AND Code = 'CLST'")
+            Dim d As New Dialogs()
+            Assert.Empty(d.Run(Sub() s.App.GetFullData()))
+            s.Main.Show()
+            Dim grid As talvilixDataGrid = Nothing
+            For Each link As String In {"Stopwatch", "Past postings", "Past time"}
+                Assert.Empty(d.Run(Sub() grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", link)))
+                Dim row As Infragistics.Win.UltraWinGrid.UltraGridRow = grid.grdData.Rows.Single()
+                If link = "Past time" Then row = row.GetChild(Infragistics.Win.UltraWinGrid.ChildRow.First)
+                Assert.Equal("BKP", row.Cells("filtWorkType").Value)
+            Next
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does; a hidden or disabled button cannot be clicked.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
