@@ -112,7 +112,7 @@ Public Class TimeJobTests3
 
     ''' <summary>
     ''' Ad hoc expenses (EX): one item at 120.00 with 20.00 VAT typed in (the claim amount is worked out as 120.00 and
-    ''' the value as 100.00), reviewed and submitted as a live posting of 100.00 net cost and 20.00 VAT.
+    ''' the value as 100.00), saved, reopened as typed, reviewed and submitted as a live posting of 100.00 net cost and 20.00 VAT.
     ''' </summary>
     <Fact>
     Public Sub AdhocExpensesReviewedAndSubmitted()
@@ -126,6 +126,13 @@ Public Class TimeJobTests3
                 grid.grdData.ActiveCell.Value = typed.Item2
             Next
             Assert.Equal({"120", "100"}, {grid.GetCellValue(0, "tCostPrice"), grid.GetCellValue(0, "tValue")})
+            ' Saved as the screen closes and opened again from its link: the claim amount keeps its VAT; saved again, the VAT is taken off once.
+            For closing As Integer = 1 To 2
+                d.Run(Sub() grid.ParentForm.Close())
+                grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings EX")
+                Assert.Equal({120D, 100D}, {CDec(grid.GetCellValue(0, "tCostPrice")), CDec(grid.GetCellValue(0, "tValue"))})
+            Next
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE tValue = 100 AND tVATAmount = 20 AND tCostPrice = 100")))
             d.Run(Sub() grid.ProcessToolbarClick("Post_Review", ""))
             Dim review As talvilixDataGrid = OpenGrid(s, "Adhoc_EX_Review")
             Assert.Equal(1, review.RowCount)
