@@ -402,7 +402,7 @@ namespace SqlServer
                 }
                 using (var reader = cmd.ExecuteReader())
                 {
-                    var table = Load(reader);
+                    var table = Load(reader, BitColumns(cmd.CommandText, true));
                     if (assigned.Count == 0) { Results.Add(table); return; }
                     if (table.Rows.Count == 0) return;
                     var last = table.Rows[table.Rows.Count - 1];
@@ -415,8 +415,34 @@ namespace SqlServer
             }
         }
 
-        /// <summary>Reads a result into a DataTable; a column without a declared type takes the type of its values.</summary>
-        internal static DataTable Load(SqliteDataReader reader)
+        /// <summary>
+        /// The names of the items CAST or CONVERT to bit (and named by AS) in the statement and in the views it reads,
+        /// which SQL Server hands over as bit: SQLite gives such an expression no declared type.
+        /// </summary>
+        HashSet<string> BitColumns(string sql, bool views)
+        {
+            var names = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
+            var t = TSqlTranslator.Significant(TSqlTokenizer.Tokenize(sql));
+            for (int i = 0; i + 2 < t.Count; i++)
+            {
+                if (!t[i].Is("CONVERT") || t[i + 1].Kind != TokenKind.Open || !t[i + 2].Text.Equals("'bit'", StringComparison.OrdinalIgnoreCase)) continue;
+                int at = TSqlTranslator.Match(t, i + 1) + 1;
+                if (at + 1 < t.Count && t[at].Is("AS")) names.Add(t[at + 1].Name);
+            }
+            if (!views) return names;
+            using (var cmd = _connection.Inner.CreateCommand())
+            {
+                cmd.CommandText = "SELECT name, sql FROM sqlite_master WHERE type = 'view' AND sql LIKE '%''bit''%'";
+                if (_connection.CurrentTransaction != null) cmd.Transaction = _connection.CurrentTransaction.Inner;
+                using (var r = cmd.ExecuteReader())
+                    while (r.Read())
+                        if (t.Any(x => x.Name.Equals(r.GetString(0), StringComparison.OrdinalIgnoreCase))) names.UnionWith(BitColumns(r.GetString(1), false));
+            }
+            return names;
+        }
+
+        /// <summary>Reads a result into a DataTable; a column without a declared type takes the type of its values (a bit, Boolean).</summary>
+        internal static DataTable Load(SqliteDataReader reader, ISet<string> bits = null)
         {
             var rows = new List<object[]>();
             int n = reader.FieldCount;
@@ -441,6 +467,12 @@ namespace SqlServer
                 try { type = string.IsNullOrEmpty(reader.GetDataTypeName(i)) ? null : reader.GetFieldType(i); } catch { }
                 if (reader.GetDataTypeName(i) == "DECIMAL_REAL") { type = typeof(decimal); foreach (var r in rows) if (r[i] is double d) r[i] = (decimal)d; }
                 var values = rows.Select(r => r[i]).Where(v => v != null && !(v is DBNull)).ToList();
+                if (type == null && bits != null && bits.Contains(name) && values.All(v => v is long))
+                {
+                    type = typeof(bool);
+                    foreach (var r in rows) if (r[i] is long b) r[i] = b != 0;
+                    values = rows.Select(r => r[i]).Where(v => v != null && !(v is DBNull)).ToList();
+                }
                 if (type == null || type == typeof(object))
                 {
                     // Expression columns: SQL Server types integer expressions as int and numeric ones as decimal.

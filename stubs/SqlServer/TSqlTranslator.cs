@@ -244,7 +244,7 @@ namespace SqlServer
             return false;
         }
 
-        static int Match(List<Token> t, int open)
+        internal static int Match(List<Token> t, int open)
         {
             int d = 0;
             for (int j = open; j < t.Count; j++)

@@ -60,11 +60,12 @@ Public Class CrmJobTests
 
     ''' <summary>
     ''' To do, from its link: no Add new; Details, Clone and a double-click on the action throw nothing and the
-    ''' screen keeps its toolbars; toolbar "UpdateAction" edits the action.
+    ''' screen keeps its toolbars; toolbar "UpdateAction" edits the action, its dialog naming the client.
     ''' </summary>
     <Fact>
     Public Sub ToDoEditsTheActionThroughUpdateActionAndItsOtherButtonsThrowNothing()
         Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
             s.Execute("INSERT INTO ActionTypes (csl_Company, Id, Description, Source) VALUES (1, 1, 'Phone call', 'S')")
             s.Execute("INSERT INTO Actions (csl_Company, ToDo, UserNumber, Number, Description, AppObject, ObjectCode, ActionDateTime, Type) VALUES (1, 1, 1, 1, 'Call', 'S', 'ACME', '2026-01-05', 1)")
             s.Main.Show()
@@ -80,13 +81,16 @@ Public Class CrmJobTests
                         GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cells, {New DataGridViewCellEventArgs(0, 0)})
                     End Sub)
             Assert.Empty(log.Messages)
+            Dim header As String = Nothing
             log.Answer(Of TallyProWin.WinForms.Action)(
                 Sub(f)
+                    header = f.Header
                     Ctl(Of talvilixTextBox)(f, "txtAction1").Text = "Called Acme"
                     Ctl(Of Button)(f, "btnAccept").PerformClick()
                 End Sub)
             log.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_ToDo", "UpdateAction"))
             Assert.Equal("Called Acme", s.Scalar("SELECT Description FROM Actions WHERE Number = 1"))
+            Assert.EndsWith("Number: ACME Name: Acme Ltd", header)
         End Using
     End Sub
 

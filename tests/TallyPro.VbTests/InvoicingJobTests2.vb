@@ -120,6 +120,25 @@ Public Class InvoicingJobTests2
         End Using
     End Sub
 
+    ''' <summary>Invoices, toolbar "Standard export" with a draft selected: the draft row is pink and the export is refused.</summary>
+    <Fact>
+    Public Sub StandardExportOfADraftIsRefusedAndTheDraftRowIsPink()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'HOLT', 'Holt & Co', 0)")
+            s.Execute("INSERT INTO Invoices_Draft (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, Exported) VALUES (1, -1, 1, 'D-1', '2026-01-31', 'HOLT', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            InvoicingJobTests3.ShowAll(grid)
+            Dim row As UltraGridRow = CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows.Single()
+            row.Selected = True
+            Assert.Equal(Drawing.Color.LightPink, row.Appearance.BackColor)
+            Dim d As New Dialogs()
+            d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Invoicing", "Exp_Generic"))
+            Assert.Equal({"One or more selected invoices are currently in draft state. You can only export invoices which have been posted."}, d.Messages)
+        End Using
+    End Sub
+
     ''' <summary>A control of a form by its field name, as the user sees it.</summary>
     Friend Shared Function Prop(f As Form, name As String) As Object
         Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f)

@@ -31,7 +31,7 @@ Public Class InvoicingJobTests3
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
             ShowAll(grid)
-            CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("Draft").Text = "0").Selected = True
+            CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("Draft").Text = "False").Selected = True
             Dim d As New Dialogs()
             d.Run(Sub() grid.ProcessToolbarClick("DeleteInvoice", ""))
             Assert.Equal({"Invoice successfully deleted"}, d.Messages)
