@@ -797,6 +797,7 @@ CREATE TABLE [dbo].[Stopwatch] (
     [Hours] decimal(18, 2),
     [StartTime] datetime,
     [WorkType] nvarchar(255),
+    [filtWorkType] AS ([WorkType]),
     [SubCode] nvarchar(255),
     [Memo] nvarchar(max),
     [UserPosting] nvarchar(255),
@@ -951,6 +952,7 @@ CREATE TABLE [dbo].[TransactionsTemp] (
     [tDate] datetime,
     [tValue] decimal(18, 2),
     [WorkType] nvarchar(255),
+    [filtWorkType] AS ([WorkType]),
     [Memo] nvarchar(max),
     [UserPosting] nvarchar(255),
     [SubCode] nvarchar(255),
@@ -1295,11 +1297,23 @@ SELECT b.*, NULL AS [Department]
 FROM [dbo].[Invoices] b
 GO
 CREATE VIEW [dbo].[InvoicesAndDrafts_V] AS
-SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], b.[InvoiceDate], 0 AS [Draft]
+SELECT b.[csl_Company], b.[ID], b.[InvoiceNumber], b.[Exported], b.[DocumentID], b.[SalesCode], b.[InvoiceDate], CAST(0 AS bit) AS [Draft]
 FROM [dbo].[Invoices] b
 UNION ALL
-SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], d.[InvoiceDate], 1 AS [Draft]
+SELECT d.[csl_Company], d.[ID], d.[InvoiceNumber], d.[Exported], d.[DocumentID], d.[SalesCode], d.[InvoiceDate], CAST(1 AS bit) AS [Draft]
 FROM [dbo].[Invoices_Draft] d
+GO
+-- The to-do list: each action with RefersTo, the title (or name) of the client, job, contact, employee, bank account or supplier it is for.
+CREATE VIEW [dbo].[ToDo_V] AS
+SELECT a.*, CASE a.[AppObject]
+    WHEN N'S' THEN (SELECT s.[Title] FROM [dbo].[SalesLedger] s WHERE s.[csl_Company] = a.[csl_Company] AND s.[Code] = a.[ObjectCode])
+    WHEN N'C' THEN (SELECT c.[Title] FROM [dbo].[CostLedger] c WHERE c.[csl_Company] = a.[csl_Company] AND c.[Code] = a.[ObjectCode])
+    WHEN N'O' THEN (SELECT o.[FirstName] + N' ' + o.[LastName] FROM [dbo].[ClientContacts] o WHERE o.[csl_Company] = a.[csl_Company] AND o.[Number] = a.[ObjectCode])
+    WHEN N'T' THEN (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [dbo].[Employees] e WHERE e.[csl_Company] = a.[csl_Company] AND e.[Number] = a.[ObjectCode])
+    WHEN N'B' THEN (SELECT k.[Title] FROM [dbo].[CashLedger] k WHERE k.[csl_Company] = a.[csl_Company] AND k.[Code] = a.[ObjectCode])
+    WHEN N'P' THEN (SELECT p.[Title] FROM [dbo].[PurchaseLedger] p WHERE p.[csl_Company] = a.[csl_Company] AND p.[Code] = a.[ObjectCode])
+    END AS [RefersTo]
+FROM [dbo].[Actions] a
 GO
 CREATE VIEW [dbo].[Invoices_V2] AS
 SELECT b.*, CASE WHEN b.[Type] = 2 THEN 'Credit Note' ELSE 'Invoice' END AS [InvoiceType]
@@ -1425,6 +1439,7 @@ CREATE VIEW [dbo].[TransLive_V] AS
 SELECT b.[tSource] AS [Source],
     b.[tMainCode] AS [MainCode],
     b.[tText3] AS [WorkType],
+    b.[tText3] AS [filtWorkType],
     (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText3]) AS [WorkTypeDescription],
     b.[tSubCode] AS [SubCode],
     b.[tMemo] AS [Memo],
@@ -1463,7 +1478,7 @@ GO
 CREATE VIEW [dbo].[TransLiveWeekly_V] AS
 SELECT b.[csl_Company], b.[EntryID], b.[tEmployee] AS [Employee], b.[tDate] AS [Date], DATEADD(day, -(DATEDIFF(day, '1900-01-01', b.[tDate]) % 7), b.[tDate]) AS [WeekStart],
     b.[tMainCode] AS [MainCode], (SELECT j.[Title] FROM [CostLedger] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[Code] = b.[tMainCode]) AS [JobTitle], NULL AS [JobClientTitle],
-    b.[tSubCode] AS [SubCode], NULL AS [SubCodeDescription], b.[tText3] AS [WorkType], (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText3]) AS [WorkTypeDescription],
+    b.[tSubCode] AS [SubCode], NULL AS [SubCodeDescription], b.[tText3] AS [WorkType], b.[tText3] AS [filtWorkType], (SELECT w.[Description] FROM [WorkTypes] w WHERE w.[csl_Company] = b.[csl_Company] AND w.[Code] = b.[tText3]) AS [WorkTypeDescription],
     b.[tMemo] AS [Memo], b.[tValue5] AS [Hours], b.[JournalID],
     (SELECT MAX(j.[JournalID]) FROM [TransactionsJournal] j WHERE j.[csl_Company] = b.[csl_Company] AND j.[JournalID] = b.[tID]) AS [IsSourceForJournal],
     CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1], CASE WHEN DATEDIFF(day, '1900-01-01', b.[tDate]) % 7 = 0 THEN b.[tValue5] END AS [Hours1_AsHoursAndMinutes_SubTotals],
@@ -1490,7 +1505,7 @@ LEFT JOIN [dbo].[TransactionsStatuses] s ON s.[csl_Company] = l.[csl_Company] AN
 WHERE l.[ID] = (SELECT MAX(x.[ID]) FROM [dbo].[TransactionsStatusChangeLog] x WHERE x.[csl_Company] = l.[csl_Company] AND x.[EntryID] = l.[EntryID])
 GO
 CREATE VIEW [dbo].[TransJournal_V] AS
-SELECT b.[ID], b.[tDate], b.[MainCode], b.[WorkType], b.[SubCode], b.[Memo], b.[tValue], b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Hours], b.[Category], b.[tCostPrice],
+SELECT b.[ID], b.[tDate], b.[MainCode], b.[WorkType], b.[WorkType] AS [filtWorkType], b.[SubCode], b.[Memo], b.[tValue], b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Hours], b.[Category], b.[tCostPrice],
     b.[JournalID], b.[IsBase], b.[Charge], b.[tBand], p.[ID] AS [Period], p.[Period] AS [PeriodNumber], p.[PYear], ISNULL(p.[Locked], 0) AS [PeriodIsLocked],
     0 AS [ApportionmentC], 0 AS [ApportionmentS], b.[csl_Company], b.[EmployeeOrUser], b.[UserPosting], b.[Source],
     (SELECT e.[FirstName] + N' ' + e.[LastName] FROM [Employees] e WHERE e.[csl_Company] = b.[csl_Company] AND e.[Number] = b.[EmployeeOrUser]) AS [EmployeeName],
@@ -1505,13 +1520,14 @@ SELECT b.[ID],
     b.[tDate],
     b.[MainCode],
     b.[WorkType],
+    b.[WorkType] AS [filtWorkType],
     b.[SubCode],
     b.[Memo],
     b.[tValue],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentC],
     CASE WHEN EXISTS (SELECT 1 FROM [Apportionments] a WHERE a.[csl_Company] = b.[csl_Company] AND a.[Code] = b.[MainCode]) THEN 1 ELSE 0 END AS [ApportionmentS],
     b.[Hours],
-    b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Category], b.[DocumentID], b.[EntryID],
+    b.[tVATAmount], b.[tVATCode], b.[tItemPrice], b.[Category], b.[DocumentID], b.[AddDocument], b.[DeleteDocument], b.[Employee], b.[EntryID],
     -- EX claims are saved with their VAT taken off the claim amount (DataView_SaveGridData_Shared); the claim amount is given back.
     CASE WHEN b.[Source] = N'EX' AND b.[tVATAmount] > 0 THEN b.[tCostPrice] + b.[tVATAmount] ELSE b.[tCostPrice] END AS [tCostPrice],
     b.[csl_Company],
@@ -1765,7 +1781,7 @@ BEGIN
 END
 GO
 -- Reverses a processed entry with a negated entry (ParentEntryID = @EntryID, status 4). Unless @ReverseOnly, a duplicate
--- entry (ParentEntryID = @EntryID, status 4) is added too. Returns the duplicate's EntryID, or the reversal's with @ReverseOnly.
+-- entry (ParentEntryID = @EntryID, status 4) is added too. Returns the duplicate's tID (the key of the Past expense detail it opens in), or the reversal's with @ReverseOnly.
 -- ReverseExpenseEntry's step: a copy of the entry with its amounts times @Sign as a new entry (ParentEntryID = @EntryID, status 4).
 CREATE PROCEDURE [dbo].[CopyExpenseEntry] @Company int, @User int, @EntryID int, @Sign int, @NewEntryID int OUTPUT AS
 BEGIN
@@ -1789,7 +1805,7 @@ BEGIN
         SET @Sign = 1
         EXEC [dbo].[CopyExpenseEntry] @Company, @User, @EntryID, @Sign, @NewEntryID OUTPUT
     END
-    SELECT @NewEntryID
+    SELECT [tID] FROM [dbo].[TransactionsLive] WHERE [csl_Company] = @Company AND [EntryID] = @NewEntryID
 END
 GO
 -- The job's cost centre code when that cost centre is inactive (status other than 0), else nothing.

@@ -73,6 +73,47 @@ Public Class TimeJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With work types as sub codes (CLST=2) the ad hoc posting screens open; a work type typed into an ad hoc time
+    ''' row is saved, shown on review and submitted with the live posting.
+    ''' </summary>
+    <Fact>
+    Public Sub AdhocPostingsWithWorkTypesAsSubCodesCarryTheWorkType()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07', Rate1 = 100 WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'BKP', 'Bookkeeping', 1, 0, 1)")
+            s.Execute("UPDATE csl_Config SET Data = '2' WHERE csl_Company = 1 AND Code = 'CLST'")
+            ' A journal in progress, as negating a past posting begins one: the JR link opens its grid.
+            s.Execute("INSERT INTO TransactionsJournal (csl_Company, EmployeeOrUser, JournalID, UserPosting, ID, Source, IsBase) VALUES (1, 1, 1, 1, 1, 'TS', 1)")
+            Dim d As New Dialogs()
+            Assert.Empty(d.Run(Sub() s.App.GetFullData()))
+            s.Main.Show()
+            Application.DoEvents()
+
+            ' The time row as the work type list fills it (the picked code goes to WorkType), reviewed and submitted from the toolbars.
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
+            Dim rows As DataTable = CType(grid.grdData.DataSource, DataSet).Tables(0)
+            rows.Rows.Add(rows.NewRow())
+            For Each typed In {("MainCode", CObj("C001")), ("WorkType", CObj("BKP")), ("tDate", CObj(New Date(2024, 1, 3))), ("tValue", CObj(2D)), ("Memo", CObj("Books"))}
+                rows.Rows(0)(typed.Item1) = typed.Item2
+            Next
+            Assert.Empty(d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Adhoc_EX", "Post_Review")))
+            Assert.Equal({"BKP"}, OpenGrid(s, "Adhoc_TS_Review").GetAll("filtWorkType"))
+            d.Reply(DialogResult.Yes).Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Adhoc_TS_Review", "Post_Submit"))
+            Assert.Equal("BKP", s.Scalar("SELECT tText3 FROM TransactionsLive WHERE tSource = 'TS' AND tEmployee = 1 AND tMainCode = 'C001' AND tValue5 = 2"))
+
+            ' Each other ad hoc screen opens without a box (the journal last: only while no other posting screen is open).
+            d.Messages.Clear()
+            For Each source In {"EC", "PC", "WO", "BL", "EX", "JR"}
+                Dim opened As talvilixDataGrid = Nothing
+                Assert.Empty(d.Run(Sub() opened = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings " & source)))
+                Assert.Equal("Adhoc_" & source, opened.DataViewInst.ID)
+                If source <> "JR" Then opened.ParentForm.Close()
+            Next
+        End Using
+    End Sub
+
     ''' <summary>Presses "Post_Review" on the weekly timesheet and returns the review grid it opens.</summary>
     Private Shared Function MoveToReview(s As TpWinSession, d As Dialogs, grid As talvilixDataGrid) As talvilixDataGrid
         d.Messages.Clear()
