@@ -132,14 +132,16 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (view == null || DisplayLayout.Bands.Count == 0) return;
             var b = DisplayLayout.Bands[0];
-            try { view.Sort = b.SortedColumns.SortExpression(c => c.IsBound); } catch (Exception) { view.Sort = ""; }
+            // Setting the same order again would end the row being added in the add-row line.
+            try { var sort = b.SortedColumns.SortExpression(c => c.IsBound); if (view.Sort != sort) view.Sort = sort; } catch (Exception) { view.Sort = ""; }
         }
 
         RowsCollection BuildRows()
         {
             if (view == null || DisplayLayout.Bands.Count == 0) return new RowsCollection(null);
             var band = DisplayLayout.Bands[0];
-            var data = view.Cast<DataRowView>().Select(v => RowFor(band, v.Row, null)).ToList();
+            // The add-row line (a row being added) is not one of the grid's rows until it is committed.
+            var data = view.Cast<DataRowView>().Where(v => !v.IsNew).Select(v => RowFor(band, v.Row, null)).ToList();
             return Group(band, data, band.SortedColumns.GroupByColumns.ToList(), 0, null);
         }
 
@@ -181,6 +183,7 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         internal UltraGridRow RowOf(DataRow dr) => dr != null && rowCache.TryGetValue(dr, out var r) ? r : null;
+        internal UltraGridRow NewRowOf(DataRow dr) => DisplayLayout.Bands.Count == 0 ? null : RowFor(DisplayLayout.Bands[0], dr, null);
 
         internal static IEnumerable<UltraGridRow> AllDataRows(RowsCollection rc)
         {
@@ -267,6 +270,9 @@ namespace Infragistics.Win.UltraWinGrid
         readonly DataGridView dgv;
         readonly Label summaryBar;
         bool layoutPending, syncing;
+        // The add-row line of an AllowAddNew template: a row the bound view is adding, and whether the user has typed in it.
+        DataRowView addRow;
+        bool addRowTyped;
         UltraGridRow lastActive;
         UIElement lastHover;
 
@@ -289,7 +295,7 @@ namespace Infragistics.Win.UltraWinGrid
             dgv.CellBeginEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); var a = new CancelEventArgs(); if (c != null && (ActivationOf(c) != UltraWinGrid.Activation.AllowEdit)) a.Cancel = true; BeforeEnterEditMode?.Invoke(this, a); e.Cancel = a.Cancel; };
             dgv.CellValidating += OnCellValidating;
             dgv.CellEndEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && !c.Column.IsBound) { c.UnboundValue = dgv[e.ColumnIndex, e.RowIndex].Value; OnAfterCellUpdate(c); } AfterExitEditMode?.Invoke(this, EventArgs.Empty); };
-            dgv.CellValueChanged += (s, e) => { if (syncing || e.RowIndex < 0) return; var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && c.Column.IsBound) AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); };
+            dgv.CellValueChanged += (s, e) => { if (syncing || e.RowIndex < 0) return; if (addRow != null && dgv.Rows[e.RowIndex].DataBoundItem == addRow) addRowTyped = true; var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && c.Column.IsBound) AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); };
             dgv.CurrentCellDirtyStateChanged += (s, e) => { var c = ActiveCell; if (c != null && dgv.IsCurrentCellDirty) CellChange?.Invoke(this, new CellEventArgs(c)); };
             dgv.CurrentCellChanged += OnCurrentCellChanged;
             dgv.CellClick += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null) ClickCell?.Invoke(this, new ClickCellEventArgs(c)); };
@@ -336,6 +342,7 @@ namespace Infragistics.Win.UltraWinGrid
         protected override void OnBound()
         {
             syncing = true;
+            addRow = null;
             dgv.DataSource = null;
             dgv.Columns.Clear();
             if (BoundView != null) dgv.DataSource = BoundView;
@@ -352,6 +359,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal override void LayoutChanged()
         {
+            // The add-row line committed untyped (the current row moved off it) is dropped at once, before a save can read it.
+            if (addRow != null && !addRow.IsNew && !addRowTyped && addRow.Row.RowState == DataRowState.Added) addRow.Row.Delete();
             if (layoutPending || Binding) return;
             if (!IsHandleCreated) { SyncColumns(); return; }
             layoutPending = true;
@@ -397,6 +406,15 @@ namespace Infragistics.Win.UltraWinGrid
             dgv.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False;
             dgv.MultiSelect = DisplayLayout.Override.SelectTypeRow != SelectType.Single;
             dgv.AllowUserToDeleteRows = DisplayLayout.Override.AllowDelete == DefaultableBoolean.True;
+            // The add-row templates give a line to type a new row in (kept as the view's row being added; Mono's own
+            // new-row line commits rows as it is entered). A typed line committed becomes a row and a new line follows.
+            var addNew = band.Override.AllowAddNew != AllowAddNew.Default ? band.Override.AllowAddNew : DisplayLayout.Override.AllowAddNew;
+            if (addRow != null && !addRow.IsNew)
+            {
+                addRow = null;
+                ((CurrencyManager)BindingContext[BoundView]).Refresh();
+            }
+            if (addNew > AllowAddNew.Yes && !dgv.ReadOnly && addRow == null && IsHandleCreated && BoundView != null && BoundView.AllowNew) { addRowTyped = false; addRow = BoundView.AddNew(); }
             DisplayLayout.Appearance.ApplyTo(dgv);
             foreach (DataGridViewRow gr in dgv.Rows) ApplyRowLook(gr);
             var sums = band.Summaries.Select(s => (s.SourceColumn?.Header.Caption ?? s.Key) + ": " + s.DisplayText).ToList();
@@ -495,7 +513,7 @@ namespace Infragistics.Win.UltraWinGrid
         UltraGridRow RowAt(int index)
         {
             if (index < 0 || index >= dgv.Rows.Count) return null;
-            return (dgv.Rows[index].DataBoundItem as DataRowView)?.Row is DataRow dr ? RowOf(dr) : null;
+            return dgv.Rows[index].DataBoundItem is DataRowView v ? (v.IsNew ? NewRowOf(v.Row) : RowOf(v.Row)) : null;
         }
         UltraGridCell CellAt(int row, int col)
         {
@@ -610,7 +628,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 case UltraGridAction.ExitEditMode: return dgv.EndEdit();
                 case UltraGridAction.EnterEditMode: return dgv.BeginEdit(true);
-                case UltraGridAction.CommitRow: dgv.EndEdit(); BindingContext[BoundView ?? (object)new object[0]].EndCurrentEdit(); return true;
+                case UltraGridAction.CommitRow: dgv.EndEdit(); if (addRowTyped || addRow == null || dgv.CurrentRow?.DataBoundItem != addRow) BindingContext[BoundView ?? (object)new object[0]].EndCurrentEdit(); return true;
                 case UltraGridAction.UndoCell: case UltraGridAction.UndoRow: return dgv.CancelEdit();
                 case UltraGridAction.DeleteRows: return DeleteSelectedRows(true);
             }

@@ -91,12 +91,14 @@ Public Class TimeJobTests
             s.Main.Show()
             Application.DoEvents()
 
-            ' The time row as the work type list fills it (the picked code goes to WorkType), reviewed and submitted from the toolbars.
+            ' The user types the time row into the grid's new-row line, picks the work type in its cell, reviews and submits from the toolbars.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
-            Dim rows As DataTable = CType(grid.grdData.DataSource, DataSet).Tables(0)
-            rows.Rows.Add(rows.NewRow())
-            For Each typed In {("MainCode", CObj("C001")), ("WorkType", CObj("BKP")), ("tDate", CObj(New Date(2024, 1, 3))), ("tValue", CObj(2D)), ("Memo", CObj("Books"))}
-                rows.Rows(0)(typed.Item1) = typed.Item2
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            For Each typed In {("MainCode", "C001"), ("filtWorkType", "BKP"), ("tDate", "2024-01-03"), ("tValue", "2"), ("Memo", "Books")}
+                table.CurrentCell = table.Rows(0).Cells(typed.Item1)
+                Assert.True(table.BeginEdit(True))
+                table.EditingControl.Text = typed.Item2
             Next
             Assert.Empty(d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Adhoc_EX", "Post_Review")))
             Assert.Equal({"BKP"}, OpenGrid(s, "Adhoc_TS_Review").GetAll("filtWorkType"))
