@@ -54,5 +54,7 @@ Friend NotInheritable Class TpWinSession
         MyBase.Dispose()
         fenmeVex.talvilixAppVars.EntryAssembly = Nothing
         TallyProCommon.Classes.AppVars.ThisTpApp = Nothing
+        ' The journal's recorded 'Posting For' employee lives as long as the program; each session starts with none.
+        TallyProWin.AppVars.PostingForBeforeJournalOpen = 0
     End Sub
 End Class
