@@ -292,6 +292,7 @@ namespace Infragistics.Win.UltraWinGrid
             dgv.CellFormatting += OnCellFormatting;
             dgv.CellPainting += OnCellPainting;
             dgv.CellParsing += OnCellParsing;
+            dgv.CellValueChanged += OnCellCommitted;
             dgv.CellBeginEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); var a = new CancelEventArgs(); if (c != null && (ActivationOf(c) != UltraWinGrid.Activation.AllowEdit)) a.Cancel = true; BeforeEnterEditMode?.Invoke(this, a); e.Cancel = a.Cancel; };
             dgv.CellValidating += OnCellValidating;
             dgv.CellEndEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && !c.Column.IsBound) { c.UnboundValue = dgv[e.ColumnIndex, e.RowIndex].Value; OnAfterCellUpdate(c); } AfterExitEditMode?.Invoke(this, EventArgs.Empty); };
@@ -465,6 +466,17 @@ namespace Infragistics.Win.UltraWinGrid
             if (c?.ValueListResolved == null) return;
             e.Value = c.ValueListResolved.GetValue(Convert.ToString(e.Value)) ?? DBNull.Value;
             e.ParsingApplied = true;
+        }
+
+        /// <summary>Mono commits an edited cell without raising CellParsing: a typed text that is an item's display text is stored as its value here, before AfterCellUpdate.</summary>
+        void OnCellCommitted(object sender, DataGridViewCellEventArgs e)
+        {
+            if (syncing || !dgv.IsCurrentCellInEditMode || dgv.CurrentCellAddress != new Point(e.ColumnIndex, e.RowIndex)) return;
+            var cell = dgv[e.ColumnIndex, e.RowIndex];
+            var v = cell.Value is string t ? CellAt(e.RowIndex, e.ColumnIndex)?.ValueListResolved?.GetValue(t) : null;
+            if (v == null || Equals(v, cell.Value)) return;
+            syncing = true;
+            try { cell.Value = v; } finally { syncing = false; }
         }
 
         void OnCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
