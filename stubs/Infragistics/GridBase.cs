@@ -270,7 +270,7 @@ namespace Infragistics.Win.UltraWinGrid
         readonly DataGridView dgv;
         readonly Label summaryBar;
         bool layoutPending, syncing;
-        // The add-row line of an AllowAddNew template: a row the bound view is adding, and whether the user has typed in it.
+        // The add-row line of an AllowAddNew template: a row the bound view is adding, and whether it is being ended as typed.
         DataRowView addRow;
         bool addRowTyped;
         UltraGridRow lastActive;
@@ -295,7 +295,7 @@ namespace Infragistics.Win.UltraWinGrid
             dgv.CellBeginEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); var a = new CancelEventArgs(); if (c != null && (ActivationOf(c) != UltraWinGrid.Activation.AllowEdit)) a.Cancel = true; BeforeEnterEditMode?.Invoke(this, a); e.Cancel = a.Cancel; };
             dgv.CellValidating += OnCellValidating;
             dgv.CellEndEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && !c.Column.IsBound) { c.UnboundValue = dgv[e.ColumnIndex, e.RowIndex].Value; OnAfterCellUpdate(c); } AfterExitEditMode?.Invoke(this, EventArgs.Empty); };
-            dgv.CellValueChanged += (s, e) => { if (syncing || e.RowIndex < 0) return; if (addRow != null && dgv.Rows[e.RowIndex].DataBoundItem == addRow) addRowTyped = true; var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && c.Column.IsBound) AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); };
+            dgv.CellValueChanged += (s, e) => { if (syncing || e.RowIndex < 0) return; if (addRow != null && dgv.Rows[e.RowIndex].DataBoundItem == addRow) NextAddRow(); var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null && c.Column.IsBound) AfterCellUpdate?.Invoke(this, new CellEventArgs(c)); };
             dgv.CurrentCellDirtyStateChanged += (s, e) => { var c = ActiveCell; if (c != null && dgv.IsCurrentCellDirty) CellChange?.Invoke(this, new CellEventArgs(c)); };
             dgv.CurrentCellChanged += OnCurrentCellChanged;
             dgv.CellClick += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); if (c != null) ClickCell?.Invoke(this, new ClickCellEventArgs(c)); };
@@ -368,6 +368,15 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); SyncColumns(); }
+
+        // A line typed into is one of the band's rows at once, with its index, and a new line to type in follows it (the view's
+        // AddNew ends the row being added). Mono's DataGridView takes the ended row for one more item: that extra line is dropped.
+        void NextAddRow()
+        {
+            addRowTyped = true; addRow = BoundView.AddNew(); addRowTyped = false;
+            while (dgv.Rows.Count > BoundView.Count) dgv.Rows.RemoveAt(dgv.Rows.Count - 1);
+            _ = Rows;
+        }
 
         void SyncColumns()
         {
