@@ -314,8 +314,9 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
-    ''' APExpenseClaims: a claim typed into its grid is saved as an expense claim posting (source, type
-    ''' and memo kept together in the memo) and moved to review; opened again, the grid reads it back.
+    ''' APExpenseClaims: two claims typed one after the other into the grid's new-row lines (client and job
+    ''' picked by the titles their cells show) and saved with the Save tool as expense claim postings on the
+    ''' job's code (source and type kept in the memo); read back when the screen opens again and moved to review.
     ''' </summary>
     <Fact>
     Public Sub APExpenseClaimsSavedAndMovedToReview()
@@ -325,21 +326,21 @@ Public Class TimeJobTests3
         Try
             Using s As New TpWinSession()
                 Arrange(s)
-                s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'J001', 'C001', 0, 'Audit 2024')")
-                s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'EXP', 'Expenses', 1, 0, 1)")
+                s.Execute("INSERT INTO CostLedger (csl_Company, Code, SalesCode, Status, Title) VALUES (1, 'K100-YE', 'C001', 0, 'Kestrel year end')")
+                s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ENC', 'Expenses', 1, 0, 1)")
                 Dim d As New Dialogs()
-                Dim rows As DataTable = OpenClaims(s)
-                rows.Rows.Add(New Date(2024, 1, 9), "C001", "J001", "EXP", "B", "CE", "Client lunch", "25.50", DBNull.Value)
-                d.Run(Sub() CType(s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims), Object).ProcessToolbarClick("Post_Review", ""))
-                Assert.Empty(d.Messages)
-                Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'EC' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'EXP' AND Memo = 'B - CE - Client lunch' AND tValue = 25.5 AND tDate = '2024-01-09 00:00:00'")))
-                Assert.Equal(1, OpenGrid(s, "Adhoc_EC_Review").RowCount)
+                Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = OpenClaims(s)
+                Assert.Equal(0, grid.Rows.Count)
+                TypeClaim(grid, 0, "2024-01-09", "Acme Ltd", "Kestrel year end", "ENC", "P", "TR", "Taxi", "12.50")
+                TypeClaim(grid, 1, "2024-01-10", "Acme Ltd", "Kestrel year end", "ENC", "P", "TR", "Train", "30")
+                Assert.Equal({"Expense details saved"}, d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "APExpenseClaims", "csl_SaveGrid")))
+                Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'EC' AND EmployeeOrUser = 1 AND MainCode = 'K100-YE' AND WorkType = 'ENC' AND (Memo = 'P - TR - Taxi' AND tValue = 12.5 AND tDate = '2024-01-09 00:00:00' OR Memo = 'P - TR - Train' AND tValue = 30)")))
 
-                Assert.Equal({"Acme Ltd", "Audit 2024", "EXP", "B", "CE", "Client lunch", "25.5", "J001"}, OpenClaims(s).Rows(0).ItemArray.Skip(1).Select(Function(v) CStr(v)))
-                ' Saved again as read back: the claim stays as it was.
-                d.Run(Sub() CType(s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims), Object).ProcessToolbarClick("csl_SaveGrid", ""))
-                Assert.Equal("Expense details saved", d.Messages.Single())
-                Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'EC' AND MainCode = 'J001' AND Memo = 'B - CE - Client lunch' AND tValue = 25.5 AND tDate = '2024-01-09 00:00:00'")))
+                grid.FindForm().Close()
+                grid = OpenClaims(s)
+                Assert.Equal({"Kestrel year end Taxi 12.5", "Kestrel year end Train 30"}, grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells("Job").Text & " " & r.Cells("Memo").Text & " " & r.Cells("Amount").Text))
+                d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "APExpenseClaims", "Post_Review"))
+                Assert.Equal(2, OpenGrid(s, "Adhoc_EC_Review").RowCount)
             End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
@@ -546,11 +547,22 @@ Public Class TimeJobTests3
         Return CType(GetType(TallyProWin.WinForms.WeeklyTime).GetProperty("ultraCalendarInfo1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Infragistics.Win.UltraWinSchedule.UltraCalendarInfo)
     End Function
 
-    Private Shared Function OpenClaims(s As TpWinSession) As DataTable
+    Private Shared Function OpenClaims(s As TpWinSession) As Infragistics.Win.UltraWinGrid.UltraGrid
         MainWindowTests.OpenLink(s.Main, "Time and expenses", "Expense claims")
         Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaims)
-        Return CType(CType(form.Controls.Find("grdData", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).DataSource, DataTable)
+        Return CType(form.Controls.Find("grdData", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid)
     End Function
+
+    ''' <summary>Types a claim's cells, from Date on, into a line of the grid as the user does, each cell made current in turn.</summary>
+    Private Shared Sub TypeClaim(grid As Infragistics.Win.UltraWinGrid.UltraGrid, line As Integer, ParamArray cells As String())
+        Dim table As DataGridView = grid.Controls.OfType(Of DataGridView)().Single()
+        table.Focus()
+        For i As Integer = 0 To cells.Length - 1
+            table.CurrentCell = table.Rows(line).Cells(i)
+            Assert.True(table.BeginEdit(True))
+            table.EditingControl.Text = cells(i)
+        Next
+    End Sub
 
     ''' <summary>The navigation link's grid with "Show all" ticked and applied.</summary>
     Private Shared Function ShowingAll(s As TpWinSession, link As String) As talvilixDataGrid
