@@ -477,16 +477,23 @@ namespace Infragistics.Win.UltraWinGrid
             e.ParsingApplied = true;
         }
 
-        /// <summary>Mono commits an edited cell without raising CellParsing: a typed text that is an item's display text is stored as its value here, before AfterCellUpdate.</summary>
+        /// <summary>Mono commits an edited cell without raising CellParsing: a typed text that is an item's display text is stored as its value here, before AfterCellUpdate.
+        /// A DropDownList column takes only an item of its list: a text that is neither an item's display text nor its value leaves the cell empty.</summary>
         void OnCellCommitted(object sender, DataGridViewCellEventArgs e)
         {
             if (syncing || !dgv.IsCurrentCellInEditMode || dgv.CurrentCellAddress != new Point(e.ColumnIndex, e.RowIndex)) return;
             var cell = dgv[e.ColumnIndex, e.RowIndex];
-            var v = cell.Value is string t ? CellAt(e.RowIndex, e.ColumnIndex)?.ValueListResolved?.GetValue(t) : null;
+            var c = CellAt(e.RowIndex, e.ColumnIndex);
+            var t = cell.Value as string;
+            var v = t != null ? c?.ValueListResolved?.GetValue(t) : null;
+            if (v != null && t != "" && c.Column.Style == ColumnStyle.DropDownList && !InList(c.ValueListResolved, t)) v = DBNull.Value;
             if (v == null || Equals(v, cell.Value)) return;
             syncing = true;
             try { cell.Value = v; } finally { syncing = false; }
         }
+
+        static bool InList(IValueList list, string t) => list is ValueList l ? l.ValueListItems.FindByText(t) != null || l.ValueListItems.FindByValue(t) != null
+            : !(list is UltraDropDownBase d) || d.FindByText(t) != null || d.FindByValue(t) != null;
 
         void OnCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
         {

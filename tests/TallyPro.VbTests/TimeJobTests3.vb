@@ -341,6 +341,10 @@ Public Class TimeJobTests3
                 Assert.Equal({"Kestrel year end Taxi 12.5", "Kestrel year end Train 30"}, grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.Cells("Job").Text & " " & r.Cells("Memo").Text & " " & r.Cells("Amount").Text))
                 d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "APExpenseClaims", "Post_Review"))
                 Assert.Equal(2, OpenGrid(s, "Adhoc_EC_Review").RowCount)
+                ' A job that is in no list does not stand in its cell, and the claim check refuses the save.
+                TypeClaim(OpenClaims(s), 2, "2024-01-11", "Acme Ltd", "Nowhere", "ENC", "P", "TR", "Bus", "5")
+                Assert.Equal("Invalid data in row 3, column: Job", d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "APExpenseClaims", "csl_SaveGrid")).Last())
+                Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE MainCode = 'Nowhere'")))
             End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
