@@ -83,6 +83,7 @@ Public Class TimeJobTests
             s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07', Rate1 = 100 WHERE csl_Company = 1 AND Number = 1")
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C001', 'Acme Ltd', 0)")
             s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'BKP', 'Bookkeeping', 1, 0, 1)")
+            s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'VAT', 'VAT returns', 1, 0, 1)")
             s.Execute("UPDATE csl_Config SET Data = '2' WHERE csl_Company = 1 AND Code = 'CLST'")
             ' A journal in progress, as negating a past posting begins one: the JR link opens its grid.
             s.Execute("INSERT INTO TransactionsJournal (csl_Company, EmployeeOrUser, JournalID, UserPosting, ID, Source, IsBase) VALUES (1, 1, 1, 1, 1, 'TS', 1)")
@@ -91,19 +92,21 @@ Public Class TimeJobTests
             s.Main.Show()
             Application.DoEvents()
 
-            ' The user types the time row into the grid's new-row line, picks the work type in its cell, reviews and submits from the toolbars.
+            ' The user types two time rows one after the other into the grid's new-row lines, the work type as its cell shows it, reviews and submits from the toolbars.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings TS")
             Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
             table.Focus()
-            For Each typed In {("MainCode", "C001"), ("filtWorkType", "BKP"), ("tDate", "2024-01-03"), ("tValue", "2"), ("Memo", "Books")}
-                table.CurrentCell = table.Rows(0).Cells(typed.Item1)
-                Assert.True(table.BeginEdit(True))
-                table.EditingControl.Text = typed.Item2
+            For Each row In {(0, "VAT returns", "2"), (1, "Bookkeeping", "3")}
+                For Each typed In {("MainCode", "C001"), ("filtWorkType", row.Item2), ("tDate", "2024-01-03"), ("tValue", row.Item3), ("Memo", "Books")}
+                    table.CurrentCell = table.Rows(row.Item1).Cells(typed.Item1)
+                    Assert.True(table.BeginEdit(True))
+                    table.EditingControl.Text = typed.Item2
+                Next
             Next
             Assert.Empty(d.Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Adhoc_EX", "Post_Review")))
-            Assert.Equal({"BKP"}, OpenGrid(s, "Adhoc_TS_Review").GetAll("filtWorkType"))
+            Assert.Equal({"VAT", "BKP"}, OpenGrid(s, "Adhoc_TS_Review").GetAll("filtWorkType"))
             d.Reply(DialogResult.Yes).Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "TLB_Adhoc_TS_Review", "Post_Submit"))
-            Assert.Equal("BKP", s.Scalar("SELECT tText3 FROM TransactionsLive WHERE tSource = 'TS' AND tEmployee = 1 AND tMainCode = 'C001' AND tValue5 = 2"))
+            Assert.Equal({"VAT", "BKP"}, {2, 3}.Select(Function(h) CStr(s.Scalar("SELECT tText3 FROM TransactionsLive WHERE tSource = 'TS' AND tEmployee = 1 AND tMainCode = 'C001' AND tValue5 = " & h))))
 
             ' Each other ad hoc screen opens without a box (the journal last: only while no other posting screen is open).
             d.Messages.Clear()
