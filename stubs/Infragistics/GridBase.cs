@@ -291,7 +291,6 @@ namespace Infragistics.Win.UltraWinGrid
             ActiveRowScrollRegion = new RowScrollRegion(this);
             dgv.CellFormatting += OnCellFormatting;
             dgv.CellPainting += OnCellPainting;
-            dgv.CellParsing += OnCellParsing;
             dgv.CellValueChanged += OnCellCommitted;
             dgv.CellBeginEdit += (s, e) => { var c = CellAt(e.RowIndex, e.ColumnIndex); var a = new CancelEventArgs(); if (c != null && (ActivationOf(c) != UltraWinGrid.Activation.AllowEdit)) a.Cancel = true; BeforeEnterEditMode?.Invoke(this, a); e.Cancel = a.Cancel; };
             dgv.CellValidating += OnCellValidating;
@@ -467,14 +466,6 @@ namespace Infragistics.Win.UltraWinGrid
             if (!c.Appearance.BackColor.IsEmpty) e.CellStyle.BackColor = c.Appearance.BackColor;
             if (!c.Appearance.ForeColor.IsEmpty) e.CellStyle.ForeColor = c.Appearance.ForeColor;
             else if (!c.Column.CellAppearance.ForeColor.IsEmpty) e.CellStyle.ForeColor = c.Column.CellAppearance.ForeColor;
-        }
-
-        void OnCellParsing(object sender, DataGridViewCellParsingEventArgs e)
-        {
-            var c = CellAt(e.RowIndex, e.ColumnIndex);
-            if (c?.ValueListResolved == null) return;
-            e.Value = c.ValueListResolved.GetValue(Convert.ToString(e.Value)) ?? DBNull.Value;
-            e.ParsingApplied = true;
         }
 
         /// <summary>Mono commits an edited cell without raising CellParsing: a typed text that is an item's display text is stored as its value here, before AfterCellUpdate.
