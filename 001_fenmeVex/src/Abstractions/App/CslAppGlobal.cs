@@ -35,7 +35,7 @@ namespace fenmeVex.Abstractions.App
         /// </summary>
         public T GetAppService<T>() where T : SoapHttpClientProtocol, new()
         {
-            if (!cslAppVars.ThisApp.AllowOnlineWebServiceUrlChange)
+            if (cslAppVars.ThisApp != null && !cslAppVars.ThisApp.AllowOnlineWebServiceUrlChange)
             {
                 return cslAppVars.ThisProductApp.AppServiceBase as T;
             }
@@ -45,7 +45,7 @@ namespace fenmeVex.Abstractions.App
                 cslAppVars.ThisApp.SetCslServerWs(true);
             }
             
-            return cslAppVars.ThisProductApp.AppServiceBase as T;
+            return cslAppVars.ThisProductApp?.AppServiceBase as T;
         }
 
         /// <summary>
