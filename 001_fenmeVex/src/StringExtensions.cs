@@ -10,8 +10,8 @@ namespace fenmeVex
         public static string Substring(this string source, int start, string type)
         {
 
-            // Uses 999999 as the length, so "truncate" returns the source whole unless it is
-            // longer than 999999 minus start.
+            // Uses 999999 as the length, so "truncate" returns the source whole unless it has
+            // at least 999999 plus start characters.
             return Substring(source, start, 999999, type);
         }
 
@@ -25,9 +25,9 @@ namespace fenmeVex
             }
             if (string.IsNullOrWhiteSpace(type) || type.ToLower() == "truncate")
             {
-                // The test uses length minus start, but the cut takes length characters from
-                // start. For "abcdef" with start 2 and length 3, 6 > 1, so it returns "cde".
-                if (source.Length > (length - start))
+                // The cut takes length characters from start only when they all fit. For
+                // "abcdef" with start 2 and length 3, 6 >= 5, so it returns "cde".
+                if (source.Length >= (start + length))
                 {
                     return source.Substring(start, length);
                 }
