@@ -48,9 +48,8 @@ namespace fenmeVex
 			int i = 0; 
 			try
 			{
-				// The array is sized for all child nodes, including ones AllowNode rejects.
-				// Rejected nodes leave trailing null slots in Items, while i counts only the
-				// filled ones.
+				// The array is sized for all child nodes, including ones AllowNode rejects,
+				// then trimmed to the filled ones, so Items holds no null slots.
 				_ChildForms = new talvilixChildForm[_Xml.ChildNodes.Count];
 				foreach (XmlNode node in _Xml.ChildNodes)
 				{
@@ -62,6 +61,7 @@ namespace fenmeVex
                         i += 1; 
 					}
 				}
+				System.Array.Resize(ref _ChildForms, i);
 			}
 			catch(System.Exception err)
 			{
