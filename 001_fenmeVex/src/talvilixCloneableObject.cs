@@ -82,16 +82,26 @@ namespace fenmeVex
                             //if list interface
                             if (listInterface != null)
                             {
-                                // Writes through the list now held by the result. Because of the
-                                // copy above, that may be the source's own list, which would
-                                // change the source in place.
+                                // Writes through the list now held by the result. A list still
+                                // shared with the source is first replaced by a copy, so the
+                                // source is not changed in place.
                                 System.Collections.IList targetList = (System.Collections.IList)(prop.GetValue(result, null));
+                                if (ReferenceEquals(targetList, enumerable) && targetList.GetType().GetConstructor(Type.EmptyTypes) != null)
+                                {
+                                    System.Collections.IList copiedList = (System.Collections.IList)Activator.CreateInstance(targetList.GetType());
+                                    foreach (object oItem in enumerable)
+                                    {
+                                        copiedList.Add(oItem);
+                                    }
+                                    targetList = copiedList;
+                                    prop.SetValue(result, targetList, null);
+                                }
 
                                 foreach (object oValue in enumerable)
                                 {
 
-                                    // A null element throws here at GetType.
-                                    if (oValue.GetType().GetInterface("ICloneable", true) != null)
+                                    // Null elements are left as copied.
+                                    if (oValue != null && oValue.GetType().GetInterface("ICloneable", true) != null)
                                     {
 
                                         System.ICloneable cloneable = (System.ICloneable)oValue;
@@ -113,14 +123,22 @@ namespace fenmeVex
                             {
 
                                 System.Collections.IDictionary targetList = (System.Collections.IDictionary)(prop.GetValue(result, null));
+                                if (ReferenceEquals(targetList, enumerable) && targetList.GetType().GetConstructor(Type.EmptyTypes) != null)
+                                {
+                                    System.Collections.IDictionary copiedDictionary = (System.Collections.IDictionary)Activator.CreateInstance(targetList.GetType());
+                                    foreach (System.Collections.DictionaryEntry oItem in targetList)
+                                    {
+                                        copiedDictionary[oItem.Key] = oItem.Value;
+                                    }
+                                    targetList = copiedDictionary;
+                                    prop.SetValue(result, targetList, null);
+                                }
 
                                 index = 0;
                                 foreach (System.Collections.DictionaryEntry oEntry in enumerable)
                                 {
-                                    // Checks DictionaryEntry itself, not the value. Foreach on
-                                    // IDictionary yields entries boxed as DictionaryEntry, a
-                                    // struct that does not implement ICloneable.
-                                    if (oEntry.GetType().GetInterface("ICloneable", true) != null)
+                                    // Checks the value held by the entry. Null values are left as copied.
+                                    if (oEntry.Value != null && oEntry.Value.GetType().GetInterface("ICloneable", true) != null)
                                     {
 
                                         System.ICloneable cloneable = (System.ICloneable)oEntry.Value;
