@@ -81,6 +81,8 @@ namespace fenmeVex
             i += 1;
           }
         }
+
+        Array.Resize(ref this._ConfigForms, i);
       }
       catch (Exception ex)
       {
