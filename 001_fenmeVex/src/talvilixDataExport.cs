@@ -250,11 +250,15 @@ namespace fenmeVex
                         Password = "Data Export Password";
                         PasswordStatus = aCompany.GetRandomPassword(ref Password);
                     }
-                    // An empty status means success. Otherwise the zip is created without a
-                    // password, but the email still shows the Password text.
+                    // An empty status means success. Otherwise the export stops with an error
+                    // before any file is added to the zip.
                     if (string.IsNullOrEmpty(PasswordStatus))
                     {
                         zipFile.Password = Password;
+                    }
+                    else
+                    {
+                        throw new Exception("DataExport - random password generation failed: " + PasswordStatus);
                     }
 
                     //Add all the files from the preceeding route into the one zip file
