@@ -963,7 +963,7 @@ namespace fenmeVex
                                 {
                                     ValidationErrors.Add(talvilixErrorMsg.OutOfRange(Control.LabelText));
                                 }
-                                else if (Convert.ToInt32(Control.MaxLength) > 0 && Control.Value.CompareTo((Control.MaxLength)) > 0) //And be less than the MaxLength specified in the definition
+                                else if (Convert.ToInt32(Control.MaxLength) > 0 && Control.Value.Length > Convert.ToInt32(Control.MaxLength)) //And be less than the MaxLength specified in the definition
                                 {
                                     ValidationErrors.Add(talvilixErrorMsg.OutOfRange(Control.LabelText));
                                 }
