@@ -22,6 +22,7 @@ namespace fenmeVex
     {
       get
       {
+        if (this._DataForms == null) { return null; }
         foreach (talvilixDataForm d in this._DataForms)
         {
           if ((d.ID ?? string.Empty) == (id ?? string.Empty))
@@ -36,6 +37,7 @@ namespace fenmeVex
 
     public talvilixDataForm get_ItemCopy(string id)
     {
+      if (this._DataForms == null) { return null; }
       foreach (talvilixDataForm d in this._DataForms)
       {
         if ((d.ID ?? string.Empty) == (id ?? string.Empty))
@@ -85,7 +87,10 @@ namespace fenmeVex
     }
     public void Sort()
     {
-      System.Array.Sort(_DataForms);
+      if (_DataForms != null)
+      {
+        System.Array.Sort(_DataForms);
+      }
     }
   }
 }
