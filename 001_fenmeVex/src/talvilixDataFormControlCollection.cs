@@ -106,8 +106,7 @@ namespace fenmeVex {
         return;
       }
 
-      // Sized for exactly one removal. If two entries are equal, this leaves a null slot at the
-      // end.
+      // Sized for one removal, then trimmed to the controls kept when several entries are equal.
       talvilixDataFormControl[] Clones = new talvilixDataFormControl[Count - 2 + 1];
       int i = 0;
       foreach (talvilixDataFormControl c in _Controls) {
@@ -117,7 +116,8 @@ namespace fenmeVex {
         }
       } // foreach (talvilixDataFormControl c in _Controls)
 
-      _Controls = Clones;
+      Array.Resize(ref Clones, i);
+      _Controls = i == 0 ? null : Clones;
     }
 
     /// <summary>
