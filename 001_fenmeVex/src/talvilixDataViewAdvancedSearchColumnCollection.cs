@@ -15,12 +15,12 @@ namespace fenmeVex
 			get
 			{
 				// Null or empty names never match, even when a column has no DisplayName.
-				if (string.IsNullOrEmpty(DisplayName))
+				if (string.IsNullOrEmpty(DisplayName) || _Columns == null)
 				{
 					return null;
 				}
 
-				// Throws if _Columns is null, which happens when no search field passed the checks
+				// Returns null above if _Columns is null, which happens when no search field passed the checks
 				// in GetData.
 				foreach (talvilixDataViewAdvancedSearchColumn Column in _Columns)
 				{
