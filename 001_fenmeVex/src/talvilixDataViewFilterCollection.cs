@@ -49,9 +49,8 @@ namespace fenmeVex
 				{
 					int RefSubscript = 0;
 
-					// The array is sized for every child, so skipped nodes leave null entries at
-					// the end; for 3 children with one skipped, Items has length 3 and a null at
-					// index 2.
+					// The array is sized for every child and trimmed to the filters kept, so
+					// skipped nodes leave no null entries.
 					_Filters = new talvilixDataViewFilter[_Xml.ChildNodes.Count];
 					foreach (XmlNode node in _Xml.ChildNodes)
 					{
@@ -65,6 +64,7 @@ namespace fenmeVex
 							RefSubscript++;
 						}
 					}
+					Array.Resize(ref _Filters, RefSubscript);
 				}
 			}
 			catch (Exception)
