@@ -40,7 +40,7 @@ namespace fenmeVex {
       int I = 0;
 
       try {
-        // Sized for all child nodes, including skipped ones. Those slots stay null at the end.
+        // Sized for all child nodes, then trimmed to the views kept, so no null slots stay.
         _DetailViews = new talvilixDetailView[_Xml.ChildNodes.Count];
         foreach (XmlNode Node in _Xml.ChildNodes) {
           if (talvilixUIGeneral.AllowNode(Node)) {
@@ -49,12 +49,13 @@ namespace fenmeVex {
             I += 1;
           }
         } // foreach
+        Array.Resize(ref _DetailViews, I);
       } catch (Exception Ex) { return false; }
       return true;
     } // GetData
 
     public void Sort() {
-      // Compares by ID. Null slots left by skipped nodes are placed first by Array.Sort.
+      // Compares by ID.
       Array.Sort(_DetailViews);
     }
 
