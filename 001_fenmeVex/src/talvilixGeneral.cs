@@ -837,12 +837,11 @@ namespace fenmeVex
             string ValueAsStr = Convert.ToString(NotNull(Value));
             if (string.IsNullOrEmpty(ValueAsStr)) { return false; }
 
-            // Numeric text is read as a short, where 1 or more means true. For example, "5" gives
-            // true and "0" or "-3" gives false. Numeric text outside the short range or with
-            // decimals makes short.Parse throw.
+            // Numeric text is read as a number, where 1 or more means true. For example, "5" gives
+            // true and "0" or "-3" gives false.
             if (Microsoft.VisualBasic.Information.IsNumeric(ValueAsStr))
             {
-                if (short.Parse(ValueAsStr) >= 1)
+                if (Convert.ToDouble(ValueAsStr) >= 1)
                 {
                     return true;
                 }
@@ -1144,7 +1143,7 @@ namespace fenmeVex
             // Paths with a backslash are parsed as a Uri and the last segment is taken. A relative
             // path with a backslash is not a valid absolute Uri and makes the constructor throw.
             Uri FileUri = new Uri(FullFilePath);
-            return FileUri.Segments[FileUri.Segments.GetUpperBound(0)];
+            return Uri.UnescapeDataString(FileUri.Segments[FileUri.Segments.GetUpperBound(0)]);
         }
 
         [MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
@@ -1611,6 +1610,8 @@ namespace fenmeVex
         [MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
         public static bool TestOutOfRange(object Value, string DataType)
         {
+            try
+            {
             switch (DataType)
             {
                 case "Byte":
@@ -1623,7 +1624,7 @@ namespace fenmeVex
                     if (Convert.ToInt32(Value) > int.MaxValue) { return true; }
                     break;
                 case "Int64":
-                    if (Convert.ToInt32(Value) > int.MaxValue) { return true; }
+                    if (Convert.ToInt64(Value) > long.MaxValue) { return true; }
                     break;
                 case "Decimal":
                     if (Convert.ToDecimal(Value) > decimal.MaxValue) { return true; }
@@ -1634,6 +1635,11 @@ namespace fenmeVex
                 case "Double":
                     if (Convert.ToDouble(Value) > Double.MaxValue) { return true; }
                     break;
+            }
+            }
+            catch (OverflowException)
+            {
+                return true;
             }
             return false;
         }
@@ -2188,11 +2194,12 @@ namespace fenmeVex
         {
             //Just zip it from this point
             MemoryStream mem = new MemoryStream();
-            // The writers are flushed but not closed, so the compressed stream may not be fully
-            // written out when the buffer is read.
+            // The writers are flushed and closed, so the compressed stream is fully written out
+            // when the buffer is read.
             StreamWriter wri = new StreamWriter(new C1.C1Zip.C1ZStreamWriter(mem));
             wri.Write(StringToCompress);
             wri.Flush();
+            wri.Close();
 
             return mem.ToArray(); ;
         }
