@@ -20,6 +20,7 @@ namespace fenmeVex
         {
             get
             {
+                if (_Menus == null) { return null; }
                 foreach (talvilixMenu Menu in _Menus)
                 {
                     if ((Menu.ID ?? string.Empty) == (ID ?? string.Empty))
@@ -35,6 +36,7 @@ namespace fenmeVex
         {
             get
             {
+                if (_Menus == null) { return null; }
                 foreach (talvilixMenu Menu in _Menus)
                 {
                     if (Menu.IsMainMenu)
@@ -97,7 +99,7 @@ namespace fenmeVex
 
         public void Sort()
         {
-            Array.Sort(_Menus);
+            if (_Menus != null) Array.Sort(_Menus);
         }
     }
 
@@ -126,6 +128,7 @@ namespace fenmeVex
         {
             get
             {
+                if (_MenuItems == null) { return null; }
                 foreach (talvilixMenuItem item in _MenuItems)
                 {
                     if ((item.ID ?? string.Empty) == (id ?? string.Empty))
