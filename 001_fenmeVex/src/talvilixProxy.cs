@@ -119,6 +119,14 @@ namespace fenmeVex
             if (!_UseProxy) return null; //no proxy required
             if (UseDefaultProxy && UseDefaultCredentials) return null;
             
+            if (UseDefaultProxy)
+            {
+                IWebProxy SystemProxy = WebRequest.GetSystemWebProxy(); //use the system default proxy
+                if (_UseCredentials)
+                    SystemProxy.Credentials = new NetworkCredential(_UserName, _Password, _Domain); //use predefined credentials
+                return SystemProxy;
+            }
+
             WebProxy Proxy = new WebProxy();
             if (!UseDefaultProxy && !string.IsNullOrWhiteSpace(_ProxyAddress))
             {
