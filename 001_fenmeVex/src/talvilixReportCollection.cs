@@ -24,6 +24,7 @@ namespace fenmeVex
     {
       get
       {
+        if (_Reports == null) { return null; }
         foreach (talvilixReport c in this._Reports)
           {
             if ((c.ID ?? string.Empty) == (ID ?? string.Empty)) { return c; }
