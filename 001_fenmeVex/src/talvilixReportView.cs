@@ -139,7 +139,7 @@ namespace fenmeVex
       {
         foreach (DictionaryEntry item in parameters)
         {
-          sqlText = sqlText.Replace("@" + item.Key.ToString(), item.Value.ToString());
+          sqlText = sqlText.Replace("@" + item.Key.ToString(), item.Value.ToString().Replace("'", "''"));
         }
       }
 
