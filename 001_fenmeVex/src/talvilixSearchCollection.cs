@@ -57,6 +57,8 @@ namespace fenmeVex
             i += 1;
           }
         }
+
+        Array.Resize(ref this._Searches, i);
       }
       catch (Exception ex)
       {
