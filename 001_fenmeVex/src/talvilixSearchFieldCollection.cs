@@ -80,6 +80,8 @@ namespace fenmeVex
             i += 1;
           }
         }
+
+        Array.Resize(ref this._SearchFields, i);
       }
       catch (Exception ex)
       {
