@@ -283,10 +283,10 @@ namespace fenmeVex
                             }
                         }
                     }
-                    // The first detail that fails the company test stops the loop with return. Any
-                    // details after it are not read, even if they would pass.
+                    // A detail that fails the company test is skipped. Any details after it are
+                    // still read.
                     if (!talvilixUIGeneral.TestCompanies(companies))
-                        return;
+                        continue;
                     if (string.IsNullOrEmpty(id))
                     {
                         // Details without an ID are numbered per call: "NoID_Detail_0",
@@ -335,10 +335,10 @@ namespace fenmeVex
                             }
                         }
                     }
-                    // As in SetGridConstraints, the first failing detail ends the whole loop, not
-                    // only that entry.
+                    // As in SetGridConstraints, a failing detail skips only that entry, not the
+                    // whole loop.
                     if (!talvilixUIGeneral.TestCompanies(companies))
-                        return;
+                        continue;
                     if (_DataFormStaticValues == null)
                         _DataFormStaticValues = new Hashtable();
                     // A missing Field element gives the key "". A duplicate field throws in Add
