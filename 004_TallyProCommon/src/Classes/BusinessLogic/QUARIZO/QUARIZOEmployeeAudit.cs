@@ -26,9 +26,8 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 employee.Number,
                 CslData.MakeNum(dc.CompanyNumber));
             DataTable rates = dc.GetDataTable(sql, ref sqlError);
-            // Rows[0] is read below without a row-count check, so an empty result throws
-            // IndexOutOfRangeException here rather than returning false.
-            if (sqlError || rates == null)
+            // Rows[0] is read below, so an empty result returns false here.
+            if (sqlError || rates == null || rates.Rows.Count == 0)
                 return false;
 
             sql = "INSERT [dbo].[QUARIZO_Employee_Audit] ([Number],[Rate],[EffectiveDate],[JobTitle],[COP],[COPName],[JobFamily],[JobRole],[JobLevel],[JobLevelId],[ContractedHours],[DSPManager],[ResourceType],[EmploymentType],[PayrollNumber],[ChangeCause],[UserNumber]) VALUES ";
