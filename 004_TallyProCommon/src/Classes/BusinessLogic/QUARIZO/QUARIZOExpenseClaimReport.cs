@@ -109,6 +109,8 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
             catch (Exception e)
             {
                 cslDatabase.LogError(e, false);
+                errorDetails = "Failed to send the export email: " + e.Message;
+                return false;
             }
             finally
             {
@@ -180,7 +182,7 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                     // the group state is simply initialised.
                     if (!String.IsNullOrWhiteSpace(userPayrollNumber))
                     {
-                        if (rowCount == lastRow)
+                        if (rowCount == lastRow && Tools.CslGeneral.CNullString(row["PayrollNumber"]) == userPayrollNumber)
                         {
                             var entryID = Tools.CslGeneral.CNullInteger(row["EntryID"]);
                             var expenseType = Tools.CslGeneral.CNullString(row["ExpenseType"]);
@@ -196,13 +198,12 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
 
                         cslGeneral.SendEmail(fromEmailAddress, fromName, email, "", "", "Expense Claims", emailContent, MailPriority.Normal, null, "127.0.0.1", cslEnum.MailFormat.Html);
 
-                        if (rowCount == lastRow)
+                        if (rowCount == lastRow && Tools.CslGeneral.CNullString(row["PayrollNumber"]) == userPayrollNumber)
                             return true;
                     }
 
-                    // If the last row starts a new employee, the previous employee is emailed and
-                    // the method returns; this branch and the append below then do not run for
-                    // that last row.
+                    // If the last row starts a new employee, the previous employee is emailed here
+                    // and the last employee's group is sent after the loop.
                     tableBodyBuilder = new StringBuilder();
                     userPayrollNumber = Tools.CslGeneral.CNullString(row["PayrollNumber"]);
                     exportTotal = Tools.CslGeneral.CNullDecimal(row["ExportTotal"]);
@@ -217,6 +218,15 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
                 var payment = Tools.CslGeneral.CNullDecimal(row["ClaimAmount"]);
 
                 tableBodyBuilder.AppendLine(String.Format("<tr><td style=\"padding-right: 10px;\">ID {0} <t/></td><td style=\"padding-right: 10px;\">{1}/{2}    </td><td>£{3}</td></tr>", id, type, subType, payment.ToString("0.00")));
+            }
+
+            if (!String.IsNullOrWhiteSpace(userPayrollNumber))
+            {
+                var emailContent = "Dear " + firstName + "<br/><br/>Your expenses up to " + previousMonthEnd.ToString("dd-MMM-yy") + " totalling £" + exportTotal.ToString("0.00") + " have been processed and sent to Welnetix for " + DateTime.Now.ToString("MMMM") + " payroll<br/><br/>";
+                emailContent += "<table>" + tableBodyBuilder.ToString() + "</table><br/><br/>";
+                emailContent += "Regards<br/><br/>MyTime<br/><br/>PLEASE NOTE THIS EMAIL ADDRESS IS NOT MONITORED, IN CASE OF QUERY PLEASE CONTACT " + financeFromAddress;
+
+                cslGeneral.SendEmail(fromEmailAddress, fromName, email, "", "", "Expense Claims", emailContent, MailPriority.Normal, null, "127.0.0.1", cslEnum.MailFormat.Html);
             }
 
             return true;
