@@ -96,6 +96,7 @@ CREATE TABLE [dbo].[ClientContacts] (
     [Position] int,
     [Email] nvarchar(255),
     [Telephone] nvarchar(255),
+    [Mobile] nvarchar(255),
     [Initials] nvarchar(255),
     [Bool2] bit,
     [Bool1] bit,

@@ -142,9 +142,11 @@ namespace TallyProCommon
                             "c.FirstName, " +
                             "c.LastName, " +
                             "c.Salutation, " +
+                            "c.Initials, " +
                             "c.Position, " +
                             "c.Email, " +
                             "c.Telephone, " +
+                            "c.Mobile, " +
                             "s.Title, " +
                             "s.Address1, " +
                             "s.Address2, " +
