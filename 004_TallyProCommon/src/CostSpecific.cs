@@ -131,7 +131,7 @@ namespace TallyProCommon
                 strings[i] = "DECLARE @Id int; " +
                              "SET @Id = ISNULL((SELECT TOP 1 ID FROM CostSpecifics WHERE csl_Company = " + AppVars.ThisTpApp.CurrentTpCompany.Number + " ORDER BY ID DESC), 0) + 1; " +
                              "IF NOT EXISTS (SELECT TOP 1 * FROM CostSpecifics WHERE csl_Company = " + AppVars.ThisTpApp.CurrentTpCompany.Number + " AND MainCode = " + CslData.MakeStr(apportionmentLink) + " AND Code = " + CslData.MakeStr(dt.Rows[i]["Code"]) + ")" +
-                             "INSERT INTO CostSpecifics (csl_Company, ID, MainCode, Code, Description, WorkType, Status, Notes, Department, Restricted) VALUES (" +
+                             "INSERT INTO CostSpecifics (csl_Company, ID, MainCode, Code, Description, WorkType, Status, Notes, Department, Restricted, Band, Chargeable) VALUES (" +
                              AppVars.ThisTpApp.CurrentTpCompany.Number +  ", " +
                              "@Id, " +
                              CslData.MakeStr(apportionmentLink) + ", " +
@@ -141,7 +141,9 @@ namespace TallyProCommon
                              0 + ", " +
                              CslData.MakeStr(dt.Rows[i]["Notes"]) + ", " +
                              CslData.MakeStr(Convert.ToString(dt.Rows[i]["Department"])) + ", " +
-                             CslData.MakeStr(dt.Rows[i]["Restricted"]) + ") ";
+                             CslData.MakeStr(dt.Rows[i]["Restricted"]) + ", " +
+                             CslData.MakeStr(dt.Rows[i]["Band"]) + ", " +
+                             CslData.MakeStr(dt.Rows[i]["Chargeable"]) + ") ";
             }
             // The errors flag reflects only the read. The return value of the batch decides the
             // result.
