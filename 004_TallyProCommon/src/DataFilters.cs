@@ -21,7 +21,9 @@ namespace TallyProCommon
                     // Each filter key becomes one bracketed OR-group, and the groups are joined
                     // with AND. For example, Dept=[A,B] and Office=[X] gives "AND ([Dept] = 'A' OR
                     // [Dept] = 'B') AND ([Office] = 'X') ". With no filters the result is an empty
-                    // string. A key with an empty list produces "AND () ".
+                    // string. A key with an empty list is skipped.
+                    if (kvp.Value.Count == 0)
+                        continue;
                     str.Append(str.Length == 0 ? "AND (" : " AND (");
                     for (int i = 0; i < kvp.Value.Count; i++)
                         str.AppendFormat(i == 0 ? "[{0}] = '{1}'" : " OR [{0}] = '{1}'", kvp.Key.Replace("]", "]]"), (kvp.Value[i] ?? "").Replace("'", "''"));
