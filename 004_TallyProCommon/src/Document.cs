@@ -380,7 +380,7 @@ namespace TallyProCommon
 
     public bool ViewDocument()
     {
-      if (!GetData())
+      if (!GetData() || string.IsNullOrEmpty(FileName))
         return false;
       // Extension already includes the leading dot, so the temp name is built from it as it
       // stands.
