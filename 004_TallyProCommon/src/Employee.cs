@@ -219,7 +219,7 @@ namespace TallyProCommon
 
 					//check for employee override 
 					sql = "SELECT TOP 1 PostingOverride1 FROM Employees WHERE csl_Company = " + CslData.MakeInteger(dc.CompanyNumber) + " " +
-						  string.Format("AND UserNumber = {0}", UserNumber);
+						  string.Format("AND Number = {0}", Number);
 					object empPostingOverride = this.dc.GetScalarValue(sql, ref errors);
 					if (errors)
 						return false;
