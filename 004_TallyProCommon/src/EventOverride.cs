@@ -927,9 +927,13 @@ namespace TallyProCommon
 							}
 							// The error message quotes the first and last period ends of the year,
 							// so the period-end table is taken to be in order.
-							if (!flag_found && periodEnds != null)
+							if (!flag_found && periodEnds != null && periodEnds.Rows.Count > 0)
 							{
 								validationErrors.Add("Selected 'Current Period' is not valid." + Environment.NewLine + "Period should be between " + periodEnds.Rows[0][0] + " and " + periodEnds.Rows[periodEnds.Rows.Count - 1][0] + " for Current Year: " + colControl_ZPCY.Value);
+							}
+							else if (!flag_found && periodEnds != null)
+							{
+								validationErrors.Add("Selected 'Current Period' is not valid." + Environment.NewLine + "No period ends found for Current Year: " + colControl_ZPCY.Value);
 							}
 						}
 					}
