@@ -201,18 +201,17 @@ namespace TallyProCommon.Models {
 
         public static bool SavePostings(string Source, DataTable dt) {
             // Existing drafts for this user and source are removed first, so saving replaces
-            // rather than appends. A failed delete stops before any insert.
-            if (!cslWsHelper.ExecuteSqlStatement("DELETE FROM TransactionsPosting WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber + " AND tUser = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " AND tSource = '" + SqlText(Source) + "'"))
-                return false;
-
-            string[] SQL = new string[dt.Rows.Count];
+            // rather than appends. The delete runs in the same batch as the inserts, so a failure
+            // keeps the existing drafts.
+            string[] SQL = new string[dt.Rows.Count + 1];
+            SQL[0] = "DELETE FROM TransactionsPosting WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber + " AND tUser = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " AND tSource = '" + SqlText(Source) + "'";
 
             // Each insert finds its own next tID. The batch runs in order, so every row sees the
             // one inserted before it.
             for (int i = 0; i < dt.Rows.Count; i++) {
                 // VALUES is positional, so the order here must match the TransactionsPosting
                 // column order exactly.
-                SQL[i] = "DECLARE @Id int " + 
+                SQL[i + 1] = "DECLARE @Id int " + 
                     "SET @Id = ISNULL((SELECT TOP 1 tID FROM TransactionsPosting WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber + " ORDER BY tID DESC), 0) + 1 " + 
                     "INSERT INTO TransactionsPosting VALUES (" + cslAppVars.ThisApp.CurrentUser.CompanyNumber + ", @Id, " + cslAppVars.ThisApp.CurrentUser.UserNumber + ", " + CslData.MakeStr(Source) + ", " + CslData.MakeDateTime(dt.Rows[i]["Date"]) + ", " + CslData.MakeStr(dt.Rows[i]["CashCode"]) + ", " + CslData.MakeNum(dt.Rows[i]["Line"]) + ", " + CslData.MakeStr(dt.Rows[i]["Ledger"]) + ", " + CslData.MakeStr(dt.Rows[i]["Code"]) + ", " + CslData.MakeStr(dt.Rows[i]["Title"]) + ", " + CslData.MakeStr(dt.Rows[i]["Reference"]) + ", " + CslData.MakeStr(dt.Rows[i]["Memo"]) + ", " + CslData.MakeNum(dt.Rows[i]["Gross"], 2) + ", " + CslData.MakeNum(dt.Rows[i]["VAT"], 2) + ", " + CslData.MakeNum(dt.Rows[i]["Net"], 2) + ", " + CslData.MakeStr(dt.Rows[i]["NominalCode"]) + ", " + CslData.MakeStr(dt.Rows[i]["CostCode"]) + ")";
             }
@@ -388,7 +387,7 @@ namespace TallyProCommon.Models {
             string SQL = "SELECT SUM(tValue5) FROM TransactionsLive WHERE csl_Company = " + dc.CompanyNumber + " AND tLedger = 'P' AND tSource = 'PI' AND tMainCode = '" + SqlText(SupplierCode) + "'";
             // Payment is the supplier's pending total taken from tValue5 before the transaction
             // begins, and it is reused for every posting and for the ledger row below.
-            decimal Payment = (decimal)dc.GetScalarValue(SQL, ref Errors);
+            decimal Payment = dc.GetScalarValue(SQL, ref Errors).CNullDecimal();
             if (Errors) {
                 return false;
             }
