@@ -25,7 +25,7 @@ namespace TallyProCommon
                 case cslEnum.CallOriginEnum.Server:
                     var strSql = "SELECT ReportXML FROM csl_Reports " +
                                     "WHERE csl_Company = " + dc.CompanyNumber +
-                                    " AND ReportKey = " + ReportKey;
+                                    " AND ReportKey = " + reportKey;
                     var oVal = dc.GetScalarValue(strSql, ref errors);
                     // A database NULL in ReportXML comes back as null rather than as an empty
                     // string.
