@@ -163,6 +163,8 @@ namespace TallyProCommon
             if (errors)
                 return false;
 
+            try
+            {
             foreach (Appointment appLoop in wkUCInfo.Appointments)
             {
                 //if Appointment owner is employee and date is for the current week, then create
@@ -250,6 +252,12 @@ namespace TallyProCommon
                 trans.ExecuteSQLStatement(sql, ref errors);
                 if (errors)
                     return false;
+            }
+            }
+            catch (Exception)
+            {
+                trans.RollBack();
+                throw;
             }
             
             trans.Commit(ref errors);
