@@ -156,14 +156,14 @@ namespace TallyProCommon
             decimal d;
             try
             {
-                d = Convert.ToDecimal(hours.Trim());
+                d = Convert.ToDecimal(hours.Trim(), CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
                 d = 0;
             }
 
-            return d == 0 ? "NULL" : d.ToString("0.00");
+            return d == 0 ? "NULL" : d.ToString("0.00", CultureInfo.InvariantCulture);
         }
         public DateTime StartDate { get; set; }
         public DateTime EndDate { get; set; }
