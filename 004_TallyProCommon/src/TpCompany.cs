@@ -906,7 +906,7 @@ public class TpCompany : cslBoBase
                   " WHERE csl_Company = " + Number +
                   " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public int GetDraftInvoiceDocumentId(int invoiceId, ref bool errors)
@@ -2280,7 +2280,7 @@ public class TpCompany : cslBoBase
             case cslEnum.CallOriginEnum.Server:
                 var errors = false;
 
-                var sql = "SELECT * FROM Years ORDER BY PYear";
+                var sql = "SELECT * FROM Years WHERE csl_Company = " + Number + " ORDER BY PYear";
                 return dc.GetDataSet(sql, ref errors);
         }
 
