@@ -136,6 +136,9 @@ Public Class BriteZoScreenTests3
     <Fact>
     Public Sub ConfigurationFormSavesTheCompanyName()
         Using s As New TpWinSession()
+            ' Another company's configuration form is stored too; this company's list still opens.
+            s.Execute("INSERT INTO csl_AppStructure (csl_Company, Section, Data) VALUES (NULL, 'ConfigurationForms', '<ConfigurationForm companies=""2""><ID>CFG_Other</ID><Type>1</Type><Title>Other company</Title><DataFormID>CFD_Company</DataFormID></ConfigurationForm>')")
+            Assert.True(s.App.GetFullData())
             s.Main.Show()
             Application.DoEvents()
             Dim list = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Configuration")
