@@ -11,6 +11,9 @@ Public Class MasterDataJobTests
     <Fact>
     Public Sub ClientAddedAndTheSamePostcodeRuleCancelsASecondClientsSave()
         Using s As New TpWinSession()
+            ' The numeric Status control is limited to one digit; its default 0 fits.
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '<DataField>Status</DataField>', '<DataField>Status</DataField><MaxLength>1</MaxLength>') WHERE Section = 'DataForms' AND Data LIKE '<DataForm><ID>DTF_Client</ID>%'")
+            Assert.True(s.App.GetFullData())
             Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
             Dim detail As talvilixDetailViewForm = AddNew(s, "Clients and jobs", "Clients", grid, log)
             SetText(detail, "Code", "ACME")
