@@ -123,7 +123,7 @@ namespace TallyProCommon
 
         public cslAppServices GetTpServerWs()
         {
-            if (AppVars.ThisApp.AllowOnlineWebServiceUrlChange)
+            if (AppVars.ThisApp != null && AppVars.ThisApp.AllowOnlineWebServiceUrlChange)
             {
                 if (AppVars.ThisApp != null)
                 {
