@@ -300,11 +300,21 @@ Public Class TimeJobTests3
 
             grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Process expense claims")
             Assert.Equal(1, grid.RowCount)
+            ' A second employee's approved claim, last in payroll order, goes into the same export.
+            s.Execute("UPDATE Employees SET EMail = 'sysadmin@example.com' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, PayrollNumber, EMail, Status) VALUES (1, 2, 'Ann', 'Lee', 'P200', 'ann@example.com', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tValue1, tVAT, tEmployee, tYear, tPeriod, tConsolidation, tMemo, EntryID) VALUES (1, 4, 'EC', 'C001', '2026-01-12', 30, 5, 2, 1, 1, 0, 'Train', 6)")
+            s.Execute("INSERT INTO TransactionsStatusChangeLog (csl_Company, EntryID, StatusID, UserNumber) VALUES (1, 6, 4, 1)")
             d.Reply(DialogResult.Yes).Run(Sub() grid.ProcessToolbarClick("ProcessExpenseClaims", ""))
             Assert.Equal("Data successfully processed, exported, and files emailed to recipients.", d.Messages.Last())
             Assert.Equal(5L, CLng(s.Scalar("SELECT StatusID FROM TransStatuses_V WHERE EntryID = 5")))
             Assert.Equal(0, grid.RowCount)
             Assert.Contains(IO.Directory.GetFiles("/tmp/TallyPro/Mail").Where(Function(f) IO.File.GetLastWriteTime(f) >= started), Function(f) IO.File.ReadAllText(f).Contains("_PAY_V1.csv"))
+            ' Each employee is mailed a summary of their own claims only.
+            Dim summaries As String() = IO.Directory.GetFiles("/tmp/TallyPro/Mail").Where(Function(f) IO.File.GetLastWriteTime(f) >= started).Select(Function(f) IO.File.ReadAllText(f)).Where(Function(m) m.Contains("Subject: Expense Claims") AndAlso m.Contains("@example.com")) _
+                .Select(Function(m) m.Substring(0, m.IndexOf(vbCrLf & vbCrLf)) & Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Substring(m.IndexOf(vbCrLf & vbCrLf))))).ToArray()
+            Assert.Single(summaries.Where(Function(m) m.Contains("To: sysadmin@example.com") AndAlso m.Contains("ID 5 ") AndAlso Not m.Contains("ID 6 ")))
+            Assert.Single(summaries.Where(Function(m) m.Contains("To: ann@example.com") AndAlso m.Contains("ID 6 ") AndAlso Not m.Contains("ID 5 ")))
 
             grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Previous expense claim exports")
             grid.grdData.ActiveRow = grid.grdData.Rows(0)
