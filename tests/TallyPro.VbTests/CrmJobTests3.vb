@@ -123,6 +123,11 @@ Public Class CrmJobTests3
             Assert.Contains("Dear Jane", mail)
             Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM Documents WHERE Code = 'O' AND ObjectCode = '7' AND Title = 'Email: Reminder'")))
             Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM Actions WHERE ObjectCode = '7' AND Description = 'New Standard Email Sent and Saved: Reminder'")))
+
+            ' The contact merge fields Initials and Mobile come with the contact's merge data.
+            s.Execute("UPDATE ClientContacts SET Initials = 'JS', Mobile = '07700 900123' WHERE Number = 7")
+            Dim merged As DataRow = New TallyProCommon.Contact With {.Number = "7"}.GetMergeData(False).Tables(0).Rows(0)
+            Assert.Equal({"JS", "07700 900123"}, {CStr(merged("Initials")), CStr(merged("Mobile"))})
         End Using
     End Sub
 
