@@ -308,6 +308,15 @@ Public Class MasterDataJobTests3
             combo("MainCode").Value = "CHILD3"
             Assert.Empty(MasterDataJobTests.Save(detail, log))
             Assert.Equal(50L, CLng(s.Scalar("SELECT Value FROM ApportionmentLinks WHERE Apportionment = 'PARENT' AND MainCode = 'CHILD3'")))
+
+            ' Closing the apportionment, now whole, extends its cost specific to the children with its band and chargeable flag.
+            s.Execute("INSERT INTO Apportionments (csl_Company, Code, Description, Status) VALUES (1, 'PARENT', 'Shared', 0)")
+            s.Execute("INSERT INTO CostSpecifics (csl_Company, ID, MainCode, Code, Description, Status, Band, Chargeable) VALUES (1, 1, 'PARENT', 'TRV', 'Travel', 0, 2, 1)")
+            Dim apportionments As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Apportionments")
+            CrmJobTests.SelectRow(apportionments, "Code", "PARENT")
+            log.Run(Sub() apportionments.ProcessToolbarClick("talvilix_ViewDetails", ""))
+            Assert.Contains(log.Reply(DialogResult.Yes).Run(Sub() s.Main.ActiveMdiChild.Close()), Function(m) m.Contains("automatically extend"))
+            Assert.Equal("CHILD1 2 1,CHILD3 2 1", CStr(s.Scalar("SELECT group_concat(MainCode || ' ' || Band || ' ' || Chargeable) FROM (SELECT * FROM CostSpecifics WHERE Code = 'TRV' AND MainCode <> 'PARENT' ORDER BY MainCode)")))
         End Using
     End Sub
 
