@@ -887,7 +887,7 @@ public class TpCompany : cslBoBase
     {
         var sql = "SELECT DocumentID FROM Invoices WHERE csl_Company = " + Number + " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public int GetInvoiceDocumentId(int invoiceId)
@@ -913,7 +913,7 @@ public class TpCompany : cslBoBase
     {
         var sql = "SELECT DocumentID FROM Invoices_Draft WHERE csl_Company = " + Number + " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public string GetNextJobCode(ref bool errors)
