@@ -162,6 +162,9 @@ namespace TallyPro.Tests
             From(cslEnum.CallOriginEnum.WindowsApp);
             Assert.True(new Accounting().CreateNewYear(1));
             Assert.Equal(years + 1, Company().GetYears().Tables[0].Rows.Count);
+            // Another company's year in the same database is not one of this company's years.
+            Assert.True(cslWsHelper.ExecuteSqlStatement("INSERT INTO Years (csl_Company, PYear) VALUES (2, 1)"));
+            Assert.Equal(years + 1, Company().GetYears().Tables[0].Rows.Count);
         }
 
         [Fact]
