@@ -30,8 +30,8 @@ namespace fenmeVex
 				{
 					int RefSubscript = 0;
 
-					// Sized to the full child count, so skipped nodes leave null entries at the
-					// end of Items.
+					// Sized to the full child count, then trimmed to the columns kept, so skipped
+					// nodes leave no null entries in Items.
 					_PopulateCols = new talvilixDataViewPopulateCol[_Xml.ChildNodes.Count];
 					foreach (XmlNode node in _Xml.ChildNodes)
 					{
@@ -45,6 +45,7 @@ namespace fenmeVex
 							RefSubscript++;
 						}
 					}
+					Array.Resize(ref _PopulateCols, RefSubscript);
 				}
 			}
 			catch (Exception)
