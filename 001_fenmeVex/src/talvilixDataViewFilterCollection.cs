@@ -15,12 +15,13 @@ namespace fenmeVex
 
 		/// <summary>
 		/// Returns the first filter whose ID matches, treating a null ID and an empty ID as equal.
-		/// Throws if GetData has not filled Items.
+		/// Returns null when Items is null.
 		/// </summary>
 		public talvilixDataViewFilter this[string FilterID]
 		{
 			get
 			{
+				if (_Filters == null) { return null; }
 				foreach (talvilixDataViewFilter Filter in _Filters)
 				{
 					if ((Filter.ID ?? "") == (FilterID ?? ""))
