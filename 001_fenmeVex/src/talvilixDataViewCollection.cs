@@ -19,8 +19,9 @@ namespace fenmeVex
 			{
 				get 
 				{
-					// This throws when _DataViews is null, that is, before GetData or when every
-					// view was filtered out. It returns the stored instance, not a copy.
+					// Null when _DataViews is null, that is, before GetData or when every view was
+					// filtered out. It returns the stored instance, not a copy.
+					if (_DataViews == null) { return null; }
 					foreach(talvilixDataView item in _DataViews)
 					{
                     if ((item.ID??"") == (id??""))
@@ -44,6 +45,7 @@ namespace fenmeVex
 
         public talvilixDataView get_ItemCopy(string id)
         {
+            if (_DataViews == null) { return null; }
             foreach (talvilixDataView item in _DataViews)
             {
                 if ((item.ID??"") == (id??""))
