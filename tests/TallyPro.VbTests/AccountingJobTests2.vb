@@ -279,6 +279,25 @@ Partial Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>Client details, tab Transactions: a grid constraint kept for another company, listed ahead of the tab's own, leaves the tab showing this client's rows only.</summary>
+    <Fact>
+    Public Sub ClientTransactionsTabKeepsItsConstraintBehindAnotherCompanys()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Balance) VALUES (1, 'C2', 'Client two', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tNomCode, tMainCode, tDate, tValue1, tValue3) VALUES (1, 9001, 1, 1, 1, 1, 'SI', 'S', '1100', 'C1', GETDATE(), 120, 0), (1, 9002, 1, 1, 2, 1, 'SI', 'S', '1100', 'C2', GETDATE(), 80, 0)")
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '<GridConstraints><Detail><ID>Ledger</ID>', '<GridConstraints><Detail><ID>Branch</ID><Constraint>1 = 0</Constraint><Companies>2</Companies></Detail><Detail><ID>Ledger</ID>') WHERE Section = 'DetailViews'")
+            Assert.Empty(New Dialogs().Run(Sub() s.App.GetFullData()))
+            s.Main.Show()
+            Application.DoEvents()
+            Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            clients.grdData.ActiveRow = clients.grdData.Rows.Cast(Of UltraGridRow)().Single(Function(r) CStr(r.Cells("Code").Value) = "C1")
+            clients.ProcessToolbarClick("talvilix_ViewDetails", "")
+            Dim grid As talvilixDataGrid = FindAll(Of talvilixDataGrid)(s.Main.ActiveMdiChild).Single(Function(g) g.DataViewInst IsNot Nothing AndAlso g.DataViewInst.ID = "DTV_Transactions_BySalesLedger")
+            Assert.Equal({"C1"}, grid.grdData.Rows.Cast(Of UltraGridRow)().Select(Function(r) CStr(r.Cells("tMainCode").Value)))
+        End Using
+    End Sub
+
     ''' <summary>Supplier details, tab Transactions, toolbar "Pay": part of one purchase invoice is marked for payment.</summary>
     <Fact>
     Public Sub PurchaseInvoiceMarkedForPayment()
