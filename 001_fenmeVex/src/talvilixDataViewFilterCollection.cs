@@ -15,12 +15,13 @@ namespace fenmeVex
 
 		/// <summary>
 		/// Returns the first filter whose ID matches, treating a null ID and an empty ID as equal.
-		/// Throws if GetData has not filled Items.
+		/// Returns null when Items is null.
 		/// </summary>
 		public talvilixDataViewFilter this[string FilterID]
 		{
 			get
 			{
+				if (_Filters == null) { return null; }
 				foreach (talvilixDataViewFilter Filter in _Filters)
 				{
 					if ((Filter.ID ?? "") == (FilterID ?? ""))
@@ -49,9 +50,8 @@ namespace fenmeVex
 				{
 					int RefSubscript = 0;
 
-					// The array is sized for every child, so skipped nodes leave null entries at
-					// the end; for 3 children with one skipped, Items has length 3 and a null at
-					// index 2.
+					// The array is sized for every child and trimmed to the filters kept, so
+					// skipped nodes leave no null entries.
 					_Filters = new talvilixDataViewFilter[_Xml.ChildNodes.Count];
 					foreach (XmlNode node in _Xml.ChildNodes)
 					{
@@ -65,6 +65,7 @@ namespace fenmeVex
 							RefSubscript++;
 						}
 					}
+					Array.Resize(ref _Filters, RefSubscript);
 				}
 			}
 			catch (Exception)

@@ -887,7 +887,7 @@ public class TpCompany : cslBoBase
     {
         var sql = "SELECT DocumentID FROM Invoices WHERE csl_Company = " + Number + " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public int GetInvoiceDocumentId(int invoiceId)
@@ -906,14 +906,14 @@ public class TpCompany : cslBoBase
                   " WHERE csl_Company = " + Number +
                   " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public int GetDraftInvoiceDocumentId(int invoiceId, ref bool errors)
     {
         var sql = "SELECT DocumentID FROM Invoices_Draft WHERE csl_Company = " + Number + " AND ID = " + invoiceId;
         var data = Convert.ToString(cslWsHelper.GetScalarValue(sql, ref errors));
-        return errors ? 0 : int.Parse(data);
+        return errors || string.IsNullOrEmpty(data) ? 0 : int.Parse(data);
     }
 
     public string GetNextJobCode(ref bool errors)
@@ -2280,7 +2280,7 @@ public class TpCompany : cslBoBase
             case cslEnum.CallOriginEnum.Server:
                 var errors = false;
 
-                var sql = "SELECT * FROM Years ORDER BY PYear";
+                var sql = "SELECT * FROM Years WHERE csl_Company = " + Number + " ORDER BY PYear";
                 return dc.GetDataSet(sql, ref errors);
         }
 
