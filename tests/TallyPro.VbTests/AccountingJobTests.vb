@@ -4,7 +4,7 @@ Imports TallyProWin.WinForms
 Imports Xunit
 
 ''' <summary>
-''' Accounting jobs (issue 11), behind the licence check, from where the main window offers them.
+''' Accounting jobs, behind the licence check, from where the main window offers them.
 ''' </summary>
 Public Class AccountingJobTests
     ''' <summary>

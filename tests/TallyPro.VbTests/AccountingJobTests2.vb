@@ -3,7 +3,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports TallyProWin.WinForms
 Imports Xunit
 
-''' <summary>Accounting jobs (issue 11), second part: the other batch types, allocation, payment and the ledger panels.</summary>
+''' <summary>Accounting jobs: the other batch types, allocation, payment and the ledger panels.</summary>
 Partial Public Class AccountingJobTests
 
     ''' <summary>

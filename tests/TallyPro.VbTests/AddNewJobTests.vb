@@ -3,12 +3,12 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Add new on the grids the navigation opens (issue 22), behind the licence check: the grid's
+''' Add new on the grids the navigation opens, behind the licence check: the grid's
 ''' Add new button as the user clicks it, the form filled and saved from its own toolbar.
 ''' </summary>
 Public Class AddNewJobTests
     ''' <summary>
-    ''' Expense types (issue 29): the grid names the seeded defaults (codes 1-3); the user's first type
+    ''' Expense types: the grid names the seeded defaults (codes 1-3); the user's first type
     ''' gets the next code, 4, and opens again from Details with its name editable.
     ''' </summary>
     <Fact>

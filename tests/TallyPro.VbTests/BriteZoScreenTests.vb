@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' briteZo's document, template, e-mail, export and saved-report screens (issue 9), behind the
+''' briteZo's document, template, e-mail, export and saved-report screens, behind the
 ''' licence check, from where the program opens them.
 ''' </summary>
 Public Class BriteZoScreenTests

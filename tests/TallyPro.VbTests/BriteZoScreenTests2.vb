@@ -3,7 +3,7 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' briteZo's e-mail editor (issue 9), behind the licence check, from where
+''' briteZo's e-mail editor, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
 Public Class BriteZoScreenTests2

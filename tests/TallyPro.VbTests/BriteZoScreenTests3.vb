@@ -3,7 +3,7 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' briteZo's data export, reports and system screens (issue 9), behind the licence check, from where
+''' briteZo's data export, reports and system screens, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
 Public Class BriteZoScreenTests3

@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinToolbars
 Imports Xunit
 
 ''' <summary>
-''' Client status changes (issue 16) from the Clients grid's toolbar, behind the licence check:
+''' Client status changes from the Clients grid's toolbar, behind the licence check:
 ''' EventOverride's ChangeStatus rules refuse a client with unbilled time and change one with none.
 ''' </summary>
 Public Class ClientStatusJobTests

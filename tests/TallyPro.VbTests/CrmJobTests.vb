@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' CRM, documents, e-mail and workflow jobs (issue 14), behind the licence check, from where the
+''' CRM, documents, e-mail and workflow jobs, behind the licence check, from where the
 ''' main window offers them.
 ''' </summary>
 Public Class CrmJobTests

@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' CRM, documents and workflow jobs (issue 14, continued), behind the licence check, from where the
+''' CRM, documents and workflow jobs, behind the licence check, from where the
 ''' main window offers them.
 ''' </summary>
 Public Class CrmJobTests2

@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Data views list the rows their names say (issue 23), behind the licence check, opened from the
+''' Data views list the rows their names say, behind the licence check, opened from the
 ''' navigation links and driven from their toolbars.
 ''' </summary>
 Public Class DataViewJobTests

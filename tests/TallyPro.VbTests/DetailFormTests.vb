@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' The detail form (issue 8), behind the licence check: a record added from a grid is saved to the
+''' The detail form, behind the licence check: a record added from a grid is saved to the
 ''' database, opened again from the grid, edited and saved; an empty required field gets the
 ''' form's own message and is not saved.
 ''' </summary>

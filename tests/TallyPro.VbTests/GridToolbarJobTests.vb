@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Grid views and detail forms (issue 22), behind the licence check: the Clients grid and the
+''' Grid views and detail forms, behind the licence check: the Clients grid and the
 ''' client detail form driven through the toolbar buttons the main window shows, as the user clicks them.
 ''' </summary>
 Public Class GridToolbarJobTests

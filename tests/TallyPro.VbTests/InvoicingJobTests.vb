@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Invoicing (issue 12), behind the licence check, from the Invoices view of the main window's
+''' Invoicing, behind the licence check, from the Invoices view of the main window's
 ''' Invoicing group: the invoice wizard raising an invoice for work in progress, and the exports.
 ''' </summary>
 Public Class InvoicingJobTests

@@ -4,7 +4,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Invoicing (issue 12, continued), behind the licence check, from the Invoices view of the main
+''' Invoicing, behind the licence check, from the Invoices view of the main
 ''' window's Invoicing group: previewing an invoice through its standard document.
 ''' </summary>
 Public Class InvoicingJobTests2

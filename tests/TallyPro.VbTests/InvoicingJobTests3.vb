@@ -5,7 +5,7 @@ Imports TallyPro.VbTests.InvoicingJobTests2
 Imports Xunit
 
 ''' <summary>
-''' Invoicing (issue 12, continued), behind the licence check, from the Invoices view of the main
+''' Invoicing, behind the licence check, from the Invoices view of the main
 ''' window's Invoicing group.
 ''' </summary>
 Public Class InvoicingJobTests3

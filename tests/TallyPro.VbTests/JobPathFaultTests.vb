@@ -4,7 +4,7 @@ Imports TallyPro.VbTests.ReportsJobTests
 Imports Xunit
 
 ''' <summary>
-''' Issue 25: job paths that stopped on a fault, behind the licence check, from the buttons the program shows.
+''' Job paths that stopped on a fault, behind the licence check, from the buttons the program shows.
 ''' </summary>
 Public Class JobPathFaultTests
     Private _Failure As Exception

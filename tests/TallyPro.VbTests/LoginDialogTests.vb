@@ -3,7 +3,7 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' The connection and login dialogs (issue 9), behind the licence check, each from where the program
+''' The connection and login dialogs, behind the licence check, each from where the program
 ''' opens it: the connection settings' test from the main window's menu, and the re-authentication
 ''' a 401 from the server opens.
 ''' </summary>
@@ -82,7 +82,7 @@ Public Class LoginDialogTests
 End Class
 
 ''' <summary>
-''' The session takeover prompt (issue 9): the login counts the processes named after the entry assembly,
+''' The session takeover prompt: the login counts the processes named after the entry assembly,
 ''' which the runner's test application domain lacks, so this class runs with -appdomains denied.
 ''' </summary>
 Public Class LoginTakeoverTests

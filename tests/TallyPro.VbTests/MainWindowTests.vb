@@ -6,7 +6,7 @@ Imports Infragistics.Win.UltraWinTree
 Imports Xunit
 
 ''' <summary>
-''' The main window (issue 8), behind the licence check: its navigation comes from the seeded app
+''' The main window, behind the licence check: its navigation comes from the seeded app
 ''' structure, and a navigation link opens its data view with the rows from the database.
 ''' </summary>
 Public Class MainWindowTests

@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Master data on TallyPro's data forms (issue 16), behind the licence check: records added and
+''' Master data on TallyPro's data forms, behind the licence check: records added and
 ''' edited through their data views and forms with TallyPro's EventOverride rules.
 ''' </summary>
 Public Class MasterDataJobTests

@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Master data on TallyPro's data forms (issue 16, continued), behind the licence check: employees,
+''' Master data on TallyPro's data forms, behind the licence check: employees,
 ''' users, client status rules, departments, work types and cost defaults through their data views and forms.
 ''' </summary>
 Public Class MasterDataJobTests2

@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Master data on TallyPro's data forms (issue 16, continued), behind the licence check: work types,
+''' Master data on TallyPro's data forms, behind the licence check: work types,
 ''' cost defaults, departments, contacts, the grids' status and favourite targets, the commercial status
 ''' rules, the Free licence limit, department mapping of new jobs, the new user and employee wizard, cost specifics,
 ''' the apportionment screen, the client form's apportionment rules and the desktop-access role check.

@@ -6,7 +6,7 @@ Imports Infragistics.Win.UltraWinTree
 Imports Xunit
 
 ''' <summary>
-''' Issue 10: behind the licence check, each navigation group's links open their screens from the
+''' Behind the licence check, each navigation group's links open their screens from the
 ''' main window with no error box, message box or exception, and close again.
 ''' </summary>
 Public Class NavigationTests

@@ -4,7 +4,7 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' Change password (issue 9), behind the licence check: from the main window's menu target the
+''' Change password, behind the licence check: from the main window's menu target the
 ''' dialog refuses a wrong current password with its own message, then stores the new one, which
 ''' the server's credential check then takes in place of the old.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Print jobs (issues 9, 11, 14), behind the licence check: each prints to the default printer, the
+''' Print jobs, behind the licence check: each prints to the default printer, the
 ''' CUPS queue .ci/printer sets up, whose device is the file read here.
 ''' </summary>
 Public Class PrintJobTests

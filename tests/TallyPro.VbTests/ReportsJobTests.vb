@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' Reports, charts, forecast and dashboard (issue 15), behind the licence check, as the main window offers them.
+''' Reports, charts, forecast and dashboard, behind the licence check, as the main window offers them.
 ''' </summary>
 Public Class ReportsJobTests
     ''' <summary>The home page's counts: to-do actions, then a posting delegate picked in its combo and that employee's week hours.</summary>

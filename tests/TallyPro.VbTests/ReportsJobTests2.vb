@@ -2,7 +2,7 @@ Imports TallyPro.VbTests.ReportsJobTests
 Imports Xunit
 
 ''' <summary>
-''' Reports (issue 15), second part: the report wizard's publish options, PDF and graph outputs, and the home page's other links, behind the licence check.
+''' Reports: the report wizard's publish options, PDF and graph outputs, and the home page's other links, behind the licence check.
 ''' </summary>
 Public Class ReportsJobTests2
     ''' <summary>Publish from the wizard's page set-up: the font chosen there is saved with the report's definition.</summary>

@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Reports > Staff utilisation report (SUROptions, issue 26), behind the licence check.
+''' Reports > Staff utilisation report (SUROptions), behind the licence check.
 ''' </summary>
 Public Class StaffUtilisationReportTests
     ''' <summary>

@@ -3,7 +3,7 @@ Imports briteZo
 Imports Xunit
 
 ''' <summary>
-''' The start (issue 4): GetInitialData reads Config.xml from the program folder and the encrypted
+''' The start: GetInitialData reads Config.xml from the program folder and the encrypted
 ''' User.xml from the user folder, creating it on the first start; a later start reads back what an
 ''' earlier one saved.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Time, expenses and scheduling (issue 13), behind the licence check, from the main window's
+''' Time, expenses and scheduling, behind the licence check, from the main window's
 ''' "Time and expenses" navigation group.
 ''' </summary>
 Public Class TimeJobTests

@@ -8,7 +8,7 @@ Imports Infragistics.Win.UltraWinTree
 Imports Xunit
 
 ''' <summary>
-''' Time, expenses and scheduling (issue 13), continued: imports, the scheduler and expense claims,
+''' Time, expenses and scheduling: imports, the scheduler and expense claims,
 ''' behind the licence check, from the main window's "Time and expenses" navigation group.
 ''' </summary>
 Public Class TimeJobTests2

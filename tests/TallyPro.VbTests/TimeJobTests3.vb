@@ -4,7 +4,7 @@ Imports TallyPro.VbTests.TimeJobTests
 Imports Xunit
 
 ''' <summary>
-''' Time, expenses and scheduling (issue 13), continued: ad hoc postings, the stopwatch, write-offs,
+''' Time, expenses and scheduling: ad hoc postings, the stopwatch, write-offs,
 ''' negations, expense claims, imports and the timesheet's day view and start date, behind the
 ''' licence check, from the "Time and expenses" group.
 ''' </summary>
@@ -226,7 +226,7 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
-    ''' Past expenses (issue 29): the grid offers no Add new (expenses are entered as ad hoc postings
+    ''' Past expenses: the grid offers no Add new (expenses are entered as ad hoc postings
     ''' and claims) and no second Delete (its own toolbar's deletes the posting); Details opens the
     ''' selected claim, its job and sub code as lists; an edit saved from its toolbar is written to the posting.
     ''' </summary>
@@ -258,7 +258,7 @@ Public Class TimeJobTests3
     End Sub
 
     ''' <summary>
-    ''' Past expenses (issue 33): a processed claim reversed with Reverse expense, answered Yes (replace it),
+    ''' Past expenses: a processed claim reversed with Reverse expense, answered Yes (replace it),
     ''' gets a reversing entry and a duplicate, and OK opens the duplicate in its detail form.
     ''' </summary>
     <Fact>

@@ -3,7 +3,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Issue 24: the screens and messages read as plain text, with no {Key} of the UI texts left.
+''' The screens and messages read as plain text, with no {Key} of the UI texts left.
 ''' </summary>
 Public Class UiTextTests
     <Fact>

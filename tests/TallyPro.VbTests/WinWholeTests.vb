@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Issue 10, TallyProWin whole: the Welnetix HR import, its resolver and the employee audit,
+''' The Welnetix HR import, its resolver and the employee audit,
 ''' behind the licence check, from the "Welnetix import" link of the Setup group.
 ''' </summary>
 Public Class WinWholeTests

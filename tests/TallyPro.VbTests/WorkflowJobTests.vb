@@ -2,7 +2,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Workflow jobs (issue 14), behind the licence check, from where the main window offers them.
+''' Workflow jobs, behind the licence check, from where the main window offers them.
 ''' </summary>
 Public Class WorkflowJobTests
     <Fact>
