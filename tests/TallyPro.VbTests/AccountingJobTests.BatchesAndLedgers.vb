@@ -499,7 +499,7 @@ Partial Public Class AccountingJobTests
             Dim shown As List(Of String) = PostBatch(grid, "SI",
                 Sub(g)
                     TypeCells(g, 0, "Code", "C1", "Title", "Client one", "Reference", "INV3", "Gross", 120D, "VAT", 20D, "NominalCode", "4000")
-                    Using BriteZoScreenTests3.SaveDialogAnswer(file)
+                    Using BriteZoSystemScreenTests.SaveDialogAnswer(file)
                         Click(g.FindForm(), "btnOptions")
                     End Using
                 End Sub, 0, d)

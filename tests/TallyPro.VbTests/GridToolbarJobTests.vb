@@ -101,7 +101,7 @@ Public Class GridToolbarJobTests
             Assert.Contains(lines, Function(l) l.Contains("Acme Ltd"))
 
             Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "Clients_" & Guid.NewGuid().ToString("N") & ".xlsx")
-            Using BriteZoScreenTests3.SaveDialogAnswer(file)
+            Using BriteZoSystemScreenTests.SaveDialogAnswer(file)
                 Assert.Empty(New Dialogs().Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ExportExcel")))
             End Using
             Using book As New ClosedXML.Excel.XLWorkbook(file)

@@ -6,7 +6,7 @@ Imports Xunit
 ''' briteZo's e-mail editor, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
-Public Class BriteZoScreenTests2
+Public Class BriteZoEmailScreenTests
     ''' <summary>Main menu "Send e-mail": a recipient, subject and body typed and sent land in the pickup folder.</summary>
     <Fact>
     Public Sub EmailEditorSendsTheTypedMessageToThePickupFolder()

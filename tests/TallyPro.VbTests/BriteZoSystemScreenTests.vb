@@ -6,7 +6,7 @@ Imports Xunit
 ''' briteZo's data export, reports and system screens, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
-Public Class BriteZoScreenTests3
+Public Class BriteZoSystemScreenTests
     ''' <summary>Main menu "Data export": no title is refused; chosen definition, title and password export a zip that opens with the e-mailed password.</summary>
     <Fact>
     Public Sub DataExportZipOpensWithItsPassword()
