@@ -146,7 +146,7 @@ Public Class InvoicingJobTests2
 
     ''' <summary>Saves standard document 1 as the document designer stores it: text with the invoice's number and total merge fields.</summary>
     Friend Shared Sub SaveInvoiceTemplate()
-        CrmJobTests2.SaveTemplate("1", "Invoice , total ", 8, New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"}, New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
+        CrmClientJobTests.SaveTemplate("1", "Invoice , total ", 8, New TXTextControl.TextField("Number") With {.Name = "Invoice|Invoice|InvoiceNumber|Number|False"}, New TXTextControl.TextField("Total Gross") With {.Name = "Invoice|Invoice|GrossValue|Total Gross|False"})
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(f As Control, name As String) As T

@@ -121,7 +121,7 @@ Public Class InvoicingJobTests3
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 2, 'Statement', '4', 'M')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tReference, tMemo, tDate, tValue1, tValue2, tValue3) VALUES (1, 1, 'SI', 'S', 'ACME', 'INV~1', 'Inv 1', '" & Date.Today.AddDays(-45).ToString("yyyy-MM-dd") & "', 420, 70, 100)")
-            CrmJobTests2.SaveTemplate("2", "Due ; 31-60 days: ", 4, New TXTextControl.TextField("Balance") With {.Name = "Statement|Statement|Balance|Balance Due|False"}, New TXTextControl.TextField("60") With {.Name = "Statement|Statement|60Days|Age 60Days|False"})
+            CrmClientJobTests.SaveTemplate("2", "Due ; 31-60 days: ", 4, New TXTextControl.TextField("Balance") With {.Name = "Statement|Statement|Balance|Balance Due|False"}, New TXTextControl.TextField("60") With {.Name = "Statement|Statement|60Days|Age 60Days|False"})
             s.Main.Show()
             Application.DoEvents()
             Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")

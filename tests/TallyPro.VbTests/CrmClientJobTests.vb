@@ -6,7 +6,7 @@ Imports Xunit
 ''' CRM, documents and workflow jobs, behind the licence check, from where the
 ''' main window offers them.
 ''' </summary>
-Public Class CrmJobTests2
+Public Class CrmClientJobTests
     <Fact>
     Public Sub LetterFromATemplateMergesTheClientAndIsSavedAndReopened()
         Using s As New TpWinSession()

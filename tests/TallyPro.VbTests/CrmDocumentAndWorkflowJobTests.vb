@@ -6,7 +6,7 @@ Imports Xunit
 ''' CRM, documents, e-mail and workflow jobs, behind the licence check, from
 ''' where the main window offers them.
 ''' </summary>
-Public Class CrmJobTests3
+Public Class CrmDocumentAndWorkflowJobTests
     <Fact>
     Public Sub EditingAStoredDocumentCopiesItUnderTheNewTitleAndSavesTheCopy()
         Using s As New TpWinSession()
@@ -182,7 +182,7 @@ Public Class CrmJobTests3
             MainWindowTests.OpenLink(s.Main, "Clients and jobs", "Merge data")
             Dim f = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.MergeData)
             Ctl(Of RadioButton)(f, "rbnJobs").Checked = True
-            Assert.Equal({"Merge job [ACME02 - Year end again] into [ACME01 - Year end]? [ACME02 - Year end again] will be removed.", "The change has been made."}, CrmJobTests2.Merge(f, "ACME02", "ACME01"))
+            Assert.Equal({"Merge job [ACME02 - Year end again] into [ACME01 - Year end]? [ACME02 - Year end again] will be removed.", "The change has been made."}, CrmClientJobTests.Merge(f, "ACME02", "ACME01"))
             Assert.Equal("ACME01", s.Scalar("SELECT tMainCode FROM TransactionsLive WHERE tID = 1"))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM CostLedger WHERE Code = 'ACME02'")))
         End Using
