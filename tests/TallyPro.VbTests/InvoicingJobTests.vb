@@ -19,7 +19,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
 
             Dim failure As Exception = Nothing
             Dim status As String = Nothing, totals As String = Nothing, lines As String() = Nothing
@@ -86,7 +86,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             Dim file As String = IO.Path.GetTempFileName()
             Try
                 Dim expected As New Dictionary(Of String, String) From {
@@ -117,7 +117,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             Dim file As String = IO.Path.GetTempFileName()
             Try
                 Dim expected As New Dictionary(Of String, String()) From {

@@ -7,7 +7,7 @@ Imports Xunit
 ''' Invoicing, behind the licence check, from the Invoices view of the main
 ''' window's Invoicing group: previewing an invoice through its standard document.
 ''' </summary>
-Public Class InvoicingJobTests2
+Public Class InvoicingPreviewAndDraftJobTests
     <Fact>
     Public Sub PreviewMergesTheInvoiceNumberAndTotalIntoTheTemplate()
         Using s As New TpWinSession()
@@ -21,7 +21,7 @@ Public Class InvoicingJobTests2
 
             ' Invoices grid, toolbar "Preview": the invoice's own standard document is chosen and merged.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows(0).Selected = True
             Dim log As New Dialogs()
             log.Answer(Of TallyProWin.WinForms.SelectDocument)(Sub(f) Ctl(Of Button)(f, "btnAccept").PerformClick())
@@ -41,7 +41,7 @@ Public Class InvoicingJobTests2
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
 
             ' The wizard, as InvoicingJobTests walks it, ends with "Draft" instead of "Final".
             Dim failure As Exception = Nothing
@@ -49,7 +49,7 @@ Public Class InvoicingJobTests2
             d.Answer(Of TallyProWin.WinForms.Invoice)(
                 Sub(f)
                     Try
-                        InvoicingJobTests3.AllocateAllOfAcme(f, Nothing)
+                        InvoicingListAndWizardJobTests.AllocateAllOfAcme(f, Nothing)
                         Prop(f, "btnNext").PerformClick()
                         Prop(f, "btnNext").PerformClick()
                     Catch ex As Exception
@@ -96,7 +96,7 @@ Public Class InvoicingJobTests2
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             For Each tool In {"talvilix_DetailGrid|talvilix_ViewDetails", "TLB_Invoicing|ViewDetails"}
                 grid.ParentForm.Activate()
                 CrmJobTests.SelectRow(grid, "ID", 7)
@@ -129,7 +129,7 @@ Public Class InvoicingJobTests2
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             Dim row As UltraGridRow = CType(grid.Controls.Find("grdData", True)(0), UltraGrid).Rows.Single()
             row.Selected = True
             Assert.Equal(Drawing.Color.LightPink, row.Appearance.BackColor)

@@ -1,14 +1,14 @@
 Imports briteZo
 Imports briteZo.talvilixUserControls
 Imports Infragistics.Win.UltraWinGrid
-Imports TallyPro.VbTests.InvoicingJobTests2
+Imports TallyPro.VbTests.InvoicingPreviewAndDraftJobTests
 Imports Xunit
 
 ''' <summary>
 ''' Invoicing, behind the licence check, from the Invoices view of the main
 ''' window's Invoicing group.
 ''' </summary>
-Public Class InvoicingJobTests3
+Public Class InvoicingListAndWizardJobTests
     ''' <summary>
     ''' An invoice of the current year posted to linked accounts (sales ledger, debtors and fees nominals): toolbar
     ''' "DeleteInvoice" reverses its ledger postings, frees its work in progress and removes it; a draft goes with its lines.
@@ -197,7 +197,7 @@ Public Class InvoicingJobTests3
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Address1, PostTown) VALUES (1, 'ACME', 'Acme Ltd', 0, '1 High St', 'Leeds')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tMemo, tValue5, tValue1, tConsolidation) VALUES (1, 1, 'TS', 'ACME', '2026-01-05', 'Audit', 2, 200, 0)")
             s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Standard invoice', '3', 'I')")
-            InvoicingJobTests2.SaveInvoiceTemplate()
+            InvoicingPreviewAndDraftJobTests.SaveInvoiceTemplate()
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
