@@ -7,7 +7,7 @@ Imports Xunit
 ''' Master data on TallyPro's data forms, behind the licence check: employees,
 ''' users, client status rules, departments, work types and cost defaults through their data views and forms.
 ''' </summary>
-Public Class MasterDataJobTests2
+Public Class MasterDataEmployeeAndUserJobTests
     <Fact>
     Public Sub EmployeeAddedAndAUserLinkedToAnotherEmployeeIsRefused()
         Using s As New TpWinSession()

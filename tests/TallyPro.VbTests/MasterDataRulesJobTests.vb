@@ -9,7 +9,7 @@ Imports Xunit
 ''' rules, the Free licence limit, department mapping of new jobs, the new user and employee wizard, cost specifics,
 ''' the apportionment screen, the client form's apportionment rules and the desktop-access role check.
 ''' </summary>
-Public Class MasterDataJobTests3
+Public Class MasterDataRulesJobTests
     <Fact>
     Public Sub WorkTypeNeedsABandWhenChargeableThenIsDeletedAndAFavourite()
         Using s As New TpWinSession()
