@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Reports: the report wizard's publish options, PDF and graph outputs, and the home page's other links, behind the licence check.
 ''' </summary>
-Public Class ReportsJobTests2
+Public Class ReportsOutputAndDashboardJobTests
     ''' <summary>Publish from the wizard's page set-up: the font chosen there is saved with the report's definition.</summary>
     <Fact>
     Public Sub WizardSavesTheFontChosenInPublish()
