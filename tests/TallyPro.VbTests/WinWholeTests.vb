@@ -25,7 +25,7 @@ Public Class WinWholeTests
                 New Object() {"PayrollNumber", "FirstName", "LastName", "ContractedHours", "Manager", "EmploymentType", "Job"},
                 New Object() {1001, "Ann", "Lee", 37.5, 1, "PERM", "XYZ"},
                 New Object() {1002, "Bob", "Day", 20, 1, "PERM", "AUD"}}
-            Dim file As String = TimeJobTests2.SaveWorkbook("welnetix_", "Staff", rows)
+            Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("welnetix_", "Staff", rows)
             Assert.True(TallyProCommon.TpApp.ImportWelnetixData(IO.File.ReadAllBytes(file), Nothing))
             IO.File.Delete(file)
             s.Main.Show()

@@ -11,7 +11,7 @@ Imports Xunit
 ''' Time, expenses and scheduling: imports, the scheduler and expense claims,
 ''' behind the licence check, from the main window's "Time and expenses" navigation group.
 ''' </summary>
-Public Class TimeJobTests2
+Public Class TimeImportAndSchedulerJobTests
     ''' <summary>
     ''' The Excel billing import: from the ad hoc billings grid's "LoadBillings" target, a workbook
     ''' made by the tester is loaded and proceeded; its rows become billing postings.

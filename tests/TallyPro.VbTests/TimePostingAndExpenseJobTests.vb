@@ -8,7 +8,7 @@ Imports Xunit
 ''' negations, expense claims, imports and the timesheet's day view and start date, behind the
 ''' licence check, from the "Time and expenses" group.
 ''' </summary>
-Public Class TimeJobTests3
+Public Class TimePostingAndExpenseJobTests
     ''' <summary>
     ''' Ad hoc time postings: typed into the grid, moved to review, rejected back with a reason,
     ''' reviewed again and submitted as live postings, which "Past postings" lists by the
@@ -411,11 +411,11 @@ Public Class TimeJobTests3
                 New Object() {"Employee Number", "Date", "Customer Code", "Project Code", "Memo", "Hours quantity", "Activity Code"},
                 New Object() {1, "2024-01-03", "C001", "SD01", "Password resets", 2.5, "ADV"},
                 New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
-            Dim file As String = TimeJobTests2.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
+            Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
             Dim d As New Dialogs()
             MainWindowTests.OpenLink(s.Main, "Time and expenses", "elvifen service desk import")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
-            Assert.Equal("Data imported successfully.", TimeJobTests2.Proceed(d, form, file))
+            Assert.Equal("Data imported successfully.", TimeImportAndSchedulerJobTests.Proceed(d, form, file))
             ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
             Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))
             Assert.Equal(3.75D, CDec(s.Scalar("SELECT SUM(tValue) FROM TransactionsTemp")))
@@ -448,7 +448,7 @@ Public Class TimeJobTests3
 
     ''' <summary>Saves the rows as the tester's one-sheet workbook, proceeds with it and returns the form's message.</summary>
     Private Shared Function ImportWorkbook(form As Form, ParamArray rows As Object()()) As String
-        Dim file As String = TimeJobTests2.SaveWorkbook("incidents_", "Incidents", rows)
+        Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("incidents_", "Incidents", rows)
         form.Controls.Find("txtFileName", True).Single().Text = file
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)})
         IO.File.Delete(file)
