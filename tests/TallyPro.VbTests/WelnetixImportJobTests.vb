@@ -8,7 +8,7 @@ Imports Xunit
 ''' The Welnetix HR import, its resolver and the employee audit,
 ''' behind the licence check, from the "Welnetix import" link of the Setup group.
 ''' </summary>
-Public Class WinWholeTests
+Public Class WelnetixImportJobTests
     ''' <summary>
     ''' A sheet made by the tester is imported into the cache; "Resolve" on its rows opens the
     ''' resolver with the differences from the employees, and "UpdateData" creates the new employee,
