@@ -4,7 +4,7 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' Grid views and detail forms (issue 22), behind the licence check: the Clients grid and the
+''' Grid views and detail forms, behind the licence check: the Clients grid and the
 ''' client detail form driven through the toolbar buttons the main window shows, as the user clicks them.
 ''' </summary>
 Public Class GridToolbarJobTests
@@ -101,7 +101,7 @@ Public Class GridToolbarJobTests
             Assert.Contains(lines, Function(l) l.Contains("Acme Ltd"))
 
             Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "Clients_" & Guid.NewGuid().ToString("N") & ".xlsx")
-            Using BriteZoScreenTests3.SaveDialogAnswer(file)
+            Using BriteZoSystemScreenTests.SaveDialogAnswer(file)
                 Assert.Empty(New Dialogs().Run(Sub() ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_ExportExcel")))
             End Using
             Using book As New ClosedXML.Excel.XLWorkbook(file)

@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Invoicing (issue 12), behind the licence check, from the Invoices view of the main window's
+''' Invoicing, behind the licence check, from the Invoices view of the main window's
 ''' Invoicing group: the invoice wizard raising an invoice for work in progress, and the exports.
 ''' </summary>
 Public Class InvoicingJobTests
@@ -19,7 +19,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
 
             Dim failure As Exception = Nothing
             Dim status As String = Nothing, totals As String = Nothing, lines As String() = Nothing
@@ -86,7 +86,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             Dim file As String = IO.Path.GetTempFileName()
             Try
                 Dim expected As New Dictionary(Of String, String) From {
@@ -117,7 +117,7 @@ Public Class InvoicingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
-            InvoicingJobTests3.ShowAll(grid)
+            InvoicingListAndWizardJobTests.ShowAll(grid)
             Dim file As String = IO.Path.GetTempFileName()
             Try
                 Dim expected As New Dictionary(Of String, String()) From {

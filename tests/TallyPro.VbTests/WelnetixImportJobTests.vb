@@ -5,10 +5,10 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Xunit
 
 ''' <summary>
-''' Issue 10, TallyProWin whole: the Welnetix HR import, its resolver and the employee audit,
+''' The Welnetix HR import, its resolver and the employee audit,
 ''' behind the licence check, from the "Welnetix import" link of the Setup group.
 ''' </summary>
-Public Class WinWholeTests
+Public Class WelnetixImportJobTests
     ''' <summary>
     ''' A sheet made by the tester is imported into the cache; "Resolve" on its rows opens the
     ''' resolver with the differences from the employees, and "UpdateData" creates the new employee,
@@ -25,7 +25,7 @@ Public Class WinWholeTests
                 New Object() {"PayrollNumber", "FirstName", "LastName", "ContractedHours", "Manager", "EmploymentType", "Job"},
                 New Object() {1001, "Ann", "Lee", 37.5, 1, "PERM", "XYZ"},
                 New Object() {1002, "Bob", "Day", 20, 1, "PERM", "AUD"}}
-            Dim file As String = TimeJobTests2.SaveWorkbook("welnetix_", "Staff", rows)
+            Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("welnetix_", "Staff", rows)
             Assert.True(TallyProCommon.TpApp.ImportWelnetixData(IO.File.ReadAllBytes(file), Nothing))
             IO.File.Delete(file)
             s.Main.Show()

@@ -3,10 +3,10 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' briteZo's data export, reports and system screens (issue 9), behind the licence check, from where
+''' briteZo's data export, reports and system screens, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
-Public Class BriteZoScreenTests3
+Public Class BriteZoSystemScreenTests
     ''' <summary>Main menu "Data export": no title is refused; chosen definition, title and password export a zip that opens with the e-mailed password.</summary>
     <Fact>
     Public Sub DataExportZipOpensWithItsPassword()

@@ -8,10 +8,10 @@ Imports Infragistics.Win.UltraWinTree
 Imports Xunit
 
 ''' <summary>
-''' Time, expenses and scheduling (issue 13), continued: imports, the scheduler and expense claims,
+''' Time, expenses and scheduling: imports, the scheduler and expense claims,
 ''' behind the licence check, from the main window's "Time and expenses" navigation group.
 ''' </summary>
-Public Class TimeJobTests2
+Public Class TimeImportAndSchedulerJobTests
     ''' <summary>
     ''' The Excel billing import: from the ad hoc billings grid's "LoadBillings" target, a workbook
     ''' made by the tester is loaded and proceeded; its rows become billing postings.

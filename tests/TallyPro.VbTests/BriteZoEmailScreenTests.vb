@@ -3,10 +3,10 @@ Imports briteZo.briteZoForms
 Imports Xunit
 
 ''' <summary>
-''' briteZo's e-mail editor (issue 9), behind the licence check, from where
+''' briteZo's e-mail editor, behind the licence check, from where
 ''' the program opens them.
 ''' </summary>
-Public Class BriteZoScreenTests2
+Public Class BriteZoEmailScreenTests
     ''' <summary>Main menu "Send e-mail": a recipient, subject and body typed and sent land in the pickup folder.</summary>
     <Fact>
     Public Sub EmailEditorSendsTheTypedMessageToThePickupFolder()

@@ -3,10 +3,10 @@ Imports briteZo.talvilixUserControls
 Imports Xunit
 
 ''' <summary>
-''' CRM, documents and workflow jobs (issue 14, continued), behind the licence check, from where the
+''' CRM, documents and workflow jobs, behind the licence check, from where the
 ''' main window offers them.
 ''' </summary>
-Public Class CrmJobTests2
+Public Class CrmClientJobTests
     <Fact>
     Public Sub LetterFromATemplateMergesTheClientAndIsSavedAndReopened()
         Using s As New TpWinSession()

@@ -3,7 +3,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports TallyProWin.WinForms
 Imports Xunit
 
-''' <summary>Accounting jobs (issue 11), second part: the other batch types, allocation, payment and the ledger panels.</summary>
+''' <summary>Accounting jobs: the other batch types, allocation, payment and the ledger panels.</summary>
 Partial Public Class AccountingJobTests
 
     ''' <summary>
@@ -518,7 +518,7 @@ Partial Public Class AccountingJobTests
             Dim shown As List(Of String) = PostBatch(grid, "SI",
                 Sub(g)
                     TypeCells(g, 0, "Code", "C1", "Title", "Client one", "Reference", "INV3", "Gross", 120D, "VAT", 20D, "NominalCode", "4000")
-                    Using BriteZoScreenTests3.SaveDialogAnswer(file)
+                    Using BriteZoSystemScreenTests.SaveDialogAnswer(file)
                         Click(g.FindForm(), "btnOptions")
                     End Using
                 End Sub, 0, d)
