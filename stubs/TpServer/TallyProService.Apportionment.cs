@@ -2,7 +2,7 @@
 // ApportionmentValidateChargeableTimeFlags, GetApportionmentTimeAllocation, from TallyProWin's apportionment link form and
 // view) and that no server code of the project holds, answering from the schema's tables with values as parameters: a link
 // exists; the number of different prevent-time flag pairs between the apportionment's main code and the chosen one (1: they
-// agree, as the caller's "above 1" test reads); the links' allocation total. The sub-code mappings are in .Master2.cs.
+// agree, as the caller's "above 1" test reads); the links' allocation total. The sub-code mappings are in .FilterMappings.cs.
 using System;
 using O = fenmeVex.cslEnum.CallOriginEnum;
 

@@ -3,7 +3,7 @@
 // for the session's company and user, and runs its server path with CalledFrom set to the origin that object's switch
 // sends to the SQL on dc. Not served (no server path in the project's code, the SOAP fault names them):
 // ChangeSubCodeWorkTypeFilterMapping_BySubCode (the apportionment operations are in TallyProService.Apportionment.cs,
-// the sub-code mappings in .Master2.cs), RegisterInital/InitialCompanyDetails(2);
+// the sub-code mappings in .FilterMappings.cs), RegisterInital/InitialCompanyDetails(2);
 // ConfigureNewCompany(Extended) and the web and mobile clients' _External operations have no caller in this program.
 using System;
 using System.Collections.Generic;
