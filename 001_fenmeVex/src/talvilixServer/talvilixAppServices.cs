@@ -126,7 +126,7 @@ namespace fenmeVex.talvilixServer
         public object RetrieveScalarValue(string selectSql, ref bool errors) {
             object[] results = this.Invoke("RetrieveScalarValue", new object[] {selectSql, errors});
             errors = (bool)results[1];
-            return (object)results[0];
+            return results[0];
         }
 
         [SoapHeader("talvilixSoapHeaderValue")]
@@ -289,7 +289,7 @@ namespace fenmeVex.talvilixServer
         public bool d(string d1, string d2, string d3, ref int d4, ref object d5) {
             object[] results = this.Invoke("d", new object[] {d1, d2, d3, d4, d5});
             d4 = (int)results[1];
-            d5 = (object)results[2];
+            d5 = results[2];
             return (bool)results[0];
         }
 
@@ -298,7 +298,7 @@ namespace fenmeVex.talvilixServer
         public object e(string e1, ref bool e2) {
             object[] results = this.Invoke("e", new object[] {e1, e2});
             e2 = (bool)results[1];
-            return (object)results[0];
+            return results[0];
         }
 
         [SoapHeader("talvilixSoapHeaderValue")]
