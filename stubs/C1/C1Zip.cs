@@ -24,7 +24,7 @@ namespace C1.C1Zip
         public C1ZStreamWriter(Stream baseStream, bool zip)
         {
             _inner = zip
-                ? (Stream)new ZlibStream(baseStream, CompressionMode.Compress, CompressionLevel.Default, true)
+                ? new ZlibStream(baseStream, CompressionMode.Compress, CompressionLevel.Default, true)
                 : new DeflateStream(baseStream, CompressionMode.Compress, CompressionLevel.Default, true);
             if (_inner is ZlibStream z) z.FlushMode = FlushType.Sync;
             else ((DeflateStream)_inner).FlushMode = FlushType.Sync;

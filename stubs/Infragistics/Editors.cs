@@ -335,7 +335,7 @@ namespace Infragistics.Win.UltraWinEditors
         }
         public new object Value
         {
-            get => isNull ? null : (object)base.Value;
+            get => isNull ? null : base.Value;
             set
             {
                 bool wasNull = isNull;
@@ -443,7 +443,7 @@ namespace Infragistics.Win.UltraWinEditors
         public object MaxValue { get => Maximum; set => Maximum = Convert.ToDecimal(value); }
         public new object Value
         {
-            get => string.IsNullOrEmpty(Text) ? null : (object)base.Value;
+            get => string.IsNullOrEmpty(Text) ? null : base.Value;
             set { if (value == null || value is DBNull) Text = ""; else base.Value = Math.Min(Maximum, Math.Max(Minimum, Convert.ToDecimal(value))); }
         }
         public void BeginInit() { }

@@ -213,7 +213,7 @@ namespace Infragistics.Win.UltraWinGrid
             switch (s.SummaryType)
             {
                 case SummaryType.Sum: return values.Sum(v => Convert.ToDecimal(v, CultureInfo.CurrentCulture));
-                case SummaryType.Average: return values.Count == 0 ? (object)null : values.Average(v => Convert.ToDecimal(v, CultureInfo.CurrentCulture));
+                case SummaryType.Average: return values.Count == 0 ? null : values.Average(v => Convert.ToDecimal(v, CultureInfo.CurrentCulture));
                 case SummaryType.Minimum: return values.Count == 0 ? null : values.Min();
                 case SummaryType.Maximum: return values.Count == 0 ? null : values.Max();
                 default: return null;
@@ -392,7 +392,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (dc == null)
                 {
                     dc = col.Style == ColumnStyle.Button || col.Style == ColumnStyle.EditButton ? new DataGridViewButtonColumn() :
-                         col.IsBound && col.DataType == typeof(bool) ? (DataGridViewColumn)new DataGridViewCheckBoxColumn() : new DataGridViewTextBoxColumn();
+                         col.IsBound && col.DataType == typeof(bool) ? new DataGridViewCheckBoxColumn() : new DataGridViewTextBoxColumn();
                     dc.Name = col.Key;
                     if (col.IsBound) dc.DataPropertyName = col.Key;
                     dgv.Columns.Add(dc);

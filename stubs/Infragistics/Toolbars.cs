@@ -251,14 +251,14 @@ namespace Infragistics.Win.UltraWinToolbars
             ToolStripItem item;
             if (t is PopupMenuTool p)
             {
-                ToolStripDropDownItem d = inMenu ? (ToolStripDropDownItem)new ToolStripMenuItem() : new ToolStripDropDownButton();
+                ToolStripDropDownItem d = inMenu ? new ToolStripMenuItem() : new ToolStripDropDownButton();
                 FillMenu(d.DropDownItems, p.Tools);
                 item = d;
             }
             else if (t is LabelTool) item = new ToolStripLabel();
             else
             {
-                item = inMenu ? (ToolStripItem)new ToolStripMenuItem() : new ToolStripButton();
+                item = inMenu ? new ToolStripMenuItem() : new ToolStripButton();
                 item.Click += (s, e) => OnToolClick(t);
             }
             item.Name = t.Key;

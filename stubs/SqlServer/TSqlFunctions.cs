@@ -81,9 +81,9 @@ namespace SqlServer
                 case "quarter": case "qq": case "q": return (b.Year - a.Year) * 4 + (b.Month - 1) / 3 - (a.Month - 1) / 3;
                 case "month": case "mm": case "m": return (b.Year - a.Year) * 12 + b.Month - a.Month;
                 case "week": case "wk": case "ww": return (long)((b.Date.AddDays(-(int)b.DayOfWeek) - a.Date.AddDays(-(int)a.DayOfWeek)).TotalDays / 7);
-                case "hour": case "hh": return (long)(Trunc(b, TimeSpan.TicksPerHour) - Trunc(a, TimeSpan.TicksPerHour)) / TimeSpan.TicksPerHour;
-                case "minute": case "mi": case "n": return (long)(Trunc(b, TimeSpan.TicksPerMinute) - Trunc(a, TimeSpan.TicksPerMinute)) / TimeSpan.TicksPerMinute;
-                case "second": case "ss": case "s": return (long)(Trunc(b, TimeSpan.TicksPerSecond) - Trunc(a, TimeSpan.TicksPerSecond)) / TimeSpan.TicksPerSecond;
+                case "hour": case "hh": return (Trunc(b, TimeSpan.TicksPerHour) - Trunc(a, TimeSpan.TicksPerHour)) / TimeSpan.TicksPerHour;
+                case "minute": case "mi": case "n": return (Trunc(b, TimeSpan.TicksPerMinute) - Trunc(a, TimeSpan.TicksPerMinute)) / TimeSpan.TicksPerMinute;
+                case "second": case "ss": case "s": return (Trunc(b, TimeSpan.TicksPerSecond) - Trunc(a, TimeSpan.TicksPerSecond)) / TimeSpan.TicksPerSecond;
                 default: return (long)(b.Date - a.Date).TotalDays;
             }
         }
@@ -157,32 +157,32 @@ namespace SqlServer
             public override object Invoke(object[] a)
             {
                 var d = ToDate(a[1]);
-                return d == null ? (object)DBNull.Value : DatePart(Convert.ToString(a[0]), d.Value);
+                return d == null ? DBNull.Value : DatePart(Convert.ToString(a[0]), d.Value);
             }
         }
 
         [SqliteFunction(Name = "YEAR", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class YearFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? (object)DBNull.Value : (long)d.Value.Year; }
+            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? DBNull.Value : (long)d.Value.Year; }
         }
 
         [SqliteFunction(Name = "MONTH", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class MonthFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? (object)DBNull.Value : (long)d.Value.Month; }
+            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? DBNull.Value : (long)d.Value.Month; }
         }
 
         [SqliteFunction(Name = "DAY", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class DayFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? (object)DBNull.Value : (long)d.Value.Day; }
+            public override object Invoke(object[] a) { var d = ToDate(a[0]); return d == null ? DBNull.Value : (long)d.Value.Day; }
         }
 
         [SqliteFunction(Name = "LEN", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class LenFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) => a[0] is DBNull ? (object)DBNull.Value : (long)Str(a[0]).TrimEnd(' ').Length;
+            public override object Invoke(object[] a) => a[0] is DBNull ? DBNull.Value : (long)Str(a[0]).TrimEnd(' ').Length;
         }
 
         [SqliteFunction(Name = "TSQL_LEFT", Arguments = 2, FuncType = FunctionType.Scalar)]
@@ -217,7 +217,7 @@ namespace SqlServer
                 if (a[0] is DBNull || a[1] is DBNull) return DBNull.Value;
                 int start = a.Length > 2 ? Math.Max(1, Convert.ToInt32(a[2])) : 1;
                 string s = Str(a[1]);
-                return start > s.Length ? 0L : (long)(s.IndexOf(Str(a[0]), start - 1, StringComparison.OrdinalIgnoreCase) + 1);
+                return start > s.Length ? 0L : s.IndexOf(Str(a[0]), start - 1, StringComparison.OrdinalIgnoreCase) + 1;
             }
         }
 
@@ -236,13 +236,13 @@ namespace SqlServer
         [SqliteFunction(Name = "FLOOR", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class FloorFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) => a[0] is DBNull ? (object)DBNull.Value : Math.Floor(Convert.ToDouble(a[0], CultureInfo.InvariantCulture));
+            public override object Invoke(object[] a) => a[0] is DBNull ? DBNull.Value : Math.Floor(Convert.ToDouble(a[0], CultureInfo.InvariantCulture));
         }
 
         [SqliteFunction(Name = "CEILING", Arguments = 1, FuncType = FunctionType.Scalar)]
         public class CeilingFunction : SqliteFunction
         {
-            public override object Invoke(object[] a) => a[0] is DBNull ? (object)DBNull.Value : Math.Ceiling(Convert.ToDouble(a[0], CultureInfo.InvariantCulture));
+            public override object Invoke(object[] a) => a[0] is DBNull ? DBNull.Value : Math.Ceiling(Convert.ToDouble(a[0], CultureInfo.InvariantCulture));
         }
 
         /// <summary>SUM as SQL Server sums decimal columns: exactly, each value taken as the decimal it stands for; whole numbers stay whole.</summary>
