@@ -1670,9 +1670,9 @@ namespace TallyProCommon.Models {
                         break;
                 }
 
-                // Resetting ii here means the Transaction array only ever holds the current row.
-                // The BR and BP loops over p therefore post just that row's subsidiary line, not
-                // every row seen so far.
+                // Resetting ii here starts the Transaction array again after a posted row. A BR or
+                // BP row with no net amount (a grouped row) skips this reset, so the group's last
+                // row posts a subsidiary line for every row of its group.
                 ii = -1;
             }
 
