@@ -167,43 +167,29 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
 
             var tableBodyBuilder = new StringBuilder();
 
-            var lastRow = results.Rows.Count - 1;
-            var rowCount = -1;
+            // The summary of the employee gathered so far: their claims, total and payroll month.
+            void SendSummary()
+            {
+                var emailContent = "Dear " + firstName + "<br/><br/>Your expenses up to " + previousMonthEnd.ToString("dd-MMM-yy") + " totalling £" + exportTotal.ToString("0.00") + " have been processed and sent to Welnetix for " + DateTime.Now.ToString("MMMM") + " payroll<br/><br/>";
+                emailContent += "<table>" + tableBodyBuilder.ToString() + "</table><br/><br/>";
+                emailContent += "Regards<br/><br/>MyTime<br/><br/>PLEASE NOTE THIS EMAIL ADDRESS IS NOT MONITORED, IN CASE OF QUERY PLEASE CONTACT " + financeFromAddress;
+
+                cslGeneral.SendEmail(fromEmailAddress, fromName, email, "", "", "Expense Claims", emailContent, MailPriority.Normal, null, "127.0.0.1", cslEnum.MailFormat.Html);
+            }
+
             foreach (DataRow row in results.Rows)
             {
-                ++rowCount;
-
-                // The final row also triggers a flush; if it belongs to the current employee it is
-                // appended inside the flush, and the method returns before the append at the
-                // bottom runs twice.
-                if (Tools.CslGeneral.CNullString(row["PayrollNumber"]) != userPayrollNumber || rowCount == lastRow)
+                // A row of another employee sends the summary of the employee before; the last
+                // employee's summary is sent after the loop.
+                if (Tools.CslGeneral.CNullString(row["PayrollNumber"]) != userPayrollNumber)
                 {
                     // On the first row userPayrollNumber is still empty, so nothing is sent and
                     // the group state is simply initialised.
                     if (!String.IsNullOrWhiteSpace(userPayrollNumber))
                     {
-                        if (rowCount == lastRow && Tools.CslGeneral.CNullString(row["PayrollNumber"]) == userPayrollNumber)
-                        {
-                            var entryID = Tools.CslGeneral.CNullInteger(row["EntryID"]);
-                            var expenseType = Tools.CslGeneral.CNullString(row["ExpenseType"]);
-                            var expenseSubType = Tools.CslGeneral.CNullString(row["ExpenseSubType"]);
-                            var claimAmount = Tools.CslGeneral.CNullDecimal(row["ClaimAmount"]);
-
-                            tableBodyBuilder.AppendLine(String.Format("<tr><td style=\"padding-right: 10px;\">ID {0} <t/></td><td style=\"padding-right: 10px;\">{1}/{2}    </td><td>£{3}</td></tr>", entryID, expenseType, expenseSubType, claimAmount.ToString("0.00")));
-                        }
-
-                        var emailContent = "Dear " + firstName + "<br/><br/>Your expenses up to " + previousMonthEnd.ToString("dd-MMM-yy") + " totalling £" + exportTotal.ToString("0.00") + " have been processed and sent to Welnetix for " + DateTime.Now.ToString("MMMM") + " payroll<br/><br/>";
-                        emailContent += "<table>" + tableBodyBuilder.ToString() + "</table><br/><br/>";
-                        emailContent += "Regards<br/><br/>MyTime<br/><br/>PLEASE NOTE THIS EMAIL ADDRESS IS NOT MONITORED, IN CASE OF QUERY PLEASE CONTACT " + financeFromAddress;
-
-                        cslGeneral.SendEmail(fromEmailAddress, fromName, email, "", "", "Expense Claims", emailContent, MailPriority.Normal, null, "127.0.0.1", cslEnum.MailFormat.Html);
-
-                        if (rowCount == lastRow && Tools.CslGeneral.CNullString(row["PayrollNumber"]) == userPayrollNumber)
-                            return true;
+                        SendSummary();
                     }
 
-                    // If the last row starts a new employee, the previous employee is emailed here
-                    // and the last employee's group is sent after the loop.
                     tableBodyBuilder = new StringBuilder();
                     userPayrollNumber = Tools.CslGeneral.CNullString(row["PayrollNumber"]);
                     exportTotal = Tools.CslGeneral.CNullDecimal(row["ExportTotal"]);
@@ -222,11 +208,7 @@ namespace TallyProCommon.Classes.BusinessLogic.QUARIZO
 
             if (!String.IsNullOrWhiteSpace(userPayrollNumber))
             {
-                var emailContent = "Dear " + firstName + "<br/><br/>Your expenses up to " + previousMonthEnd.ToString("dd-MMM-yy") + " totalling £" + exportTotal.ToString("0.00") + " have been processed and sent to Welnetix for " + DateTime.Now.ToString("MMMM") + " payroll<br/><br/>";
-                emailContent += "<table>" + tableBodyBuilder.ToString() + "</table><br/><br/>";
-                emailContent += "Regards<br/><br/>MyTime<br/><br/>PLEASE NOTE THIS EMAIL ADDRESS IS NOT MONITORED, IN CASE OF QUERY PLEASE CONTACT " + financeFromAddress;
-
-                cslGeneral.SendEmail(fromEmailAddress, fromName, email, "", "", "Expense Claims", emailContent, MailPriority.Normal, null, "127.0.0.1", cslEnum.MailFormat.Html);
+                SendSummary();
             }
 
             return true;
