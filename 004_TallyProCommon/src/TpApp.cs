@@ -123,9 +123,9 @@ namespace TallyProCommon
 
         public cslAppServices GetTpServerWs()
         {
-            if (AppVars.ThisApp != null && AppVars.ThisApp.AllowOnlineWebServiceUrlChange)
+            if (AppVars.ThisApp != null)
             {
-                if (AppVars.ThisApp != null)
+                if (AppVars.ThisApp.AllowOnlineWebServiceUrlChange)
                 {
                     AppVars.ThisApp.SetCslServerWs(true);
                 }
