@@ -370,7 +370,9 @@ Public Class briteZoApp
 		talvilixAppVars.ThisApp.IsClosingThroughAuthenticationError = True
 		Dim LoginForm As New briteZoForms.talvilixLoginInternal
 		LoginForm.ShowDialog()
-		If LoginForm.DialogResult = DialogResult.OK Then
+		Dim LoginResult As DialogResult = LoginForm.DialogResult
+		LoginForm.Dispose()
+		If LoginResult = DialogResult.OK Then
 			talvilixAppVars.ThisApp.IsClosingThroughAuthenticationError = False
 			Return WebServiceErrorNextAction.Retry
 		Else
@@ -897,10 +899,13 @@ Public Class briteZoApp
 		Select Case ChildFormBase.ContentType
 			Case fenmeVex.talvilixChildForm.FormContentTypes.GridForm
 				Dim DataViewBase As fenmeVex.talvilixDataView
-				If talvilixAppVars.ThisApp.DataViews Is Nothing OrElse talvilixAppVars.ThisApp.DataViews.ItemCopy(ChildFormBase.ContentId) Is Nothing Then ShowAppStructureMissingObjectError("DataView", ChildFormBase.ContentId)
+				If talvilixAppVars.ThisApp.DataViews Is Nothing OrElse talvilixAppVars.ThisApp.DataViews.ItemCopy(ChildFormBase.ContentId) Is Nothing Then
+					ShowAppStructureMissingObjectError("DataView", ChildFormBase.ContentId)
+					Return False
+				End If
 				DataViewBase = talvilixAppVars.ThisApp.DataViews.ItemCopy(ChildFormBase.ContentId)
 				If DataViewBase Is Nothing Then
-					Return True
+					Return False
 				End If
 				
 				'Apply filter based on Key Field Data, if required
@@ -951,7 +956,7 @@ Public Class briteZoApp
 			Case fenmeVex.talvilixChildForm.FormContentTypes.CustomForm
 				Dim NewFormInst As talvilixCustomForm = Nothing
 				If Not OpenForm(ChildFormBase.ContentId, False, False, True, talvilixAppVars.MainFormRef, NewFormInst, False,
-												Parameter, False, "", CustomDll) Then
+												Parameter, False, ExtraData, CustomDll) Then
 					Return False
 				End If
 				
@@ -960,7 +965,7 @@ Public Class briteZoApp
 					With NewFormInst
 						.ChildFormInst = ChildFormBase
 						.Parameter = Parameter
-						.ExtraData = ExtraData
+						.ExtraData = If(CustomDll = "", ExtraData, ExtraData & "|" & CurrentUser.CompanyCode & "|" & CurrentUser.LogCode)
 						.ExtraObjectData = ExtraObjectData
 						.Build()
 					End With
