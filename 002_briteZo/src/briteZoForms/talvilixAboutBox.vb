@@ -61,6 +61,8 @@ Public Class talvilixAboutBox
                         ' Any load failure leaves loadedOK False, so the form keeps its designed
                         ' size and gets no logo.
                         .Image = Image.FromFile(sImageFileWhole)
+                        Dim logo As Image = .Image
+                        AddHandler tempImage.Disposed, Sub(s As Object, ev As EventArgs) logo.Dispose()
                         loadedOK = True
                     Catch ex As Exception
 
