@@ -135,7 +135,9 @@ Public Class talvilixChildForm
         Get
             ' Any DPI other than 96 counts as custom; for example, 120 at 125% scaling returns
             ' True.
-            Return Not (CreateGraphics.DpiX = 96)
+            Using g As Graphics = CreateGraphics()
+                Return Not (g.DpiX = 96)
+            End Using
         End Get
     End Property
 
