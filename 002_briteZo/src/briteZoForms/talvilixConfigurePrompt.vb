@@ -12,7 +12,7 @@ Public Class talvilixConfigurePrompt
             ' Opens the configuration address with the system's default handler for it.
             Process.Start(talvilixAppVars.ThisApp.InitialConfigurationUrl)
         Catch ex As Exception
-
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
