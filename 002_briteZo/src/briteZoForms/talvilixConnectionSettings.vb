@@ -92,9 +92,9 @@ Public Class talvilixConnectionSettings
         End If
 
         With talvilixAppVars.ThisApp
-            .OnlineWebServiceUrl = txtServer_Online.Text
-            .OnlineWebServiceUrlFailover = txtServer_Failover.Text
-            .OnlineHelpUrl = txtServer_Help.Text
+            If txtServer_Online.Text <> "" Then .OnlineWebServiceUrl = txtServer_Online.Text
+            If txtServer_Failover.Text <> "" Then .OnlineWebServiceUrlFailover = txtServer_Failover.Text
+            If txtServer_Help.Text <> "" Then .OnlineHelpUrl = txtServer_Help.Text
             Dim proxy As fenmeVex.talvilixProxy = BuildProxy()
             ' The proxy is written to the Proxy settings section before it replaces the app's
             ' proxy, so a failed write keeps the previous proxy in use.
