@@ -199,12 +199,16 @@ Public Class talvilixDetailViewForm
 
                     _Tab.TabPage.Controls.Add(_ctlGrid)
                 Else
+                    tabMain.Tabs.Remove(_Tab)
                     Exit Sub
                 End If
             Case fenmeVex.talvilixChildForm.FormContentTypes.Detail
                 _Tab = tabMain.Tabs.Add(Tab.ID, Tab.Title)
                 _DataForm = talvilixAppVars.ThisApp.DataForms.Item(Tab.ContentId)
-                If _DataForm Is Nothing Then Exit Sub
+                If _DataForm Is Nothing Then
+                    tabMain.Tabs.Remove(_Tab)
+                    Exit Sub
+                End If
 
                 If talvilixUIGeneral.TestRolesAndAccessLevels(_DataForm.ReadRoles, _DataForm.ReadLevel) = True Then
                     _ctlData = New cslUserControls.cslDataEntry
@@ -216,6 +220,7 @@ Public Class talvilixDetailViewForm
                     End With
                     _Tab.TabPage.Controls.Add(_ctlData)
                 Else
+                    tabMain.Tabs.Remove(_Tab)
                     Exit Sub
                 End If
         End Select
@@ -326,7 +331,7 @@ Public Class talvilixDetailViewForm
                                     _SVValue = _OwnerGrid.GetSelected(_SVField)
 
                                     'if field has @ prefix then ensure we add only when it matches the row selected in the grid
-                                    If _OwnerGrid.GetSelectedKey.ToLower <> KeyFieldData.ToLower Then
+                                    If _OwnerGrid.GetSelectedKey.ToLower <> If(KeyFieldData, "").ToLower Then
                                         _SVReplace = False
                                     End If
                                 End If
@@ -395,6 +400,8 @@ Public Class talvilixDetailViewForm
 
         Select Case _ContentType
             Case fenmeVex.talvilixChildForm.FormContentTypes.List
+                ' A list tab that becomes the first tab is selected before its grid is added.
+                If tabMain.SelectedTab.TabPage.Controls.Count = 0 Then Exit Sub
                 With CType(tabMain.SelectedTab.TabPage.Controls(0), talvilixDataGrid)
                     .ShowToolbars()
                 End With
