@@ -678,7 +678,7 @@ Public Class talvilixDocumentEditor
 
     Private Sub textControl1_DocumentLinkClicked(ByVal sender As System.Object, ByVal e As TXTextControl.DocumentLinkEventArgs) Handles textControl1.DocumentLinkClicked
         ' set focus to the linked text field
-        CType(e.DocumentLink, TXTextControl.TextField).ScrollTo()
+        e.DocumentLink.DocumentTarget.ScrollTo()
     End Sub
 
     Private Sub textControl1_InputPositionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles textControl1.InputPositionChanged
@@ -774,27 +774,32 @@ Public Class talvilixDocumentEditor
 
     ''' <summary>
     ''' Switches within the same kind: the regular header and footer pair with each other, and the
-    ''' first-page header and footer pair with each other. The counterpart is activated without a
-    ''' Nothing check, so it must exist.
+    ''' first-page header and footer pair with each other. Nothing happens when the counterpart
+    ''' does not exist.
     ''' </summary>
     Public Sub SwitchBetweenHeaderAndFooter()
         If Not m_ActiveHeaderFooter Is Nothing Then
+            Dim target As HeaderFooter = Nothing
             If m_ActiveHeaderFooter.Type = HeaderFooterType.Header Then
 
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Footer).Activate()
+                target = textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Footer)
 
             ElseIf m_ActiveHeaderFooter.Type = HeaderFooterType.Footer Then
 
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Header).Activate()
+                target = textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Header)
 
             ElseIf m_ActiveHeaderFooter.Type = HeaderFooterType.FirstPageHeader Then
 
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageFooter).Activate()
+                target = textControl1.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageFooter)
 
             ElseIf m_ActiveHeaderFooter.Type = HeaderFooterType.FirstPageFooter Then
 
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageHeader).Activate()
+                target = textControl1.HeadersAndFooters.GetItem(HeaderFooterType.FirstPageHeader)
 
+            End If
+
+            If target IsNot Nothing Then
+                target.Activate()
             End If
 
         End If
@@ -1065,7 +1070,8 @@ Public Class talvilixDocumentEditor
         DocumentSaveSettings.PageMargins = textControl1.PageMargins
         Dim f As BinaryStreamType
         ' A StreamType field that was never assigned is zero, and then format 64 is used. Any
-        ' other DocumentType is carried over to BinaryStreamType by its numeric value.
+        ' other DocumentType is carried over to BinaryStreamType by its numeric value, except HTML,
+        ' which is saved as text below.
         If IsNothing(DocumentType) OrElse DocumentType = CType(0, StreamType) Then
             f = CType(64, BinaryStreamType)
         Else
@@ -1076,7 +1082,13 @@ Public Class talvilixDocumentEditor
         ' If serialising fails, the error is shown and nothing else changes: the document stays
         ' dirty, WasUpdated is untouched, and the form stays open even for Save and Close.
         Try
-            textControl1.Save(DocContent, f)
+            If DocumentType = StreamType.HTMLFormat Then
+                Dim sHTML As String = Nothing
+                textControl1.Save(sHTML, StringStreamType.HTMLFormat)
+                DocContent = System.Text.Encoding.UTF8.GetBytes(sHTML)
+            Else
+                textControl1.Save(DocContent, f)
+            End If
         Catch ex As Exception
             briteZoGeneral.ShowSystemError()
             Exit Sub
