@@ -198,6 +198,8 @@ Public Class talvilixEmailEditor
             dlgRecip.Dispose()
             dlgRecip = Nothing
             Me.AddRecipient(sAddress, sName, RecipientType)
+        Else
+            dlgRecip.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -237,10 +239,10 @@ Public Class talvilixEmailEditor
         'verify that it hasn't already been entered
         DuplicateEncountered = False
         For lngCtr = 0 To cmb.Items.Count - 1
-            ' This compares each item's DisplayText with the bare DisplayName. The loop does not
+            ' This compares the address portion of each item's DataValue with the Address. The loop does not
             ' exit on a match, so the last matching item ends up selected, and nothing is added
             ' when any item matched.
-            If cmb.Items(lngCtr).DisplayText = DisplayName Then
+            If CStr(cmb.Items(lngCtr).DataValue).Split("|"c)(0) = Address Then
                 cmb.SelectedIndex = lngCtr
                 DuplicateEncountered = True
             End If
@@ -460,7 +462,7 @@ Public Class talvilixEmailEditor
             Me.CcRecipients, Me.BccRecipients, Me.txtSubject.Text, Me.Body, _
             MailPriority.Normal, Me.Attachments, fenmeVex.talvilixEnum.MailFormat.Html, _
             eErr)
-        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        System.Windows.Forms.Cursor.Current = Cursors.Default
         If Not boolSent Then
             'If there's an error, turn the body back on and don't reset form
             briteZoGeneral.showerror(eErr)
