@@ -136,7 +136,9 @@ Public Class talvilixLogin
                 ' An unreadable image leaves node_OK False, so the form keeps its size and no logo
                 ' is added.
                 Try
-                    .Image = Image.FromFile(imgLogoFilePath)
+                    Using imgFile As Image = Image.FromFile(imgLogoFilePath)
+                        .Image = New Bitmap(imgFile)
+                    End Using
                     node_OK = True
                 Catch ex As Exception
                     'Nothing to do, Hide the logo
@@ -182,7 +184,7 @@ Public Class talvilixLogin
         End If
 
         ' Set the default company code (if any)
-        If talvilixAppVars.ThisApp.CompanyCode <> String.Empty Then
+        If talvilixAppVars.ThisApp.CompanyCodeOverride = String.Empty AndAlso talvilixAppVars.ThisApp.CompanyCode <> String.Empty Then
             Me.txtCompanyCode.Text = talvilixAppVars.ThisApp.CompanyCode
             Me.txtUserName.Select()
         End If
@@ -360,14 +362,16 @@ Public Class talvilixLogin
             '  For now though, at least we have something to work with
             If Not talvilixAppVars.ThisApp.GetFullData Then
                 briteZoGeneral.ShowSystemError("{ErrSc_GetAppData}")
+                talvilixAppVars.ThisApp.CurrentUser = Nothing
                 Me.SetStatus("")
                 Exit Sub
             End If
 
-            ' CurrentUser is already assigned here, so leaving at this point keeps it set while
+            ' CurrentUser is already assigned here, so leaving at this point clears it again while
             ' UserLoggedIn stays False.
             If response.ForcePasswordReset > 0 Then
                 If Not talvilixAppVars.ThisApp.ChangePassword(response.ForcePasswordReset, 0) Then
+                    talvilixAppVars.ThisApp.CurrentUser = Nothing
                     Me.SetStatus("")
                     Exit Sub
                 End If
@@ -492,14 +496,15 @@ Public Class talvilixLogin
                     Return Me.GetGroupFromDataRow(groups.Rows(0))
                 Else
 
-                    Dim selectGroupForm As New talvilixSelectGroup()
-                    selectGroupForm.cboGroups.DataSource = groups
-                    selectGroupForm.cboGroups.DisplayMember = "Name"
-                    selectGroupForm.cboGroups.ValueMember = "ID"
+                    Using selectGroupForm As New talvilixSelectGroup()
+                        selectGroupForm.cboGroups.DataSource = groups
+                        selectGroupForm.cboGroups.DisplayMember = "Name"
+                        selectGroupForm.cboGroups.ValueMember = "ID"
 
-                    If (selectGroupForm.ShowDialog() = DialogResult.OK) Then
-                        Return Me.GetGroupFromDataRow(selectGroupForm.cboGroups.SelectedItem)
-                    End If
+                        If (selectGroupForm.ShowDialog() = DialogResult.OK) Then
+                            Return Me.GetGroupFromDataRow(selectGroupForm.cboGroups.SelectedItem)
+                        End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
