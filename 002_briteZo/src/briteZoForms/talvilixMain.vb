@@ -139,9 +139,10 @@ Public Class talvilixMain
 	''' </summary>
 	Private Sub BuildToolbars()
 
-		' The missing-structure message is shown, but building still continues.
+		' The missing-structure message is shown, but building still continues when the toolbar collection exists.
 		If IsNothing(talvilixAppVars.ThisApp.Toolbars) OrElse IsNothing(talvilixAppVars.ThisApp.Toolbars.Items) OrElse IsNothing(talvilixAppVars.ThisApp.Toolbars.Item("talvilix_Main")) Then
 			briteZoGeneral.ShowAppStructureMissingObjectError("Toolbar", "talvilix_Main")
+			If IsNothing(talvilixAppVars.ThisApp.Toolbars) OrElse IsNothing(talvilixAppVars.ThisApp.Toolbars.Items) Then Exit Sub
 		End If
 		For Each tb As talvilixToolbar In talvilixAppVars.ThisApp.Toolbars.Items
 			BuildToolbar(tb)
@@ -462,12 +463,12 @@ Public Class talvilixMain
 	End Sub
 
 	Public Function GetHomePageForm() As talvilixDashboard
-		If Me.MdiChildren Is Nothing Then
+		If Me.MdiChildren Is Nothing OrElse Me.MdiChildren.Length = 0 Then
 			Return Nothing
 		Else
 			' Relies on the dashboard being the first MDI child. LoadDashboard opens it during
 			' Load, before any other form.
-			Return Me.MdiChildren(0)
+			Return TryCast(Me.MdiChildren(0), talvilixDashboard)
 		End If
 	End Function
 
@@ -562,6 +563,8 @@ Public Class talvilixMain
 
 	Private Sub talvilixMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
+		If Me.IsTheCriticalForm = False AndAlso talvilixAppVars.MainFormRef IsNot Me Then Exit Sub
+
 		If ExitApplication() = False Then
 			e.Cancel = True
 		End If
@@ -606,8 +609,9 @@ Public Class talvilixMain
 		tlbManager.Toolbars.Item("talvilix_MenuBar").Tools.Clear()
 
 		If IsNothing(talvilixAppVars.ThisApp.Menus) OrElse IsNothing(talvilixAppVars.ThisApp.Menus.MainMenu) Then
-			' The error is shown, and AddMenu still runs afterwards.
+			' The error is shown, and the menu is not built.
 			briteZoGeneral.ShowAppStructureError("Unable to locate Main Menu. There should be one Menu with IsMainMenu set to true")
+			Exit Sub
 
 		End If
 		briteZoUI.AddMenu(tlbManager, talvilixAppVars.ThisApp.Menus.MainMenu.ID, "talvilix_MenuBar")
@@ -668,6 +672,7 @@ Public Class talvilixMain
 
 		If IsNothing(talvilixAppVars.ThisApp.ChildForms) OrElse IsNothing(talvilixAppVars.ThisApp.ChildForms("talvilix_Home")) Then
 			briteZoGeneral.ShowAppStructureMissingObjectError("ChildForm", "talvilix_Home")
+			Exit Sub
 		End If
 		Dim cfDef As fenmeVex.talvilixChildForm = talvilixAppVars.ThisApp.ChildForms("talvilix_Home")
 		If Not cfDef Is Nothing Then
