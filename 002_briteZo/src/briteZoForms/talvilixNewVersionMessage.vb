@@ -127,7 +127,7 @@ Public Class talvilixNewVersionMessage
 #Region " UI Interface "
 
     Private Sub UpdateStatus(ByVal text As String)
-        lblStatus.Text = "Downloading installer..."
+        lblStatus.Text = text
         lblStatus.Refresh()
         Me.Refresh()
     End Sub
