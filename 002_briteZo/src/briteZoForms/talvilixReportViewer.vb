@@ -78,7 +78,7 @@ Public Class talvilixReportViewer
                 rptViewer.RefreshReport()
             End With
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, _ReportInst.Name, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region
