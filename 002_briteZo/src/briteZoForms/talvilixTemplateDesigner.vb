@@ -412,18 +412,18 @@ Public Class talvilixTemplateDesigner
     ''' opens showing the last colour picked by any of them.
     ''' </summary>
     Private Sub mnuFormat_TextColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormat_TextColor.Click
-        ColorDialog1.ShowDialog()
+        If ColorDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         TextControl1.Selection.ForeColor = ColorDialog1.Color
     End Sub
 
     Private Sub mnuFormat_TextbackgroundColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormat_TextbackgroundColor.Click
-        ColorDialog1.ShowDialog()
+        If ColorDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         TextControl1.Selection.TextBackColor = ColorDialog1.Color
 
     End Sub
 
     Private Sub mnuFormat_DocumentBackgroundColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormat_DocumentBackgroundColor.Click
-        ColorDialog1.ShowDialog()
+        If ColorDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         TextControl1.BackColor = ColorDialog1.Color
     End Sub
 
@@ -782,7 +782,7 @@ Public Class talvilixTemplateDesigner
 
         'show default context menu on text control
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
-            ContextMenu_Text.Show(Me, textPosition)
+            ContextMenu_Text.Show(TextControl1, textPosition)
         End If
     End Sub
 
@@ -926,13 +926,13 @@ Public Class talvilixTemplateDesigner
         ' active HeaderFooter is Header or Footer
         If Not m_ActiveHeaderFooter Is Nothing Then
             If m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.Header Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Footer).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Footer)?.Activate()
             ElseIf m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.Footer Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Header).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Header)?.Activate()
             ElseIf m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.FirstPageHeader Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.FirstPageFooter).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.FirstPageFooter)?.Activate()
             ElseIf m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.FirstPageFooter Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.FirstPageHeader).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.FirstPageHeader)?.Activate()
             End If
         End If
     End Sub
@@ -965,9 +965,9 @@ Public Class talvilixTemplateDesigner
         ' Activate default header or footer if current HeaderFooter is default header or footer for first page
         If Not m_ActiveHeaderFooter Is Nothing Then
             If m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.FirstPageHeader Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Header).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Header)?.Activate()
             ElseIf m_ActiveHeaderFooter.Type = TXTextControl.HeaderFooterType.FirstPageFooter Then
-                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Footer).Activate()
+                TextControl1.HeadersAndFooters.GetItem(TXTextControl.HeaderFooterType.Footer)?.Activate()
             End If
         End If
     End Sub
