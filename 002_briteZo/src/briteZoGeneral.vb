@@ -56,9 +56,9 @@ Public Module briteZoGeneral
 #Region " talvilixMsg "
     Public Function talvilixMsg(Text As String, Optional Buttons As MessageBoxButtons = MessageBoxButtons.OK,
                            Optional Icon As MessageBoxIcon = MessageBoxIcon.Information, Optional Title As String = "", Optional DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
-        If Title = "" Then If Not ThisApp Is Nothing Then Title = ThisApp.Name Else Title = ThisApp.TranslateText("{Msg}")
+        If Title = "" AndAlso Not ThisApp Is Nothing Then Title = ThisApp.Name
         ' Text passes through TranslateText before display; a blank Title is replaced first.
-        Return MessageBox.Show(ThisApp.TranslateText(Text) & "   ", Title, Buttons, Icon, DefaultButton)
+        Return MessageBox.Show(If(ThisApp Is Nothing, Text, ThisApp.TranslateText(Text)) & "   ", Title, Buttons, Icon, DefaultButton)
     End Function
     ' The csl name TallyProWin uses.
     Public Function cslMsg(Text As String, Optional Buttons As MessageBoxButtons = MessageBoxButtons.OK,
@@ -136,13 +136,17 @@ Public Module briteZoGeneral
         Dim ED = New talvilixErrorDialog
         ED.Message = Messages.ToString
         ED.Open()
-        Return ED.DialogResult
+        Dim result As DialogResult = ED.DialogResult
+        ED.Dispose()
+        Return result
     End Function
     Public Function ShowErrorDialog(Message As String) As DialogResult
         Dim ED = New talvilixErrorDialog
         ED.Message = Message
         ED.Open()
-        Return ED.DialogResult
+        Dim result As DialogResult = ED.DialogResult
+        ED.Dispose()
+        Return result
     End Function
 
     Public Sub ShowAppStructureError(message As String)
