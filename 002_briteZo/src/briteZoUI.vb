@@ -163,7 +163,7 @@ Public Class briteZoUI
                         End If
                         ' IsFirstInGroup draws a separator above the tool when the item starts a
                         ' new group.
-                        ToAdd.InstanceProps.IsFirstInGroup = MenuItem.NewGroup
+                        If ToAdd IsNot Nothing Then ToAdd.InstanceProps.IsFirstInGroup = MenuItem.NewGroup
                         'add submenu items
                         If MenuItem.MenuItems IsNot Nothing AndAlso MenuItem.MenuItems.Items IsNot Nothing Then
                             For Each Itm In MenuItem.MenuItems.Items
@@ -178,8 +178,14 @@ Public Class briteZoUI
                             Tool = GetButtonTool(ToolId, .Text, .Type, .Target, .Parameter, .ExtraData, .Image, .Tooltip, .Enabled, .CustomDll)
                         End With
                         ToolbarManager.Tools.Add(Tool)
-                        ToAdd = CType(ToolbarManager.Tools(ParentPopupId), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.AddTool(Tool.Key)
-                        ToAdd.InstanceProps.IsFirstInGroup = MenuItem.NewGroup
+                        If IsRoot Then 'add to toolbar
+                            If ToolbarId <> "" Then
+                                ToAdd = ToolbarManager.Toolbars.Item(ToolbarId).Tools.AddTool(Tool.Key)
+                            End If
+                        Else 'add to parent
+                            ToAdd = CType(ToolbarManager.Tools(ParentPopupId), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.AddTool(Tool.Key)
+                        End If
+                        If ToAdd IsNot Nothing Then ToAdd.InstanceProps.IsFirstInGroup = MenuItem.NewGroup
                 End Select
             End If
         End With
