@@ -42,7 +42,7 @@ Public Class talvilixNumericalInput
         ' And binds tighter than Or, so AllowNegativeValue gates only the minus key. Decimal and
         ' period keys pass this test either way.
         If (e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Or e.KeyCode = Keys.OemMinus And _AllowNegativeValue = True) Then
-            If Text.Contains(Keys.Decimal.ToString) = False Then flag = True
+            If e.KeyCode = Keys.OemMinus OrElse Text.Contains(".") = False Then flag = True
         End If
 
         ' Cases only ever set the flag to True, so a key already allowed above stays allowed.
