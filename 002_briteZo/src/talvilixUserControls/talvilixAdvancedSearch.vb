@@ -647,8 +647,8 @@ Public Class talvilixAdvancedSearch
         If onError Then
 
             briteZoGeneral.ShowSystemError()
-            ' On error no constraint list is returned for this level.
-            Return Nothing
+            ' On error an empty constraint list is returned for this level.
+            Return New List(Of String)()
 
         Else
 
@@ -991,6 +991,13 @@ Public Class talvilixAdvancedSearch
 
         End If 'If ((SearchType = SearchTypes.KeyWords) AndAlso chkNewSearch_KeyWords.Checked)
 
+        ' No level beyond the last one; move down a level or start a new search first.
+        If _currentLevel = _MAXLEVELS Then
+
+            Exit Sub
+
+        End If 'If _currentLevel = _MAXLEVELS Then
+
         ' Searching from a lower level drops the levels above it: _totalLevels becomes the new
         ' level and its slot is overwritten. E.g. a search at level 2 of 4 gives 3/3.
         _currentLevel += 1
@@ -1008,12 +1015,8 @@ Public Class talvilixAdvancedSearch
 
         'User is allowed only 9 levels deep. 
         'Disable "Search" button.
-        If _currentLevel = _MAXLEVELS Then
-
-            ' Search stops at level 9, so _currentLevel - 1 never passes the last slot index, 8.
-            btnSearch_KeyWords.Enabled = False
-
-        End If 'If _currentLevel = _MAXLEVELS Then
+        ' Search stops at level 9, so _currentLevel - 1 never passes the last slot index, 8.
+        btnSearch_KeyWords.Enabled = (_currentLevel < _MAXLEVELS)
 
         If SearchType = SearchTypes.KeyWords Then
 
@@ -1121,7 +1124,7 @@ Public Class talvilixAdvancedSearch
 
         'User is allowed only 9 levels deep. 
         'Disable "Search" button.
-        If _currentLevel = _MAXLEVELS Then btnSearch_KeyWords.Enabled = False
+        btnSearch_KeyWords.Enabled = (_currentLevel < _MAXLEVELS)
 
     End Sub 'Private Sub MoveLevel(ByVal IsDown As Boolean)
 
