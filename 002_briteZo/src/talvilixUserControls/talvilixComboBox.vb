@@ -166,7 +166,7 @@ Public Class talvilixComboBox
             ' Built only once. Changing LookupId or LookupFilter after the first call has no
             ' effect on the cached view.
             _DataViewInst = talvilixAppVars.ThisApp.DataViews.ItemCopy(_LookupId)
-            If Not String.IsNullOrWhiteSpace(_LookupFilter) Then
+            If _DataViewInst IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(_LookupFilter) Then
                 _DataViewInst.AddSqlConstraint(_LookupFilter)
             End If
 
@@ -227,6 +227,7 @@ Public Class talvilixComboBox
 
         ' Makes the next BeforeDropDown re-measure the columns against the new rows.
         _ColumnsAutoSized = False
+        Return True
 
     End Function
 
@@ -244,7 +245,7 @@ Public Class talvilixComboBox
         Catch ex As Exception
             ' Check for missing DataField
             If ex.Message.ToLowerInvariant.Contains("key not found") Then
-                briteZoGeneral.ShowAppStructureMissingColumnError(_DataViewInst.ID, _DataViewInst.KeyField, briteZoGeneral.AppStructureDataViewColumnRequiredReason.KeyFieldOrDisplayField)
+                briteZoGeneral.ShowAppStructureMissingColumnError(_DataViewInst.ID, DataField, briteZoGeneral.AppStructureDataViewColumnRequiredReason.KeyFieldOrDisplayField)
             End If
             Throw
         End Try
