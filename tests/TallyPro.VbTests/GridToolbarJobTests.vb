@@ -52,6 +52,29 @@ Public Class GridToolbarJobTests
     End Sub
 
     <Fact>
+    Public Sub ClientAddedWithCtrlSPressedInItsTitleIsSavedOnce()
+        Using s As New TpWinSession()
+            Dim grid As talvilixDataGrid = Nothing, log As New Dialogs()
+            Dim detail As talvilixDetailViewForm = MasterDataJobTests.AddNew(s, "Clients and jobs", "Clients", grid, log)
+            MasterDataJobTests.SetText(detail, "Code", "ACME")
+            MasterDataJobTests.SetText(detail, "Postcode", "AB1 2CD")
+            Dim title As Control = detail.DataEntryInst.DataFormInst.GetControl("Title").Control
+            title.Focus()
+            title.Text = "Acme Ltd"
+            Assert.Empty(log.Run(Sub() PressKeys(title, Keys.Control Or Keys.S)))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM SalesLedger WHERE Code = 'ACME'")))
+            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+        End Using
+    End Sub
+
+    ''' <summary>Sends the keys' release to the focused control as the keyboard does, through the form's key preview.</summary>
+    Friend Shared Sub PressKeys(target As Control, keys As Keys)
+        Dim m As Message = Message.Create(target.Handle, &H101, New IntPtr(CInt(keys)), IntPtr.Zero)
+        GetType(Control).GetMethod("ProcessKeyMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {m})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
     Public Sub ClientClonedFromTheGridsToolbar()
         Using s As New TpWinSession()
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, PostTown, Postcode) VALUES (1, 'ACME', 'Acme Ltd', 0, 'Leeds', 'LS1 1AA')")

@@ -723,6 +723,12 @@ Public Class talvilixDataEntry
 
     Private Sub GetData()
         If _DataFormInst.GetRecordData = False Then
+            ' Only a record already saved can be overwritten with what the form failed to read. A
+            ' form with no key, such as a new record or report parameters, has nothing to read.
+            If Not _DataFormInst.IsAddNew Then
+                briteZoGeneral.ShowSystemError()
+                _CanSave = False
+            End If
             Exit Sub
         End If
     End Sub
