@@ -220,7 +220,9 @@ Partial Public Class talvilixDataGrid
     ''' </summary>
     Public ReadOnly Property IsUsingCustomDpiSettings() As Boolean
         Get
-            Return Not (Me.CreateGraphics().DpiX = 96)
+            Using g As System.Drawing.Graphics = Me.CreateGraphics()
+                Return Not (g.DpiX = 96)
+            End Using
         End Get
     End Property
 
