@@ -161,9 +161,10 @@ Namespace talvilixUserControls
                         Rebuild()
                     Case "talvilix_ResetPassword"
                         If Me.DataViewInst.ID.ToLower = "talvilix_users" Then
-                            ' This needs an active row with a numeric key. An empty key makes CInt
-                            ' throw.
-                            Dim UserID As Integer = CInt(GetSelectedKey)
+                            ' This needs an active row with a numeric key. Otherwise nothing
+                            ' happens.
+                            Dim UserID As Integer
+                            If Not Integer.TryParse(GetSelectedKey, UserID) Then Exit Sub
                             Dim sNewPass As String = ""
                             If talvilixAppVars.ThisApp.CurrentUser.Company.PasswordRegExRandomReset Then 'if password reset is random
                                 If briteZoGeneral.talvilixMsg("This will generate a random password, and send it to the User by email. Please make sure the User has a valid email address. Do you wish to proceed?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, "Password Reset") = DialogResult.Yes Then
@@ -304,7 +305,6 @@ Namespace talvilixUserControls
                     grdData.DisplayLayout.Bands(0).Override.HeaderPlacement = HeaderPlacement.Default
 
                     expExcelExport.Export(grdData, fleSaveExport.FileName)
-                    grdData.DisplayLayout.Bands(0).Override.HeaderPlacement = _HeaderPlacementCache
                 Catch ioe As System.IO.IOException
                     briteZoGeneral.ShowError("The target file may be open. Please make sure the target file is closed, and then retry. Note, you may need to close and reopen the application to clear the problem.")
                 Catch ex As Exception
@@ -314,6 +314,8 @@ Namespace talvilixUserControls
                     Else
                         briteZoGeneral.ShowSystemError()
                     End If
+                Finally
+                    grdData.DisplayLayout.Bands(0).Override.HeaderPlacement = _HeaderPlacementCache
                 End Try
             End If
         End Sub
