@@ -248,6 +248,7 @@ Partial Public Class talvilixDataGrid
             GridCBO.DisplayLayout.Bands(0).ColumnFilters(Col.EditControl.FilterField).FilterConditions.Add(FilterComparisionOperator.Equals, GetSelected(Col.EditControl.FilterSource))
         Else
             briteZoGeneral.ShowError("Unable to filter drop down")
+            Exit Sub
         End If
         talvilixAppVars.ThisApp.Override.DataView_AfterGridComboFilter(GridCBO, Me, GridCBO.DisplayLayout.Bands(0).ColumnFilters(Col.EditControl.FilterField).FilterConditions)
     End Sub
@@ -260,7 +261,7 @@ Partial Public Class talvilixDataGrid
                 ' _TaggedItemCount.
                 If GetBoolean(e.Row.Cells("IsTagged").Value) Then
                     e.Row.Appearance.FontData.Bold = DefaultableBoolean.True
-                    _TaggedItemCount += 1
+                    If Not e.ReInitialize Then _TaggedItemCount += 1
                 End If
             Catch ex As Exception
                 ' Do nothing at this stage, this event gets triggered from other code
@@ -416,6 +417,7 @@ Partial Public Class talvilixDataGrid
                 talvilixAppVars.ThisApp.Override.DataView_HyperLinkClicked(_DataViewInst, e.Context, Me, ColumnKey)
                 ' The column is looked up in the top-level view's columns only.
                 Dim ColInst As talvilixDataViewColumn = _DataViewInst.Columns.Item(ColumnKey)
+                If ColInst Is Nothing Then Exit Sub
                 If ColInst.Type = talvilixDataViewColumn.ColumnTypes.Email Then
                     ' The mail link uses the displayed link text, read before any test-data column
                     ' replaces it.
