@@ -64,10 +64,14 @@ Partial Public Class talvilixDataGrid
     Private Sub SetCellNotesForRow(ByVal Row As UltraGridRow)
         If Not Row.IsDataRow Then
             If Not Row.HasChild Then Exit Sub
-            ' A non-data row (such as a group-by row) only passes its first child on. It then
+            ' A non-data row (such as a group-by row) passes each of its children on. It then
             ' still runs the column loop itself, where the Try absorbs any failure reading its
             ' cells.
-            SetCellNotesForRow(Row.GetChild(ChildRow.First)) ' spin off a child row for each parent row (could be group by or based on grid filter criteria)
+            Dim child As UltraGridRow = Row.GetChild(ChildRow.First) ' spin off a child row for each parent row (could be group by or based on grid filter criteria)
+            While child IsNot Nothing
+                SetCellNotesForRow(child)
+                child = child.GetSibling(SiblingRow.Next)
+            End While
         End If
         For Each c In _DataViewInst.Columns.Items ' columns
             If c.NotesField <> "" Then ' there is a notesfield defined
@@ -153,7 +157,7 @@ Partial Public Class talvilixDataGrid
 
     Private Sub ShowNotesEditor(Optional ByVal CloseUp As Boolean = False)
         With grdData.ActiveCell
-            If Not CloseUp AndAlso Not .IsInEditMode Then grdData.PerformAction(UltraGridAction.ExitEditMode)
+            If Not CloseUp AndAlso Not .IsInEditMode Then grdData.PerformAction(UltraGridAction.EnterEditMode)
             ' The first right-hand button of the cell's resolved editor must be a
             ' DropDownEditorButton, otherwise this cast throws.
             Dim btn As DropDownEditorButton = DirectCast(DirectCast(.EditorResolved, EmbeddableEditorButtonBase).ButtonsRight(0), DropDownEditorButton)
@@ -203,6 +207,12 @@ Partial Public Class talvilixDataGrid
             ' Show and Hide must mirror each other. For a 60 px panel, Show moves the grid down 60
             ' and, on a talvilixGridForm, shrinks it by 60; Hide reverses both.
             grdData.Top += pnlCustom.Height
+            If ThisApp IsNot Nothing AndAlso ThisApp.UIStyle = briteZoApp.UIStyleOption.IG2016Style Then
+                grdData.Top += 2
+                grdData.Height -= 5
+                grdData.Width -= 2
+                grdData.Location = New Point(grdData.Location.X + 1, grdData.Location.Y)
+            End If
             If TypeOf Me.ParentForm Is talvilixGridForm Then
                 grdData.Height -= pnlCustom.Height
             End If
