@@ -548,8 +548,9 @@ Partial Public Class talvilixDataGrid
 					tlb = talvilixAppVars.ThisApp.Toolbars.PresetToolbar(fenmeVex.talvilixToolbar.PresetTypes.TagGridDetail)
 					If tlb Is Nothing Then
 						briteZoGeneral.ShowAppStuctureMissingPreset("Toolbar", "DataGrid")
+					Else
+						toolbarID = tlb.ID
 					End If
-					toolbarID = tlb.ID
 					If toolbarID <> "" Then
 						'Check visibility and access for add/delete - do they apply to the gridform or the detailForm?
 						talvilixAppVars.ThisApp.TestDetailViewAccess(_DataViewInst, _CanViewDetails, _CanAddNew, _CanDelete, _
