@@ -327,7 +327,7 @@ End Class
 
 
 ''' <summary>
-''' Filters only the AfterDrawElement phase, for every element, and reports each one as handled
+''' Filters only the BeforeDrawBorders phase, for every element, and reports each one as handled
 ''' without drawing anything.
 ''' </summary>
 Public Class NoRowBordersDrawFilter
@@ -341,7 +341,7 @@ Public Class NoRowBordersDrawFilter
     Function GetPhasesToFilter(ByRef drawParams As _
     UIElementDrawParams) As Infragistics.Win.DrawPhase _
     Implements IUIElementDrawFilter.GetPhasesToFilter
-        Return DrawPhase.AfterDrawElement
+        Return DrawPhase.BeforeDrawBorders
     End Function
 End Class
 End Namespace
