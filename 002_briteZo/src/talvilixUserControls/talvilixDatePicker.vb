@@ -51,13 +51,15 @@ Public Class talvilixDatePicker
 
             DaysOfWeek = CByte(dat.DayOfWeek)
             If Not String.IsNullOrWhiteSpace(Me.DaysAllowed) Then
-                Dim s() As String = DaysAllowed.Replace(" ", "").Split(CChar(","))
+                Dim s() As String = DaysAllowed.Replace(" ", "").Split(New Char() {CChar(",")}, System.StringSplitOptions.RemoveEmptyEntries)
                 If s IsNot Nothing Then
                     If s.Length > 0 Then
                         restricted = True
                         For Each i As String In s
-                            restrictedDates.AppendLine(CType(CInt(i), DayOfWeek).ToString)
-                            If DaysOfWeek = CByte(i) Then
+                            Dim dayNum As Integer
+                            If Not Integer.TryParse(i, dayNum) Then Continue For
+                            restrictedDates.AppendLine(CType(dayNum, DayOfWeek).ToString)
+                            If DaysOfWeek = dayNum Then
                                 restricted = False
                             End If
                         Next
