@@ -36,7 +36,9 @@ Public Class talvilixFormAssistant
     Public ReadOnly Property IsUsingCustomDpiSettings As Boolean
         Get
             ' True whenever horizontal DPI differs from 96, for example 144 at 150% scaling.
-            Return (Me.CreateGraphics.DpiX <> 96)
+            Using g As Graphics = Me.CreateGraphics()
+                Return (g.DpiX <> 96)
+            End Using
         End Get
     End Property
 
