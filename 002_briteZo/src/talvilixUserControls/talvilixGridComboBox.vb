@@ -166,6 +166,8 @@ Public Class talvilixGridComboBox
         ' Makes the next drop-down re-fit the columns to the new rows.
         _ColumnsAutoSized = False
 
+        Return True
+
 
     End Function
 
