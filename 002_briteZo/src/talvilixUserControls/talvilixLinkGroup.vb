@@ -29,6 +29,7 @@ Public Class talvilixLinkGroup
 
         ' Add any initialization after the InitializeComponent() call.
         treeLinks.Nodes.Clear()
+        _Title = GroupTitle
         grpGroup.Text = GroupTitle
         ' Removes the height of the designer's sample link, which was just cleared, so _OrigHeight
         ' is the empty box (48 - 22 = 26).
