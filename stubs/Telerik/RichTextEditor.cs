@@ -93,6 +93,7 @@ namespace Telerik.WinControls.UI
 
         public RichTextEditorElement RichTextBoxElement { get; }
         public bool AcceptsReturn { get; set; } = true;
+        public bool IsReadOnly { get => _box.ReadOnly; set => _box.ReadOnly = value; }
         public bool DocumentInheritsDefaultStyleSettings { get; set; }
 
         public RadDocument Document

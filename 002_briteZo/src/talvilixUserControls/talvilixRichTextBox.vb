@@ -46,7 +46,8 @@ Namespace talvilixUserControls
 
     Private _Enabled As Boolean = True
     ''' <summary>
-    ''' Overloads hides the base Enabled. Through this type the value is only stored in _Enabled.
+    ''' Overloads hides the base Enabled. Through this type the value is stored in _Enabled and a
+    ''' disabled box is made read-only, so its text can still be scrolled and read.
     ''' </summary>
     Public Overloads Property Enabled() As Boolean
       Get
@@ -54,6 +55,7 @@ Namespace talvilixUserControls
       End Get
       Set(value As Boolean)
         _Enabled = value
+        IsReadOnly = Not value
       End Set
     End Property
 
