@@ -284,6 +284,10 @@ Public Class talvilixSavedReports
     Private Sub Delete()
         Dim savedReport As talvilixSavedReport
 
+        If lstSavedReports.SelectedItem Is Nothing Then
+            Exit Sub
+        End If
+
         ' Only a No answer cancels. Button1 is the default, so Enter confirms the delete.
         If talvilixMsg("{Conf_DelSel}", MessageBoxButtons.YesNo, MessageBoxIcon.Question, "", MessageBoxDefaultButton.Button1) = DialogResult.No Then
             Exit Sub
