@@ -109,6 +109,7 @@ Public Class talvilixSearch
 
         'make sure search has been built
         If _SearchInst Is Nothing Then Return
+        If cmbSearchBy.SelectedItem Is Nothing Then Return
 
         ' Stays True while the list is cleared and rebound, so selection changes raised by the
         ' binding do not return a value.
@@ -118,6 +119,7 @@ Public Class talvilixSearch
         _HasResults = False 'set to no results
         'clear the results
         lstResults.DataSource = Nothing
+        lstResults.Items.Clear()
 
         'list the results
         ds = _SearchInst.PeformSearch(cmbSearchBy.SelectedItem.DataValue, _txtSearch.Text)
