@@ -159,6 +159,8 @@ Public Class talvilixTextBox
                     AddHandler .Click, AddressOf HyperlinkBtnClick
                 End With
                 ButtonsRight.Add(btnHyperlink)
+            Else
+                ButtonsRight("btnHyperlink").Visible = True
             End If
         Else
             If ButtonsRight.IndexOf("btnHyperlink") > -1 Then ButtonsRight("btnHyperlink").Visible = False
@@ -175,6 +177,7 @@ Public Class talvilixTextBox
             Else
                 ' The button already exists, so only its caption changes.
                 CType(ButtonsRight("btnGeneral"), EditorButton).Text = Me.ButtonText
+                ButtonsRight("btnGeneral").Visible = True
             End If
         Else
             If ButtonsRight.IndexOf("btnGeneral") > -1 Then ButtonsRight("btnGeneral").Visible = False
@@ -185,8 +188,8 @@ Public Class talvilixTextBox
         ' A span of 0 or 1 gives no drop-down editor, and any existing multi-line button is
         ' hidden.
         If _MultiLineDropDown = True AndAlso _MultiLineDropDownRowSpan > 1 Then
-            ' The button and its editor are created once per control. Later calls only resize
-            ' them, which keeps handlers from being attached twice.
+            ' The button and its editor are created once per control. Later calls only show and
+            ' resize them, which keeps handlers from being attached twice.
             If ButtonsRight.IndexOf("btnMultiline") = -1 Then
                 _DropDownCtl = New UltraTextEditor
                 With _DropDownCtl
@@ -202,6 +205,8 @@ Public Class talvilixTextBox
                 AddHandler btnMultiline.BeforeDropDown, AddressOf MultiLine_BeforeEditorButtonDropDown
                 AddHandler btnMultiline.AfterCloseUp, AddressOf MultiLine_AfterEditorButtonCloseUp
                 ButtonsRight.Add(btnMultiline)
+            Else
+                ButtonsRight("btnMultiline").Visible = True
             End If
             With _DropDownCtl
                 ' The drop-down is a whole number of rows tall, e.g. Height 20 with span 5 gives
@@ -268,7 +273,7 @@ Public Class talvilixTextBox
     Private Sub talvilixTextBox_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F4
-                If _MultiLineDropDown Then
+                If _MultiLineDropDown AndAlso _MultiLineDropDownRowSpan > 1 Then
                     ' This lookup expects btnMultiline to exist, which needs a row span above 1.
                     ' F4 toggles the drop-down open or closed.
                     With CType(Me.ButtonsRight("btnMultiline"), DropDownEditorButton)
