@@ -31,7 +31,7 @@ Partial Public Class EventOverride
             PostingAuthorityOverride = General.NullShort(dt.Tables(0).Rows(0).Item("Number"))
             Return True
         Else
-            Dim SelectPostingManager As New WinForms.SelectPostingManager
+            Using SelectPostingManager As New WinForms.SelectPostingManager
             SelectPostingManager.ddlPostingManagers.DataSource = dt.Tables(0)
             ' Preselecting the employee's own expense authority is best effort. If that value is
             ' not in the list, the exception is ignored and the dialog opens with no selection.
@@ -48,6 +48,7 @@ Partial Public Class EventOverride
             Else
                 Return False
             End If
+            End Using
         End If
 
     End Function
