@@ -126,7 +126,7 @@ Partial Public Class EventOverride
                             Dim grdD_HM As Decimal = General.NullD(grdD.grdData.ActiveRow.Cells("Hours").Value)
                             Dim grdD_UC As Decimal = General.NullD(grdD.grdData.ActiveRow.Cells("tItemPrice").Value)
                             Dim grdD_TT As String = General.NullS(grdD.grdData.ActiveRow.Cells("Category").Value)
-                            Dim grdD_VA As Integer = General.NullI(grdD.grdData.ActiveRow.Cells("tVATAmount").Value)
+                            Dim grdD_VA As Decimal = General.NullD(grdD.grdData.ActiveRow.Cells("tVATAmount").Value)
                             Dim grdD_CA As Decimal = General.NullD(grdD.grdData.ActiveRow.Cells("tCostPrice").Value)
                             Dim grdD_SC As String = General.NullS(grdD.grdData.ActiveRow.Cells("SubCode").Value)
 
