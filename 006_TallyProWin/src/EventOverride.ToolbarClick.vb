@@ -742,7 +742,12 @@ Partial Public Class EventOverride
 
                         ' Past years not authorised to delete
                         Dim blnFault As Boolean = False
-                        If LiveTransaction.GetTransactionYear(DataGrid.GetSelected("ID"), blnFault) <> AppVars.ThisTpApp.CurrentTpCompany.YearNumber Then
+                        Dim intTransYear = LiveTransaction.GetTransactionYear(DataGrid.GetSelected("ID"), blnFault)
+                        If blnFault Then
+                            ShowSystemError()
+                            Exit Sub
+                        End If
+                        If intTransYear <> AppVars.ThisTpApp.CurrentTpCompany.YearNumber Then
                             ShowError("Only the transactions from current year can be deleted.")
                             Exit Sub
                         End If
@@ -788,6 +793,7 @@ Partial Public Class EventOverride
                         If intEntryId = 0 Then
                             ShowSystemError()
                             fenmeVex.cslLogger.cslDatabase.LogError("Error changing the status of this claim': Unable to identify Entry ID.")
+                            Exit Sub
                         End If
 
                         Dim onHoldSuccess = TpWs.ChangeExpenseClaimStatus(intStatusId, 7, intEntryId)
@@ -830,6 +836,7 @@ Partial Public Class EventOverride
                         If intEntryId = 0 Then
                             ShowSystemError()
                             fenmeVex.cslLogger.cslDatabase.LogError("Error changing the status of this claim': Unable to identify Entry ID.")
+                            Exit Sub
                         End If
 
                         Dim refuseSuccess = TpWs.ChangeExpenseClaimStatus(intStatusId, 8, intEntryId)
@@ -863,6 +870,7 @@ Partial Public Class EventOverride
                         If intEntryId = 0 Then
                             ShowSystemError()
                             fenmeVex.cslLogger.cslDatabase.LogError("Error changing the status of this claim': Unable to identify Entry ID.")
+                            Exit Sub
                         End If
 
                         If TpWs.ChangeExpenseClaimStatus(intStatusId, 4, intEntryId) = False Then Exit Sub
@@ -902,6 +910,7 @@ Partial Public Class EventOverride
                         If intEntryId = 0 Then
                             ShowSystemError()
                             fenmeVex.cslLogger.cslDatabase.LogError("Error splitting this claim': Unable to identify Entry ID.")
+                            Exit Sub
                         End If
 
                         Dim frmSplitExpense As New SplitExpense
@@ -981,6 +990,7 @@ Partial Public Class EventOverride
                         If intEntryId = 0 Then
                             ShowSystemError()
                             fenmeVex.cslLogger.cslDatabase.LogError("Error reversing this claim': Unable to identify Entry ID.")
+                            Exit Sub
                         End If
 
                         Dim blnReversalError As Boolean = False
@@ -1601,7 +1611,7 @@ Thank you.")
                         End If
 
                     Case "Email"
-                        TpWinApp.NewEmailFromGrid(DataGrid.GetSelected("Email"), Parameter, "S", DataGrid.GetSelectedKey(), EmployeeFullName)
+                        TpWinApp.NewEmailFromGrid(DataGrid.GetSelected("Email"), Parameter, "T", DataGrid.GetSelectedKey(), EmployeeFullName)
 
                     Case "StandardEmail"
                         TpWinApp.SelectStandardEmail("T", DataGrid.GetMultiSelectedKey(), EmployeeFullName, DataGrid.GetMultiSelected("Email"), Parameter)
@@ -2066,15 +2076,15 @@ Thank you.")
 
                     Case "DesignGraph"
                         ' Designs a graph
-                        If TpWinApp.ReportWizard("G", CInt(DataGrid.GetSelectedKey()), True, DataGrid.GetSelected(1)) Then DataGrid.GetData()
+                        If DataGrid.GetSelectedKey() <> "" AndAlso TpWinApp.ReportWizard("G", CInt(DataGrid.GetSelectedKey()), True, DataGrid.GetSelected(1)) Then DataGrid.GetData()
 
                     Case "RunGraph"
                         ' Runs a graph
-                        If TpWinApp.ReportWizard("G", CInt(DataGrid.GetSelectedKey()), False, DataGrid.GetSelected(1), True) Then DataGrid.GetData()
+                        If DataGrid.GetSelectedKey() <> "" AndAlso TpWinApp.ReportWizard("G", CInt(DataGrid.GetSelectedKey()), False, DataGrid.GetSelected(1), True) Then DataGrid.GetData()
 
                     Case "DeleteGraph"
                         ' Deletes a graph
-                        If Not TpWinApp.ReportDelete(CInt(DataGrid.GetSelectedKey()), DataGrid.GetSelected(1)) Then Exit Sub
+                        If DataGrid.GetSelectedKey() = "" OrElse Not TpWinApp.ReportDelete(CInt(DataGrid.GetSelectedKey()), DataGrid.GetSelected(1)) Then Exit Sub
                         DataGrid.GetData()
                         Exit Sub
                 End Select
