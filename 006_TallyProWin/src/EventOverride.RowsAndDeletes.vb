@@ -304,7 +304,7 @@ Partial Public Class EventOverride
 
       Case "Adhoc_JR"
         ' AndAlso ensures IsBase is read only when the column exists.
-        If LR.HasCell("IsBase") AndAlso LR.Cells("IsBase").Value = True Then
+        If LR.HasCell("IsBase") AndAlso Not IsDBNull(LR.Cells("IsBase").Value) AndAlso LR.Cells("IsBase").Value = True Then
           validationErrors.Add("This row is the base record for this journal entry, and therefore cannot be deleted.")
         End If
     End Select
