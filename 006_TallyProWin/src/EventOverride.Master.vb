@@ -480,7 +480,8 @@ Partial Public Class EventOverride
             Return True
         End If
 
-        With New WinForms.SelectPostingManager
+        Using dlg As New WinForms.SelectPostingManager
+        With dlg
             .ddlPostingManagers.DataSource = postingMgrDs.Tables(0)
             ' Preselects the employee's own posting authority. If that value isn't in the list,
             ' the error is ignored and the dialog opens with nothing preselected.
@@ -496,6 +497,7 @@ Partial Public Class EventOverride
                 Return False
             End If
         End With
+        End Using
     End Function
 
 End Class
