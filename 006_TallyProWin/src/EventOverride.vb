@@ -63,9 +63,10 @@ Partial Public Class EventOverride
         ' check user profile permissions for Desktop Client access
         If Not TallyProCommon.Classes.AppVars.ThisApp.UISecurity.AllowRoles(TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.DesktopUserAccessRoles, TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.DesktopUserAccessLevel) Then
             cslMsg("You don't have permission to use the desktop version of this application." & vbNewLine & vbNewLine & "This application will now close.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, "", MessageBoxDefaultButton.Button1)
-            ' Application.Exit only asks the message loop to close, so the lines below still
-            ' run after the user is refused.
+            ' Application.Exit only asks the message loop to close, so the method returns
+            ' here to keep the lines below from running after the user is refused.
             Application.Exit()
+            Exit Sub
         End If
 
         ' The permission check above reads the company from the existing ThisTpApp, so it must
