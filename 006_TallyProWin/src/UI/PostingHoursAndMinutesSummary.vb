@@ -52,7 +52,7 @@ Namespace UI
             If _TotalsHM > 0 Then
                 ' Turns decimal hours back into h.mm. For example, 2.75 gives 2 + 0.75 * 60 / 100
                 ' = 2.45.
-                Dim MyVal As Decimal = CDec(Fix(_TotalsHM) + (((_TotalsHM * 100) Mod 100) / 100) * 60 / 100)
+                Dim MyVal As Decimal = CDec(Fix(Math.Round(_TotalsHM * 60) / 60) + (Math.Round(_TotalsHM * 60) Mod 60) / 100)
                 ReturnValue = String.Format("{0:0.00}", MyVal)
             Else
                 If _Source <> "PostPast" AndAlso TallyProCommon.Classes.AppVars.ThisTpApp.CurrentTpCompany.TimePostingUnits = TimePostingUnitsEnum.AsHoursAndMinutes Then
