@@ -22,6 +22,7 @@ Public Class Batches
 
         ' Periods load for the company's current year, not for whatever ddlYears ended up holding.
         dt = TpApp.GetPeriodEnds(Classes.AppVars.ThisTpApp.CurrentTpCompany.YearNumber)
+        ddlPeriods.Items.Clear()
         For Each dr As DataRow In dt.Rows
             Dim item As New Infragistics.Win.ValueListItem
             item.DataValue = dr("Period")
