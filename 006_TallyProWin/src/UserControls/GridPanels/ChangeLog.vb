@@ -39,7 +39,7 @@ Public Class ChangeLog
                 "[ChangeTimestamp] >= " & Data.MakeDateTime(_dateFrom))
             DataViewInst.AddSqlConstraint( _
                 "DateTo", _
-                "[ChangeTimestamp] <= " & Data.MakeDateTime(_dateTo))
+                "[ChangeTimestamp] < " & Data.MakeDateTime(_dateTo.Date.AddDays(1)))
         Else
             'Clear constraints (go unconstrained)
             DataViewInst.RemoveSqlConstraint("DateFrom")
