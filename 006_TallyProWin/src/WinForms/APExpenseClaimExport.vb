@@ -86,7 +86,7 @@ Public Class APExpenseClaimExport
         If blnError = False Then
             For i = 0 To dt.Rows.Count - 1
 
-                ddlEmployee.Items.Add(New Infragistics.Win.ValueListItem(dt.Rows(i).Item(0), CStr(dt.Rows(i).Item(1))))
+                ddlEmployee.Items.Add(New Infragistics.Win.ValueListItem(dt.Rows(i).Item(0), dt.Rows(i).Item(1).ToString))
 
             Next
         End If
@@ -131,6 +131,7 @@ Public Class APExpenseClaimExport
         End If
 
         LoadData()
+        If dt Is Nothing Then Exit Sub
         Dim blnError As Boolean = False
         SetGrid(blnError)
 
@@ -204,9 +205,11 @@ Public Class APExpenseClaimExport
             dt = fenmeVex.talvilixWsHelper.GetDataTable(strSQL, blnError)
 
             If blnError = True Then
+                dt = Nothing
                 ShowError("An error occured while loading the expenses data.")
             End If
         Catch ex As Exception
+            dt = Nothing
 
             MessageBox.Show("An error occured while loading the expenses data.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -283,7 +286,7 @@ Public Class APExpenseClaimExport
         For Each dr As DataRow In dt.Rows
             intNo = intNo + 1
 
-            strData(0) = GetSource(dr("Memo").ToString.Substring(0, 1))
+            strData(0) = GetSource(Microsoft.VisualBasic.Left(dr("Memo").ToString, 1))
             ' Number is a running row count for this load, not the employee number.
             strData(1) = intNo.ToString
             strData(2) = dr("Name").ToString
@@ -295,9 +298,9 @@ Public Class APExpenseClaimExport
             ' The claim type is characters 5-6 of the memo, and it is left empty when the memo is
             ' shorter than 7 characters.
             strData(8) = CStr(IIf(dr("Memo").ToString.Length >= 7, _
-                                  dr("Memo").ToString.Substring(4, 2), ""))
+                                  Mid(dr("Memo").ToString, 5, 2), ""))
             strData(9) = CStr(IIf(dr("Memo").ToString.Length >= 10, _
-                                  dr("Memo").ToString.Substring(9), ""))
+                                  Mid(dr("Memo").ToString, 10), ""))
             strData(10) = GetNominalCode(dr)
             strData(11) = GetDept(dr)
 
@@ -618,7 +621,7 @@ Public Class APExpenseClaimExport
                         ' The reference comes from the To date, not from the claim date. A To date
                         ' of 31 March gives EXP_<year>_0331, or BCC_ for card rows.
                         strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "EXP_", "BCC_") & Year(Me.dtpTo.Value).ToString & "_" & Format(Month(Me.dtpTo.Value), "00") & Format(DateAndTime.Day(Me.dtpTo.Value), "00") & ControlChars.Quote & ",")
-                        strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "TP_Expenses", "TP_BCard_" & ugrID.Cells("Name_Formatted").Value.ToString) & "_" & ugrID.Cells("Memo").Value.ToString & ControlChars.Quote & ",")
+                        strRowText.Append(ControlChars.Quote & IIf(strSource = "1", "TP_Expenses", "TP_BCard_" & ugrID.Cells("Name_Formatted").Value.ToString) & "_" & ugrID.Cells("Memo").Value.ToString.Replace("""", """""") & ControlChars.Quote & ",")
                         strRowText.Append(Format(dblCost, "0.00") & ",")
                         ' Tax code "N" rows go out as T9 with zero tax. All other rows go out as
                         ' T2 with the tax worked out above.
