@@ -24,7 +24,7 @@ Public Class APExpenseClaims
                     If cslMsg("Delete Selected Row?", MessageBoxButtons.YesNo, MessageBoxIcon.Information, "", MessageBoxDefaultButton.Button1) = DialogResult.No Then
                         Exit Sub
                     End If
-                    grdData.ActiveRow.Delete(False)
+                    grdData.Selected.Rows(0).Delete(False)
                 End If
             Case "csl_RefreshData"
                 ' The grid is saved before reloading so that unsaved edits are not lost. If the
@@ -32,6 +32,7 @@ Public Class APExpenseClaims
                 Dim str As String = SaveData()
                 If str = "" Then
                     LoadData()
+                    SetGrid()
                 Else
                     ShowError(str)
                 End If
@@ -76,9 +77,14 @@ Public Class APExpenseClaims
 #Region " Event Handlers "
 
     Private Sub ExpenseClaims_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' This saves on close unless Post_Review has already saved. The returned error text is not
-        ' shown here.
-        If Not savedIndicator Then SaveData()
+        ' This saves on close unless Post_Review has already saved. If the save fails, the error
+        ' text is shown and the user may stay on the form.
+        If Not savedIndicator Then
+            Dim str As String = SaveData()
+            If str <> "" AndAlso cslMsg(str & vbCrLf & "Close without saving?", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, "", MessageBoxDefaultButton.Button2) = DialogResult.No Then
+                e.Cancel = True
+            End If
+        End If
     End Sub
 
     Private Sub mnuDeleteSelected_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -158,7 +164,6 @@ Public Class APExpenseClaims
             If isError OrElse IsNothing(empr) Then
                 ShowError("An error occured while loading the employee data.")
             End If
-            employeeNumber = Int16.Parse(empr.ToString)
             employeeNumber = ThisTpApp.CurrentEmployee.Number
         Catch ex As Exception
             ShowError("An error occured while loading the employee data.")
