@@ -461,7 +461,7 @@ Public Class AccountsProduction
             ' The grid is oversized first and trimmed afterwards: columns to col + 1 once the
             ' layout is known, and rows to Row + 1 after the body is written.
             .Cols.Count = 40
-            .Rows.Count = 1000
+            .Rows.Count = Math.Max(1000, dt.Rows.Count + 3 * Chart.Length + 5)
 
             .Cols(0).Width = 30
             .Cols(1).Width = 60 'Code
@@ -914,12 +914,12 @@ Public Class AccountsProduction
                     Case 0
                 End Select
 
+                grpPer = 0
+                grpTot = 0
+                grpPerB = 0
+                grpTotB = 0
                 R += 1
                 If R <= dt.Rows.Count - 1 Then
-                    grpPer = 0
-                    grpTot = 0
-                    grpPerB = 0
-                    grpTotB = 0
                     ' Rows and Chart() are walked forward together. Rows come ordered by Chart,
                     ' and Chart() must be in the same ascending order. Rows whose Chart is lower
                     ' than the current entry match no entry and are skipped. If the rows run out,
@@ -1254,11 +1254,11 @@ Public Class AccountsProduction
                     Case 0
                 End Select
 
+                For J = 1 To NumPeriods + 1
+                    TotVal(J) = 0
+                Next
                 R += 1
                 If R <= dt.Rows.Count - 1 Then
-                    For J = 1 To NumPeriods + 1
-                        TotVal(J) = 0
-                    Next
                     Do While dt.Rows(R)("Chart") < Chart(I).Code
                         R += 1
                         If R > dt.Rows.Count - 1 Then Continue For
