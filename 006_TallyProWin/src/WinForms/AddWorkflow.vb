@@ -95,7 +95,7 @@ Public Class AddWorkflow
             If Not Workflow.AddWorkflowActual(lblAppObject.Text, lblObjectKey.Text, sWorkflow, (i + 1), dtActuals.Rows(i).Item("Description").ToString, sAction, dtWFPhase, CByte(dtActuals.Rows(i).Item("ActionType"))) Then
                 briteZoGeneral.ShowError("Error In Updating Phase " & (i + 1).ToString)
                 ' Phases added before a failed one are kept.
-                Exit For
+                Exit Sub
             End If
         Next i
 
