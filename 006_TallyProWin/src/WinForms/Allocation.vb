@@ -246,6 +246,8 @@ Public Class Allocation
                 Exit Sub
 
             Else
+                ' The journal is now posted, so a repeated Accept only retries the allocation.
+                opsOptions.Enabled = False
                 Dim postingID As Integer = tc.TpApp.GetPostingID(_source, _code)
 
                 ' When no posting ID is returned, allocation goes ahead with only the original
@@ -343,6 +345,8 @@ Public Class Allocation
             'the allocation
             Dim selItem As Integer = -1
 
+            ddlPeriod.Items.Clear()
+
             For i As Integer = 0 To _dsPeriods.Tables(0).Rows.Count - 1
                 ddlPeriod.Items.Add(New Infragistics.Win.ValueListItem(_dsPeriods.Tables(0).Rows(i)("Period"), _
                                     CStr(_dsPeriods.Tables(0).Rows(i)("Description"))))
@@ -360,6 +364,7 @@ Public Class Allocation
     End Sub
 
     Private Sub ddlPeriod_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlPeriod.ValueChanged
+        If IsNothing(ddlPeriod.SelectedItem) Then Exit Sub
         SetPostingsDate()
     End Sub
 
