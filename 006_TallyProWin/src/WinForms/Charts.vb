@@ -282,7 +282,7 @@ Public Class Charts
 
         Select Case dType
             Case 0  'Weekly
-                topDate = dDate.AddDays(1 - CInt(dDate.DayOfWeek))
+                topDate = dDate.AddDays(-((CInt(dDate.DayOfWeek) + 6) Mod 7))
                 For y = 0 To 6
                     dtDate = topDate.AddDays(y)
                     _dt.Columns.Add(Format(dtDate, "ddd d MMM"), Type.GetType("System.Decimal"))
@@ -327,8 +327,10 @@ Public Class Charts
             Case 2  'Company
                 ' The budget and actual rows are built from the same periods table that created
                 ' the columns, so the entries line up with those columns one for one.
-                If dView.Contains("1") Then _dt.Rows.Add(GetCompanyBudget(wds.Tables(0)))
-                If dView.Contains("2") Then _dt.Rows.Add(GetCompanyActual(wds.Tables(0)))
+                If Not IsNothing(wds) Then
+                    If dView.Contains("1") Then _dt.Rows.Add(GetCompanyBudget(wds.Tables(0)))
+                    If dView.Contains("2") Then _dt.Rows.Add(GetCompanyActual(wds.Tables(0)))
+                End If
         End Select
 
     End Sub
@@ -361,7 +363,7 @@ Public Class Charts
             Case 0  'Weekly
                 ReDim eRows(7)
                 eRows(0) = "Planned"
-                Dim topDate As Date = eDate.AddDays(1 - CInt(eDate.DayOfWeek))
+                Dim topDate As Date = eDate.AddDays(-((CInt(eDate.DayOfWeek) + 6) Mod 7))
                 For y = 0 To 6
                     eHours1 = 0
                     dtDate = topDate.AddDays(y)
@@ -416,7 +418,7 @@ Public Class Charts
 
         Select Case eType
             Case 0  'Weekly
-                topDate = eDate.AddDays(1 - CInt(eDate.DayOfWeek))
+                topDate = eDate.AddDays(-((CInt(eDate.DayOfWeek) + 6) Mod 7))
                 nDays = 7
             Case 1  'Monthly
                 topDate = DateSerial(eDate.Year, eDate.Month, 1)
@@ -472,7 +474,7 @@ Public Class Charts
                 eRows(0) = "Available"
                 Dim eHours1 As Decimal
 
-                Dim topDate As Date = eDate.AddDays(1 - CInt(eDate.DayOfWeek))
+                Dim topDate As Date = eDate.AddDays(-((CInt(eDate.DayOfWeek) + 6) Mod 7))
                 For y = 0 To 6
                     eHours1 = 0
                     dtDate = topDate.AddDays(y)
