@@ -509,7 +509,9 @@ Public Class DocumentViewer
             g.TranslateTransform(200.0F, 500.0F)
         End If
 
-        g.DrawString(Me.Watermark, New Font("Arial", 75, FontStyle.Bold), New SolidBrush(Color.FromArgb(64, Color.Black)), 0, 60)
+        Using WatermarkFont As New Font("Arial", 75, FontStyle.Bold), WatermarkBrush As New SolidBrush(Color.FromArgb(64, Color.Black))
+            g.DrawString(Me.Watermark, WatermarkFont, WatermarkBrush, 0, 60)
+        End Using
     End Sub
 
 End Class
