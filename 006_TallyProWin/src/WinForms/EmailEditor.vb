@@ -36,16 +36,16 @@ Public Class EmailEditor
 
     Public Sub LoadStandardDocument()
         Dim PullError = False
-        Me.ClearAllRecipients()
-        ' EmailAddresses is indexed in step with ObjectNumbers, so it needs an entry for every
-        ' object number.
-        Me.AddRecipient(EmailAddresses(_Index), String.Empty)
         Dim oData = Document.GetStandardDocumentMergeData(DocumentSource, ObjectNumbers(_Index), PullError)
         ' If the merge data fails, the error is shown and the current document is left as it is.
         If PullError Or oData Is Nothing Then
             briteZo.briteZoGeneral.ShowSystemError()
             Return
         End If
+        Me.ClearAllRecipients()
+        ' EmailAddresses is indexed in step with ObjectNumbers, so it needs an entry for every
+        ' object number.
+        Me.AddRecipient(EmailAddresses(_Index), String.Empty)
         LoadMergedDocument(DocumentBase, oData)
     End Sub
 
@@ -179,7 +179,7 @@ Public Class EmailEditor
         End If
         HTML.Append("</td></tr>")
         HTML.Append("<tr><td bgcolor='#D3D3D3' width=1 nowrap valign='top'><font face='Tahoma' size=2><b>&nbsp;Sent:&nbsp;</td>")
-        Dim sTemp As String = Format(DateTime.Now, "dd MMM yyyy hh:mm")
+        Dim sTemp As String = Format(DateTime.Now, "dd MMM yyyy HH:mm")
         HTML.Append("<td><font face='Tahoma' size=2>&nbsp;" & sTemp & "</td>")
 
         HTML.Append("<tr><td bgcolor='#D3D3D3' width=1 nowrap valign='top'><font face='Tahoma' size=2><b>&nbsp;Attachments:&nbsp;</td>")
@@ -202,10 +202,10 @@ Public Class EmailEditor
         HTML.Append("</table>")
         HTML.Append("<br>")
         Dim sHTML As String = Me.Body
-        ' The header table goes straight after the opening body tag, so Body must contain "<body"
-        ' followed by a ">". Without it IndexOf returns -1 and the next search throws.
-        Dim nStart As Int16 = sHTML.IndexOf("<body")
-        Dim nEnd As Int16 = sHTML.IndexOf(">", nStart)
+        ' The header table goes straight after the opening body tag when Body contains "<body"
+        ' followed by a ">". Without it the header table goes at the start of the body.
+        Dim nStart As Integer = sHTML.IndexOf("<body")
+        Dim nEnd As Integer = If(nStart < 0, -1, sHTML.IndexOf(">", nStart))
         sHTML = sHTML.Insert(nEnd + 1, HTML.ToString)
         Dim oDocument = New TallyProCommon.Document With
         {
