@@ -105,7 +105,12 @@ Public Class Forecast
                         ' No closes the form. _hasChanged has already been cleared by a complete
                         ' upload, so no second prompt appears. Yes re-enables the option buttons
                         ' that UploadForecast disabled and reloads the grid from the server.
-                        If briteZo.briteZoGeneral.cslMsg("Changes Uploaded - Reload Forecast?", MessageBoxButtons.YesNo, MessageBoxIcon.Information, "", MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
+                        If _hasChanged Then
+                            btnOk.Enabled = True
+                            btnCancel.Enabled = True
+                            lblUpload.Visible = False
+                            prgUpload.Visible = False
+                        ElseIf briteZo.briteZoGeneral.cslMsg("Changes Uploaded - Reload Forecast?", MessageBoxButtons.YesNo, MessageBoxIcon.Information, "", MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
                             Me.Close()
                         Else
                             btnOk.Enabled = True
@@ -781,7 +786,7 @@ Public Class Forecast
             Select Case intdefault
                 ' Actual period cells are blue. Cases are tested in order, so a column matched
                 ' here is not tested against the bold case.
-                Case 6 To 5 + _lastActualPeriod
+                Case 6 To 5 + Math.Min(_lastActualPeriod, 12)
                     e.Row.Cells(intdefault).Appearance.ForeColor = System.Drawing.Color.Blue
                 ' Total, WIP b/f and WIP c/f are bold.
                 Case 18, 20, 25
