@@ -121,7 +121,7 @@ Public Class InstantReport
         If Not bIsError Then
             If Not IsNothing(dtS) Then
 
-                sSQL = "SELECT B.*, "
+                sSQL = "SELECT B.*, 0.00 + "
                 For Each drC As DataRow In dtC.Rows
                     sSQL &= "B." & QuoteName(drC.Item("Description").ToString) & " + "
                 Next
@@ -170,6 +170,7 @@ Public Class InstantReport
                 ' last row of dt and gets the bold styling below.
                 Dim sX As String = sSQL & " UNION ALL " & lSQL
                 dt = TpApp.GetDataTable(sX, bIsError)
+                If bIsError OrElse IsNothing(dt) Then Exit Sub
                 Clipboard.SetText(sX)
                 With flgData
                     .Redraw = False
