@@ -97,7 +97,7 @@ Partial Public Class Invoice
 
             ' A draft is loaded only when DraftID has been set, and it must convert to an integer
             ' through CInt.
-            If DraftID IsNot String.Empty Then
+            If Not String.IsNullOrEmpty(DraftID) Then
                 'we are loading a draft for edit
 
                 _inv = New TallyProCommon.Invoice() With {
@@ -110,6 +110,7 @@ Partial Public Class Invoice
                 If Not _inv.RecordFound Then
                     briteZo.briteZoGeneral.ShowError("Failed to load draft invoice")
                     Close()
+                    Exit Sub
                 End If
 
                 SetData()
