@@ -286,7 +286,7 @@ Partial Public Class Invoice
                     c.CellAppearance.TextHAlign = Infragistics.Win.HAlign.Right
                     c.Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Right
                     Dim summary As SummarySettings = c.Band.Summaries.Add("Smry_" & i.ToString, Infragistics.Win.UltraWinGrid.SummaryType.Sum, c)
-                    summary.SummaryDisplayArea = SummaryDisplayAreas.InGroupByRows
+                    summary.SummaryDisplayArea = SummaryDisplayAreas.Bottom
                     summary.DisplayFormat = "{0:0.00}"
                     summary.Appearance.TextHAlign = Infragistics.Win.HAlign.Right
                     c.Band.Override.SummaryFooterCaptionVisible = DefaultableBoolean.False
@@ -448,8 +448,13 @@ Partial Public Class Invoice
                 m = General.NullByte(ddlPeriods.Value)
                 For i As Integer = 0 To _dsPeriods.Tables(0).Rows.Count - 1
                     If General.NullByte(_dsPeriods.Tables(0).Rows(i).Item("Period")) = m Then
-                        dtpInvDate.MinDate = _dsPeriods.Tables(0).Rows(i).Item("FromDate")
-                        dtpInvDate.MaxDate = _dsPeriods.Tables(0).Rows(i).Item("ToDate")
+                        If CDate(_dsPeriods.Tables(0).Rows(i).Item("FromDate")) > dtpInvDate.MaxDate Then
+                            dtpInvDate.MaxDate = _dsPeriods.Tables(0).Rows(i).Item("ToDate")
+                            dtpInvDate.MinDate = _dsPeriods.Tables(0).Rows(i).Item("FromDate")
+                        Else
+                            dtpInvDate.MinDate = _dsPeriods.Tables(0).Rows(i).Item("FromDate")
+                            dtpInvDate.MaxDate = _dsPeriods.Tables(0).Rows(i).Item("ToDate")
+                        End If
                         ' If today lies inside the period, today is used. Otherwise the period end
                         ' is used and the label turns red. For example, with a period of 1 Apr to
                         ' 30 Apr and a current date of 15 May, the date becomes 30 Apr.
