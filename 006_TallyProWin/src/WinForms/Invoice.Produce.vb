@@ -56,7 +56,7 @@ Partial Public Class Invoice
                         ' Tax is Charge times TaxRate percent, rounded to 2 places; for example,
                         ' 123.45 at 20 gives 24.69. Math.Round with no mode rounds a midpoint to
                         ' the even digit.
-                        dr("TaxCharge") = Math.Round((NullD(dr("Charge"))) * Val(NullS(dr("TaxRate")) / 100), 2)
+                        dr("TaxCharge") = Math.Round((NullD(dr("Charge"))) * Val(NullS(dr("TaxRate"))) / 100, 2)
                         _taxInvoiced += NullD(dr("TaxCharge"))
                     End If
                 Next
@@ -136,6 +136,7 @@ Partial Public Class Invoice
                 Next
                 SetTotalInvoiced()
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -205,12 +206,14 @@ Partial Public Class Invoice
         frm.ShowDialog() ' Invoice Type/Options/Do we invoice or save as a draft?
         ' A cancelled options dialog exits before any control is disabled or any setting is saved.
         If frm.Cancel Then
+            frm.Dispose()
             Exit Sub
         Else
             If frm.Draft Then
                 bDraft = True
             End If
         End If
+        frm.Dispose()
         frm = Nothing
 
         btnPreview.Visible = False
@@ -373,6 +376,7 @@ Partial Public Class Invoice
                                _batchNumber,
                                sInvoiceNumber) Then
             ShowError("Error in previewing invoice")
+            _invoiceNumber = ""
             Exit Sub
 
         End If
@@ -486,11 +490,13 @@ Partial Public Class Invoice
 
         btnPreview.Enabled = False
         ProducePreviewInvoice()
-        Dim inv(0) As String
-        inv(0) = _invoiceNumber
-        TpWinApp.PreviewStandardDocumentWithWatermark("I", inv, _documentID, "PREVIEW", Nothing, False)
-        ' The preview is posted only to render the watermarked copy, then deleted by its number.
-        TallyProCommon.Invoice.DeletePreviewInvoice(inv(0))
+        If _invoiceNumber <> "" Then
+            Dim inv(0) As String
+            inv(0) = _invoiceNumber
+            TpWinApp.PreviewStandardDocumentWithWatermark("I", inv, _documentID, "PREVIEW", Nothing, False)
+            ' The preview is posted only to render the watermarked copy, then deleted by its number.
+            TallyProCommon.Invoice.DeletePreviewInvoice(inv(0))
+        End If
         btnPreview.Enabled = True
 
     End Sub
