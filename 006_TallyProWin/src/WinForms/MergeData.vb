@@ -47,6 +47,7 @@ Public Class MergeData
         With cboTo
             ' Both combos share one dataset, so From and To offer the same records.
             .DataSource = dset
+            .LimitToList = False
             .AutoCompleteMode = Infragistics.Win.AutoCompleteMode.SuggestAppend
             ' The typed code is capped at the mask's length, or 15 characters when no mask is set.
             .MaxLength = IIf(AppVars.ThisTpApp.CurrentTpCompany.ClientInputMask <> "", AppVars.ThisTpApp.CurrentTpCompany.ClientInputMask.Length, 15)
