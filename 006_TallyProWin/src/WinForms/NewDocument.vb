@@ -122,10 +122,12 @@ Public Class NewDocument
         Select Case rblSelect.Value
             Case "F"
                 lblDocPath.Text = "File Name"
+                lblFilterIndex.Text = If(fleOpenFile.FileName <> "" AndAlso txtFileName.Text = fleOpenFile.FileName, fleOpenFile.FilterIndex.ToString, "0")
                 txtFileName.Visible = True
                 ddlStandardDocuments.Visible = False
             Case "D"
                 lblDocPath.Text = "Document"
+                lblFilterIndex.Text = If(ddlStandardDocuments.SelectedItem Is Nothing, "0", CStr(ddlStandardDocuments.SelectedItem.DataValue))
                 ddlStandardDocuments.Visible = True
                 txtFileName.Visible = False
         End Select
@@ -143,8 +145,8 @@ Public Class NewDocument
 
     Private Sub ddlStandardDocuments_ValueChanged(sender As Object, e As EventArgs) Handles ddlStandardDocuments.ValueChanged
         With ddlStandardDocuments.SelectedItem
-            ' The same hidden label also holds the chosen standard document's DataValue, so it
-            ' carries whichever value was set last.
+            ' The same hidden label also holds the chosen standard document's DataValue; each
+            ' option sets it back to its own value when chosen.
             lblFilterIndex.Text = CStr(.DataValue)
             txtTitle.Text = .DisplayText
         End With
