@@ -261,9 +261,20 @@ Public Class NewPostingBatch
                 Dim tnom As String, tcos As String
                 Dim nodeStatements As XmlNodeList, node As XmlNode, child As XmlNode
                 'Read file, ignore everything before opening tag, load to XmlDocument
-                ofx = My.Computer.FileSystem.ReadAllText(txtImport.Text)
+                Try
+                    ofx = My.Computer.FileSystem.ReadAllText(txtImport.Text)
+                Catch ex As Exception
+                    Me.Cursor = Cursors.Default
+                    ShowError("Error loading OFX file - " & ex.Message)
+                    Exit Sub
+                End Try
                 lSO = ofx.IndexOf("<OFX>")
-                If lSO > 0 Then
+                If lSO < 0 Then
+                    Me.Cursor = Cursors.Default
+                    ShowError("No OFX data found in file")
+                    Exit Sub
+                End If
+                If lSO >= 0 Then
                     ' Text before the <OFX> tag is header lines, not XML, and would make LoadXml
                     ' fail.
                     ofx = ofx.Substring(lSO)
@@ -292,7 +303,7 @@ Public Class NewPostingBatch
                             ' whose enumerator was taken when that loop began.
                             nodeStatements = node.SelectNodes("BANKTRANLIST/STMTTRN")
                             For Each child In nodeStatements
-                                ' A missing date, or one that is not exactly eight characters,
+                                ' A missing date, or one shorter than eight characters,
                                 ' comes back as 1 Jan 1900, and that transaction is skipped.
                                 tdte = SetNodeDate(child, "DTPOSTED") : If tdte.Year <= 1900 Then Continue For
                                 tsrt = "" : tcty = "" : tdesc = ""
@@ -436,8 +447,8 @@ Public Class NewPostingBatch
         Return txt
     End Function
     ''' <summary>
-    ''' Expects the year in the first four characters, then the month in two and the day in the last
-    ''' two. A missing node gives 1 Jan 1900.
+    ''' Expects the year in the first four characters, then the month in two and the day in the next
+    ''' two; any time part after that is ignored. A missing node gives 1 Jan 1900.
     ''' </summary>
     Private Function SetNodeDate(tnde As XmlNode, tfld As String) As Date
         Dim sdt As String, idt As Date = DateSerial(1900, 1, 1)
@@ -446,8 +457,8 @@ Public Class NewPostingBatch
         Catch ex As Exception
             Return idt
         End Try
-        If Len(sdt) = 8 Then
-            idt = DateSerial(CInt(Val(Strings.Left(sdt, 4))), CInt(Val(Mid(sdt, 5, 2))), CInt(Val(Strings.Right(sdt, 2))))
+        If Len(sdt) >= 8 Then
+            idt = DateSerial(CInt(Val(Strings.Left(sdt, 4))), CInt(Val(Mid(sdt, 5, 2))), CInt(Val(Mid(sdt, 7, 2))))
         End If
         Return idt
     End Function
