@@ -64,8 +64,6 @@ Public Class Parameters
                 If (ctl.Tag.ToString.Contains("Client") = True Or ctl.Tag.ToString.Contains("Job") = True) And CType(ctl, cslComboBox).Text.ToString <> "" Then
                   hasclientJob = True
                 End If
-                ' Lookup values are stored as "value|text".
-                .Value = CType(ctl, cslComboBox).Value.ToString & "|" & CType(ctl, cslComboBox).Text
                 If ctl.Tag.ToString.Contains("Employee") Then
                   If AppVars.ThisTpApp.CurrentEmployee Is Nothing Then
                     If Not AppVars.ThisApp.UISecurity.AllowRoles("Management,Payroll Officers", SecurityRoles.Administrator) Then
@@ -73,6 +71,8 @@ Public Class Parameters
                     End If
                   End If
                 End If
+                ' Lookup values are stored as "value|text".
+                .Value = CType(ctl, cslComboBox).Value.ToString & "|" & CType(ctl, cslComboBox).Text
               Case "cslDatePicker"
                 ' An empty date adds a required-field message. The conversion below then fails
                 ' into the Catch, so that parameter keeps its earlier value.
@@ -91,7 +91,7 @@ Public Class Parameters
     Next
     ' The Detailed Cost report needs at least one Client or Job lookup with text. The wording
     ' depends on the company's costing type.
-    If Me._reportName.StartsWith("Detailed Cost " & " Report") And hasclientJob = False Then
+    If Me._reportName.StartsWith("Detailed Cost " & "Report") And hasclientJob = False Then
       If AppVars.ThisTpApp.CurrentTpCompany.CostingType.ToString = "Commercial" Then
         msgtext = "You must enter either a Client or a Job range for this report" & vbCrLf & vbCrLf
       Else
