@@ -44,7 +44,7 @@ Public Class PostingAnalysis
             If _dt.Rows.Count > 0 Then
                 For Each r In _dt.Rows
                     If CNullS(r("Code")) <> "" Then
-                        s += CNullS(r("Code")) & ";" & CNullDec(r("Value")) & ";" & CNullS(r("Memo")) & "|"
+                        s += CNullS(r("Code")) & ";" & CNullDec(r("Value")) & ";" & CNullS(r("Memo")).Replace(";", " ").Replace("|", " ") & "|"
                     End If
                 Next
                 ' Result text is "code;value;memo" per coded row, joined with "|", e.g. two rows
@@ -132,7 +132,7 @@ Public Class PostingAnalysis
             For i = 0 To s.GetUpperBound(0)
                 Dim t() As String = s(i).Split(";"c)
                 ' Only pieces that split into exactly three fields load. Any other piece is
-                ' skipped, including an empty one or one whose memo holds ";".
+                ' skipped, including an empty one.
                 If t.GetUpperBound(0) = 2 Then
                     Dim dr As DataRow = dt.NewRow
                     dr("Code") = t(0)
