@@ -27,9 +27,23 @@ Public Class Publish
 
     Private Sub lnkPageSetup_LinkClicked(ByVal sender As Object, ByVal e As Infragistics.Win.FormattedLinkLabel.LinkClickedEventArgs) Handles lnkPageSetup.LinkClicked
         With Me.PageSetupDialog1
-            ' A new PageSettings is created on every click, so the dialog opens on the default
-            ' printer's settings rather than the values already in _po.
+            ' A new PageSettings is created on every click and filled from the values already
+            ' in _po, so the dialog opens on the earlier choices.
             .PageSettings = New System.Drawing.Printing.PageSettings
+            If Not IsNothing(_po.MarginTop) And Not IsNothing(_po.MarginBottom) And Not IsNothing(_po.MarginLeft) And Not IsNothing(_po.MarginRight) Then
+                .PageSettings.Margins = New System.Drawing.Printing.Margins(CInt(_po.MarginLeft), CInt(_po.MarginRight), CInt(_po.MarginTop), CInt(_po.MarginBottom))
+            End If
+            If Not IsNothing(_po.Landscape) Then
+                .PageSettings.Landscape = CBool(_po.Landscape)
+            End If
+            If Not IsNothing(_po.PaperSize) Then
+                For Each ps As System.Drawing.Printing.PaperSize In .PageSettings.PrinterSettings.PaperSizes
+                    If ps.PaperName = _po.PaperSize Then
+                        .PageSettings.PaperSize = ps
+                        Exit For
+                    End If
+                Next
+            End If
             .AllowPrinter = False
             .ShowNetwork = False
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
