@@ -45,7 +45,7 @@ Namespace WinForms
                     BuildReportI()
                 Else
                     ' Print from a datagrid
-                    BuildReport(Me.Parameter.Substring(0, 1))
+                    BuildReport(If(Me.Parameter.StartsWith("PC"), "PC", Me.Parameter.Substring(0, 1)))
                 End If
             End If
         End Sub
@@ -101,7 +101,7 @@ Namespace WinForms
                 Dim r As New ReportViewerReportName(CStr(row(0)), AppVars.ThisApp.TranslateText(CStr(row(0))))
                 ddlListBox.Items.Add(r)
             Next
-            ddlListBox.SelectedIndex = 0
+            If ddlListBox.Items.Count > 0 Then ddlListBox.SelectedIndex = 0
 
             _dropDownsSet = True
         End Sub
@@ -138,11 +138,12 @@ Namespace WinForms
 
                     Case "P", "PP"
                         ' Get defaults etc
+                        po = New TallyProCommon.PublishOptions
 
                     Case "PC"
                         Try
                             po = CType(AppVars.GenObj.Tag, TallyProCommon.PublishOptions)
-                            headerString = IIf(Me.Parameter.Length = 1, "", Me.Parameter.Substring(1))
+                            headerString = IIf(Me.Parameter.Length <= 2, "", Me.Parameter.Substring(2))
                         Catch ex As Exception
                             Exit Sub
                         End Try
@@ -169,7 +170,7 @@ Namespace WinForms
 
                     With c1r.Layout
                         Dim pd As New PrintDocument
-                        Dim W As Double = .Width
+                        Dim W As Double = .Width / 1440 * 100
 
                         For x = 0 To pd.PrinterSettings.PaperSizes.Count - 1
                             If pd.PrinterSettings.PaperSizes(x).PaperName = po.PaperSize Then
@@ -307,7 +308,7 @@ Namespace WinForms
                     If Me.Parameter.Length > 1 Then
                         sql = Me.Parameter.Substring(1)
                         x = sql.IndexOf("|")
-                        If x <= 0 Then
+                        If x < 0 Then
                             header = sql
                             footer = sql
                         Else
@@ -339,7 +340,7 @@ Namespace WinForms
 
                     With c1r.Layout
                         Dim pd As New PrintDocument
-                        Dim W As Double = .Width
+                        Dim W As Double = .Width / 1440 * 100
 
                         For x = 0 To pd.PrinterSettings.PaperSizes.Count - 1
                             If pd.PrinterSettings.PaperSizes(x).PaperName = po.PaperSize Then
@@ -501,6 +502,10 @@ Namespace WinForms
             Try
                 Dim msg As String = ""
                 Dim reportXML As XmlDocument = TpApp.GetReport(CType(ddlListBox.SelectedItem, ReportViewerReportName).ID, msg)
+                If msg <> "" Then
+                    briteZoGeneral.ShowError("Error loading report - " & msg)
+                    Exit Sub
+                End If
                 reportInfo = C1Report1.GetReportInfo(reportXML)
             Catch ex As Exception
                 briteZoGeneral.ShowError("Error reading report definitions from XML file")
@@ -559,7 +564,9 @@ Namespace WinForms
 
             ' Show parameter dialog
             Dim p As New Parameters(parms, _reportName)
-            If p.ShowDialog <> DialogResult.OK Then
+            Dim result As DialogResult = p.ShowDialog
+            p.Dispose()
+            If result <> DialogResult.OK Then
                 ' User cancelled dialog - cancel report
                 rep.Cancel = True
                 _reportCancelled = True
