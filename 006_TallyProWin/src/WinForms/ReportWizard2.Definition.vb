@@ -37,6 +37,7 @@ Partial Public Class ReportWizard2
         ds = ds.Replace("zzz" & costingType & _ro.Source & "_0_", "")
         ds = ds.Replace("zzz" & costingType & _ro.Source & "_" & AppVars.ThisTpApp.CurrentTpCompany.Number.ToString & "_", "")
         ds = ds.Substring(0, ds.Length - 1)
+        ds = CType(AppVars.ThisApp, fenmeVex.talvilixApplication).TranslateText(ds)
         ddlDataViews.Text = ds           'SET DATA SOURCE
 
         ' Other values, including 0, leave the currency dropdown at its default.
@@ -377,6 +378,7 @@ Partial Public Class ReportWizard2
                     Else
                         tab1.Tabs(4).Enabled = True
                         tab1.SelectedTab = tab1.Tabs(4)
+                        tab1.Tabs(2).Enabled = False
                         btnNext.Text = "Produce"
                     End If
                 End If
@@ -432,6 +434,7 @@ Partial Public Class ReportWizard2
                 Else
                     tab1.Tabs(2).Enabled = True
                     tab1.SelectedTab = tab1.Tabs(2)
+                    tab1.Tabs(4).Enabled = False
                 End If
                 btnNext.Text = "Next >>>"
             Case Else
@@ -556,6 +559,7 @@ Partial Public Class ReportWizard2
         End If
 
 
+        d.Dispose()
         d = Nothing
     End Sub
 
