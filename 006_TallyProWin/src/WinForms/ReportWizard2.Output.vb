@@ -149,7 +149,7 @@ Partial Public Class ReportWizard2
 
             ' A disabled picker saves 0. The access role is stored as a Byte and the data filter
             ' as an Integer. All of ReportOptions is stored as XML with the definition.
-            If rs.SaveReport(_ro.Source, ReportKey, ddlSave.Text, CType(IIf(ddlAccessRoles.Enabled, ddlAccessRoles.SelectedItem.DataValue, 0), Byte), CType(IIf(ddlDataFilters.Enabled, ddlDataFilters.SelectedItem.DataValue, 0), Integer), txtReportName.Text, Tools.CslXml.SerialiseToXml(_ro)) = False Then
+            If rs.SaveReport(_ro.Source, ReportKey, ddlSave.Text, CType(If(ddlAccessRoles.Enabled AndAlso ddlAccessRoles.SelectedItem IsNot Nothing, ddlAccessRoles.SelectedItem.DataValue, 0), Byte), CType(If(ddlDataFilters.Enabled AndAlso ddlDataFilters.SelectedItem IsNot Nothing, ddlDataFilters.SelectedItem.DataValue, 0), Integer), txtReportName.Text, Tools.CslXml.SerialiseToXml(_ro)) = False Then
                 rs = Nothing
                 briteZoGeneral.ShowError("Error in saving report definition")
                 Exit Sub
@@ -367,6 +367,8 @@ Partial Public Class ReportWizard2
                 _filter = 2
             Case "BIT"
                 _filter = 3
+            Case Else
+                _filter = 0
         End Select
 
         Select Case _filter
