@@ -9,7 +9,7 @@ Imports Xunit
 ''' </summary>
 Public Class CrashReportTests
     <Fact>
-    Public Sub AcceptingAnEmptiedRunDateCrashesAndTheCrashIsReported()
+    Public Sub AnExceptionTheMessageLoopLeavesUnhandledIsReported()
         Dim log As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Raygun4Net", "crash-reports.log")
         Dim before As Long = If(File.Exists(log), New FileInfo(log).Length, 0)
         Using s As New TpWinSession()
@@ -18,24 +18,12 @@ Public Class CrashReportTests
             ' As MyApplication's Startup after briteZoApp.Run returned True (behind the licence check).
             AddHandler Application.ThreadException, AddressOf TallyProWin.My.MyApplication.Application_ThreadException
             Try
-                Dim f As Form = s.OpenForm("SUROptions")
-                Dim runDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor = ReportsJobTests.Find(f, "dtpRunDate")
-                Dim accept As Button = ReportsJobTests.Find(f, "btnAccept")
-                runDate.Focus()
-                ' A Tuesday two weeks back or more: the form takes only Mondays.
-                runDate.Value = Date.Today.AddDays(-14 - ((Date.Today.DayOfWeek + 5) Mod 7))
-                Dim boxes As List(Of String) = New Dialogs().Run(
-                    Sub()
-                        ' The user clicks Accept: the date box loses the focus (its check empties it), then the click.
-                        accept.Focus()
-                        Try
-                            accept.PerformClick()
-                        Catch ex As Exception
-                            ' As the message loop hands on what an event handler leaves unhandled.
-                            Application.OnThreadException(ex)
-                        End Try
-                    End Sub)
-                Assert.Equal({"This field is restricted to allow only the following week days: Monday"}, boxes)
+                ' A fault in the main window's paint event: the message loop hands it to the handler.
+                Dim fault As PaintEventHandler = Sub() Throw New InvalidOperationException("fault in a window event")
+                AddHandler s.Main.Paint, fault
+                s.Main.Invalidate()
+                Application.DoEvents()
+                RemoveHandler s.Main.Paint, fault
             Finally
                 RemoveHandler Application.ThreadException, AddressOf TallyProWin.My.MyApplication.Application_ThreadException
             End Try
@@ -45,7 +33,6 @@ Public Class CrashReportTests
             r.Seek(before, SeekOrigin.Begin)
             report = New StreamReader(r).ReadToEnd()
         End Using
-        Assert.Contains("Tags: Product=TallyPro" & Environment.NewLine & "System.NullReferenceException: ", report)
-        Assert.Contains("SUROptions.btnAccept_Click", report)
+        Assert.Contains("Tags: Product=TallyPro" & Environment.NewLine & "System.InvalidOperationException: fault in a window event", report)
     End Sub
 End Class

@@ -21,6 +21,10 @@ Public Class SUROptions
 
     Private Sub CalculateRange()
         ' 112 days is 16 weeks, so the range starts 16 Mondays before the selected one.
+        If dtpRunDate.Value Is Nothing Then
+            lblCaptureInfo.Text = String.Empty
+            Return
+        End If
         Dim startDate As DateTime = CDate(dtpRunDate.Value.AddDays(-112))
         Dim endDate As DateTime = CDate(dtpRunDate.Value)
         lblCaptureInfo.Text = String.Format("The selected run date will result in the following report date range. Week Start: {0} back to Week Start: {1}", endDate.ToString("dd/MM/yyyy"), startDate.ToString("dd/MM/yyyy"))
@@ -31,14 +35,14 @@ Public Class SUROptions
             Dim aDate As DateTime = CDate(CType(sender, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value)
             If (aDate.DayOfWeek <> DayOfWeek.Monday) Then
                 ShowError("This field is restricted to allow only the following week days: " & "Monday")
-                CType(sender, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value = Nothing
                 e.Cancel = True
+                CType(sender, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value = Nothing
             End If
             ' A Monday exactly seven days ago is accepted, because adding 7 gives today.
             If aDate.AddDays(7) > DateTime.Today Then
                 ShowError("Selected week start must be earlier than the current week.")
-                CType(sender, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value = Nothing
                 e.Cancel = True
+                CType(sender, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value = Nothing
             End If
         Catch ex As Exception
             cslLogger.cslDatabase.LogError(ex, False)
@@ -47,6 +51,10 @@ Public Class SUROptions
 
     Private Sub btnAccept_Click(sender As Object, e As EventArgs) Handles btnAccept.Click
         Dim errc As New cslErrorCollection
+        If dtpRunDate.Value Is Nothing Then
+            ShowError("Please select a run date.")
+            Return
+        End If
         ' The server is given the Monday after the selected week, so the selected week is fully
         ' inside the range.
         If Not TpApp.RunQUARIZOStaffUtilisationReport(CDate(dtpRunDate.Value.AddDays(7)), errc) Then
