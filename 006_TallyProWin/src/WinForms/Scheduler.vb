@@ -92,6 +92,7 @@ Public Class Scheduler
             Case "AddNew"
                 ultraCalendarInfo1.DisplayAppointmentDialog(Now, Now.AddHours(1), False)
             Case "Delete"
+                If IsNothing(_owner) Then Exit Select
                 Dim d As New AppointmentsDelete
                 d.Header = "Delete Appointments For " & _owner.Name
                 d.dtpFromDate.Value = DateSerial(1980, 1, 1)
@@ -101,6 +102,7 @@ Public Class Scheduler
                     ' owner only, even in grouped modes.
                     _owner.GetAppointmentsInRange(CDate(d.dtpFromDate.Value), CDate(d.dtpToDate.Value)).Clear()
                 End If
+                d.Dispose()
                 d = Nothing
             Case "Print"
                 UltraPrintPreviewDialog1.ShowDialog(Me)
@@ -220,10 +222,14 @@ Public Class Scheduler
                 Me.svwDay.GroupingStyle = DayViewGroupingStyle.TimeGroupPerOwner
                 Me.svwWeek.OwnerDisplayStyle = OwnerDisplayStyle.Separate
                 Me.svwMonth.OwnerDisplayStyle = OwnerDisplayStyle.Separate
-                ' Needs at least one checked item; btnOk enforces exactly one for mode 0. Key "0"
-                ' is the Unassigned list item, and other keys are employee numbers that double as
-                ' owner keys.
-                _empNumber = CInt(Me.ulvEmployees.CheckedItems(0).Key)
+                ' With nothing checked the unassigned owner is used; btnOk enforces exactly one for
+                ' mode 0. Key "0" is the Unassigned list item, and other keys are employee numbers
+                ' that double as owner keys.
+                If Me.ulvEmployees.CheckedItems.Count = 0 Then
+                    _empNumber = 0
+                Else
+                    _empNumber = CInt(Me.ulvEmployees.CheckedItems(0).Key)
+                End If
                 If _empNumber = 0 Then
                     sOwnerKey = "{unassigned_owner}"
                 Else
@@ -290,7 +296,7 @@ Public Class Scheduler
         e.Cancel = True
         If e.Cancel Then
             Dim dlg As New Appointment(1)
-            e.Appointment.Owner = _owner
+            If Not e.IsExistingAppointment Then e.Appointment.Owner = _owner
             dlg.Show(e.Appointment, Me.ultraCalendarInfo1)
         End If
     End Sub
