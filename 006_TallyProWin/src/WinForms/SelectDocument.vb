@@ -9,7 +9,7 @@ Public Class SelectDocument
         ' The hidden labels carry the caller's settings. "M" shows the date range with defaults
         ' from 1 Jan 1980 to today.
         If lblAppObject.Text = "M" Then
-            dtpFromDate.Value = CDate("01 Jan 1980")
+            dtpFromDate.Value = New Date(1980, 1, 1)
             dtpToDate.Value = Date.Today
             dtpStatementDate.Value = Date.Today
         Else
