@@ -19,8 +19,10 @@ Partial Public Class SimplePostings
         ' Only Cancel aborts; any other result acts on the option chosen.
         If Options.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             RetVal = Options.opsOptions.Value.ToString
+            Options.Dispose()
             Options = Nothing
         Else
+            Options.Dispose()
             Exit Sub
         End If
 
@@ -105,6 +107,7 @@ Partial Public Class SimplePostings
         VatAmount = CNullDec(Update.lblData.Text)
         TaxRate = CNullI(Update.lblData.Text)
         Copy = Update.chkCopyData.Checked
+        Update.Dispose()
         Update = Nothing
         If result = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
