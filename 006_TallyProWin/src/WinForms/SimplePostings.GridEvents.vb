@@ -105,7 +105,7 @@ Partial Public Class SimplePostings
                     ' In journals a row carries Gross or VAT, never both. A non-zero value is
                     ' refused while the other cell is non-zero.
                     Case "IJ", "NJ", "RJ", "SJ"
-                        If e.NewValue <> 0 And CNullDec(e.Cell.Row.Cells("VAT").Value) <> 0 Then
+                        If CNullDec(e.NewValue) <> 0 And CNullDec(e.Cell.Row.Cells("VAT").Value) <> 0 Then
                             e.Cancel = True
                         End If
 
@@ -114,7 +114,7 @@ Partial Public Class SimplePostings
             Case "VAT"
                 Select Case _source
                     Case "IJ", "NJ", "RJ", "SJ"
-                        If e.NewValue <> 0 And CNullDec(e.Cell.Row.Cells("Gross").Value) <> 0 Then
+                        If CNullDec(e.NewValue) <> 0 And CNullDec(e.Cell.Row.Cells("Gross").Value) <> 0 Then
                             e.Cancel = True
                         End If
 
@@ -310,9 +310,12 @@ Partial Public Class SimplePostings
             Dim index As Integer = row.Index
             ' Selected rows are moved one by one to the target's index, in the order of the
             ' selection collection. The dragged data must be a SelectedRowsCollection.
-            For Each selectedRow As Infragistics.Win.UltraWinGrid.UltraGridRow In CType(e.Data.GetData(GetType(Infragistics.Win.UltraWinGrid.SelectedRowsCollection)), Infragistics.Win.UltraWinGrid.SelectedRowsCollection)
-                Me.grdPostings.Rows.Move(selectedRow, index)
-            Next
+            Dim selectedRows As Infragistics.Win.UltraWinGrid.SelectedRowsCollection = TryCast(e.Data.GetData(GetType(Infragistics.Win.UltraWinGrid.SelectedRowsCollection)), Infragistics.Win.UltraWinGrid.SelectedRowsCollection)
+            If selectedRows IsNot Nothing Then
+                For Each selectedRow As Infragistics.Win.UltraWinGrid.UltraGridRow In selectedRows
+                    Me.grdPostings.Rows.Move(selectedRow, index)
+                Next
+            End If
         End If
     End Sub
 
