@@ -214,9 +214,6 @@ Namespace WinForms
                     ' total.
                     .Rows(iRow).Cells("Net").Value = 0 'do not want to see incorrect data in points where grouping is one
                     .Rows(iRow).Cells("Net").Appearance.ForeColor = Color.Black
-                    ' This is set only inside the loop, so the blank entry row is re-added only
-                    ' when no rows were left to group.
-                    bWasAdded = True
                     If CNullD(.Rows(iRow).Cells("Date").Value) = dNet And CNullS(.Rows(iRow).Cells("CashCode").Value) = sCash And CNullI(.Rows(iRow).Cells("Line").Value) > 0 And CNullI(.Rows(iRow).Cells("Line").Value) = iLine Then
                         dSum = dSum + CNullDec(.Rows(iRow).Cells("Gross").Value)
                     Else
@@ -235,6 +232,9 @@ Namespace WinForms
                 If iRow > 0 Then .Rows(iRow - 1).Cells("Net").Value = dSum : .Rows(iRow - 1).Cells("Net").Appearance.ForeColor = Color.Red 'set last one
             End With
 
+            ' Setting a Net cell above makes BeforeCellUpdate add the blank entry row when the
+            ' active row is the last one; otherwise it is added here.
+            bWasAdded = grdPostings.Rows.Count > iRow
             If Not bWasAdded Then AddNewRow()
             btnPost.Text = "Post"
         End Sub
