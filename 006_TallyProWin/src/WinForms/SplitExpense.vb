@@ -69,8 +69,8 @@ Public Class SplitExpense
         numNetAmount2.UseAppStyling = False
         numVAT2.UseAppStyling = False
 
-        ' FormOK stays true from this call until an amount changes and ValidateData runs.
-        SetStatus("OK", True)
+        ' FormOK stays false from this call until an amount changes and ValidateData passes.
+        SetStatus("ERROR: amount must be greater than 0", False)
     End Sub
 #End Region
 
@@ -165,6 +165,8 @@ Public Class SplitExpense
             End If
 
         Catch ex As Exception
+            SetStatus("ERROR: " & ex.Message, False)
+            blnValidAmount = False
         End Try
 
         If blnValidAmount = True Then
