@@ -55,7 +55,7 @@ Public Class UpdateTimesheetDate
         If dteTs.Text = "" Then
             Errors.Add(NotEntered("{UpTsDte_Cpy}"))
         Else
-            If dteTs.Value = ThisTpApp.CurrentEmployee.TimesheetStart Then
+            If DateTime.Parse(dteTs.Value).AddDays(-1) = ThisTpApp.CurrentEmployee.TimesheetStart Then
                 Errors.Add("{UpTsDte_Same}")
             End If
 
