@@ -263,6 +263,12 @@ Public Class Validation
                     newRange = flgResults.GetCellRange(rowCount, 0, rowCount, 1)
                     newRange.Data = "Forcing Cash Ledger ..."
                     flgResults.Rows(rowCount).AllowMerging = True
+                    sResults = oTallyPro.ForcePostings(opsValidations.CheckedItem.DataValue, "B", _yearNumber, chkCurrentYear.Checked)
+                    flgResults.Rows.Count = rowCount + sResults.GetUpperBound(0) + 2
+                    For i = 0 To sResults.GetUpperBound(0)
+                        rowCount += 1
+                        flgResults(rowCount, 1) = sResults(i)
+                    Next
                 End If
                 If chkCost.Checked Then
                     rowCount += 2
@@ -270,6 +276,12 @@ Public Class Validation
                     newRange = flgResults.GetCellRange(rowCount, 0, rowCount, 1)
                     newRange.Data = "Forcing Cost Ledger ..."
                     flgResults.Rows(rowCount).AllowMerging = True
+                    sResults = oTallyPro.ForcePostings(opsValidations.CheckedItem.DataValue, "C", _yearNumber, chkCurrentYear.Checked)
+                    flgResults.Rows.Count = rowCount + sResults.GetUpperBound(0) + 2
+                    For i = 0 To sResults.GetUpperBound(0)
+                        rowCount += 1
+                        flgResults(rowCount, 1) = sResults(i)
+                    Next
                 End If
             ' Period Values.
             Case 3
