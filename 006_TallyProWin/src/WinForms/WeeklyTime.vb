@@ -52,7 +52,7 @@ Public Class WeeklyTime
 
         pnlDay.Visible = True
 
-        _empNumber = AppVars.ThisTpApp.CurrentEmployee.Number
+        If AppVars.ThisTpApp.CurrentEmployee IsNot Nothing Then _empNumber = AppVars.ThisTpApp.CurrentEmployee.Number
         Me.Header = "Week Commencing " & Format(_firstDateOfWeek, "dd MMMM yyyy")
         TranslateLabel(lblPopulate)
         TranslatePanel(pnlContent)
@@ -162,7 +162,7 @@ Public Class WeeklyTime
             objtp = New TimeTransaction
             ' The Tag fields are positional and must stay in the order LoadData writes them:
             ' client, main, sub, work type, memo.
-            s = objapp.Tag.ToString.Split(CChar("|"))
+            s = objapp.Tag.ToString.Split(New Char() {"|"c}, 5)
 
             objtp.EmployeePosting = Me._empNumber
             objtp.StartDate = objapp.StartDateTime
@@ -199,7 +199,7 @@ Public Class WeeklyTime
 
             Dim objapp As Infragistics.Win.UltraWinSchedule.Appointment = ultraCalendarInfo1.Appointments.Item(i)
             objtp = New TimeTransaction
-            s = objapp.Tag.ToString.Split(CChar("|"))
+            s = objapp.Tag.ToString.Split(New Char() {"|"c}, 5)
 
             objtp.EmployeePosting = Me._empNumber
             objtp.StartDate = objapp.StartDateTime
