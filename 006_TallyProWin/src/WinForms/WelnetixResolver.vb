@@ -286,6 +286,9 @@ Public Class WelnetixResolver
 
         Catch ex As Exception
             fenmeVex.talvilixLogger.talvilixDatabase.LogError(ex, False)
+            talvilixAppVars.ThisApp.SetToolbarItemEnabled("tb_WelnetixResolver", "UpdateData", True)
+            Me.Header = "Status: Ready"
+            Application.DoEvents()
             briteZoGeneral.ShowSystemError()
         End Try
 
