@@ -63,6 +63,7 @@ Public Class WorkflowActions
     If txtTableName.Text = "" Then Call tmpErrors.Add("No Table Entered")
     If txtFieldName.Text = "" Then Call tmpErrors.Add("No Field Entered")
     If opsFieldType.CheckedIndex < 0 Then Call tmpErrors.Add("No Field Type Selected")
+    If txtValue.Text.Contains(";") Then Call tmpErrors.Add("Value Cannot Contain ;")
     If txtValue.Text = "" Then
       Call tmpErrors.Add("No Value Entered")
     ElseIf Not opsFieldType.CheckedItem Is Nothing Then
