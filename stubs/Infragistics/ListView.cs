@@ -88,6 +88,7 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewItem this[int index] => items[index];
         public UltraListViewItem this[string key] => items.FirstOrDefault(i => i.Key == key) ?? throw new KeyNotFoundException("Key not found: " + key);
         public int IndexOf(UltraListViewItem item) => items.IndexOf(item);
+        public bool Exists(string key) => items.Any(i => i.Key == key);
         public UltraListViewItem Add(string key, object value) { var i = new UltraListViewItem(key, value); Insert(items.Count, i); return i; }
         public void Insert(int index, UltraListViewItem item)
         {

@@ -79,6 +79,7 @@ Public Class WorkflowEmails
         If opsUser.CheckedIndex < 0 Then _errors.Add("No User Selected")
         If opsUser.CheckedItem IsNot Nothing AndAlso (opsUser.CheckedItem.DataValue = "S" And lblUserNumber.Text = "") Then _errors.Add("No Specific User Selected")
         If txtMessage.Text = "" Then _errors.Add("No Message Entered")
+        If txtMessage.Text.Contains(";") Then _errors.Add("Message cannot contain ';'")
         If _errors.Count > 0 Then
             ShowError(_errors)
             Exit Sub
@@ -86,7 +87,7 @@ Public Class WorkflowEmails
         ' The entry reads "=" + action name in capitals + "(user number|user name|message)";
         ' "Default User" uses number 0, giving e.g. "=EMAIL(0|Default User|Call back)".
         Dim _email As String = "=" & opsOptions.CheckedItem.DisplayText.ToUpper & "(" & IIf(opsUser.CheckedItem.DataValue = "D", "0", lblUserNumber.Text) & "|" & IIf(opsUser.CheckedItem.DataValue = "D", "Default User", cboUser.Text) & "|" & txtMessage.Text & ")"
-        ulvEmails.Items.Add(_email, _email)
+        If Not ulvEmails.Items.Exists(_email) Then ulvEmails.Items.Add(_email, _email)
     End Sub
 
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
