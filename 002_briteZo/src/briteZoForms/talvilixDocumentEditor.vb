@@ -832,9 +832,9 @@ Public Class talvilixDocumentEditor
     Public Sub GoToDefault()
         If Not m_ActiveHeaderFooter Is Nothing Then
             If m_ActiveHeaderFooter.Type = HeaderFooterType.FirstPageHeader Then
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Header).Activate()
+                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Header)?.Activate()
             ElseIf m_ActiveHeaderFooter.Type = HeaderFooterType.FirstPageFooter Then
-                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Footer).Activate()
+                textControl1.HeadersAndFooters.GetItem(HeaderFooterType.Footer)?.Activate()
             End If
         End If
     End Sub
