@@ -49,6 +49,48 @@ Public Class CrmDocumentAndWorkflowJobTests
         End Using
     End Sub
 
+    ''' <summary>A letter with a header and no footer, edited: in its header, the toolbar's switch to the footer does nothing, and the copy is saved.</summary>
+    <Fact>
+    Public Sub SwitchingFromTheHeaderOfALetterWithoutAFooterKeepsTheEditorWorking()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            Dim letter As New TXTextControl.TextControl With {.Text = "Dear client"}
+            letter.HeadersAndFooters.Add(TXTextControl.HeaderFooterType.Header)
+            Dim content() As Byte = Nothing
+            letter.Save(content, TXTextControl.BinaryStreamType.InternalFormat)
+            Assert.NotEqual("", New TallyProCommon.Document With {.AppObject = "S", .ObjectCode = "ACME", .Title = "Letter", .FileName = "letter.txt",
+                .DocDate = Date.Today, .Author = "ADMIN", .DocumentType = TXTextControl.StreamType.InternalFormat}.AddDocumentGetDocId(content))
+            s.Main.Show()
+            Application.DoEvents()
+
+            Dim docs As talvilixDataGrid = DocumentsTab(s)
+            docs.grdData.ActiveRow = docs.grdData.Rows.Single()
+            Dim copyForm As Form = Nothing, thrown As Exception = Nothing
+            Dim log As New Dialogs()
+            log.Answer(Of TallyProWin.WinForms.CopyDocument)(
+                Sub(f)
+                    copyForm = f
+                    Ctl(Of Control)(f, "txtAuthor").Text = "ADMIN"
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                End Sub)
+            log.Answer(Of TallyProWin.WinForms.DocumentEditor)(
+                Sub(f)
+                    MenuItem(f, "mnuView", "mnuView_HeadersAndFooters").PerformClick()
+                    Try
+                        Ctl(Of ToolStrip)(f, "toolStrip1").Items("toolStripButton13").PerformClick()
+                    Catch ex As Exception
+                        thrown = ex
+                    End Try
+                    MenuItem(f, "mnuFile", "mnuFile_SaveClose").PerformClick()
+                End Sub)
+            log.Run(Sub() docs.ProcessToolbarClick("EditDocument", ""))
+            copyForm.Dispose()
+            Assert.Null(thrown)
+            Assert.Empty(log.Messages)
+            Assert.Equal("Dear client", StoredText(CInt(s.Scalar("SELECT ID FROM Documents WHERE Title = 'Letter - Copy'"))))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub StandardLetterIsMergedSavedWithItsActionAndMailedAsPdfFromTheViewer()
         Using s As New TpWinSession()
