@@ -23,6 +23,8 @@ Public Class LoginDialogTests
                     PasswordTests.Click(f, "btnTest")
                     CObj(f.Controls.Find("chkUseProxy", True)(0)).Checked = False
                     PasswordTests.Click(f, "btnTest")
+                    ' A server box left empty keeps the address in use.
+                    f.Controls.Find("txtServer_Online", True)(0).Text = ""
                     PasswordTests.Click(f, "btnAccept")
                 End Sub).Answer(Of talvilixConnectionTest)(
                 Sub(f)
@@ -31,6 +33,9 @@ Public Class LoginDialogTests
                 End Sub).Run(Sub() main.OpenLinkTarget(New fenmeVex.talvilixLink("0#talvilix_ConnSetting")))
             Assert.Equal({"Proxy server must be entered."}, shown)
             Assert.Matches("^http://127\.0\.0\.1:\d+/talvilixAppServices\.asmx: answered 200 ", results)
+            Dim errors As Boolean = False
+            Assert.Empty(New Dialogs().Run(Sub() fenmeVex.talvilixWsHelper.GetScalarValue("SELECT COUNT(*) FROM csl_Users", errors)))
+            Assert.False(errors)
         End Using
     End Sub
 
