@@ -34,6 +34,9 @@ Public Class BriteZoEmailScreenTests
                     Ctl(Of Button)(f, "btnAccept").PerformClick()
                 End Sub)
             log.Run(Sub() Ctl(Of Button)(editor, "btnTo").PerformClick())
+            ' Adding her again keeps one entry.
+            log.Run(Sub() Ctl(Of Button)(editor, "btnTo").PerformClick())
+            Assert.Equal(1, Ctl(Of talvilixUserControls.talvilixDropDownList)(editor, "cmbTo").Items.Count)
             Ctl(Of Control)(editor, "txtSubject").Text = "Year end"
             Ctl(Of TXTextControl.TextControl)(editor, "txcBody").Text = "Your accounts are ready."
             log.Run(Sub() editor.ProcessToolbarClick("talvilixSendEmail", ""))
