@@ -63,6 +63,24 @@ Public Class DetailFormTests
         End Using
     End Sub
 
+    ''' <summary>Job details from the grid, for a user whose roles may not read the job's own data form: the costs tab is shown alone.</summary>
+    <Fact>
+    Public Sub DetailsWithATabTheUserMayNotReadShowTheOtherTabs()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '</DataTable>', '</DataTable><ReadRoles>5</ReadRoles>') WHERE Section = 'DataForms' AND Data LIKE '<DataForm><ID>DTF_Job</ID>%'")
+            Assert.True(s.App.GetFullData())
+            s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, 'ACME01', 'Year end', 'ACME', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Jobs")
+            grid.grdData.ActiveRow = grid.grdData.Rows.Single()
+            grid.ProcessToolbarClick("talvilix_ViewDetails", "")
+            Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
+            Dim tabs = CType(detail.Controls.Find("tabMain", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl).Tabs
+            Assert.Equal({"Cost specifics"}, tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab)().Select(Function(t) t.Text))
+        End Using
+    End Sub
+
     Private Shared Sub SetText(detail As talvilixDetailViewForm, field As String, text As String)
         CType(detail.DataEntryInst.DataFormInst.GetControl(field).Control, talvilixTextBox).Text = text
     End Sub
