@@ -798,7 +798,7 @@ Public Class talvilixTemplateDesigner
     Private Sub textControl1_DocumentLinkClicked(ByVal sender As System.Object, ByVal e As TXTextControl.DocumentLinkEventArgs) Handles TextControl1.DocumentLinkClicked
 
         ' Scroll to the linked text field
-        CType(e.DocumentLink, TXTextControl.TextField).ScrollTo()
+        e.DocumentLink.DocumentTarget.ScrollTo()
 
     End Sub
 
