@@ -2,6 +2,7 @@ Imports briteZo
 Imports briteZo.briteZoForms
 Imports briteZo.talvilixUserControls
 Imports Infragistics.Win.UltraWinExplorerBar
+Imports Infragistics.Win.UltraWinToolbars
 Imports Infragistics.Win.UltraWinTree
 Imports Xunit
 
@@ -31,6 +32,45 @@ Public Class MainWindowTests
             Assert.False(errors)
             Assert.Equal("Tax", rows.Rows.Cast(Of DataRow)().Single()(0))
         End Using
+    End Sub
+
+    ''' <summary>View menu "Rebuild", clicked in the main window and again in the rebuilt one: the session stays open for the data calls after it.</summary>
+    <Fact>
+    Public Sub RebuildingTheMainWindowTwiceKeepsTheSession()
+        Using session As New LoggedInSession()
+            talvilixAppVars.MainFormRef = New talvilixMain
+            Dim first As talvilixMain = talvilixAppVars.MainFormRef
+            first.Show()
+            Application.DoEvents()
+            ClickMenu(first, "View", "Rebuild")
+            Dim second As talvilixMain = talvilixAppVars.MainFormRef
+            ClickMenu(second, "View", "Rebuild")
+            Try
+                Dim asked As Boolean = False
+                Dim errors As Boolean = False
+                Dim users As Object = Nothing
+                Call New Dialogs().Answer(Of talvilixLoginInternal)(
+                    Sub(f)
+                        asked = True
+                        PasswordTests.Click(f, "btnClose")
+                    End Sub).Run(Sub() users = fenmeVex.talvilixWsHelper.GetScalarValue("SELECT COUNT(*) FROM csl_Users", errors))
+                Assert.False(asked)
+                Assert.False(errors)
+                Assert.Equal(1L, CLng(users))
+                Assert.True(talvilixAppVars.MainFormRef.Visible)
+            Finally
+                first.Dispose()
+                second.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Clicks an item of the main window's menu bar, as the user does.</summary>
+    Private Shared Sub ClickMenu(main As talvilixMain, menu As String, item As String)
+        Dim manager As UltraToolbarsManager = CType(GetType(talvilixMain).GetProperty("tlbManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main), UltraToolbarsManager)
+        Dim popup As PopupMenuTool = manager.Toolbars("talvilix_MenuBar").Tools.OfType(Of PopupMenuTool)().Single(Function(t) t.SharedProps.Caption = menu)
+        main.ProcessToolbarLink(popup.Tools.Cast(Of ToolBase)().Single(Function(t) t.SharedProps.Caption = item))
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Clicks a link of a navigation group as the user does and returns the grid of the view it opens.</summary>
