@@ -94,6 +94,39 @@ Public Class BriteZoScreenTests
         End Using
     End Sub
 
+    ''' <summary>Standard documents view, "EditDoc": a template given only a header (Format, headers and footers) switches from that header to the missing footer without an error.</summary>
+    <Fact>
+    Public Sub TemplateDesignerSwitchesFromAHeaderThatHasNoFooter()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Welcome letter', 1, 'S')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim templates As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Standard documents")
+            CrmJobTests.SelectRow(templates, "Name", "Welcome letter")
+            Dim thrown As Exception = Nothing
+            Dim log As New Dialogs()
+            log.Answer(Of briteZoForms.talvilixHeaderSettings)(
+                Sub(f)
+                    Ctl(Of CheckBox)(f, "chkHeader").Checked = True
+                    Ctl(Of Button)(f, "btnOK").PerformClick()
+                End Sub)
+            log.Answer(Of TallyProWin.WinForms.DocumentDesigner)(
+                Sub(f)
+                    CType(Member(f, "mnuFormat_HeadersAndFooters"), ToolStripMenuItem).PerformClick()
+                    CType(Member(f, "mnuView_HeadersAndFooters"), ToolStripMenuItem).PerformClick()
+                    Try
+                        CType(Member(f, "toolStripButton13"), ToolStripButton).PerformClick()
+                    Catch ex As Exception
+                        thrown = ex
+                    End Try
+                    CType(Member(f, "mnuFile_SaveClose"), ToolStripMenuItem).PerformClick()
+                End Sub)
+            log.Run(Sub() templates.ProcessToolbarClick("EditDoc", ""))
+            Assert.Null(thrown)
+            Assert.Empty(log.Messages)
+        End Using
+    End Sub
+
     Friend Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c
