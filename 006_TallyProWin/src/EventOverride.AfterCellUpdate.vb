@@ -38,7 +38,7 @@ Partial Public Class EventOverride
                                 ' This converts the decimal total back to hours.minutes. For
                                 ' example, 7.5 + 1.75 = 9.25 becomes 9 + 0.25 * 60 / 100 = 9.15,
                                 ' meaning 9 h 15 min.
-                                Dim TTT As Decimal = Fix(ttl60) + (ttl60 * 100 Mod 100) / 100 * 60 / 100
+                                Dim TTT As Decimal = Fix(Math.Round(ttl60 * 60) / 60) + (Math.Round(ttl60 * 60) Mod 60) / 100
                                 Row.Cells("TTL").Value = TTT
                             Else
                                 Row.Cells("TTL").Value = TTL

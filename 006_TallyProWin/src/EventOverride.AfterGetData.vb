@@ -64,7 +64,7 @@ Partial Public Class EventOverride
                                     ' This turns the decimal total back into hours-and-minutes
                                     ' form, so 3.75 becomes 3 + (75 / 100 * 60) / 100 = 3.45,
                                     ' meaning 3 h 45 min.
-                                    Dim totalH As Decimal = (Fix(DayMinutes)) + (((((DayMinutes * 100) Mod 100) / 100) * 60) / 100)
+                                    Dim totalH As Decimal = (Fix(Math.Round(DayMinutes * 60) / 60)) + ((Math.Round(DayMinutes * 60) Mod 60) / 100)
                                     Row.Cells("TTL").Value = totalH
 
                                 Case Else
