@@ -1134,7 +1134,7 @@ Public Class AccountsProduction
             .AllowMerging = AllowMergingEnum.Spill
 
             .Cols.Count = 40
-            .Rows.Count = 1000
+            .Rows.Count = Math.Max(1000, dt.Rows.Count + 3 * Chart.Length + 5)
 
             .Cols(0).Width = 30
             .Cols(1).Width = 60 'Code
