@@ -74,6 +74,49 @@ Public Class TimeJobTests
     End Sub
 
     ''' <summary>
+    ''' The weekly timesheet in hours and minutes: minutes that make whole hours (7.20 + 0.20 + 0.20) total 8.00 in the
+    ''' row's total as typed and on review, and in the review's day total over three rows.
+    ''' </summary>
+    <Fact>
+    Public Sub WeeklyTimesheetMinutesMakeWholeHours()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ADV', 'Advice', 1, 0, 1)")
+            For Each code In {"C001", "C002", "C003"}
+                s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, '" & code & "', 'Client " & code & "', 0)")
+                s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, '" & code & "', 1)")
+            Next
+            s.Execute("UPDATE csl_Config SET Data = '1' WHERE csl_Company = 1 AND Code = 'TLTP'")
+            TallyProCommon.TpApp.RefreshTallyProData()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            d.Run(Sub() grid.ProcessToolbarClick("PopulateTs", ""))
+            d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
+            Dim first As Integer = Array.IndexOf(grid.GetAll("MainCode"), "C001")
+
+            ' The user types each row's work type and hours, cell after cell.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            For r As Integer = 0 To 2
+                Dim typed = If(r = first, {("WorkType", "ADV"), ("Hours1", "7.2"), ("Hours2", "0.2"), ("Hours3", "0.2")}, {("WorkType", "ADV"), ("Hours1", "0.2")})
+                For Each cell In typed
+                    table.CurrentCell = table.Rows(r).Cells(cell.Item1)
+                    Assert.True(table.BeginEdit(True))
+                    table.EditingControl.Text = cell.Item2
+                Next
+            Next
+            table.CurrentCell = table.Rows(first).Cells("WorkType")
+            Assert.Equal(8D, CDec(grid.GetCellValue(first, "TTL")))
+
+            Dim review As talvilixDataGrid = MoveToReview(s, d, grid)
+            Assert.Equal(8D, CDec(review.GetCellValue(Array.IndexOf(review.GetAll("MainCode"), "C001"), "TTL")))
+            Assert.Equal("8.00", SummaryText(review, "Smry_Hours1"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' With work types as sub codes (CLST=2) the ad hoc posting screens open; a work type typed into an ad hoc time
     ''' row is saved, shown on review and submitted with the live posting.
     ''' </summary>
