@@ -202,16 +202,18 @@ Public Class CrmDocumentAndWorkflowJobTests
         Using s As New TpWinSession()
             s.Execute("INSERT INTO csl_ChangeLog (csl_Company, ID, ChangeTimestamp, ChangeType, UserID, AppObject, AppObjectCode, Description) VALUES (1, 1, '" & Date.Today.ToString("yyyy-MM-dd") & "', 1, 1, 'S', 'ACME', 'Acme Ltd')")
             s.Execute("INSERT INTO csl_ChangeLog (csl_Company, ID, ChangeTimestamp, ChangeType, UserID, AppObject, AppObjectCode, Description) VALUES (1, 2, '2020-01-15', 1, 1, 'S', 'OLD', 'Old Ltd')")
+            ' A change made in the afternoon of the month's last day is still this month's.
+            s.Execute("INSERT INTO csl_ChangeLog (csl_Company, ID, ChangeTimestamp, ChangeType, UserID, AppObject, AppObjectCode, Description) VALUES (1, 3, '" & New Date(Date.Today.Year, Date.Today.Month, Date.DaysInMonth(Date.Today.Year, Date.Today.Month), 17, 30, 0).ToString("yyyy-MM-dd HH:mm:ss") & "', 1, 1, 'S', 'LATE', 'Late Ltd')")
             s.Main.Show()
             Application.DoEvents()
 
-            ' Documents and actions, Change log: the panel's range is this month; "Show all" and Go list both.
+            ' Documents and actions, Change log: the panel's range is this month; "Show all" and Go list all three.
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Documents and actions", "Change log")
-            Assert.Equal({"Acme Ltd"}, grid.GetAllDisplay())
+            Assert.Equal({"Acme Ltd", "Late Ltd"}, grid.GetAllDisplay())
             Ctl(Of talvilixCheckBox)(grid.CustomGridPanel, "chkShowAll").Checked = True
             ' The Go button is a picture box: clicked as a mouse click raises Click.
             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of PictureBox)(grid.CustomGridPanel, "btnGo"), {EventArgs.Empty})
-            Assert.Equal(2, grid.RowCount)
+            Assert.Equal(3, grid.RowCount)
         End Using
     End Sub
 
