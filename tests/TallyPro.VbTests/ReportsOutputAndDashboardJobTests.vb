@@ -68,6 +68,10 @@ Public Class ReportsOutputAndDashboardJobTests
         Using s As New TpWinSession()
             Arrange(s)
             Dim graphs = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Graphs")
+            ' With no graph listed yet, designing, running or deleting one does nothing.
+            For Each tool In {"DesignGraph", "RunGraph", "DeleteGraph"}
+                Assert.Empty(New Dialogs().Run(Sub() graphs.ProcessToolbarClick(tool, "")))
+            Next
             Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(
                 Sub(w) Drive(w,
                 Sub()
