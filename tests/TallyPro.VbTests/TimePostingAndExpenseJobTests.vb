@@ -144,6 +144,25 @@ Public Class TimePostingAndExpenseJobTests
     End Sub
 
     ''' <summary>
+    ''' A mileage claim (category 2) takes no VAT: 0.40 typed into its VAT cell is refused with the code's message and cleared.
+    ''' </summary>
+    <Fact>
+    Public Sub AdhocMileageClaimRefusesVat()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings EX")
+            AddRow(grid, New Date(2024, 1, 10), 0D, "Client visit")
+            For Each typed In {("Category", CObj("2")), ("Hours", CObj(100D)), ("tVATAmount", CObj(0.4D))}
+                grid.grdData.ActiveCell = grid.grdData.Rows(0).Cells(typed.Item1)
+                d.Run(Sub() grid.grdData.ActiveCell.Value = typed.Item2)
+            Next
+            Assert.Equal("For Mileage claims no VAT amount is applicable.", d.Messages.Last())
+            Assert.Equal(0D, CDec(grid.GetCellValue(0, "tVATAmount")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A past posting negated from "Past postings": the period picked in NegateTransaction, the
     ''' negating journal entry made and the journal opened with it.
     ''' </summary>
