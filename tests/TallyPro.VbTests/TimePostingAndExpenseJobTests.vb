@@ -183,7 +183,13 @@ Public Class TimePostingAndExpenseJobTests
             ' The open periods from the posting's (January) to the current one (January).
             Assert.Equal(1, periods)
             Assert.Equal(-200D, CDec(s.Scalar("SELECT Charge FROM TransactionsJournal WHERE JournalID = 7 AND Hours = -2 AND Period = 1 AND UserPosting = '1'")))
-            Assert.Equal(1, OpenGrid(s, "Adhoc_JR").RowCount)
+            Dim journal As talvilixDataGrid = OpenGrid(s, "Adhoc_JR")
+            Assert.Equal(1, journal.RowCount)
+            ' A line the user adds to the journal is deleted again once the question is answered Yes.
+            AddRow(journal, New Date(2026, 1, 10), 1D, "Extra")
+            journal.grdData.ActiveRow = journal.grdData.Rows(1)
+            d.Reply(DialogResult.Yes).Run(Sub() journal.ProcessToolbarClick("talvilix_Delete", ""))
+            Assert.Equal(1, journal.RowCount)
         End Using
     End Sub
 
