@@ -399,6 +399,7 @@ Public Class TimePostingAndExpenseJobTests
             s.Execute("INSERT INTO TaxLedger (csl_Company, Code, Title, Rate) VALUES (1, 'T1', 'Standard', 20)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'C', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'C', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 3, 'EC', 'C', 'J001', 'EXP', '2024-01-12', 5, 1, 0, 'B - PO - 2"" labels')")
             Dim d As New Dialogs()
             MainWindowTests.OpenLink(s.Main, "Time and expenses", "Expense claim export")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaimExport)
@@ -429,6 +430,8 @@ Public Class TimePostingAndExpenseJobTests
             ' Card postage: the card account, the job's department, nominal 5010, no tax.
             Assert.StartsWith("""PI"",""BARC02"",""5010"",""AUD"",""10/01/2024"",""BCC_2024_0131"",", lines(1))
             Assert.EndsWith("_Stamps"",30.00,""T9"",0.00,1,"""",""Tally""", lines(1))
+            ' A quote in the memo is doubled, so the field keeps it and the columns after it stay in place.
+            Assert.EndsWith("_2"""" labels"",5.00,""T9"",0.00,1,"""",""Tally""", lines(2))
         End Using
     End Sub
 
