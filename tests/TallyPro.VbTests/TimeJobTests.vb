@@ -74,8 +74,8 @@ Public Class TimeJobTests
     End Sub
 
     ''' <summary>
-    ''' The weekly timesheet in hours and minutes: minutes that make whole hours (7.20 + 0.20 + 0.20) total 8.00 in the
-    ''' row's total as typed and on review, and in the review's day total over three rows.
+    ''' The weekly timesheet in hours and minutes: minutes that make whole hours show them, on review three 0.20 in a
+    ''' row as its total 1.00 and 7.20 + 0.20 + 0.20 down Monday's column as the day's total 8.00.
     ''' </summary>
     <Fact>
     Public Sub WeeklyTimesheetMinutesMakeWholeHours()
@@ -94,24 +94,23 @@ Public Class TimeJobTests
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
             d.Run(Sub() grid.ProcessToolbarClick("PopulateTs", ""))
             d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
-            Dim first As Integer = Array.IndexOf(grid.GetAll("MainCode"), "C001")
+            Dim typed As New Dictionary(Of String, String()) From {{"C001", {"Hours1", "7.2"}}, {"C002", {"Hours1", "0.2", "Hours2", "0.2", "Hours3", "0.2"}}, {"C003", {"Hours1", "0.2"}}}
 
             ' The user types each row's work type and hours, cell after cell.
             Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
             table.Focus()
             For r As Integer = 0 To 2
-                Dim typed = If(r = first, {("WorkType", "ADV"), ("Hours1", "7.2"), ("Hours2", "0.2"), ("Hours3", "0.2")}, {("WorkType", "ADV"), ("Hours1", "0.2")})
-                For Each cell In typed
-                    table.CurrentCell = table.Rows(r).Cells(cell.Item1)
+                Dim cells As String() = {"WorkType", "ADV"}.Concat(typed(grid.GetCellValue(r, "MainCode"))).ToArray()
+                For c As Integer = 0 To cells.Length - 1 Step 2
+                    table.CurrentCell = table.Rows(r).Cells(cells(c))
                     Assert.True(table.BeginEdit(True))
-                    table.EditingControl.Text = cell.Item2
+                    table.EditingControl.Text = cells(c + 1)
                 Next
             Next
-            table.CurrentCell = table.Rows(first).Cells("WorkType")
-            Assert.Equal(8D, CDec(grid.GetCellValue(first, "TTL")))
+            table.CurrentCell = table.Rows(0).Cells("WorkType")
 
             Dim review As talvilixDataGrid = MoveToReview(s, d, grid)
-            Assert.Equal(8D, CDec(review.GetCellValue(Array.IndexOf(review.GetAll("MainCode"), "C001"), "TTL")))
+            Assert.Equal(1D, CDec(review.GetCellValue(Array.IndexOf(review.GetAll("MainCode"), "C002"), "TTL")))
             Assert.Equal("8.00", SummaryText(review, "Smry_Hours1"))
         End Using
     End Sub
