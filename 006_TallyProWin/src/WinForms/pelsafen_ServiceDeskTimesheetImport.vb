@@ -75,7 +75,7 @@ Public Class pelsafen_ServiceDeskTimesheetImport
                 Dim iCalendarYear As Integer = 0
                 Dim iCalendarMonthNumber As Integer = 0
                 Dim dDate As Decimal = 0
-                Dim dtDate As Date = CDate("1 JAN 1900")
+                Dim dtDate As Date = New Date(1900, 1, 1)
                 Dim sSubmitter As String = ""
                 Dim sFirstName As String = ""
                 Dim sLastName As String = ""
@@ -111,10 +111,10 @@ Public Class pelsafen_ServiceDeskTimesheetImport
                     If Integer.TryParse(CStr(r.Cells(13).Value), iTimeSev13) = False Then mErr.Add("Invalid data on row(" & r.Index + 1 & "), cell (Time_Sev_1_3). Cannot convert value to an integer.")
                     If Integer.TryParse(CStr(r.Cells(14).Value), iTimeSev45) = False Then mErr.Add("Invalid data on row(" & r.Index + 1 & "), cell (Time_Sev_4_5). Cannot convert value to an integer.")
 
-                    If dtDate = CDate("1 JAN 1900") And dDate > 0 Then
+                    If dtDate = New Date(1900, 1, 1) And dDate > 0 Then
                         dtDate = dtDate.AddDays(dDate - 2)
                     Else
-                        If dtDate <= CDate("1 JAN 1900") Then mErr.Add("Invalid data on row(" & r.Index + 1 & "), cell (Date). Cannot convert value to a date.")
+                        If dtDate <= New Date(1900, 1, 1) Then mErr.Add("Invalid data on row(" & r.Index + 1 & "), cell (Date). Cannot convert value to a date.")
                     End If
 
                     If mErr.Count = 0 Then
