@@ -77,4 +77,20 @@ Public Class StaffUtilisationReportTests
             Assert.Equal("2,Ann Lee," & week.ToString("yyyy-MM-dd") & ",0.00,0.00,20.00,0.00%", lines(32))
         End Using
     End Sub
+
+    ''' <summary>Reports > Staff utilisation report, the run date cleared, then Accept: a run date is asked for.</summary>
+    <Fact>
+    Public Sub AcceptWithTheRunDateClearedAsksForOne()
+        Using s As New TpWinSession()
+            s.Main.Show()
+            Application.DoEvents()
+            MainWindowTests.OpenLink(s.Main, "Reports", "Staff utilisation report")
+            Dim form As Form = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.SUROptions)().Single()
+            Dim messages = New Dialogs().Run(Sub()
+                                                 CType(form.Controls.Find("dtpRunDate", True)(0), Object).Value = Nothing
+                                                 CType(form.Controls.Find("btnAccept", True)(0), Button).PerformClick()
+                                             End Sub)
+            Assert.Equal({"Please select a run date."}, messages)
+        End Using
+    End Sub
 End Class
