@@ -78,6 +78,34 @@ Public Class TimeImportAndSchedulerJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The scheduler showing two employees (Options, separate): another employee's appointment opened
+    ''' from the month view and the dialog cancelled stays that employee's.
+    ''' </summary>
+    <Fact>
+    Public Sub SchedulerOpeningAnotherOwnersAppointmentKeepsItsOwner()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status, PostingDelegate) VALUES (1, 2, 'Ann', 'Lee', 0, 1)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim form As TallyProWin.WinForms.Scheduler = OpenScheduler(s)
+            Calendar(form).Appointments.Add(Date.Today.AddHours(9), Date.Today.AddHours(10), "Tax review").OwnerKey = "2"
+            form.ProcessToolbarClick("Options", "")
+            CType(form.Controls.Find("rblSelect", True).Single(), Object).CheckedIndex = 1
+            CType(form.Controls.Find("ulvEmployees", True).Single(), Object).Items("2").CheckState = CheckState.Checked
+            CType(form.Controls.Find("btnOk", True).Single(), Button).PerformClick()
+            Dim list As ListView = form.Controls.Find("svwMonth", True).Single().Controls.OfType(Of ListView)().Single()
+            list.Items(0).Selected = True
+            Dim d As New Dialogs()
+            d.Answer(Of TallyProWin.WinForms.Appointment)(Sub(f) f.CancelButton.PerformClick()).Run(
+                Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {EventArgs.Empty}))
+            form.Close()
+            form = OpenScheduler(s)
+            Assert.Equal("2", Calendar(form).Appointments.Single().Owner.Key)
+            form.Close()
+        End Using
+    End Sub
+
     ''' <summary>Saves the rows as the tester's one-sheet workbook in a new temporary file and returns its path.</summary>
     Friend Shared Function SaveWorkbook(prefix As String, sheetName As String, ParamArray rows As Object()()) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N") & ".xlsx")
