@@ -5,7 +5,7 @@ Imports Xunit
 ''' Reports: the report wizard's publish options, PDF and graph outputs, and the home page's other links, behind the licence check.
 ''' </summary>
 Public Class ReportsOutputAndDashboardJobTests
-    ''' <summary>Publish from the wizard's page set-up: the font chosen there is saved with the report's definition.</summary>
+    ''' <summary>Publish from the wizard's page set-up: its page set-up accepted as it opens and the font chosen there are saved with the report's definition.</summary>
     <Fact>
     Public Sub WizardSavesTheFontChosenInPublish()
         Using s As New TpWinSession()
@@ -23,6 +23,8 @@ Public Class ReportsOutputAndDashboardJobTests
                 Sub(p) Drive(p,
                 Sub()
                     AcceptNextCommonDialog()
+                    ClickLink(Member(p, "lnkPageSetup"))
+                    AcceptNextCommonDialog()
                     ClickLink(Member(p, "lnkFontSetup"))
                     chosen = Member(p, "FontDialog1").Font
                     Assert.Equal(chosen.Name, Member(p, "txtFontName").Text)
@@ -33,6 +35,7 @@ Public Class ReportsOutputAndDashboardJobTests
             Assert.NotEqual("Arial", chosen.Name)
             Dim definition = CStr(s.Scalar("SELECT ReportXML FROM csl_Reports WHERE ReportName = 'Hours' AND ReportType = 'R'"))
             Assert.Contains("<FontName>" & chosen.Name & "</FontName>", definition)
+            Assert.Contains("<MarginTop>39</MarginTop>", definition)
         End Using
     End Sub
 
