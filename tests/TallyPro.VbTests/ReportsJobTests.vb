@@ -177,6 +177,23 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
+    ''' <summary>The report viewer for a user whom no stored report is open to: it opens with an empty list.</summary>
+    <Fact>
+    Public Sub ReportViewerOpensWithNoReportOpenToTheUser()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_Reports SET ReportAccesslevel = 99")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = Nothing
+            Dim messages = New Dialogs().Run(Sub()
+                                                 f = MainWindowTests.OpenLink(s.Main, "Reports", "Report viewer")
+                                                 CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", "")
+                                             End Sub)
+            Assert.Empty(messages)
+            Assert.Empty(CType(Member(f, "ddlListBox").Items, IEnumerable).Cast(Of Object)())
+        End Using
+    End Sub
+
     Private _Failure As Exception
 
     ''' <summary>The report's rows under their employee group rows, as "employee:hours".</summary>
