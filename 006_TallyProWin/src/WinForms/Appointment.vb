@@ -65,7 +65,7 @@ Public Class Appointment
         dtpStart.Value = appt.StartDateTime
         dtpEnd.Value = If(appt.EndDateTime < appt.StartDateTime, appt.StartDateTime, appt.EndDateTime)
         chkAllDay.Checked = appt.AllDayEvent
-        Dim codes() As String = CStr(If(appt.Tag, "")).Split("|"c)
+        Dim codes() As String = CStr(If(appt.Tag, "")).Split(New Char() {"|"c}, txtCodes.Length)
         For i As Integer = 0 To Math.Min(codes.Length, txtCodes.Length) - 1
             txtCodes(i).Text = codes(i)
         Next
@@ -78,7 +78,7 @@ Public Class Appointment
                 appt.AllDayEvent = _type = 1 AndAlso chkAllDay.Checked
                 appt.StartDateTime = If(appt.AllDayEvent, dtpStart.Value.Date, dtpStart.Value)
                 appt.EndDateTime = If(appt.AllDayEvent, dtpStart.Value.Date.AddDays(1), dtpEnd.Value)
-                appt.Tag = String.Join("|", txtCodes.Select(Function(t) t.Text.Replace("|", "")))
+                appt.Tag = String.Join("|", txtCodes.Select(Function(t, i) If(i < txtCodes.Length - 1, t.Text.Replace("|", ""), t.Text)))
                 If _type = 1 Then appt.Description = txtDescription.Text
                 If Not existing Then calendarInfo.Appointments.Add(appt)
             Case DialogResult.Abort
