@@ -87,7 +87,7 @@ Public Class WorkflowActions
       ' Builds e.g. "=UPDATE FIELD(Orders|Qty|N|5)" from Update Field, table Orders, field Qty,
       ' Number, value 5.
       tmpAction = "=" & opsOptions.CheckedItem.DisplayText.ToUpper & "(" & txtTableName.Text & "|" & txtFieldName.Text & "|" & opsFieldType.CheckedItem.DataValue & "|" & txtValue.Text & ")"
-      ulvActions.Items.Add(tmpAction, tmpAction)
+      If Not ulvActions.Items.Exists(tmpAction) Then ulvActions.Items.Add(tmpAction, tmpAction)
     End If
   End Sub
 
