@@ -58,6 +58,34 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
+    ''' Bank receipts grouped with the first row current, ungrouped through "Options" (PostingOptions), grouped
+    ''' again and posted: both receipts are posted.
+    ''' </summary>
+    <Fact>
+    Public Sub BankReceiptsUngroupedAndRegroupedKeepEveryRow()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim day As Date = CDate(s.Scalar("SELECT FromDate FROM Periods WHERE PYear = 1 AND Period = 1"))
+            Dim d As New Dialogs()
+            d.Answer(Of PostingOptions)(Sub(f) Choose(f, "Ungroup"))
+            Dim shown As List(Of String) = PostBatch(grid, "BR",
+                Sub(g)
+                    For r = 0 To 1
+                        TypeCells(g, r, "Date", day, "CashCode", "B1", "Line", 1, "Ledger", "S", "Code", "C1", "Title", "Client one", "Reference", "R" & r, "Memo", "Receipt", "Gross", If(r = 0, 70D, 50D), "VAT", 0D)
+                    Next
+                    g.Rows(0).Cells("Reference").Activate()
+                    Click(g.FindForm(), "btnPost")
+                    Click(g.FindForm(), "btnOptions")
+                End Sub, 2, d)
+            Assert.Contains(shown, Function(m) m.Contains("New Batch Succesfully Posted"))
+            Assert.Equal(120D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'BR' AND tLedger = 'B'")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An integrated journal posts to a customer through its control account; a recurring (standard) journal
     ''' is posted, kept, and offered again re-dated by the next batch of its type; a reversing journal posts once, into the current period.
     ''' </summary>
