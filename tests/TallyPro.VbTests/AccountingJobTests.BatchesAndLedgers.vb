@@ -133,7 +133,7 @@ Partial Public Class AccountingJobTests
 
     ''' <summary>
     ''' Posting batches, toolbar "Validation": the full test names a posting to an unknown nominal code, ledger balances
-    ''' name an account out of line with its postings until "Force" rebuilds it, period values one out of line with its period, control accounts compare ledger and control.
+    ''' name an account out of line with its postings until "Force" rebuilds it (the cash book too), period values one out of line with its period, control accounts compare ledger and control.
     ''' </summary>
     <Fact>
     Public Sub ValidationFullTestBalancesForceAndControlAccounts()
@@ -141,13 +141,14 @@ Partial Public Class AccountingJobTests
             Arrange(s)
             s.Execute("UPDATE NominalLedger SET Balance = 99 WHERE Code = '4000'")
             s.Execute("UPDATE SalesLedger SET Balance = 40 WHERE Code = 'C1'")
+            s.Execute("UPDATE CashLedger SET Balance = 30 WHERE Code = 'B1'")
             s.Execute("INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value2) VALUES (1, 'N', '7000', 1, 1, 5)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tNomCode, tLedger, tValue1) VALUES (1, 9001, 1, 1, 7, 1, 'NJ', '9999', 'N', 0)")
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
             Dim results As New List(Of String)
-            Call New Dialogs().Reply(DialogResult.Yes).Answer(Of Validation)(
+            Call New Dialogs().Reply(DialogResult.Yes, DialogResult.Yes).Answer(Of Validation)(
                 Sub(f)
                     Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsValidations", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
                     CObj(f.Controls.Find("chkNominal", True)(0)).Checked = True
@@ -157,6 +158,9 @@ Partial Public Class AccountingJobTests
                         Dim flg As C1.Win.C1FlexGrid.C1FlexGrid = CType(f.Controls.Find("flgResults", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
                         results.Add(String.Join("|", Enumerable.Range(3, Math.Max(0, flg.Rows.Count - 3)).Select(Function(r) CStr(flg(r, 1)))))
                     Next
+                    CObj(f.Controls.Find("chkCash", True)(0)).Checked = True
+                    ops.CheckedIndex = 2
+                    Click(f, "btnForce")
                     Click(f, "btnClose")
                 End Sub).Run(Sub() grid.ProcessToolbarClick("Validation", ""))
             Assert.Contains("NomCode = 9999", results(0))
@@ -166,6 +170,7 @@ Partial Public Class AccountingJobTests
             Assert.Contains("Code [7000], Year [1], Period [1], Period Balance = 5", results(4))
             Assert.Contains("Type [Sales], Title [Sales Ledger], Nominal Balance = 0", results(5))
             Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '4000'")))
+            Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
         End Using
     End Sub
 
