@@ -9,7 +9,8 @@ Imports Xunit
 Public Class AccountingJobTests
     ''' <summary>
     ''' Posting batches, toolbar "NewBatch": a nominal journal is picked in NewPostingBatch and typed into
-    ''' SimplePostings; unbalanced it gets the code's message, balanced it is posted to the ledgers;
+    ''' SimplePostings; unbalanced it gets the code's message, its credit cleared and typed again it is
+    ''' balanced and posted to the ledgers;
     ''' toolbar "Delete" then takes the posted batch out again.
     ''' </summary>
     <Fact>
@@ -32,6 +33,8 @@ Public Class AccountingJobTests
                     TypeRow(g, 1, "7000", Nothing, 90D)
                     Click(f, "btnPost")
                     firstTry = d.Messages.ToList()
+                    g.Rows(1).Cells("VAT").Activate()
+                    g.Rows(1).Cells("VAT").Value = DBNull.Value
                     TypeRow(g, 1, "7000", Nothing, 100D)
                     Click(f, "btnPost")
                     If f.Visible Then f.Close()
