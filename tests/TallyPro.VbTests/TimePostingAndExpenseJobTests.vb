@@ -583,6 +583,17 @@ Public Class TimePostingAndExpenseJobTests
         End Using
     End Sub
 
+    ''' <summary>WeeklyTime: an appointment whose memo holds a "|" keeps its whole memo when the view closes and saves it.</summary>
+    <Fact>
+    Public Sub WeeklyTimeMemoWithABarIsSavedWhole()
+        Using s As New TpWinSession()
+            Arrange(s)
+            OpenWeeklyTime(s).Appointments.Add(New Date(2024, 1, 9, 9, 0, 0), New Date(2024, 1, 9, 11, 0, 0), "Audit planning").Tag = "C001|C001||ADV|Planning|phase 2"
+            s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single().Close()
+            Assert.Equal("Planning|phase 2", CStr(s.Scalar("SELECT Memo FROM TransactionsTime WHERE Employee = 1")))
+        End Using
+    End Sub
+
     Private Shared Function OpenWeeklyTime(s As TpWinSession) As Infragistics.Win.UltraWinSchedule.UltraCalendarInfo
         MainWindowTests.OpenLink(s.Main, "Time and expenses", "Weekly time")
         Dim form As TallyProWin.WinForms.WeeklyTime = s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single()
