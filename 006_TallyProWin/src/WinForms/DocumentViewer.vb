@@ -475,7 +475,9 @@ Public Class DocumentViewer
             g.Clear(Color.White)
 
             ' draw the string
-            g.DrawString(Me.Watermark, New Font("Arial", 90, FontStyle.Bold), New SolidBrush(Me.WatermarkColor), 0, 60)
+            Using WatermarkFont As New Font("Arial", 90, FontStyle.Bold), WatermarkBrush As New SolidBrush(Me.WatermarkColor)
+                g.DrawString(Me.Watermark, WatermarkFont, WatermarkBrush, 0, 60)
+            End Using
 
             ' dispose of Graphics object to free any resources
             g.Dispose()
