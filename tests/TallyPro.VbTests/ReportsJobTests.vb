@@ -132,6 +132,19 @@ Public Class ReportsJobTests
             Dim data As DataTable = Member(f, "chtMain").Data.DataSource
             Assert.Equal(8, data.Columns.Count)
             Assert.Equal({"Actual", "7.5", "0", "2", "0", "0", "0", "0"}, data.Rows.Cast(Of DataRow)().Single().ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
+
+            ' A Sunday charts the week it ends, from Monday 2 March.
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
+            Member(f, "dtpEDate").Value = New Date(2026, 3, 8)
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            data = Member(f, "chtMain").Data.DataSource
+            Assert.Equal({"Actual", "7.5", "0", "2", "0", "0", "0", "0"}, data.Rows.Cast(Of DataRow)().Single().ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
+
+            ' By company, the week has no company rows to chart.
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
+            Member(f, "rblSelect").CheckedIndex = 2
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            Assert.Empty(CType(Member(f, "chtMain").Data.DataSource, DataTable).Rows)
         End Using
     End Sub
 
