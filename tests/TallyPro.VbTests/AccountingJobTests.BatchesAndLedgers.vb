@@ -274,6 +274,16 @@ Partial Public Class AccountingJobTests
             Assert.Contains("Audit work|100.5|40.25|140.75", lines)
             Assert.Contains("Tax work|0|60.75|60.75", lines)
             Assert.Contains("Totals|100.5|101|201.5", lines)
+
+            ' With no staff categories the report still lists the cost types, with their totals column.
+            s.Execute("DELETE FROM Categories")
+            s.Main.ActiveMdiChild.Close()
+            grid.ProcessToolbarClick("InstantReports", "SIP9")
+            Application.DoEvents()
+            report = CType(s.Main.ActiveMdiChild.Controls.Find("flgData", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            lines = Enumerable.Range(0, report.Rows.Count).Select(Function(r) String.Join("|", Enumerable.Range(0, report.Cols.Count).Select(Function(c) CStr(report(r, c))).Where(Function(v) v <> ""))).ToList()
+            Assert.Contains("Audit work|0", lines)
+            Assert.Contains("Totals|0", lines)
         End Using
     End Sub
 
