@@ -447,7 +447,7 @@ Partial Public Class AccountingJobTests
             Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Statement_" & Guid.NewGuid().ToString("N") & ".ofx")
             IO.File.WriteAllText(file, "OFXHEADER:100" & vbCrLf & "DATA:OFXSGML" & vbCrLf & vbCrLf &
                 "<OFX><BANKMSGSRSV1><STMTTRNRS><STMTRS><BANKACCTFROM><BANKID>401122</BANKID><ACCTID>12345678</ACCTID></BANKACCTFROM><BANKTRANLIST>" &
-                "<STMTTRN><TRNTYPE>CREDIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>150.00</TRNAMT><NAME>CLIENT ONE</NAME><MEMO>INV1</MEMO></STMTTRN>" &
+                "<STMTTRN><TRNTYPE>CREDIT</TRNTYPE><DTPOSTED>" & day & "120000[0:GMT]</DTPOSTED><TRNAMT>150.00</TRNAMT><NAME>CLIENT ONE</NAME><MEMO>INV1</MEMO></STMTTRN>" &
                 "<STMTTRN><TRNTYPE>DEBIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>-20.00</TRNAMT><NAME>RENT</NAME><MEMO>DD</MEMO></STMTTRN>" &
                 "</BANKTRANLIST></STMTRS></STMTTRNRS></BANKMSGSRSV1></OFX>")
             s.Main.Show()
