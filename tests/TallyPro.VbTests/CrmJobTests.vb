@@ -58,6 +58,35 @@ Public Class CrmJobTests
         End Using
     End Sub
 
+    ''' <summary>Clients grid, toolbar "AddDocument": a template picked, a typed file under External File refused, the template taken again.</summary>
+    <Fact>
+    Public Sub NewDocumentTakesTheTemplateAgainAfterATypedFileIsRefused()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 2, 'Welcome letter', '0', 'S')")
+            CrmClientJobTests.SaveTemplate("2", "Dear ", 5, New TXTextControl.TextField("Title") With {.Name = "Clients|Clients|Title|Title|False"}, New TXTextControl.TextField("Title") With {.Name = "Clients|Clients|Title|Title|False"})
+            Dim file As String = IO.Path.GetTempFileName()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            Dim log As New Dialogs()
+            log.Answer(Of TallyProWin.WinForms.NewDocument)(
+                Sub(f)
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "rblSelect").Value = "D"
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(f, "ddlStandardDocuments").SelectedIndex = 0
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "rblSelect").Value = "F"
+                    Ctl(Of Control)(f, "txtFileName").Text = file
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                    Ctl(Of Infragistics.Win.UltraWinEditors.UltraOptionSet)(f, "rblSelect").Value = "D"
+                    Ctl(Of Button)(f, "btnAccept").PerformClick()
+                End Sub)
+            log.Run(Sub() grid.ProcessToolbarClick("AddDocument", ""))
+            IO.File.Delete(file)
+            Assert.Equal({"No File Selected"}, log.Messages)
+            Assert.Equal("Welcome letter", s.Scalar("SELECT Title FROM Documents WHERE Code = 'S' AND ObjectCode = 'ACME'"))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' To do, from its link: no Add new; Details, Clone and a double-click on the action throw nothing and the
     ''' screen keeps its toolbars; toolbar "UpdateAction" edits the action, its dialog naming the client.
