@@ -58,6 +58,34 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
+    ''' Bank receipts grouped with the first row current, ungrouped through "Options" (PostingOptions), grouped
+    ''' again and posted: both receipts are posted.
+    ''' </summary>
+    <Fact>
+    Public Sub BankReceiptsUngroupedAndRegroupedKeepEveryRow()
+        Using s As New TpWinSession()
+            Arrange(s)
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
+            Dim day As Date = CDate(s.Scalar("SELECT FromDate FROM Periods WHERE PYear = 1 AND Period = 1"))
+            Dim d As New Dialogs()
+            d.Answer(Of PostingOptions)(Sub(f) Choose(f, "Ungroup"))
+            Dim shown As List(Of String) = PostBatch(grid, "BR",
+                Sub(g)
+                    For r = 0 To 1
+                        TypeCells(g, r, "Date", day, "CashCode", "B1", "Line", 1, "Ledger", "S", "Code", "C1", "Title", "Client one", "Reference", "R" & r, "Memo", "Receipt", "Gross", If(r = 0, 70D, 50D), "VAT", 0D)
+                    Next
+                    g.Rows(0).Cells("Reference").Activate()
+                    Click(g.FindForm(), "btnPost")
+                    Click(g.FindForm(), "btnOptions")
+                End Sub, 2, d)
+            Assert.Contains(shown, Function(m) m.Contains("New Batch Succesfully Posted"))
+            Assert.Equal(120D, CDec(s.Scalar("SELECT tValue1 FROM TransactionsLive WHERE tSource = 'BR' AND tLedger = 'B'")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An integrated journal posts to a customer through its control account; a recurring (standard) journal
     ''' is posted, kept, and offered again re-dated by the next batch of its type; a reversing journal posts once, into the current period.
     ''' </summary>
@@ -105,7 +133,7 @@ Partial Public Class AccountingJobTests
 
     ''' <summary>
     ''' Posting batches, toolbar "Validation": the full test names a posting to an unknown nominal code, ledger balances
-    ''' name an account out of line with its postings until "Force" rebuilds it, period values one out of line with its period, control accounts compare ledger and control.
+    ''' name an account out of line with its postings until "Force" rebuilds it (the cash book too), period values one out of line with its period, control accounts compare ledger and control.
     ''' </summary>
     <Fact>
     Public Sub ValidationFullTestBalancesForceAndControlAccounts()
@@ -113,13 +141,14 @@ Partial Public Class AccountingJobTests
             Arrange(s)
             s.Execute("UPDATE NominalLedger SET Balance = 99 WHERE Code = '4000'")
             s.Execute("UPDATE SalesLedger SET Balance = 40 WHERE Code = 'C1'")
+            s.Execute("UPDATE CashLedger SET Balance = 30 WHERE Code = 'B1'")
             s.Execute("INSERT INTO PeriodValues (csl_Company, AppObject, Code, PYear, Period, Value2) VALUES (1, 'N', '7000', 1, 1, 5)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tNomCode, tLedger, tValue1) VALUES (1, 9001, 1, 1, 7, 1, 'NJ', '9999', 'N', 0)")
             s.Main.Show()
             Application.DoEvents()
             Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Accounting", "Posting batches")
             Dim results As New List(Of String)
-            Call New Dialogs().Reply(DialogResult.Yes).Answer(Of Validation)(
+            Call New Dialogs().Reply(DialogResult.Yes, DialogResult.Yes).Answer(Of Validation)(
                 Sub(f)
                     Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsValidations", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
                     CObj(f.Controls.Find("chkNominal", True)(0)).Checked = True
@@ -129,6 +158,9 @@ Partial Public Class AccountingJobTests
                         Dim flg As C1.Win.C1FlexGrid.C1FlexGrid = CType(f.Controls.Find("flgResults", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
                         results.Add(String.Join("|", Enumerable.Range(3, Math.Max(0, flg.Rows.Count - 3)).Select(Function(r) CStr(flg(r, 1)))))
                     Next
+                    CObj(f.Controls.Find("chkCash", True)(0)).Checked = True
+                    ops.CheckedIndex = 2
+                    Click(f, "btnForce")
                     Click(f, "btnClose")
                 End Sub).Run(Sub() grid.ProcessToolbarClick("Validation", ""))
             Assert.Contains("NomCode = 9999", results(0))
@@ -138,6 +170,7 @@ Partial Public Class AccountingJobTests
             Assert.Contains("Code [7000], Year [1], Period [1], Period Balance = 5", results(4))
             Assert.Contains("Type [Sales], Title [Sales Ledger], Nominal Balance = 0", results(5))
             Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '4000'")))
+            Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
         End Using
     End Sub
 
@@ -241,6 +274,16 @@ Partial Public Class AccountingJobTests
             Assert.Contains("Audit work|100.5|40.25|140.75", lines)
             Assert.Contains("Tax work|0|60.75|60.75", lines)
             Assert.Contains("Totals|100.5|101|201.5", lines)
+
+            ' With no staff categories the report still lists the cost types, with their totals column.
+            s.Execute("DELETE FROM Categories")
+            s.Main.ActiveMdiChild.Close()
+            grid.ProcessToolbarClick("InstantReports", "SIP9")
+            Application.DoEvents()
+            report = CType(s.Main.ActiveMdiChild.Controls.Find("flgData", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            lines = Enumerable.Range(0, report.Rows.Count).Select(Function(r) String.Join("|", Enumerable.Range(0, report.Cols.Count).Select(Function(c) CStr(report(r, c))).Where(Function(v) v <> ""))).ToList()
+            Assert.Contains("Audit work|0", lines)
+            Assert.Contains("Totals|0", lines)
         End Using
     End Sub
 
@@ -404,7 +447,7 @@ Partial Public Class AccountingJobTests
             Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Statement_" & Guid.NewGuid().ToString("N") & ".ofx")
             IO.File.WriteAllText(file, "OFXHEADER:100" & vbCrLf & "DATA:OFXSGML" & vbCrLf & vbCrLf &
                 "<OFX><BANKMSGSRSV1><STMTTRNRS><STMTRS><BANKACCTFROM><BANKID>401122</BANKID><ACCTID>12345678</ACCTID></BANKACCTFROM><BANKTRANLIST>" &
-                "<STMTTRN><TRNTYPE>CREDIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>150.00</TRNAMT><NAME>CLIENT ONE</NAME><MEMO>INV1</MEMO></STMTTRN>" &
+                "<STMTTRN><TRNTYPE>CREDIT</TRNTYPE><DTPOSTED>" & day & "120000[0:GMT]</DTPOSTED><TRNAMT>150.00</TRNAMT><NAME>CLIENT ONE</NAME><MEMO>INV1</MEMO></STMTTRN>" &
                 "<STMTTRN><TRNTYPE>DEBIT</TRNTYPE><DTPOSTED>" & day & "</DTPOSTED><TRNAMT>-20.00</TRNAMT><NAME>RENT</NAME><MEMO>DD</MEMO></STMTTRN>" &
                 "</BANKTRANLIST></STMTRS></STMTTRNRS></BANKMSGSRSV1></OFX>")
             s.Main.Show()

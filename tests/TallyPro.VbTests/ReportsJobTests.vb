@@ -132,6 +132,19 @@ Public Class ReportsJobTests
             Dim data As DataTable = Member(f, "chtMain").Data.DataSource
             Assert.Equal(8, data.Columns.Count)
             Assert.Equal({"Actual", "7.5", "0", "2", "0", "0", "0", "0"}, data.Rows.Cast(Of DataRow)().Single().ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
+
+            ' A Sunday charts the week it ends, from Monday 2 March.
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
+            Member(f, "dtpEDate").Value = New Date(2026, 3, 8)
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            data = Member(f, "chtMain").Data.DataSource
+            Assert.Equal({"Actual", "7.5", "0", "2", "0", "0", "0", "0"}, data.Rows.Cast(Of DataRow)().Single().ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
+
+            ' By company, the week has no company rows to chart.
+            CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("Options", "")
+            Member(f, "rblSelect").CheckedIndex = 2
+            Assert.Empty(New Dialogs().Run(Sub() Member(f, "btnOk").PerformClick()))
+            Assert.Empty(CType(Member(f, "chtMain").Data.DataSource, DataTable).Rows)
         End Using
     End Sub
 
@@ -174,6 +187,23 @@ Public Class ReportsJobTests
             Dim rows As DataTable = report.DataSource.Recordset
             Assert.Equal({"Bob Ray:J2:4", "Ann Lee:J2:2"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) r("Employee") & ":" & r("Job") & ":" & CDec(r("Hours")).ToString("0.##")).ToArray())
             Assert.Same(report, Member(f, "ppvReport").Document)
+        End Using
+    End Sub
+
+    ''' <summary>The report viewer for a user whom no stored report is open to: it opens with an empty list.</summary>
+    <Fact>
+    Public Sub ReportViewerOpensWithNoReportOpenToTheUser()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_Reports SET ReportAccesslevel = 99")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim f As Form = Nothing
+            Dim messages = New Dialogs().Run(Sub()
+                                                 f = MainWindowTests.OpenLink(s.Main, "Reports", "Report viewer")
+                                                 CType(f, briteZo.briteZoForms.talvilixChildForm).ProcessToolbarClick("ReportOptions", "")
+                                             End Sub)
+            Assert.Empty(messages)
+            Assert.Empty(CType(Member(f, "ddlListBox").Items, IEnumerable).Cast(Of Object)())
         End Using
     End Sub
 

@@ -74,6 +74,48 @@ Public Class TimeJobTests
     End Sub
 
     ''' <summary>
+    ''' The weekly timesheet in hours and minutes: minutes that make whole hours show them, on review three 0.20 in a
+    ''' row as its total 1.00 and 7.20 + 0.20 + 0.20 down Monday's column as the day's total 8.00.
+    ''' </summary>
+    <Fact>
+    Public Sub WeeklyTimesheetMinutesMakeWholeHours()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE Employees SET LastTimeSheet = '2024-01-07' WHERE csl_Company = 1 AND Number = 1")
+            s.Execute("INSERT INTO WorkTypes (csl_Company, Code, Description, Chargeable, Status, Band) VALUES (1, 'ADV', 'Advice', 1, 0, 1)")
+            For Each code In {"C001", "C002", "C003"}
+                s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, '" & code & "', 'Client " & code & "', 0)")
+                s.Execute("INSERT INTO Favourites (csl_Company, MainCode, Employee) VALUES (1, '" & code & "', 1)")
+            Next
+            s.Execute("UPDATE csl_Config SET Data = '1' WHERE csl_Company = 1 AND Code = 'TLTP'")
+            TallyProCommon.TpApp.RefreshTallyProData()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Weekly timesheet")
+            d.Run(Sub() grid.ProcessToolbarClick("PopulateTs", ""))
+            d.Run(Sub() CType(s.Main.ActiveMdiChild.Controls.Find("btnOk", True).Single(), Button).PerformClick())
+            Dim typed As New Dictionary(Of String, String()) From {{"C001", {"Hours1", "7.2"}}, {"C002", {"Hours1", "0.2", "Hours2", "0.2", "Hours3", "0.2"}}, {"C003", {"Hours1", "0.2"}}}
+
+            ' The user types each row's work type and hours, cell after cell.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            table.Focus()
+            For r As Integer = 0 To 2
+                Dim cells As String() = {"WorkType", "ADV"}.Concat(typed(grid.GetCellValue(r, "MainCode"))).ToArray()
+                For c As Integer = 0 To cells.Length - 1 Step 2
+                    table.CurrentCell = table.Rows(r).Cells(cells(c))
+                    Assert.True(table.BeginEdit(True))
+                    table.EditingControl.Text = cells(c + 1)
+                Next
+            Next
+            table.CurrentCell = table.Rows(0).Cells("WorkType")
+
+            Dim review As talvilixDataGrid = MoveToReview(s, d, grid)
+            Assert.Equal(1D, CDec(review.GetCellValue(Array.IndexOf(review.GetAll("MainCode"), "C002"), "TTL")))
+            Assert.Equal("8.00", SummaryText(review, "Smry_Hours1"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' With work types as sub codes (CLST=2) the ad hoc posting screens open; a work type typed into an ad hoc time
     ''' row is saved, shown on review and submitted with the live posting.
     ''' </summary>

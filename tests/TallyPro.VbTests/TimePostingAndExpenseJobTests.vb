@@ -144,6 +144,25 @@ Public Class TimePostingAndExpenseJobTests
     End Sub
 
     ''' <summary>
+    ''' A mileage claim (category 2) takes no VAT: 0.40 typed into its VAT cell is refused with the code's message and cleared.
+    ''' </summary>
+    <Fact>
+    Public Sub AdhocMileageClaimRefusesVat()
+        Using s As New TpWinSession()
+            Arrange(s)
+            Dim d As New Dialogs()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Ad hoc postings EX")
+            AddRow(grid, New Date(2024, 1, 10), 0D, "Client visit")
+            For Each typed In {("Category", CObj("2")), ("Hours", CObj(100D)), ("tVATAmount", CObj(0.4D))}
+                grid.grdData.ActiveCell = grid.grdData.Rows(0).Cells(typed.Item1)
+                d.Run(Sub() grid.grdData.ActiveCell.Value = typed.Item2)
+            Next
+            Assert.Equal("For Mileage claims no VAT amount is applicable.", d.Messages.Last())
+            Assert.Equal(0D, CDec(grid.GetCellValue(0, "tVATAmount")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A past posting negated from "Past postings": the period picked in NegateTransaction, the
     ''' negating journal entry made and the journal opened with it.
     ''' </summary>
@@ -164,7 +183,13 @@ Public Class TimePostingAndExpenseJobTests
             ' The open periods from the posting's (January) to the current one (January).
             Assert.Equal(1, periods)
             Assert.Equal(-200D, CDec(s.Scalar("SELECT Charge FROM TransactionsJournal WHERE JournalID = 7 AND Hours = -2 AND Period = 1 AND UserPosting = '1'")))
-            Assert.Equal(1, OpenGrid(s, "Adhoc_JR").RowCount)
+            Dim journal As talvilixDataGrid = OpenGrid(s, "Adhoc_JR")
+            Assert.Equal(1, journal.RowCount)
+            ' A line the user adds to the journal is deleted again once the question is answered Yes.
+            AddRow(journal, New Date(2026, 1, 10), 1D, "Extra")
+            journal.grdData.ActiveRow = journal.grdData.Rows(1)
+            d.Reply(DialogResult.Yes).Run(Sub() journal.ProcessToolbarClick("talvilix_Delete", ""))
+            Assert.Equal(1, journal.RowCount)
         End Using
     End Sub
 
@@ -374,6 +399,7 @@ Public Class TimePostingAndExpenseJobTests
             s.Execute("INSERT INTO TaxLedger (csl_Company, Code, Title, Rate) VALUES (1, 'T1', 'Standard', 20)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 1, 'EC', 'C', 'J001', 'ENC', '2024-01-09', 120, 1, 0, 'P - ST - Paper')")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 2, 'EC', 'C', 'J001', 'EXP', '2024-01-10', 30, 1, 0, 'B - PO - Stamps')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tLedger, tMainCode, tSubCode, tDate, tValue2, tEmployee, tConsolidation, tMemo) VALUES (1, 3, 'EC', 'C', 'J001', 'EXP', '2024-01-12', 5, 1, 0, 'B - PO - 2"" labels')")
             Dim d As New Dialogs()
             MainWindowTests.OpenLink(s.Main, "Time and expenses", "Expense claim export")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.APExpenseClaimExport)
@@ -404,6 +430,8 @@ Public Class TimePostingAndExpenseJobTests
             ' Card postage: the card account, the job's department, nominal 5010, no tax.
             Assert.StartsWith("""PI"",""BARC02"",""5010"",""AUD"",""10/01/2024"",""BCC_2024_0131"",", lines(1))
             Assert.EndsWith("_Stamps"",30.00,""T9"",0.00,1,"""",""Tally""", lines(1))
+            ' A quote in the memo is doubled, so the field keeps it and the columns after it stay in place.
+            Assert.EndsWith("_2"""" labels"",5.00,""T9"",0.00,1,"""",""Tally""", lines(2))
         End Using
     End Sub
 
@@ -552,6 +580,17 @@ Public Class TimePostingAndExpenseJobTests
             ' Tuesday 2h30, Thursday 45 minutes.
             Assert.Equal(2.5D, CDec(s.Scalar("SELECT Hours2 FROM TransactionsWeekly WHERE Employee = 1 AND Memo = 'Planning' AND MainCode = 'C001' AND WorkType = 'ADV' AND Hours4 IS NULL")))
             Assert.Equal(0.75D, CDec(s.Scalar("SELECT Hours4 FROM TransactionsWeekly WHERE Employee = 1 AND Memo = 'Call' AND Hours2 IS NULL")))
+        End Using
+    End Sub
+
+    ''' <summary>WeeklyTime: an appointment whose memo holds a "|" keeps its whole memo when the view closes and saves it.</summary>
+    <Fact>
+    Public Sub WeeklyTimeMemoWithABarIsSavedWhole()
+        Using s As New TpWinSession()
+            Arrange(s)
+            OpenWeeklyTime(s).Appointments.Add(New Date(2024, 1, 9, 9, 0, 0), New Date(2024, 1, 9, 11, 0, 0), "Audit planning").Tag = "C001|C001||ADV|Planning|phase 2"
+            s.Main.MdiChildren.OfType(Of TallyProWin.WinForms.WeeklyTime)().Single().Close()
+            Assert.Equal("Planning|phase 2", CStr(s.Scalar("SELECT Memo FROM TransactionsTime WHERE Employee = 1")))
         End Using
     End Sub
 

@@ -63,6 +63,7 @@ Public Class WorkflowActions
     If txtTableName.Text = "" Then Call tmpErrors.Add("No Table Entered")
     If txtFieldName.Text = "" Then Call tmpErrors.Add("No Field Entered")
     If opsFieldType.CheckedIndex < 0 Then Call tmpErrors.Add("No Field Type Selected")
+    If txtValue.Text.Contains(";") Then Call tmpErrors.Add("Value Cannot Contain ;")
     If txtValue.Text = "" Then
       Call tmpErrors.Add("No Value Entered")
     ElseIf Not opsFieldType.CheckedItem Is Nothing Then
@@ -86,7 +87,7 @@ Public Class WorkflowActions
       ' Builds e.g. "=UPDATE FIELD(Orders|Qty|N|5)" from Update Field, table Orders, field Qty,
       ' Number, value 5.
       tmpAction = "=" & opsOptions.CheckedItem.DisplayText.ToUpper & "(" & txtTableName.Text & "|" & txtFieldName.Text & "|" & opsFieldType.CheckedItem.DataValue & "|" & txtValue.Text & ")"
-      ulvActions.Items.Add(tmpAction, tmpAction)
+      If Not ulvActions.Items.Exists(tmpAction) Then ulvActions.Items.Add(tmpAction, tmpAction)
     End If
   End Sub
 
