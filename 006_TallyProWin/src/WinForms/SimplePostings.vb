@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports CSV = System.Windows.Forms.Clipboard
 Imports System.Environment
 Imports TallyProCommon.DataLayer
 Imports Infragistics.Win
