@@ -2926,7 +2926,7 @@ WHERE j.csl_Company = {Number} AND j.Status = 0 AND j.[ApportionmentAllowSelecti
                     sql += "AND [Consolidated] = " + consolidated + " ";
                 sql += "ORDER BY [Date]";
                 sql = string.Format(sql,
-                    (byte)CostingType == 0
+                    CostingType == CostingTypes.Commercial
                         ? " JobTitle, JobClientCode AS Client, JobClientTitle AS ClientTitle "
                         : " ClientTitle ");
                 return dc.GetDataSet(sql, ref errors);
@@ -2958,7 +2958,7 @@ WHERE csl_Company = " + Number + @" AND [ID] IN
         WHERE csl_Company = " + Number + @" AND InvoiceType = 1 AND InvoiceNumber = " + invoiceNo + ")" + @"
 ORDER BY [Date]";
                 sql = string.Format(sql,
-                    (byte)CostingType == 0
+                    CostingType == CostingTypes.Commercial
                         ? "JobTitle, JobClientCode AS Client, JobClientTitle AS ClientTitle"
                         : "ClientTitle");
                 return dc.GetDataSet(sql, ref errors);
@@ -2989,7 +2989,7 @@ WHERE t.csl_Company = {Number} AND t.Source = '{LiveTransaction.GetSourceText(so
                     sql += "AND t.[Date] <= " + Convert.ToString(CslData.MakeDateTime(toDate)) + " ";
                 sql += " ORDER BY t.[Date] DESC";
                 sql = string.Format(sql,
-                    (byte)CostingType == 0
+                    CostingType == CostingTypes.Commercial
                         ? " t.JobTitle, t.JobClientTitle AS ClientTitle "
                         : " '' AS JobTitle, t.ClientTitle ");
                 return dc.GetDataSet(sql, ref errors);
@@ -3023,7 +3023,7 @@ WHERE t.csl_Company = {Number} AND t.Source = '{LiveTransaction.GetSourceText(so
                 sql += "AND [Employee] = " + employee + " ";
                 sql += " GROUP BY {1}, [MainCode], [SubCode], [SubCodeDescription], [WorkType], [WorkTypeDescription], [Memo] ";
 
-                if ((byte)CostingType == 0)
+                if (CostingType == CostingTypes.Commercial)
                 {
                     sql = string.Format(sql,
                         " [JobTitle], [JobClientTitle] AS [ClientTitle] ",
