@@ -1504,7 +1504,7 @@ namespace fenmeVex
                 {
                     for (int j = this.Sections.Items[i].Controls.Count, k = 0; k < j; k++)
                     {
-                        talvilixDataFormControl thisDataFormControl = (talvilixDataFormControl)this.Sections.Items[i].Controls.Items[k];
+                        talvilixDataFormControl thisDataFormControl = this.Sections.Items[i].Controls.Items[k];
 
                         thisDataFormControl.Control = sourceDataForm.Sections.Items[i].Controls.Items[k].Control;
                         thisDataFormControl.LabelControl = sourceDataForm.Sections.Items[i].Controls.Items[k].Control;

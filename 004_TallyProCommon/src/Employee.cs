@@ -1274,7 +1274,7 @@ namespace TallyProCommon
 						else
 							hasNonAbsencePostings = true;
 
-						posting.Memo = Convert.ToString(!string.IsNullOrEmpty(Convert.ToString(CslGeneral.NotNull(row["Hours" + day + "Memo"]))) ? row["Hours" + day + "Memo"] : (object)CslGeneral.NotNull(row["Memo"]));
+						posting.Memo = Convert.ToString(!string.IsNullOrEmpty(Convert.ToString(CslGeneral.NotNull(row["Hours" + day + "Memo"]))) ? row["Hours" + day + "Memo"] : CslGeneral.NotNull(row["Memo"]));
 
 						decimal chargeRate = 0;
 						bool hasSpecificRate = false;

@@ -176,7 +176,7 @@ namespace TallyProCommon
                     // The costing type decides whether the job code or the client code is treated
                     // as the main code. DeleteInvoice later uses it to update the sales ledger
                     // balance.
-                    if ((byte)company.CostingType == (byte)TpCompany.CostingTypes.Commercial)
+                    if (company.CostingType == TpCompany.CostingTypes.Commercial)
                         this.MainCode = this.JobCode;
                     else
                         this.MainCode = this.ClientCode;
@@ -334,7 +334,7 @@ namespace TallyProCommon
 
             // The job and job title fields are offered only when the company costs by job; the
             // client field is always offered.
-            if ((byte)TpCompany.CostingTypes.Commercial == (byte)AppVars.ThisTpApp.CurrentTpCompany.CostingType)
+            if (TpCompany.CostingTypes.Commercial == AppVars.ThisTpApp.CurrentTpCompany.CostingType)
             {
                 fields.Add(new cslDocument.MergeField("Invoice", "CostCode", "Job" ));
                 fields.Add(new cslDocument.MergeField("Invoice", "SalesCode", "Client" ));
@@ -731,7 +731,7 @@ namespace TallyProCommon
                 if (!accounting.PostTransaction(company.YearNumber, periodNumber, batchNumber, transactionNo, 1, 0, Int16.Parse(this.dc.UserNumber), invoiceDate, "SI",
                     defaultNominal, "C", costCode, "", allocationReferenceCode,
                     Microsoft.VisualBasic.Strings.Left("Inv " + invoiceNumber + " - " + invoiceMemo, 100), (invoiceNet * -1), 0,
-                    0, 0, 0, 0, "", company.TaxControl, (byte)(affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated), ref dt))
+                    0, 0, 0, 0, "", company.TaxControl, (affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated), ref dt))
                 {
                     dt.RollBack();
                     return false;
@@ -1386,7 +1386,7 @@ namespace TallyProCommon
                     }
 
                     //Post each invoice line against its financial code
-                    byte lineConsstatus = (byte)(affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated);
+                    byte lineConsstatus = (affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated);
                     foreach (DataRow dr in invoiceLines.Rows)
                     {
                         // Each line is posted negated against its own financial code, so the lines
@@ -1805,7 +1805,7 @@ namespace TallyProCommon
                     }
 
                     //Post each invoice line against its financial code
-                    byte lineConsstatus = (byte)(affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated);
+                    byte lineConsstatus = (affectedMainCodes.Count > 0 ? (byte)TpDefault.TransactionConsolidationStatusEnum.Consolidated : (byte)TpDefault.TransactionConsolidationStatusEnum.NotConsolidated);
                     foreach (DataRow dr in invoiceLines.Rows)
                     {
                         // Same sign rule and skip rule as the line loop in PostInvoice_Server2:
@@ -1939,15 +1939,15 @@ namespace TallyProCommon
             switch (exportFormat)
             {
                 case ExportFormats.Generic:
-                    sbDetails.Append("InvoiceType, InvoiceNumber, InvoiceDate, SalesCode, CostCode, OrderReference, PaymentTerms, DateProduced, ProducedBy, InvoiceName, InvoiceContact, Address1, Address2, Address3, PostTown, County, Postcode, Country, TaxNumber, TaxCode, Tax1, Tax2, NetValue, Accounts_SalesCode, Accounts_Nominal FROM " + (((byte)exportType == (byte)ExportTypes.SingleLine) ? "Invoices_V2 " : "Invoices_L_V "));
+                    sbDetails.Append("InvoiceType, InvoiceNumber, InvoiceDate, SalesCode, CostCode, OrderReference, PaymentTerms, DateProduced, ProducedBy, InvoiceName, InvoiceContact, Address1, Address2, Address3, PostTown, County, Postcode, Country, TaxNumber, TaxCode, Tax1, Tax2, NetValue, Accounts_SalesCode, Accounts_Nominal FROM " + ((exportType == ExportTypes.SingleLine) ? "Invoices_V2 " : "Invoices_L_V "));
                     break;
                 case ExportFormats.SageLine50:
                     // Type 2 exports as "SC" and every other type as "SI". Tax1 and Tax2 are
                     // summed into one column.
-                    sbDetails.Append("CASE WHEN Type = 2 THEN 'SC' ELSE 'SI' END, Accounts_SalesCode, Accounts_Nominal, Department, InvoiceDate, InvoiceNumber, InvoiceMemo, NetValue, TaxCode, Tax1 + Tax2, 1, CostCode, 'Tally' FROM " + (((byte)exportType == (byte)ExportTypes.SingleLine) ? "Invoices_V " : "Invoices_L_V "));
+                    sbDetails.Append("CASE WHEN Type = 2 THEN 'SC' ELSE 'SI' END, Accounts_SalesCode, Accounts_Nominal, Department, InvoiceDate, InvoiceNumber, InvoiceMemo, NetValue, TaxCode, Tax1 + Tax2, 1, CostCode, 'Tally' FROM " + ((exportType == ExportTypes.SingleLine) ? "Invoices_V " : "Invoices_L_V "));
                     break;
                 case ExportFormats.KashFlow:
-                    sbDetails.Append("InvoiceNumber, InvoiceType, InvoiceDate, SalesCode, SalesTitle, InvoiceMemo, NetValue, LineRate, LineQuantity, LineVatAmount, GrossValue, Accounts_Nominal, TaxCode, OrderReference, Exported, ExportedTimeStamp FROM " + (((byte)exportType == (byte)ExportTypes.SingleLine) ? "Invoices_Export_KashFlow_SL_V " : "Invoices_Export_KashFlow_ML_V "));
+                    sbDetails.Append("InvoiceNumber, InvoiceType, InvoiceDate, SalesCode, SalesTitle, InvoiceMemo, NetValue, LineRate, LineQuantity, LineVatAmount, GrossValue, Accounts_Nominal, TaxCode, OrderReference, Exported, ExportedTimeStamp FROM " + ((exportType == ExportTypes.SingleLine) ? "Invoices_Export_KashFlow_SL_V " : "Invoices_Export_KashFlow_ML_V "));
                     break;
                 // For bespoke exports, the stored configuration text is used as the whole SELECT.
                 // It must accept a WHERE clause appended directly after it.
@@ -2013,7 +2013,7 @@ namespace TallyProCommon
                     // for the multi-column format, 4 for the ledger format, and every column for
                     // bespoke. Numeric strings are skipped so that amounts are not read as dates.
                     // Example: "2024-03-05" becomes "05/03/2024".
-                    if ((j == 2 || j == 7) && (byte)exportFormat == (byte)ExportFormats.Generic || (j == 2 || j == 15) && exportFormat == ExportFormats.KashFlow || exportFormat == ExportFormats.Bespoke || (j == 4 && exportFormat == ExportFormats.SageLine50))
+                    if ((j == 2 || j == 7) && exportFormat == ExportFormats.Generic || (j == 2 || j == 15) && exportFormat == ExportFormats.KashFlow || exportFormat == ExportFormats.Bespoke || (j == 4 && exportFormat == ExportFormats.SageLine50))
                     {
                         if (DateHelper.IsDate(details[j, i]) && !NumericHelper.IsNumeric(details[j, i]))
                             details[j, i] = DateTime.Parse(details[j, i]).ToString("dd/MM/yyyy");

@@ -139,7 +139,7 @@ namespace TallyProCommon
                             {
                                 DataField = ("Total" + calcs + co.Number.ToString()),
                                 Header = "Total",
-                                Width = (short)75,
+                                Width = 75,
                                 Align = cslEnum.Alignments.Right,
                                 Format = "",
                                 Formula = columnCalc,

@@ -627,7 +627,7 @@ namespace TallyProCommon
                     int jdx;
                     int wkDay = 0;
 
-                    if ((bool)Classes.AppVars.ThisTpApp.CurrentTpCompany.Prevent24HourValidationOnPostings == false)
+                    if (Classes.AppVars.ThisTpApp.CurrentTpCompany.Prevent24HourValidationOnPostings == false)
                     {
                         var DateHours = new List<Tuple<DateTime, decimal>>();
 
@@ -722,7 +722,7 @@ namespace TallyProCommon
                             {
                                 decimal hours = dsPostings.Tables[0].Rows[j][i].CNullDecimal();
 
-                                if (hours > 24 && !(bool)Classes.AppVars.ThisTpApp.CurrentTpCompany.Prevent24HourValidationOnPostings)
+                                if (hours > 24 && !Classes.AppVars.ThisTpApp.CurrentTpCompany.Prevent24HourValidationOnPostings)
                                 {
                                     errors.Add("Row " + (j + 1).ToString() + " Hours cannot exceed 24");
                                 }

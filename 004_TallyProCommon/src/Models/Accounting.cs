@@ -605,7 +605,7 @@ namespace TallyProCommon.Models {
 
                     SQL = "SELECT PYear FROM Years WHERE csl_Company = " + dc.CompanyNumber + " AND PYear = " + NewPeriodYear.ToString();
 
-                    bool NewYearExists = (bool)dc.GetExists(SQL, ref Errors);
+                    bool NewYearExists = dc.GetExists(SQL, ref Errors);
                     if (Errors) {
                         Trans.RollBack();
                         return false;
@@ -1752,7 +1752,7 @@ namespace TallyProCommon.Models {
         }
 
         private bool UpdateLedger(byte Year, byte Period, string Source, string Ledger, string Code, string Title, decimal Value1, decimal Value2) {
-            return UpdateLedger(Year, Period, Source, Ledger, Code, Title, Value1, Value2, (cslDataTransaction)null);
+            return UpdateLedger(Year, Period, Source, Ledger, Code, Title, Value1, Value2, null);
         }
 
         private bool UpdateLedger(byte Year, byte Period, string Source, string Ledger, string Code, string Title, decimal Value1, decimal Value2, cslDataTransaction Trans) {

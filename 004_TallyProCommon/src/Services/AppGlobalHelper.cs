@@ -19,18 +19,18 @@ namespace TallyProCommon.Services
 
             switch (oPeriodType)
             {
-                case (byte) 0: // Monthly
+                case 0: // Monthly
                     // For 15 Mar 2024 the month count is 1490, so adding 1491 months gives 1 Apr
                     // 2024 and stepping back one day gives 31 Mar 2024.
                     retDate = zDate.AddMonths((int) DateHelper.DateDiff(DateHelper.DateInterval.Month, zDate, oDate) + 1);
                     return retDate.AddDays(-1);
-                case (byte) 1: // Quarterly
+                case 1: // Quarterly
                     retDate = DateAndTime.DateAdd(DateInterval.Quarter,
                         DateHelper.DateDiff(DateHelper.DateInterval.Quarter, zDate, oDate) + 1, zDate);
                     // Quarters are aligned to calendar quarters because the base date starts one,
                     // so 15 Feb 2024 ends on 31 Mar 2024.
                     return retDate.AddDays(-1);
-                case (byte) 2: // Yearly
+                case 2: // Yearly
                     retDate = zDate.AddYears((int) DateHelper.DateDiff(DateHelper.DateInterval.Year, zDate, oDate) + 1);
                     return retDate.AddDays(-1);
                 default:

@@ -225,7 +225,7 @@ namespace TallyProCommon.TpServer
             d4 = ((int)(results[1]));
             // d5 is typed object, so its runtime type depends on what the XML serializer produces
             // from the response.
-            d5 = ((object)(results[2]));
+            d5 = results[2];
             return ((bool)(results[0]));
         }
         
@@ -266,7 +266,7 @@ namespace TallyProCommon.TpServer
                         e2});
             // The boolean must be present, or the unboxing throws.
             e2 = ((bool)(results[1]));
-            return ((object)(results[0]));
+            return results[0];
         }
         
         public void eAsync(string e1, bool e2) {
@@ -408,7 +408,7 @@ namespace TallyProCommon.TpServer
                         i5});
             // This replaces the caller's array reference rather than filling the old array.
             i4 = ((int[])(results[1]));
-            i5 = ((object)(results[2]));
+            i5 = results[2];
             return ((bool)(results[0]));
         }
         

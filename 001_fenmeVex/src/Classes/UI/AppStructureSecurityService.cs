@@ -20,12 +20,12 @@ namespace fenmeVex.Classes.UI
             {
                 return true;
             }
-            return this.AllowRoles(roles?.TrimBothEnds().Split(new[] { ',' }), (byte)0);
+            return this.AllowRoles(roles?.TrimBothEnds().Split(new[] { ',' }), 0);
         }
 
         public bool AllowRoles(string[] roles)
         {
-            return this.AllowRoles(roles, (byte)0);
+            return this.AllowRoles(roles, 0);
         }
 
         public bool AllowRoles(string roles, byte accessLevel)
