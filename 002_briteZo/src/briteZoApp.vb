@@ -1108,7 +1108,7 @@ Public Class briteZoApp
 		Dim ChildFormBase As fenmeVex.talvilixChildForm = talvilixAppVars.ThisApp.ChildForms("talvilix_RepParam")
 		If ChildFormBase Is Nothing Then Return False
 		
-		Dim ReportBase As fenmeVex.talvilixReport = CType(talvilixAppVars.ThisApp.Reports.Item(ReportId), fenmeVex.talvilixReport)
+		Dim ReportBase As fenmeVex.talvilixReport = talvilixAppVars.ThisApp.Reports.Item(ReportId)
 		Dim ParamDefBase As fenmeVex.talvilixDataForm = DataForms.Item(ReportBase.ParamDefinitionId)
 		
 		' Any open parameter screen is closed, so only one report's parameters are shown at a
@@ -1689,7 +1689,7 @@ Public Class briteZoApp
 			' be returned in error cases), but for the purposes of the calling
 			' function here we need it to be explicitly declared as a string
 			' (even though it may be an empty string in error cases).
-			Return CStr(decryptResult)
+			Return decryptResult
 		End If
 	End Function
 	

@@ -24,7 +24,7 @@ Public Class talvilixImaging
             g.InterpolationMode = InterpolationMode.HighQualityBicubic
             g.DrawImage(image, 0, 0, resizedImageSize.Width, resizedImageSize.Height)
         End Using
-        Return CType(resizedImage, Image)
+        Return resizedImage
     End Function
 
 End Class

@@ -348,7 +348,7 @@ Public Class talvilixMain
 			' Only button tools carry a link tag, so label tools are ignored. The tag is read from
 			' the root tool.
 			Dim s As String = briteZoUI.GetRootTool(Tool).Tag
-			Dim lk As New talvilixLink(CStr(s))
+			Dim lk As New talvilixLink(s)
 			OpenLinkTarget(lk, "")
 		End If
 	End Sub

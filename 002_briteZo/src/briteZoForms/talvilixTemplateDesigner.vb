@@ -1100,7 +1100,7 @@ Public Class talvilixTemplateDesigner
     ''' selection, and Paste needs pasteable clipboard content.
     ''' </summary>
     Private Sub ContextMenu_Text_Popup(ByVal sender As System.Object, ByVal e As CancelEventArgs) Handles ContextMenu_Text.Opening
-        ContextMenu_Text_TableProperties.Enabled = CType((Not Me.textControl1.Tables.GetItem Is Nothing), Boolean)
+        ContextMenu_Text_TableProperties.Enabled = (Not Me.textControl1.Tables.GetItem Is Nothing)
 
         ' check clipboard contents
         ContextMenu_Text_Cut.Enabled = Me.textControl1.CanCopy()

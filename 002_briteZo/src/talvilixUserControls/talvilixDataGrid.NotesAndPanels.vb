@@ -49,7 +49,7 @@ Partial Public Class talvilixDataGrid
                 If c.NotesField <> "" Then ' there is a notesfield defined
                     ' Every notes column first gets the empty editor with its button always shown.
                     ' Rows that already hold a note then override this per cell below.
-                    With DirectCast(grdData.DisplayLayout.Bands(0).Columns(c.DataField), UltraGridColumn)
+                    With grdData.DisplayLayout.Bands(0).Columns(c.DataField)
                         .EditorControl = txtCellNotes_Empty
                         .ButtonDisplayStyle = ButtonDisplayStyle.Always
                     End With ' column
