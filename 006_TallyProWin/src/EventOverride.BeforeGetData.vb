@@ -95,7 +95,7 @@ Partial Public Class EventOverride
                             ds.Tables.Add(dt)
 
                             ' Assign the revised dataset to the dataview;
-                            CType(dataViewInst, talvilixDataView).CustomDataSet = ds
+                            dataViewInst.CustomDataSet = ds
 
                             If (isApportion) Then
                                 briteZo.talvilixAppVars.ThisApp.SetToolbarItemVisibility(dataViewInst.ToolbarId, "Post_Submit", False)
@@ -194,18 +194,18 @@ Partial Public Class EventOverride
 
                 ' Both apportionment constraints are removed first, so a lookup reused under a
                 ' different parent view does not keep the previous parent's filter.
-                If CType(dataViewInst, talvilixDataView).GetParentDataViewIdForComboBoxOnly = "TsWeekly" Then
+                If dataViewInst.GetParentDataViewIdForComboBoxOnly = "TsWeekly" Then
                     dataViewInst.AddSqlConstraint("ApportionmentAllowSelection", "[ApportionmentAllowSelection] = 1")
                 End If
 
                 ' INC0000678 - use the parent data view of the combo box;
-                If (Not CType(dataViewInst, talvilixDataView).GetParentDataViewIdForComboBoxOnly() = "TsWeekly") Then
+                If (Not dataViewInst.GetParentDataViewIdForComboBoxOnly() = "TsWeekly") Then
                     dataViewInst.AddSqlConstraint("Apportionment", "ISNULL([Apportionment], 0) = 0")
                 End If
 
                 ' This check is on the parent form, not the parent view, and adds under the same
                 ' "Apportionment" name as the exclusion above.
-                If (CType(dataViewInst, talvilixDataView).GetParentDataFormIdForComboBoxOnly() = "DTF_Apportionments") Then
+                If (dataViewInst.GetParentDataFormIdForComboBoxOnly() = "DTF_Apportionments") Then
                     dataViewInst.AddSqlConstraint("Apportionment", "ISNULL([Apportionment], 0) = 1")
                 End If
 
@@ -229,16 +229,16 @@ Partial Public Class EventOverride
                     dataViewInst.RemoveSqlConstraint("Apportionment")
                     dataViewInst.RemoveSqlConstraint("ApportionmentAllowSelection")
 
-                    If CType(dataViewInst, talvilixDataView).GetParentDataViewIdForComboBoxOnly = "TsWeekly" Then
+                    If dataViewInst.GetParentDataViewIdForComboBoxOnly = "TsWeekly" Then
                         dataViewInst.AddSqlConstraint("ApportionmentAllowSelection", "[ApportionmentAllowSelection] = 1")
                     End If
 
                     ' INC0000678 - use the parent data view of the combo box;
-                    If (Not CType(dataViewInst, talvilixDataView).GetParentDataViewIdForComboBoxOnly() = "TsWeekly") Then
+                    If (Not dataViewInst.GetParentDataViewIdForComboBoxOnly() = "TsWeekly") Then
                         dataViewInst.AddSqlConstraint("Apportionment", "ISNULL([Apportionment], 0) = 0")
                     End If
 
-                    If CType(dataViewInst, talvilixDataView).GetParentDataFormIdForComboBoxOnly = "DTF_Apportionments" Then
+                    If dataViewInst.GetParentDataFormIdForComboBoxOnly = "DTF_Apportionments" Then
                         dataViewInst.AddSqlConstraint("Apportionment", "ISNULL([Apportionment], 0) = 1")
                     End If
 
@@ -247,7 +247,7 @@ Partial Public Class EventOverride
                 ' Apply constraints to allow only the restricted source lookups against main row source;
                 If (AppVars.ThisTpApp.CurrentTpCompany.GetConfigItem(Of Boolean)("SLPT", False)) Then
 
-                    Select Case (CType(dataViewInst, talvilixDataView).GetParentDataViewIdForComboBoxOnly)
+                    Select Case (dataViewInst.GetParentDataViewIdForComboBoxOnly)
 
                         Case "TsWeekly", "Adhoc_TS"
 

@@ -38,24 +38,24 @@ Partial Public Class EventOverride
                                     ' OriginalValue is used, not Value, so the baseline is
                                     ' what the record held when it was loaded and not what the
                                     ' user just picked.
-                                    _PastExpenseClaims_CurrentSelectedMainCode = CType(DataFormInst.GetControl("tMainCode"), talvilixDataFormControl).OriginalValue
+                                    _PastExpenseClaims_CurrentSelectedMainCode = DataFormInst.GetControl("tMainCode").OriginalValue
                                     If _PastExpenseClaims_CurrentSelectedMainCode = "MILEAGE" Then
                                         _PastExpenseClaims_OriginalIsMileage = True
-                                        _PastExpenseClaims_CurrentSelectedSubCode = CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).OriginalValue
+                                        _PastExpenseClaims_CurrentSelectedSubCode = DataFormInst.GetControl("tSubCode").OriginalValue
                                     End If
                                 End If
 
                                 If _PastExpenseClaims_PreventingMileageChange = False Then
                                     ' Going back to original MILEAGE value is fine
                                     Dim NewMainCodeValue As String
-                                    NewMainCodeValue = CType(DataFormInst.GetControl("tMainCode"), talvilixDataFormControl).Value
+                                    NewMainCodeValue = DataFormInst.GetControl("tMainCode").Value
                                     ' Reject attempt to convert to MILEAGE
                                     If Not _PastExpenseClaims_OriginalIsMileage AndAlso NewMainCodeValue = "MILEAGE" Then
                                         ' The flag is raised before the combo is set back, so
                                         ' the change event that this write raises skips the
                                         ' mileage checks. The flag is cleared straight after.
                                         _PastExpenseClaims_PreventingMileageChange = True
-                                        CType(CType(DataFormInst.GetControl("tMainCode"), talvilixDataFormControl).Control, talvilixComboBox).Value = _PastExpenseClaims_CurrentSelectedMainCode
+                                        CType(DataFormInst.GetControl("tMainCode").Control, talvilixComboBox).Value = _PastExpenseClaims_CurrentSelectedMainCode
                                         _PastExpenseClaims_PreventingMileageChange = False
                                         briteZoGeneral.talvilixMsg("Changing an existing entry to MILEAGE is not permitted, re-calculation of gross amount not allowed.")
                                         ' Exiting here skips the sub code filtering and the
@@ -68,14 +68,14 @@ Partial Public Class EventOverride
                                     ' MILEAGE. Its original sub code is restored and then
                                     ' locked.
                                     If _PastExpenseClaims_OriginalIsMileage AndAlso NewMainCodeValue = "MILEAGE" Then
-                                        CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox).Value = _PastExpenseClaims_CurrentSelectedSubCode
-                                        CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox).Enabled = False
+                                        CType(DataFormInst.GetControl("tSubCode").Control, talvilixComboBox).Value = _PastExpenseClaims_CurrentSelectedSubCode
+                                        CType(DataFormInst.GetControl("tSubCode").Control, talvilixComboBox).Enabled = False
                                     Else
-                                        CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox).Enabled = True
+                                        CType(DataFormInst.GetControl("tSubCode").Control, talvilixComboBox).Enabled = True
                                     End If
 
-                                    Dim WorkTypeCmb As talvilixComboBox = CType(DataFormInst.GetControl("tText3"), talvilixDataFormControl).Control
-                                    With CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox)
+                                    Dim WorkTypeCmb As talvilixComboBox = DataFormInst.GetControl("tText3").Control
+                                    With CType(DataFormInst.GetControl("tSubCode").Control, talvilixComboBox)
                                         ' The sub code list is restricted to the chosen main
                                         ' code.
                                         .DataViewInst.AddSqlConstraint("MainCode", $"MainCode = {Tools.DataIO.TalvilixData.MakeStr(NewMainCodeValue)}")
@@ -89,17 +89,17 @@ Partial Public Class EventOverride
                                 ' This line also runs during the nested revert. That is how
                                 ' the stored main code ends up as the restored value, not the
                                 ' rejected MILEAGE.
-                                _PastExpenseClaims_CurrentSelectedMainCode = CType(CType(DataFormInst.GetControl("tMainCode"), talvilixDataFormControl).Control, talvilixComboBox).Value
+                                _PastExpenseClaims_CurrentSelectedMainCode = CType(DataFormInst.GetControl("tMainCode").Control, talvilixComboBox).Value
 
                             End If
 
                         Case "tSubCode"
-                            With CType(CType(DataFormInst.GetControl("tSubCode"), talvilixDataFormControl).Control, talvilixComboBox)
+                            With CType(DataFormInst.GetControl("tSubCode").Control, talvilixComboBox)
                                 Dim NewValue As String = ""
                                 ' With no sub code row selected, the work type is cleared
                                 ' rather than left stale.
                                 If Not .SelectedRow Is Nothing Then NewValue = .SelectedRow.Cells("WorkType").Value
-                                CType(CType(DataFormInst.GetControl("tText3"), talvilixDataFormControl).Control, talvilixComboBox).Value = NewValue
+                                CType(DataFormInst.GetControl("tText3").Control, talvilixComboBox).Value = NewValue
                             End With
 
                         Case "tValue1"
@@ -116,16 +116,16 @@ Partial Public Class EventOverride
                             End If
 
                             ' We don't need to update a field if that field is the one that's changing, so set the Amount2 value as Total - Amount1
-                            Dim Total1 As Decimal = CNullDec(CType(CType(DataFormInst.GetControl("tValue2"), talvilixDataFormControl).Control, talvilixNumericalInput).Value)
+                            Dim Total1 As Decimal = CNullDec(CType(DataFormInst.GetControl("tValue2").Control, talvilixNumericalInput).Value)
                             ' For example, GrossAmount 100 with tValue1 set to 30 gives
                             ' tValue2 = 70.
-                            Dim Total2 As Decimal = CNullDec(CType(CType(DataFormInst.GetControl("GrossAmount"), talvilixDataFormControl).Control, talvilixNumericalInput).Value) - CNullDec(CType(CType(DataFormInst.GetControl("tValue1"), talvilixDataFormControl).Control, talvilixNumericalInput).Value)
+                            Dim Total2 As Decimal = CNullDec(CType(DataFormInst.GetControl("GrossAmount").Control, talvilixNumericalInput).Value) - CNullDec(CType(DataFormInst.GetControl("tValue1").Control, talvilixNumericalInput).Value)
                             ' The write happens only when the figure differs, so the flag is
                             ' raised only when a write will follow. The invariant kept is
                             ' tValue1 + tValue2 = GrossAmount.
                             If Total1 <> Total2 Then
                                 _PastExpenseClaims_ChangingAmounts = True
-                                CType(CType(DataFormInst.GetControl("tValue2"), talvilixDataFormControl).Control, talvilixNumericalInput).Value = Total2
+                                CType(DataFormInst.GetControl("tValue2").Control, talvilixNumericalInput).Value = Total2
                             End If
 
                         Case "tValue2"
@@ -138,13 +138,13 @@ Partial Public Class EventOverride
                             End If
 
                             ' We don't need to update a field if that field is the one that's changing, so set the Amount1 value as Total - Amount2
-                            Dim Total1 As Decimal = CNullDec(CType(CType(DataFormInst.GetControl("tValue1"), talvilixDataFormControl).Control, talvilixNumericalInput).Value)
+                            Dim Total1 As Decimal = CNullDec(CType(DataFormInst.GetControl("tValue1").Control, talvilixNumericalInput).Value)
                             ' For example, GrossAmount 100 with tValue2 set to 25 gives
                             ' tValue1 = 75.
-                            Dim Total2 As Decimal = CNullDec(CType(CType(DataFormInst.GetControl("GrossAmount"), talvilixDataFormControl).Control, talvilixNumericalInput).Value) - CNullDec(CType(CType(DataFormInst.GetControl("tValue2"), talvilixDataFormControl).Control, talvilixNumericalInput).Value)
+                            Dim Total2 As Decimal = CNullDec(CType(DataFormInst.GetControl("GrossAmount").Control, talvilixNumericalInput).Value) - CNullDec(CType(DataFormInst.GetControl("tValue2").Control, talvilixNumericalInput).Value)
                             If Total1 <> Total2 Then
                                 _PastExpenseClaims_ChangingAmounts = True
-                                CType(CType(DataFormInst.GetControl("tValue1"), talvilixDataFormControl).Control, talvilixNumericalInput).Value = Total2
+                                CType(DataFormInst.GetControl("tValue1").Control, talvilixNumericalInput).Value = Total2
                             End If
 
                     End Select
@@ -165,7 +165,7 @@ Partial Public Class EventOverride
                         If DataFormInst.ContainsControl("SalesCode") Then
                             Dim SalesCodeValue As String = DataFormInst.GetControl("SalesCode").Value
                             If DataFormInst.ContainsControl("Text2") Then
-                                With CType(CType(DataFormInst.GetControl("Text2"), talvilixDataFormControl).Control, talvilixComboBox)
+                                With CType(DataFormInst.GetControl("Text2").Control, talvilixComboBox)
                                     ' The old constraint is removed first, so a new sales code
                                     ' replaces the previous filter instead of adding to it.
                                     .DataViewInst.RemoveSqlConstraint("SalesCode")
@@ -175,7 +175,7 @@ Partial Public Class EventOverride
                             End If
                             If DataFormInst.ContainsControl("Text3") Then
                                 DataFormInst.TestExistsField = "Text3"
-                                With CType(CType(DataFormInst.GetControl("Text3"), talvilixDataFormControl).Control, talvilixComboBox)
+                                With CType(DataFormInst.GetControl("Text3").Control, talvilixComboBox)
                                     .DataViewInst.RemoveSqlConstraint("SalesCode")
                                     .DataViewInst.AddSqlConstraint("SalesCode", "SalesCode = " & Tools.DataIO.TalvilixData.MakeStr(SalesCodeValue))
                                     .GetData()
@@ -187,18 +187,18 @@ Partial Public Class EventOverride
                         ' Only checking a box clears the other one. Unchecking leaves both
                         ' boxes as they are. Clearing the other box raises its own event,
                         ' which then does nothing because that box is unchecked.
-                        If CType(CType(DataFormInst.GetControl("PreventNonChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked Then
+                        If CType(DataFormInst.GetControl("PreventNonChargeableTime").Control, talvilixCheckBox).Checked Then
                             If DataFormInst.ContainsControl("PreventChargeableTime") Then
                                 ' Remove other check, so both can't be set
-                                CType(CType(DataFormInst.GetControl("PreventChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked = False
+                                CType(DataFormInst.GetControl("PreventChargeableTime").Control, talvilixCheckBox).Checked = False
                             End If
                         End If
 
                     Case "PreventChargeableTime"
-                        If CType(CType(DataFormInst.GetControl("PreventChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked Then
+                        If CType(DataFormInst.GetControl("PreventChargeableTime").Control, talvilixCheckBox).Checked Then
                             If DataFormInst.ContainsControl("PreventNonChargeableTime") Then
                                 ' Remove other check, so both can't be set
-                                CType(CType(DataFormInst.GetControl("PreventNonChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked = False
+                                CType(DataFormInst.GetControl("PreventNonChargeableTime").Control, talvilixCheckBox).Checked = False
                             End If
                         End If
 
@@ -212,18 +212,18 @@ Partial Public Class EventOverride
                     Case "PreventNonChargeableTime"
                         ' This keeps the same rule as the job form: at most one of the two
                         ' Prevent flags may be set.
-                        If CType(CType(DataFormInst.GetControl("PreventNonChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked Then
+                        If CType(DataFormInst.GetControl("PreventNonChargeableTime").Control, talvilixCheckBox).Checked Then
                             If DataFormInst.ContainsControl("PreventChargeableTime") Then
                                 ' Remove other check, so both can't be set
-                                CType(CType(DataFormInst.GetControl("PreventChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked = False
+                                CType(DataFormInst.GetControl("PreventChargeableTime").Control, talvilixCheckBox).Checked = False
                             End If
                         End If
 
                     Case "PreventChargeableTime"
-                        If CType(CType(DataFormInst.GetControl("PreventChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked Then
+                        If CType(DataFormInst.GetControl("PreventChargeableTime").Control, talvilixCheckBox).Checked Then
                             If DataFormInst.ContainsControl("PreventNonChargeableTime") Then
                                 ' Remove other check, so both can't be set
-                                CType(CType(DataFormInst.GetControl("PreventNonChargeableTime"), talvilixDataFormControl).Control, talvilixCheckBox).Checked = False
+                                CType(DataFormInst.GetControl("PreventNonChargeableTime").Control, talvilixCheckBox).Checked = False
                             End If
                         End If
 
@@ -231,7 +231,7 @@ Partial Public Class EventOverride
 
                         If DataFormInst.ContainsControl("SmartAddress") Then
                             Dim SmartControl As talvilixAddressPicker
-                            SmartControl = CType(DataFormInst.GetControl("SmartAddress"), talvilixDataFormControl).Control
+                            SmartControl = DataFormInst.GetControl("SmartAddress").Control
 
                             ' Address2, Address3, PostTown, County and Postcode are filled
                             ' only when the form has Address1.
@@ -241,26 +241,26 @@ Partial Public Class EventOverride
                                 ' Address1 is cut to 40 characters. For example, a 45
                                 ' character name and street keeps only its first 40.
                                 If Full1.Length > 40 Then
-                                    CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value = Full1.Substring(0, 40)
+                                    CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value = Full1.Substring(0, 40)
 
                                 Else
-                                    CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value = Full1
+                                    CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value = Full1
 
                                 End If
 
                                 ' This trims the trailing separator left when Street is empty,
                                 ' so "12, " becomes "12".
-                                If CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value.EndsWith(", ") Then CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value = CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value.ToString.Substring(0, CType(CType(DataFormInst.GetControl("Address1"), talvilixDataFormControl).Control, talvilixTextBox).Value.Length - 2)
+                                If CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value.EndsWith(", ") Then CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value = CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value.ToString.Substring(0, CType(DataFormInst.GetControl("Address1").Control, talvilixTextBox).Value.Length - 2)
 
-                                CType(CType(DataFormInst.GetControl("Address2"), talvilixDataFormControl).Control, talvilixTextBox).Value = SmartControl.Additional1 & ", " & SmartControl.Additional2
+                                CType(DataFormInst.GetControl("Address2").Control, talvilixTextBox).Value = SmartControl.Additional1 & ", " & SmartControl.Additional2
                                 ' This trims the separator when Additional2 is empty, so "Flat
                                 ' 2, " becomes "Flat 2".
-                                If CType(CType(DataFormInst.GetControl("Address2"), talvilixDataFormControl).Control, talvilixTextBox).Value.EndsWith(", ") Then CType(CType(DataFormInst.GetControl("Address2"), talvilixDataFormControl).Control, talvilixTextBox).Value = CType(CType(DataFormInst.GetControl("Address2"), talvilixDataFormControl).Control, talvilixTextBox).Value.ToString.Substring(0, CType(CType(DataFormInst.GetControl("Address2"), talvilixDataFormControl).Control, talvilixTextBox).Value.Length - 2)
-                                CType(CType(DataFormInst.GetControl("Address3"), talvilixDataFormControl).Control, talvilixTextBox).Value = SmartControl.Additional3
+                                If CType(DataFormInst.GetControl("Address2").Control, talvilixTextBox).Value.EndsWith(", ") Then CType(DataFormInst.GetControl("Address2").Control, talvilixTextBox).Value = CType(DataFormInst.GetControl("Address2").Control, talvilixTextBox).Value.ToString.Substring(0, CType(DataFormInst.GetControl("Address2").Control, talvilixTextBox).Value.Length - 2)
+                                CType(DataFormInst.GetControl("Address3").Control, talvilixTextBox).Value = SmartControl.Additional3
 
-                                CType(CType(DataFormInst.GetControl("PostTown"), talvilixDataFormControl).Control, talvilixTextBox).Value = SmartControl.PostTown
-                                CType(CType(DataFormInst.GetControl("County"), talvilixDataFormControl).Control, talvilixTextBox).Value = SmartControl.County
-                                CType(CType(DataFormInst.GetControl("Postcode"), talvilixDataFormControl).Control, talvilixTextBox).Value = SmartControl.Postcode
+                                CType(DataFormInst.GetControl("PostTown").Control, talvilixTextBox).Value = SmartControl.PostTown
+                                CType(DataFormInst.GetControl("County").Control, talvilixTextBox).Value = SmartControl.County
+                                CType(DataFormInst.GetControl("Postcode").Control, talvilixTextBox).Value = SmartControl.Postcode
                             End If
                         End If
 

@@ -287,10 +287,10 @@ Public Class APExpenseClaimExport
             ' Number is a running row count for this load, not the employee number.
             strData(1) = intNo.ToString
             strData(2) = dr("Name").ToString
-            strData(3) = CStr(dr("Date").ToString)
+            strData(3) = dr("Date").ToString
             strData(4) = dr("Client").ToString
             strData(5) = dr("Job").ToString
-            strData(6) = CStr(dr("Sub").ToString)
+            strData(6) = dr("Sub").ToString
             strData(7) = Format(Val(dr("Cost").ToString), "0.00")
             ' The claim type is characters 5-6 of the memo, and it is left empty when the memo is
             ' shorter than 7 characters.

@@ -130,7 +130,7 @@ Public Class AddWorkflow
         ' 0 as per-phase defaults.
         ddlDefaultUser.Items.Add(New ValueListItem("0", "Workflow Default"))
         If Not IsNothing(arr) Then
-            For i = 0 To CInt(arr.GetUpperBound(1))
+            For i = 0 To arr.GetUpperBound(1)
                 ddlDefaultUser.Items.Add(New ValueListItem(arr(0, i), arr(1, i)))
             Next i
         End If

@@ -81,7 +81,7 @@ Public Class Parameters
                 End If
                 .Value = CDate(CType(ctl, cslDatePicker).Text)
               Case Else
-                .Value = CType(ctl, Control).Text
+                .Value = ctl.Text
             End Select
           End With
         Catch ex As Exception
@@ -221,7 +221,7 @@ Public Class Parameters
     Else
       Try
         dtFrom = CDate(strCtl.ToString)
-        dtpCtl.Value = CDate(dtFrom)
+        dtpCtl.Value = dtFrom
       Catch ex As Exception
         dtpCtl.Value = (Today.Date)
       End Try
@@ -259,7 +259,7 @@ Public Class Parameters
     ' are doubled for the SQL literal.
     If AppVars.ThisTpApp.CurrentEmployee IsNot Nothing Then
       If AppVars.ThisApp.UISecurity.AllowRoles("7,8,9,10", SecurityRoles.Employee) = False Then
-        strSQL = strSQL & " AND Name = '" & CStr(AppVars.ThisTpApp.CurrentEmployee.FullName).Replace("'", "''") & "'"
+        strSQL = strSQL & " AND Name = '" & AppVars.ThisTpApp.CurrentEmployee.FullName.Replace("'", "''") & "'"
       End If
     End If
     strSQL = strSQL & IIf(orderby = "", "", " ORDER BY " & orderby)

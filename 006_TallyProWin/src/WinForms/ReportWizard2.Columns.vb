@@ -470,7 +470,7 @@ Partial Public Class ReportWizard2
         ' Report output needs no file. PDF and XPS default to "Report.<ext>" in My Documents and
         ' allow rotation and end graphics. Image formats default to "Graph.<ext>" and have no page
         ' setup.
-        Select Case CType(ddlFormat.Text, String).ToUpper
+        Select Case ddlFormat.Text.ToUpper
             Case "REPORT"
                 lnkPageSetup.Enabled = True
                 lblFileName.Visible = False
@@ -481,7 +481,7 @@ Partial Public Class ReportWizard2
                 ddlGraphics.Enabled = False
             Case "PDF", "XPS"
                 lnkPageSetup.Enabled = True
-                txtFileName.Text = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Report." & CType(ddlFormat.Text, String).ToLower
+                txtFileName.Text = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Report." & ddlFormat.Text.ToLower
                 lblFileName.Visible = True
                 txtFileName.Visible = True
                 chkRotate.Visible = True
@@ -490,7 +490,7 @@ Partial Public Class ReportWizard2
                 ddlGraphics.Enabled = True
             Case "PNG", "BMP", "JPEG", "GIF"
                 lnkPageSetup.Enabled = False
-                txtFileName.Text = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Graph." & CType(ddlFormat.Text, String).ToLower
+                txtFileName.Text = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Graph." & ddlFormat.Text.ToLower
                 lblFileName.Visible = True
                 txtFileName.Visible = True
                 txtFooter.Enabled = True
