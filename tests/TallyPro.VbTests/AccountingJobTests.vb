@@ -96,7 +96,7 @@ Public Class AccountingJobTests
             s.Main.Show()
             Application.DoEvents()
             Dim form As Form = MainWindowTests.OpenLink(s.Main, "Accounting", "Period end")
-            Assert.Equal("1", CType(form.Controls.Find("txtCurrentPeriod", True)(0), Control).Text)
+            Assert.Equal("1", form.Controls.Find("txtCurrentPeriod", True)(0).Text)
             CType(form.Controls.Find("chkLockCurrent", True)(0), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = True
             Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes).Run(
                 Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find("hplProceed", True)(0), {New LinkLabelLinkClickedEventArgs(Nothing)}))

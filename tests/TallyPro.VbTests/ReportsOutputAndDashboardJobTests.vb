@@ -51,7 +51,7 @@ Public Class ReportsOutputAndDashboardJobTests
                     Member(w, "btnNext").PerformClick()
                 End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
             ' The export then opens the file in the desktop's viewer for PDF, which this machine may lack.
-            Assert.True(_Failure Is Nothing OrElse TypeOf _Failure Is ComponentModel.Win32Exception, CStr(_Failure?.ToString()))
+            Assert.True(_Failure Is Nothing OrElse TypeOf _Failure Is ComponentModel.Win32Exception, _Failure?.ToString())
             Assert.Empty(messages)
             Dim pdf = IO.File.ReadAllText(file, Text.Encoding.GetEncoding(28591))
             IO.File.Delete(file)
