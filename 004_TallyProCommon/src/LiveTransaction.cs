@@ -471,7 +471,7 @@ namespace TallyProCommon
 
 			// This company always requires a sub code. For new expense claims with the EXCT
 			// setting on, the message key is {SubCode-EX}.
-			if (dc.CompanyNumber == "788" && string.IsNullOrWhiteSpace(SubCode)) // #834
+			if (dc.CompanyNumber == "788" && string.IsNullOrWhiteSpace(SubCode))
 			{
 				if (Source == TransSourceEnum.NewExpenseClaim && thisCompany.GetConfigItem<bool>("EXCT", false))
 				{
@@ -954,7 +954,7 @@ namespace TallyProCommon
 				byte tempYear = thisCompany.YearNumber;
 				byte tempPeriod = thisCompany.PeriodNumber;
 
-                // #2208 - keep the transactions that we are adding so we can then delete from temp table without delete other single line claims
+                // Keep the transactions that we are adding so we can then delete from temp table without delete other single line claims
                 bool isSingleExpenseLine = thisCompany.GetConfigItem<bool>("EX_SLS", false);
 
                 if (isSingleExpenseLine)
@@ -1178,7 +1178,7 @@ namespace TallyProCommon
 					sql += " AND UserPosting = " + dc.UserNumber + " ";
 				}
 
-				// #2208 only delete the transactions that were just posted. We dont want to delete transactions that were added by other users at the same time
+				// Only delete the transactions that were just posted. We dont want to delete transactions that were added by other users at the same time
 				if (singleLineSubmission && source == TransSourceEnum.NewExpenseClaim && entryIDs != null && entryIDs.Count() > 0)
 				{
 					if (entryIDs.Any(entryId => !int.TryParse(entryId, out _)))

@@ -53,7 +53,7 @@ Partial Public Class EventOverride
                 ' The warning is shown only when the current company links invoicing to
                 ' accounting.
                 If AppVars.ThisTpApp.CurrentTpCompany.LinkAccounting Then
-                    'TP-2351 - need to warn the user that if they delete this invoice the accounting will also be deleted:
+                    'Need to warn the user that if they delete this invoice the accounting will also be deleted:
                     briteZoGeneral.talvilixMsg("If you delete this invoice, accounting transactions will be deleted." & vbCrLf & "Are you sure you wish to delete the selected invoice?",
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Question, "", MessageBoxDefaultButton.Button1)
                 End If
@@ -227,7 +227,6 @@ Partial Public Class EventOverride
 
             Case "DTF_ExpensesTypes"
 
-                'TP-875 (CP-10)
                 If Not dataFormInst.IsAddNew AndAlso CInt(dataFormInst.KeyFieldData.ToString) <= 2 Then
 
                     dataFormInst.DataTable = "ExpenseTypes_V"

@@ -236,8 +236,8 @@ Partial Public Class EventOverride
         Select Case DataFormInst.ID
             Case "ExPast"
                 Try
-                    'TP-2105: Mileage Values disabled
-                    'TP-2669: Value 1 and Value 2 disabled for all except stat code 'RECORDED'
+                    'Mileage Values disabled
+                    'Value 1 and Value 2 disabled for all except stat code 'RECORDED'
                     If DataFormInst.ContainsControl("tMainCode") AndAlso DataFormInst.ContainsControl("tSubCode") Then
                         Dim cboMainCode As cslComboBox = CType(DataFormInst.GetControl("tMainCode").Control, cslComboBox)
                         Dim cboSubCode As cslComboBox = CType(DataFormInst.GetControl("tSubCode").Control, cslComboBox)

@@ -215,7 +215,7 @@ Partial Public Class EventOverride
                 End If
         End Select
 
-        ' TPW-619 need to ensure users click Edit Postings, or select an employee before posting to a child form
+        ' Need to ensure users click Edit Postings, or select an employee before posting to a child form
         _UserClickedEditPostings = False
     End Sub
 
