@@ -1257,8 +1257,7 @@ namespace TallyProCommon
 				return 0;
 			}
 
-			TransSourceEnum postingSource = GetSource(postingSourceStr);
-			return postingSource;
+			return GetSource(postingSourceStr);
 		}
 
 
