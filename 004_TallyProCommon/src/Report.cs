@@ -38,8 +38,8 @@ namespace TallyProCommon
             // A null DataRows still runs the loop once, giving a single SELECT.
             for (i = 0; i <= (_ro.DataRows?.GetUpperBound(0) ?? 0); i++)
             {
-                int thing = 0;
-                DateTime thingDate = _ro.StartDate;
+                int periodCount = 0;
+                DateTime periodDate = _ro.StartDate;
                 if (i > 0) sql = sql + " UNION ";
                 sql = sql + "SELECT ";
                 int col;
@@ -92,12 +92,12 @@ namespace TallyProCommon
                         // EndDate, so fewer columns than Number can appear.
                         for (calc = 1; calc <= co.Number; calc++)
                         {
-                            thing++;
+                            periodCount++;
                             if (i == 0)
                             {
                                 cslDataViewColumn ess = new cslDataViewColumn
                                 {
-                                    DataField = ("Prd" + thing),
+                                    DataField = ("Prd" + periodCount),
                                     Header = "",
                                     Width = 75,
                                     Align = cslEnum.Alignments.Right,
@@ -111,29 +111,29 @@ namespace TallyProCommon
                             switch (co.Type)
                             {
                                 case 0:
-                                    thingDate = thingDate.AddMonths(1);
+                                    periodDate = periodDate.AddMonths(1);
                                     break;
                                 case 1:
-                                    thingDate = Microsoft.VisualBasic.DateAndTime.DateAdd(Microsoft.VisualBasic.DateInterval.Quarter, 1, thingDate);
+                                    periodDate = Microsoft.VisualBasic.DateAndTime.DateAdd(Microsoft.VisualBasic.DateInterval.Quarter, 1, periodDate);
                                     break;
                                 case 2:
-                                    thingDate = thingDate.AddYears(1);
+                                    periodDate = periodDate.AddYears(1);
                                     break;
                             }
 
-                            if (thingDate > _ro.EndDate)
+                            if (periodDate > _ro.EndDate)
                                 break;
                         }
 
                         if (co.TotalColumn && i == 0)
                         {
                             string columnCalc = "";
-                            // Sums the last Number period columns. For example, with thing=6 and
+                            // Sums the last Number period columns. For example, with periodCount=6 and
                             // Number=3 the formula is "[Prd4] + [Prd5] + [Prd6]". If the loop
                             // above stopped early, these names can point at periods that were not
                             // created.
                             for (col = co.Number - 1; col >= 0; col--)
-                                columnCalc = columnCalc + Convert.ToString(col == co.Number - 1 ? "" : " + ") + "[Prd" + (thing - col) + "]";
+                                columnCalc = columnCalc + Convert.ToString(col == co.Number - 1 ? "" : " + ") + "[Prd" + (periodCount - col) + "]";
 
                             cslDataViewColumn ess = new cslDataViewColumn
                             {
