@@ -7,7 +7,6 @@ using TallyProCommon.Classes;
 using TallyProCommon.ClientApp;
 using System.Collections.Generic;
 
-using ExportedDataSet = System.Data.DataSet;
 using TallyProCommon.Classes.BusinessLogic.QUARIZO;
 using System.IO;
 using Tools.Excel;
@@ -142,7 +141,7 @@ namespace TallyProCommon
 
         public static string[,] GetEmployees(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS [Name] FROM Employees WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY FirstName", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS [Name] FROM Employees WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY FirstName", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -167,7 +166,7 @@ namespace TallyProCommon
 
         public static string[,] GetDepartments(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Name FROM Departments WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " AND (DepStatus = 0 or DepStatus IS NULL) ORDER BY Name", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Name FROM Departments WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " AND (DepStatus = 0 or DepStatus IS NULL) ORDER BY Name", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -192,7 +191,7 @@ namespace TallyProCommon
 
         private static string[,] GetWorkTypes(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Description FROM WorkTypes WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY Description", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Description FROM WorkTypes WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY Description", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -217,7 +216,7 @@ namespace TallyProCommon
 
         private static string[,] GetCategories(string appObject, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Description FROM Categories WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " AND AppObject = " + CslData.MakeStr(appObject) + " ORDER BY Description", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Description FROM Categories WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " AND AppObject = " + CslData.MakeStr(appObject) + " ORDER BY Description", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -266,7 +265,7 @@ namespace TallyProCommon
 
         private static string[,] GetPaymentTerms(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Title FROM PaymentTerms WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY Title", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Code, Title FROM PaymentTerms WHERE csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString() + " ORDER BY Title", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -283,13 +282,13 @@ namespace TallyProCommon
             return result;
         }
 
-        public static ExportedDataSet GetFilterData(string tableName, string appObject)
+        public static DataSet GetFilterData(string tableName, string appObject)
         {
             bool errors = false;
             return GetFilterData(tableName, appObject, ref errors);
         }
 
-        private static ExportedDataSet GetFilterData(string tableName, string appObject, ref bool errors)
+        private static DataSet GetFilterData(string tableName, string appObject, ref bool errors)
         {
             string query = "";
 
@@ -319,7 +318,7 @@ namespace TallyProCommon
             // A column with no lookup has no values to offer.
             if (query == "") return null;
 
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -345,7 +344,7 @@ namespace TallyProCommon
 
         public static DataTable GetDataTable(string cmdText, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet(cmdText, ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet(cmdText, ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables.Count != 1) return null;
@@ -379,7 +378,7 @@ namespace TallyProCommon
 
         private static string[,] GetActionTypes(string source, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Id, Description FROM ActionTypes WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Source = " + CslData.MakeStr(source) + " ORDER BY Description", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Id, Description FROM ActionTypes WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND Source = " + CslData.MakeStr(source) + " ORDER BY Description", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -421,7 +420,7 @@ namespace TallyProCommon
 
         private static string[,] GetStandardDocuments(string source, string type, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM StandardDocuments WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " " + Convert.ToString(!string.IsNullOrEmpty(source) ? "AND AppObject = " + CslData.MakeStr(source) + " " : "") + Convert.ToString(!string.IsNullOrEmpty(type) ? "AND Type = " + CslData.MakeNum(type) + " " : "") + "ORDER BY Name", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM StandardDocuments WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " " + Convert.ToString(!string.IsNullOrEmpty(source) ? "AND AppObject = " + CslData.MakeStr(source) + " " : "") + Convert.ToString(!string.IsNullOrEmpty(type) ? "AND Type = " + CslData.MakeNum(type) + " " : "") + "ORDER BY Name", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -817,7 +816,7 @@ namespace TallyProCommon
         {
             string[,] result = null;
 
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS Name FROM csl_Users WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY FirstName", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT Number, ISNULL(FirstName, '') + ' ' + ISNULL(LastName, '') AS Name FROM csl_Users WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY FirstName", ref errors);
             if (errors) return result;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return result;
@@ -895,7 +894,7 @@ namespace TallyProCommon
                 query = "SELECT Number, FullName FROM Employees_V WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " AND (PostingDelegate = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " OR PostingAuthority = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " OR ExpenseAuthority = " + cslAppVars.ThisApp.CurrentUser.UserNumber + " ) AND Status = 0 ORDER BY FullName";
             }
 
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet(query, ref errors);
             if (errors) return result;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return result;
@@ -1375,7 +1374,7 @@ namespace TallyProCommon
             string firmBaseView = "zzz" + firm + reportSource + "_0_";
             string userBaseView = "zzz" + firm + reportSource + "_" + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + "_";
 
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.Tables WHERE TABLE_TYPE = 'VIEW' AND ( ( LEFT(TABLE_NAME, 8) = " + CslData.MakeStr(firmBaseView) + " ) OR LEFT(TABLE_NAME, " + userBaseView.Length.ToString() + ") = " + CslData.MakeStr(userBaseView) + " ) ORDER BY SUBSTRING(TABLE_NAME, 9, LEN(TABLE_NAME) - 9), SUBSTRING(TABLE_NAME, 7, 1) DESC", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.Tables WHERE TABLE_TYPE = 'VIEW' AND ( ( LEFT(TABLE_NAME, 8) = " + CslData.MakeStr(firmBaseView) + " ) OR LEFT(TABLE_NAME, " + userBaseView.Length.ToString() + ") = " + CslData.MakeStr(userBaseView) + " ) ORDER BY SUBSTRING(TABLE_NAME, 9, LEN(TABLE_NAME) - 9), SUBSTRING(TABLE_NAME, 7, 1) DESC", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -1420,7 +1419,7 @@ namespace TallyProCommon
 
         private static string[,] GetViewColumns(string viewName, ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT COLUMN_NAME, DATA_TYPE FROM INFORMATION_SCHEMA.Columns WHERE TABLE_NAME = " + CslData.MakeStr(viewName), ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT COLUMN_NAME, DATA_TYPE FROM INFORMATION_SCHEMA.Columns WHERE TABLE_NAME = " + CslData.MakeStr(viewName), ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -1445,7 +1444,7 @@ namespace TallyProCommon
 
         private static string[,] GetUserAccessLevels(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT AccessLevel, Name FROM csl_UserAccessLevels WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY AccessLevel", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT AccessLevel, Name FROM csl_UserAccessLevels WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY AccessLevel", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
@@ -1470,7 +1469,7 @@ namespace TallyProCommon
 
         private static string[,] GetDataFilters(ref bool errors)
         {
-            ExportedDataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM csl_DataFilters WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Name", ref errors);
+            DataSet dsLookup = cslWsHelper.GetDataSet("SELECT ID, Name FROM csl_DataFilters WHERE csl_Company = " + cslAppVars.ThisApp.CurrentUser.CompanyNumber.ToString() + " ORDER BY Name", ref errors);
             if (errors) return null;
 
             if (dsLookup == null || dsLookup.Tables[0].Rows.Count <= 0) return null;
