@@ -202,9 +202,9 @@ Partial Public Class EventOverride
                         With pt
                             .Id = strDocumentFilename
                             If .GetData Then
-                                ' Only sources 2, 12 and 5 keep their toolbar and context menu. If
-                                ' GetData fails, both are left as they were.
-                                If (.Source <> 2) And (.Source <> 12) And (.Source <> 5) Then
+                                ' Only expense claims, new expense claims and other costs keep their toolbar and context
+                                ' menu. If GetData fails, both are left as they were.
+                                If (.Source <> TallyProCommon.LiveTransaction.TransSourceEnum.ExpenseClaim) And (.Source <> TallyProCommon.LiveTransaction.TransSourceEnum.NewExpenseClaim) And (.Source <> TallyProCommon.LiveTransaction.TransSourceEnum.OtherCost) Then
                                     dataViewInst.ToolbarId = ""
                                     dataViewInst.ContextMenuId = ""
                                 End If
