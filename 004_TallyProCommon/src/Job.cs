@@ -233,14 +233,14 @@ namespace TallyProCommon
                                         // A setting of 0 checks both transitions. DeletionOnly
                                         // still checks the move to Dormant, and DormantOnly still
                                         // checks the move to Deleted.
-                                        if (company.AllowDeleteUnbilledTime == 0 || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DeletionOnly)
+                                        if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DeletionOnly)
                                         {
                                             checkWip = true;
                                             checkApportionment = true;
                                         }
                                         break;
                                     case LiveStatusEnum.Deleted:
-                                        if (company.AllowDeleteUnbilledTime == 0 || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
+                                        if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
                                         {
                                             checkWip = true;
                                             checkApportionment = true;
@@ -251,7 +251,7 @@ namespace TallyProCommon
                             case LiveStatusEnum.Dormant:
                                 if (newStatus == LiveStatusEnum.Deleted)
                                 {
-                                    if (company.AllowDeleteUnbilledTime == 0 || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
+                                    if (company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.Never || company.AllowDeleteUnbilledTime == TpCompany.DeleteUnbilledEnum.DormantOnly)
                                     {
                                         checkWip = true;
                                         checkApportionment = true;
