@@ -1684,11 +1684,6 @@ Public Class briteZoApp
 			talvilixLogger.talvilixFile.LogError(ErrorMessage)			
 			Return String.Empty
 		Else
-			' Required because the returned value type (from an
-			' encrypt/decrypt operation) is an object (so that Nothing may also
-			' be returned in error cases), but for the purposes of the calling
-			' function here we need it to be explicitly declared as a string
-			' (even though it may be an empty string in error cases).
 			Return decryptResult
 		End If
 	End Function
