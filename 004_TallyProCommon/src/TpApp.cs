@@ -1535,7 +1535,7 @@ namespace TallyProCommon
 
             try
             {
-                string xml = Convert.ToString(cslWsHelper.GetScalarValue($"SELECT TOP 1 [ReportXML] FROM [dbo].[csl_Reports]  WHERE (ReportType = 'P' {(Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType == TpCompany.CostingTypes.Commercial ? "OR ReportType = 'PC' " : "OR ReportType = 'PP' ")}) AND [ReportName] = '{reportName.Replace("'", "''")}'", ref errors));
+                string xml = Convert.ToString(cslWsHelper.GetScalarValue($"SELECT TOP 1 [ReportXML] FROM [dbo].[csl_Reports]  WHERE (ReportType = 'P' {(Classes.AppVars.ThisTpApp.CurrentTpCompany.CostingType == TpCompany.CostingTypes.Commercial ? "OR ReportType = 'PC' " : "OR ReportType = 'PP' ")}) AND [ReportName] = '{reportName.Replace("'", "''")}' AND csl_Company IN (0, {Classes.AppVars.ThisTpApp.CurrentTpCompany.Number})", ref errors));
 
                 if (errors)
                 {

@@ -157,6 +157,9 @@ Public Class ReportsJobTests
             s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Acme', 0), (1, 'C2', 'Beta', 0)")
             s.Execute("INSERT INTO CostLedger (csl_Company, Code, Title, SalesCode, Status) VALUES (1, 'J1', 'Audit', 'C1', 0), (1, 'J2', 'Tax', 'C1', 0), (1, 'J3', 'Books', 'C2', 0)")
             s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 4, 'TS', 6, 'J3', '2026-03-05 00:00:00', 3)")
+            ' Another company's report of the same name, stored before this one, is not the one loaded.
+            s.Execute("INSERT INTO csl_Reports (csl_Company, ReportKey, ReportName, ReportType, ReportAccesslevel, ReportXML) SELECT 0, 2, ReportName, ReportType, ReportAccesslevel, ReportXML FROM csl_Reports WHERE ReportKey = 1")
+            s.Execute("UPDATE csl_Reports SET csl_Company = 2, ReportXML = N'<Reports><Report><Name>Fees by partner</Name></Report></Reports>' WHERE ReportKey = 1")
             s.Main.Show()
             Application.DoEvents()
             Dim f As Form = Nothing
