@@ -1030,14 +1030,14 @@ namespace TallyProCommon
                     return false;
             }
 
-            sqlEx = sqlEx + "SET DocDef = " + CslData.MakeNum(docId) + constraint + CslData.MakeStr(tableKeyNo);
+            sqlEx = sqlEx + "SET DocDef = " + CslData.MakeNum(docId) + constraint + CslData.MakeStr(tableKeyNo) + " AND csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString();
 
             return cslWsHelper.ExecuteSqlStatement(sqlEx);
         }
 
         public static bool SetDefaultContact(string tableKeyNo, string contactId)
         {
-            return cslWsHelper.ExecuteSqlStatement("UPDATE SalesLedger SET ConDef = " + CslData.MakeNum(contactId) + " WHERE Code = " + CslData.MakeStr(tableKeyNo));
+            return cslWsHelper.ExecuteSqlStatement("UPDATE SalesLedger SET ConDef = " + CslData.MakeNum(contactId) + " WHERE Code = " + CslData.MakeStr(tableKeyNo) + " AND csl_Company = " + Classes.AppVars.ThisTpApp.CurrentTpCompany.Number.ToString());
         }
 
         public static bool ApportionmentLinkAcceptRoundingHit(int id, string apportionment)
