@@ -63,7 +63,7 @@ Public Class DetailFormTests
         End Using
     End Sub
 
-    ''' <summary>Job details from the grid, for a user whose roles may not read the job's own data form: the costs tab is shown alone.</summary>
+    ''' <summary>Job details from the grid, for a user whose roles may not read the job's own data form: the costs tab is shown alone; a contact's details, with no other tab, do not open for a user below their form's read level.</summary>
     <Fact>
     Public Sub DetailsWithATabTheUserMayNotReadShowTheOtherTabs()
         Using s As New TpWinSession()
@@ -78,6 +78,15 @@ Public Class DetailFormTests
             Dim detail As talvilixDetailViewForm = CType(s.Main.ActiveMdiChild, talvilixDetailViewForm)
             Dim tabs = CType(detail.Controls.Find("tabMain", True)(0), Infragistics.Win.UltraWinTabControl.UltraTabControl).Tabs
             Assert.Equal({"Cost specifics"}, tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab)().Select(Function(t) t.Text))
+
+            ' A contact's details, whose only tab is a form above the user's access level, do not open.
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '</DataTable>', '</DataTable><ReadLevel>99</ReadLevel>') WHERE Section = 'DataForms' AND Data LIKE '<DataForm><ID>ClientContact</ID>%'")
+            Assert.True(s.App.GetFullData())
+            s.Execute("INSERT INTO ClientContacts (csl_Company, Number, Name, SalesCode) VALUES (1, 7, 'Jane Smith', 'ACME')")
+            Dim contacts As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "All contacts")
+            contacts.grdData.ActiveRow = contacts.grdData.Rows.Single()
+            contacts.ProcessToolbarClick("talvilix_ViewDetails", "")
+            Assert.Same(contacts.FindForm(), s.Main.ActiveMdiChild)
         End Using
     End Sub
 

@@ -335,13 +335,16 @@ namespace fenmeVex.Classes.UI
                                 }
                         }
                     }
-                    // If the data tab gave no read access, the presence of any tab still grants
-                    // viewing.
+                    // If the data tab gave no read access, the presence of any other tab still
+                    // grants viewing.
                     if (!canViewDetails)
                     {
                         foreach (var tab in detailView.Tabs.Items)
                         {
+                            if (tab.ContentType != talvilixChildForm.FormContentTypes.Data)
+                            {
                                 canViewDetails = true;
+                            }
                         }
                     }
                 }
