@@ -126,6 +126,9 @@ Public Class briteZoUI
             If ToHide IsNot Nothing AndAlso ToHide.Contains(.Target) Then Exit Sub
             Dim ToAdd As Infragistics.Win.UltraWinToolbars.ToolBase = Nothing
             Dim ToolId As String = briteZoUI.GetToolId("mnu_", .ID, Counter)
+            ' The manager holds each key once, and a grid adds both bands' menus to it: a key that
+            ' another menu took already gets this item's parent menu key in front.
+            If ToolbarManager.Tools.IndexOf(ToolId) >= 0 Then ToolId = ParentPopupId & ToolId
             ' With a virtual delete, the delete item reads "Mark as live" when reinstating and
             ' "Mark as deleted" otherwise. With a real delete, it takes the translated "{Delete}".
             If .ID = "talvilix_Delete" AndAlso isVirtualDelete <> False AndAlso deleteIsReInstate <> False Then

@@ -260,6 +260,34 @@ Public Class GridToolbarJobTests
         End Using
     End Sub
 
+    ''' <summary>Past time with a context menu on each band, both with an Actions submenu: a right-click on a week shows the week menu's actions alone.</summary>
+    <Fact>
+    Public Sub RightClickOnAWeekShowsItsOwnMenuWhenTheEntriesMenuRepeatsItsItemIds()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, EntryID, tSource, tLedger, tMainCode, tEmployee, tDate, tValue5, tConsolidation) VALUES (1, 1, 1, 'TS', 'C', 'C001', 1, " & Format(Today, "\'yyyy-MM-dd\'") & ", 2, 0)")
+            s.Execute("INSERT INTO csl_AppStructure (csl_Company, Section, Data) VALUES (NULL, 'Menus', '<Menu><ID>ctx_Weeks</ID><MenuItems><MenuItem><ID>Actions</ID><Text>Actions</Text><Type>8</Type><MenuItems><MenuItem><ID>GoHome</ID><Text>Home</Text><Type>0</Type><Target>talvilix_Home</Target></MenuItem></MenuItems></MenuItem></MenuItems></Menu>')")
+            s.Execute("INSERT INTO csl_AppStructure (csl_Company, Section, Data) VALUES (NULL, 'Menus', '<Menu><ID>ctx_Entries</ID><MenuItems><MenuItem><ID>Actions</ID><Text>Actions</Text><Type>8</Type><MenuItems><MenuItem><ID>SendMail</ID><Text>Send e-mail</Text><Type>0</Type><Target>talvilix_SendEmail</Target></MenuItem></MenuItems></MenuItem></MenuItems></Menu>')")
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '<ChildBand>', '<ContextMenuID>ctx_Weeks</ContextMenuID><ChildBand><ContextMenuID>ctx_Entries</ContextMenuID>') WHERE Section = 'DataViews' AND Data LIKE '<DataView><ID>TsPast</ID>%'")
+            Dim d As New Dialogs()
+            Assert.Empty(d.Run(Sub() s.App.GetFullData()))
+            s.Main.Show()
+            Dim grid As talvilixDataGrid = Nothing
+            Assert.Empty(d.Run(Sub() grid = MainWindowTests.OpenFromNavigation(s.Main, "Time and expenses", "Past time")))
+
+            ' The user right-clicks the week's row.
+            Dim table As DataGridView = grid.grdData.Controls.OfType(Of DataGridView)().Single()
+            Dim cell As Drawing.Rectangle = table.GetCellDisplayRectangle(table.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Visible).Index, 0, False)
+            Dim click As New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0)
+            Assert.Empty(d.Run(Sub() GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(table, {click})))
+            Application.DoEvents()
+            Dim shown = CType(GetType(ToolStripManager).GetField("toolstrips", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), IEnumerable(Of WeakReference))
+            Dim popup As ContextMenuStrip = shown.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Single(Function(m) m IsNot Nothing AndAlso m.Visible)
+            Dim actions As ToolStripMenuItem = popup.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "Actions")
+            Assert.Equal({"Home"}, actions.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+            popup.Close()
+        End Using
+    End Sub
+
     ''' <summary>Clicks the button of the main window's toolbar as the user does; a hidden or disabled button cannot be clicked.</summary>
     Friend Shared Sub ClickTool(main As talvilixMain, toolbar As String, item As String)
         Application.DoEvents()
