@@ -51,11 +51,13 @@ Partial Public Class EventOverride
 
             Case "Invoicing"
                 ' The warning is shown only when the current company links invoicing to
-                ' accounting.
+                ' accounting. Any answer but Yes is kept for DataView_ValidateDelete, which
+                ' then stops the delete.
+                _InvDeleteDeclined = False
                 If AppVars.ThisTpApp.CurrentTpCompany.LinkAccounting Then
                     'Need to warn the user that if they delete this invoice the accounting will also be deleted:
-                    briteZoGeneral.talvilixMsg("If you delete this invoice, accounting transactions will be deleted." & vbCrLf & "Are you sure you wish to delete the selected invoice?",
-                                    MessageBoxButtons.YesNo, MessageBoxIcon.Question, "", MessageBoxDefaultButton.Button1)
+                    _InvDeleteDeclined = briteZoGeneral.talvilixMsg("If you delete this invoice, accounting transactions will be deleted." & vbCrLf & "Are you sure you wish to delete the selected invoice?",
+                                    MessageBoxButtons.YesNo, MessageBoxIcon.Question, "", MessageBoxDefaultButton.Button1) <> DialogResult.Yes
                 End If
 
             Case "DTV_EmployeeRates"

@@ -302,6 +302,10 @@ Partial Public Class EventOverride
           End If
         End If
 
+      Case "Invoicing"
+        ' The accounting warning of DataView_BeforeDelete was not answered Yes.
+        If _InvDeleteDeclined Then validationErrors.Add("The invoice has not been deleted.")
+
       Case "Adhoc_JR"
         ' AndAlso ensures IsBase is read only when the column exists.
         If LR.HasCell("IsBase") AndAlso Not IsDBNull(LR.Cells("IsBase").Value) AndAlso LR.Cells("IsBase").Value = True Then

@@ -18,6 +18,7 @@ Partial Public Class EventOverride
     Private _FinancialCodes(,) As String = Nothing
     Private _TaxCodes(,) As String = Nothing
     Private _InvExported As Boolean = False
+    Private _InvDeleteDeclined As Boolean = False
     Private _ApportionmentChanged As Boolean = False
     Private _CurTransBatch As Integer = 0
     Private _CurTransYear As Integer = 0

@@ -51,6 +51,32 @@ Public Class InvoicingListAndWizardJobTests
     End Sub
 
     ''' <summary>
+    ''' A company linking invoicing to accounting, whose Invoices view offers its users the grid's own "Delete" of the
+    ''' invoice row: the delete warns that the accounting goes too; answered No, the invoice stays.
+    ''' </summary>
+    <Fact>
+    Public Sub InvoiceKeptWhenTheAccountingWarningIsAnsweredNo()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '<DeleteLevel>10</DeleteLevel>', '<DeleteLevel>1</DeleteLevel>') WHERE Section = 'DataForms' AND Data LIKE '<DataForm><ID>Invoice</ID>%'")
+            s.Execute("UPDATE csl_AppStructure SET Data = REPLACE(Data, '<KeyField>', '<BaseDataTable>Invoices</BaseDataTable><KeyField>') WHERE Section = 'DataViews' AND Data LIKE '<DataView><ID>Invoicing</ID>%'")
+            Assert.True(s.App.GetFullData())
+            s.Execute("UPDATE csl_Config SET Data = 'true' WHERE csl_Company = 1 AND Code = 'AALK'")
+            TallyProCommon.TpApp.RefreshTallyProData()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'ACME', 'Acme Ltd', 0)")
+            s.Execute("INSERT INTO Invoices (csl_Company, ID, Type, InvoiceNumber, InvoiceDate, SalesCode, InvoiceMemo, NetValue, Tax1, Tax2, TaxCode, Exported) VALUES (1, 1, 1, '1', '" & Date.Today.ToString("yyyy-MM-dd") & "', 'ACME', 'Work', 350, 70, 0, 'S', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+            CrmJobTests.SelectRow(grid, "InvoiceNumber", "1")
+            Dim shown As List(Of String) = New Dialogs().Reply(DialogResult.Yes, DialogResult.No).Run(Sub() GridToolbarJobTests.ClickTool(s.Main, "talvilix_DetailGrid", "talvilix_Delete"))
+            Assert.Equal("Delete the selected items?", shown(0))
+            Assert.StartsWith("If you delete this invoice, accounting transactions will be deleted.", shown(1))
+            Assert.Equal({"The invoice has not been deleted."}, shown.Skip(2))
+            Assert.Equal(1L, CLng(s.Scalar("SELECT COUNT(*) FROM Invoices")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The Invoices view's own panel: this month's invoices at first; "Show all" and the exported filter, applied with Go.
     ''' </summary>
     <Fact>
