@@ -199,6 +199,27 @@ Public Class AccountingJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Clients grid, toolbar "ConsCosts" for a client removed since the grid was read: the screen says the client lookup
+    ''' failed and offers no calculation, rather than failing on Calculate.
+    ''' </summary>
+    <Fact>
+    Public Sub ClientConsolidationForAClientThatCannotBeReadOffersNoCalculation()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Client one', 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(clients, "Code", "C1")
+            s.Execute("DELETE FROM SalesLedger WHERE Code = 'C1'")
+            Dim shown As List(Of String) = New Dialogs().Run(Sub() clients.ProcessToolbarClick("ConsCosts", ""))
+            Assert.Single(shown)
+            Assert.Contains("the client lookup", shown(0))
+            Dim form As Form = s.Main.MdiChildren.OfType(Of ConsolidateCosts)().Single()
+            Assert.Empty(New Dialogs().Run(Sub() Click(form, "btnCalculate")))
+        End Using
+    End Sub
+
     ''' <summary>Cash book, toolbar "BankReconciliation": the statement balance typed in, the unreconciled postings and the difference the report works out.</summary>
     <Fact>
     Public Sub BankReconciliationReport()

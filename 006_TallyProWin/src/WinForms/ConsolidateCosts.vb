@@ -44,6 +44,7 @@ Public Class ConsolidateCosts
                 objJob.Code = _MainCode
                 If Not objJob.GetData Then
                     briteZo.briteZoGeneral.ShowSystemError("{ErrSc_GetJobData}")
+                    Me.btnCalculate.Enabled = False
                     Exit Sub
                 Else
                     Me.lblMainCode.Text = objJob.Code & " : " & objJob.Description & " -- " & objJob.ClientTitle
@@ -54,6 +55,7 @@ Public Class ConsolidateCosts
                 objClient.Code = _MainCode
                 If Not objClient.GetData Then
                     briteZo.briteZoGeneral.ShowSystemError("{ErrSc_GetClientData}")
+                    Me.btnCalculate.Enabled = False
                     Exit Sub
                 Else
                     Me.lblMainCode.Text = objClient.Code & " : " & objClient.Title
