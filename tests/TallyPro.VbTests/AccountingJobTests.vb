@@ -200,6 +200,32 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
+    ''' Clients grid, toolbar "ConsCosts" for one client: the totals are calculated, then the date range is moved back before
+    ''' the client's posting; Proceed waits for a new calculation instead of posting the old range's totals.
+    ''' </summary>
+    <Fact>
+    Public Sub ClientConsolidationTakesANewCalculationAfterTheDatesChange()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status) VALUES (1, 'C1', 'Client one', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tYear, tPeriod, tBatch, tPost, tSource, tLedger, tMainCode, tDate, tValue5, tValue2, tValue1, tConsolidation) VALUES (1, 9001, 1, 1, 0, 1, 'TS', 'C', 'C1', DATEADD(day, -1, GETDATE()), 3, 150, 0, 0)")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim clients As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Clients and jobs", "Clients")
+            CrmJobTests.SelectRow(clients, "Code", "C1")
+            clients.ProcessToolbarClick("ConsCosts", "")
+            Application.DoEvents()
+            Dim form As Form = s.Main.MdiChildren.OfType(Of ConsolidateCosts)().Single()
+            Click(form, "btnCalculate")
+            Assert.Equal("150.00", form.Controls.Find("lblCost", True)(0).Text)
+            CType(form.Controls.Find("dteTo", True)(0), talvilixDatePicker).Value = Date.Today.AddDays(-10)
+            Assert.Empty(New Dialogs().Reply(DialogResult.Yes).Run(Sub() Click(form, "btnProceed")))
+            Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsLive WHERE tSource = 'CC'")))
+            Click(form, "btnCalculate")
+            Assert.Equal("0.00", form.Controls.Find("lblCost", True)(0).Text)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Clients grid, toolbar "ConsCosts" for a client removed since the grid was read: the screen says the client lookup
     ''' failed and offers no calculation, rather than failing on Calculate.
     ''' </summary>

@@ -80,6 +80,12 @@ Public Class ConsolidateCosts
         GetBalances()
     End Sub
 
+    Private Sub dteDates_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dteFrom.ValueChanged, dteTo.ValueChanged
+        'The figures shown are for the old date range: disable proceed, etc, until they are calculated again
+        Me.numWriteOff.Enabled = False
+        Me.btnProceed.Enabled = False
+    End Sub
+
     Private Sub GetBalances()
         'Gets all billings and costs posted against the code within the date period
         'Declare variables
