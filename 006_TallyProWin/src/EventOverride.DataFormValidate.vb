@@ -416,7 +416,9 @@ Partial Public Class EventOverride
                 ' The rest runs only when the EXCL value was changed on this form.
                 If dataFormInst.ContainsControl("EXCL") AndAlso dataFormInst.GetControl("EXCL").ValueChanged Then
                     'Check if unsubmitted claims/transactions exist before allowing change to setting.
-                    If Tools.TalvilixGeneral.IsNull(dataFormInst.GetControl("EXCL").OriginalValue) OrElse CDbl(dataFormInst.GetControl("EXCL").OriginalValue) = 1 Then
+                    ' The original version's claims are checked and deleted below: version 0 (Advanced,
+                    ' also when unset) keeps them as EX, version 1 (Standard) as EC.
+                    If Tools.TalvilixGeneral.IsNull(dataFormInst.GetControl("EXCL").OriginalValue) OrElse CDbl(dataFormInst.GetControl("EXCL").OriginalValue) = 0 Then
                         noRecs = TallyProCommon.TpCompany.UnsubmittedTransactionsExists("EX")
                     Else
                         noRecs = TallyProCommon.TpCompany.UnsubmittedTransactionsExists("EC")
