@@ -44,6 +44,7 @@ Public Class ConsolidateCosts
                 objJob.Code = _MainCode
                 If Not objJob.GetData Then
                     briteZo.briteZoGeneral.ShowSystemError("{ErrSc_GetJobData}")
+                    Me.btnCalculate.Enabled = False
                     Exit Sub
                 Else
                     Me.lblMainCode.Text = objJob.Code & " : " & objJob.Description & " -- " & objJob.ClientTitle
@@ -54,6 +55,7 @@ Public Class ConsolidateCosts
                 objClient.Code = _MainCode
                 If Not objClient.GetData Then
                     briteZo.briteZoGeneral.ShowSystemError("{ErrSc_GetClientData}")
+                    Me.btnCalculate.Enabled = False
                     Exit Sub
                 Else
                     Me.lblMainCode.Text = objClient.Code & " : " & objClient.Title
@@ -76,6 +78,12 @@ Public Class ConsolidateCosts
 
     Private Sub btnCalculate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalculate.Click
         GetBalances()
+    End Sub
+
+    Private Sub dteDates_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dteFrom.ValueChanged, dteTo.ValueChanged
+        'The figures shown are for the old date range: disable proceed, etc, until they are calculated again
+        Me.numWriteOff.Enabled = False
+        Me.btnProceed.Enabled = False
     End Sub
 
     Private Sub GetBalances()
