@@ -436,8 +436,8 @@ Public Class TimePostingAndExpenseJobTests
     End Sub
 
     ''' <summary>
-    ''' The service desk timesheet import: a workbook made by the tester (sheet "TimesheetImport", dates
-    ''' typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings.
+    ''' The service desk timesheet import: a workbook made by the tester (sheet "TimesheetImport" behind a
+    ''' notes sheet, dates typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings.
     ''' </summary>
     <Fact>
     Public Sub ServiceDeskTimesheetImportsAnExcelFileAsPostings()
@@ -450,6 +450,11 @@ Public Class TimePostingAndExpenseJobTests
                 New Object() {1, "2024-01-03", "C001", "SD01", "Password resets", 2.5, "ADV"},
                 New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
             Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
+            ' The headers are read from the import sheet, not from the first sheet of the workbook.
+            Using book As New ClosedXML.Excel.XLWorkbook(file)
+                book.Worksheets.Add("Notes", 1).Cell(1, 1).Value = "Exported from the service desk"
+                book.Save()
+            End Using
             Dim d As New Dialogs()
             MainWindowTests.OpenLink(s.Main, "Time and expenses", "elvifen service desk import")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)

@@ -765,7 +765,7 @@ Public Class elvifen_ServiceDeskTimesheetImport
                             tempStrCounter = "G"
                     End Select
 
-                    Select Case _importData.Worksheets(0).Rows(0).Cells(Col.Index).Value
+                    Select Case _importData.Worksheets(_importWorksheetIndex).Rows(0).Cells(Col.Index).Value
                         Case "Employee Number"
                             _employeeNumberColLetterIndex = tempStrCounter
                         Case "Date"
@@ -802,7 +802,7 @@ Public Class elvifen_ServiceDeskTimesheetImport
                         Case 6
                             tempStrCounter = "G"
                     End Select
-                    Select Case _importData.Worksheets(0).Rows(0).Cells(Col.ColumnIndex).Value
+                    Select Case _importData.Worksheets(_importWorksheetIndex).Rows(0).Cells(Col.ColumnIndex).Value
                         Case "Employee Number"
                             _employeeNumberColLetterIndex = tempStrCounter
                         Case "Date"
