@@ -188,6 +188,54 @@ Public Class InvoicingListAndWizardJobTests
     End Sub
 
     ''' <summary>
+    ''' With accounts linked, NewInvoiceLine's standard paragraph is taxed at the tax ledger's rate for its tax code,
+    ''' as the work in progress is at the default code chosen on the first step.
+    ''' </summary>
+    <Fact>
+    Public Sub WizardTaxesAStandardParagraphAtItsTaxCodesRate()
+        Using s As New TpWinSession()
+            s.Execute("UPDATE csl_Config SET [Data] = 'true' WHERE csl_Company = 1 AND [Code] = 'AALK'")
+            s.Execute("INSERT INTO NominalLedger (csl_Company, Code, Title, Type, Balance) VALUES (1, '4000', 'Fees', 'P', 0)")
+            s.Execute("INSERT INTO TaxLedger (csl_Company, Code, Title, Rate) VALUES (1, 'T1', 'Standard', 20)")
+            s.Execute("INSERT INTO SalesLedger (csl_Company, Code, Title, Status, Address1, PostTown) VALUES (1, 'ACME', 'Acme Ltd', 0, '1 High St', 'Leeds')")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tMainCode, tDate, tMemo, tValue5, tValue1, tConsolidation) VALUES (1, 1, 'TS', 'ACME', '2026-01-05', 'Audit', 2, 200, 0)")
+            s.Execute("INSERT INTO StandardDocuments (csl_Company, ID, Name, Type, AppObject) VALUES (1, 1, 'Standard invoice', '3', 'I')")
+            s.Execute("INSERT INTO InvoiceParagraphs (csl_Company, Name, Memo, Charge, TaxCode, FinancialCode) VALUES (1, 'Travel', 'Travel to site', 50, 'T1', '4000')")
+            TallyProCommon.TpApp.RefreshTallyProData()
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Invoicing", "Invoices")
+
+            Dim failure As Exception = Nothing, totals As String = Nothing
+            Dim d As New Dialogs()
+            d.Answer(Of TallyProWin.WinForms.Invoice)(
+                Sub(f)
+                    Try
+                        AllocateAllOfAcme(f, Sub()
+                                                 Prop(f, "ddlNominal").Value = "4000"
+                                                 Prop(f, "ddlVAT").Value = "T1"
+                                             End Sub)
+                        Prop(f, "btnAddLine").PerformClick()
+                        totals = Prop(f, "lblCharge").Text & " + " & Prop(f, "lblTax").Text
+                    Catch ex As Exception
+                        failure = ex
+                    End Try
+                    f.Close()
+                End Sub)
+            d.Answer(Of TallyProWin.WinForms.NewInvoiceLine)(
+                Sub(l)
+                    Prop(l, "opsOptions").CheckedIndex = 1
+                    Prop(l, "ddlStandardLines").Text = "Travel"
+                    Prop(l, "btnAccept").PerformClick()
+                End Sub)
+            d.Run(Sub() grid.ProcessToolbarClick("NewInvoice", ""))
+            Assert.Null(failure)
+            Assert.Empty(d.Messages)
+            Assert.Equal("250.00 + 50.00", totals)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The wizard's Preview at the summary step posts a preview invoice (PostPreviewInvoice), shows it merged into the
     ''' client's standard document with a watermark, and deletes it again (DeletePreviewInvoice), leaving the work in progress.
     ''' </summary>

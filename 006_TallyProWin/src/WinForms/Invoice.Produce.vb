@@ -28,7 +28,7 @@ Partial Public Class Invoice
             ' and copying the rate from column 2. A line with no match keeps its old rate, and an
             ' error here is logged while the totals below still run.
             For Each row As UltraGridRow In grdInvoiceLines.Rows
-                Dim tc As Integer = CType(row.Cells("TaxCode").Value, Integer)
+                Dim tc As String = NullS(row.Cells("TaxCode").Value)
                 For Each r As UltraGridRow In gcbVAT.Rows
                     If r.Cells(0).Value = tc Then
                         row.Cells("TaxRate").Value = r.Cells(2).Value
