@@ -320,12 +320,14 @@ namespace Infragistics.Win.UltraWinTabControl
     {
         readonly TabControl strip = new TabControl { Dock = DockStyle.Fill };
         UltraTab lastSelected;
-        bool syncing;
+        bool syncing, setting;
         public UltraTabControlBase()
         {
             Tabs = new UltraTabsCollection(this);
             Controls.Add(strip);
             strip.SelectedIndexChanged += (s, e) => { if (!syncing) RaiseSelected(); };
+            // A click on a disabled tab's header does not select it; the code's own SelectedTab does.
+            strip.Selecting += (s, e) => { if (!syncing && !setting && e.TabPage != null && Tabs.FirstOrDefault(t => t.TabPage == e.TabPage)?.Enabled == false) e.Cancel = true; };
         }
         public UltraTabsCollection Tabs { get; }
         public UltraTabSharedControlsPage SharedControlsPage { get; set; }
@@ -346,7 +348,12 @@ namespace Infragistics.Win.UltraWinTabControl
         public UltraTab SelectedTab
         {
             get => (strip.SelectedTab as UltraTabPageControl) is UltraTabPageControl p ? Tabs.FirstOrDefault(t => t.TabPage == p) : null;
-            set { if (value?.TabPage != null && strip.TabPages.Contains(value.TabPage)) strip.SelectedTab = value.TabPage; }
+            set
+            {
+                if (value?.TabPage == null || !strip.TabPages.Contains(value.TabPage)) return;
+                setting = true;
+                try { strip.SelectedTab = value.TabPage; } finally { setting = false; }
+            }
         }
         public UltraTab ActiveTab { get => SelectedTab; set => SelectedTab = value; }
 

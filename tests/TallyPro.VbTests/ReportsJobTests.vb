@@ -61,6 +61,9 @@ Public Class ReportsJobTests
                     reporting.Items(0).Activate()
                     Member(w, "btnLeft").PerformClick()
                     Member(w, "btnNext").PerformClick()
+                    ' The grouping tab is behind the user now: a click on its header leaves the wizard on the output tab.
+                    ClickTab(w, 2)
+                    Assert.Equal(4, CInt(Member(w, "tab1").ActiveTab.Index))
                     Member(w, "ddlSave").Text = "Me Only"
                     Member(w, "btnNext").PerformClick()
                     Member(w, "txtReportName").Text = "Hours by employee"
@@ -230,6 +233,14 @@ Public Class ReportsJobTests
         If p IsNot Nothing Then Return p.GetValue(owner)
         Return owner.GetType().GetField("_" & name, flags).GetValue(owner)
     End Function
+
+    ''' <summary>Clicks the header of the wizard's tab of that index, as the user does.</summary>
+    Private Shared Sub ClickTab(wizard As Form, index As Integer)
+        Dim tabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Member(wizard, "tab1")
+        Dim strip = tabs.Controls.OfType(Of TabControl)().Single()
+        Dim header = strip.GetTabRect(strip.TabPages.IndexOf(tabs.Tabs(index).TabPage))
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(strip, {New MouseEventArgs(MouseButtons.Left, 1, header.X + header.Width \ 2, header.Y + header.Height \ 2, 0)})
+    End Sub
 
     Friend Shared Sub ClickLink(link As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
