@@ -35,7 +35,7 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
-    ''' <summary>The report wizard from the Reports view's toolbar: a view, columns, a grouping, the no-name message, save; the saved report runs again.</summary>
+    ''' <summary>The report wizard from the Reports view's toolbar: a view, columns, a grouping, the tabs left behind closed to a click, the no-name message, save; the saved report runs again.</summary>
     <Fact>
     Public Sub ReportWizardBuildsOverAViewSavesAndRunsAgain()
         Using s As New TpWinSession()
@@ -64,6 +64,11 @@ Public Class ReportsJobTests
                     ' The grouping tab is behind the user now: a click on its header leaves the wizard on the output tab.
                     ClickTab(w, 2)
                     Assert.Equal(4, CInt(Member(w, "tab1").ActiveTab.Index))
+                    ' Back returns to the grouping tab, and the output tab is reached again only through Next.
+                    Member(w, "btnBack").PerformClick()
+                    ClickTab(w, 4)
+                    Assert.Equal(2, CInt(Member(w, "tab1").ActiveTab.Index))
+                    Member(w, "btnNext").PerformClick()
                     Member(w, "ddlSave").Text = "Me Only"
                     Member(w, "btnNext").PerformClick()
                     Member(w, "txtReportName").Text = "Hours by employee"
