@@ -34,7 +34,7 @@ Public Class JobPathFaultTests
         End Using
     End Sub
 
-    ''' <summary>Report wizard, columns page: clicking a text column with no lookup (Code) shows its filter page with no values.</summary>
+    ''' <summary>Report wizard, columns page: clicking a text column with no lookup (Code) shows its filter page with no values; a number column (Hours) clicked next shows no filter.</summary>
     <Fact>
     Public Sub WizardTextColumnWithNoLookupShowsAnEmptyFilter()
         Using s As New TpWinSession()
@@ -43,20 +43,26 @@ Public Class JobPathFaultTests
             Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Reports")
             Dim label As String = Nothing
             Dim values As Integer = -1
+            Dim numberLabel As String = Nothing
             Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(
                 Sub(w) Drive(w,
                 Sub()
                     Member(w, "ddlDataViews").Value = "zzzPR_0_TimeL"
                     Member(w, "btnNext").PerformClick()
-                    CType(Member(w, "ulvAvailableColumns").Controls(0), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text.Trim() = "Code").Selected = True
+                    Dim columns = CType(Member(w, "ulvAvailableColumns").Controls(0), ListView).Items.Cast(Of ListViewItem)().ToList()
+                    columns.Single(Function(i) i.Text.Trim() = "Code").Selected = True
                     label = Member(w, "lblData").Text
                     values = Member(w, "ulvFields2").Items.Count
+                    ' A number column next has no filter.
+                    columns.Single(Function(i) i.Text.Trim() = "Hours").Selected = True
+                    numberLabel = Member(w, "lblData").Text
                     w.Close()
                 End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
             Assert.Null(_Failure)
             Assert.Empty(messages)
             Assert.Equal("Code", label)
             Assert.Equal(0, values)
+            Assert.Equal("No Filter Available", numberLabel)
         End Using
     End Sub
 
