@@ -35,7 +35,7 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
-    ''' <summary>The report wizard from the Reports view's toolbar: a view, columns, a grouping, the no-name message, save; the saved report runs again.</summary>
+    ''' <summary>The report wizard from the Reports view's toolbar: a view, columns, a grouping, the tabs left behind closed to a click, the no-name message, save; the saved report runs again.</summary>
     <Fact>
     Public Sub ReportWizardBuildsOverAViewSavesAndRunsAgain()
         Using s As New TpWinSession()
@@ -60,6 +60,14 @@ Public Class ReportsJobTests
                     Dim reporting = Member(w, "ulvReportingColumns")
                     reporting.Items(0).Activate()
                     Member(w, "btnLeft").PerformClick()
+                    Member(w, "btnNext").PerformClick()
+                    ' The grouping tab is behind the user now: a click on its header leaves the wizard on the output tab.
+                    ClickTab(w, 2)
+                    Assert.Equal(4, CInt(Member(w, "tab1").ActiveTab.Index))
+                    ' Back returns to the grouping tab, and the output tab is reached again only through Next.
+                    Member(w, "btnBack").PerformClick()
+                    ClickTab(w, 4)
+                    Assert.Equal(2, CInt(Member(w, "tab1").ActiveTab.Index))
                     Member(w, "btnNext").PerformClick()
                     Member(w, "ddlSave").Text = "Me Only"
                     Member(w, "btnNext").PerformClick()
@@ -233,6 +241,14 @@ Public Class ReportsJobTests
         If p IsNot Nothing Then Return p.GetValue(owner)
         Return owner.GetType().GetField("_" & name, flags).GetValue(owner)
     End Function
+
+    ''' <summary>Clicks the header of the wizard's tab of that index, as the user does.</summary>
+    Private Shared Sub ClickTab(wizard As Form, index As Integer)
+        Dim tabs As Infragistics.Win.UltraWinTabControl.UltraTabControl = Member(wizard, "tab1")
+        Dim strip = tabs.Controls.OfType(Of TabControl)().Single()
+        Dim header = strip.GetTabRect(strip.TabPages.IndexOf(tabs.Tabs(index).TabPage))
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(strip, {New MouseEventArgs(MouseButtons.Left, 1, header.X + header.Width \ 2, header.Y + header.Height \ 2, 0)})
+    End Sub
 
     Friend Shared Sub ClickLink(link As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
