@@ -236,10 +236,9 @@ namespace TallyProCommon
                     sql = sql + " GROUP BY " + sqlGroup;
             }
 
-            // For X, ordering places _AssignmentKey before Assignee. This is a plain text replace
-            // and affects any name that contains "Assignee".
+            // For X, ordering places _AssignmentKey before the bracketed Assignee column.
             if (_ro.DataSelection.Equals("X", StringComparison.OrdinalIgnoreCase))
-                sqlGroup = sqlGroup.Replace("Assignee", "_AssignmentKey, Assignee");
+                sqlGroup = sqlGroup.Replace("[Assignee]", "[_AssignmentKey], [Assignee]");
 
             sql = sql + " ORDER BY " + sqlGroup;
 

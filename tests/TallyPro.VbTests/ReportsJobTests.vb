@@ -83,6 +83,37 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
+    ''' <summary>The report wizard over an assignment view (data selection X) with its Assignee column: the rows come in assignment order.</summary>
+    <Fact>
+    Public Sub ReportWizardOrdersAnAssignmentViewByAssignment()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status) VALUES (1, 5, 'Ann', 'Lee', 0), (1, 6, 'Bob', 'Ray', 0)")
+            s.Execute("INSERT INTO TransactionsLive (csl_Company, tID, tSource, tEmployee, tMainCode, tDate, tValue5) VALUES (1, 1, 'TS', 5, 'A2', '2026-03-02 00:00:00', 4), (1, 2, 'TS', 6, 'A1', '2026-03-03 00:00:00', 7.5)")
+            s.Execute("CREATE VIEW [dbo].[zzzPR_0_AssignX] AS SELECT t.[csl_Company] AS [_csl_Company], e.[FirstName] + N' ' + e.[LastName] AS [Assignee], t.[tMainCode] AS [_AssignmentKey], t.[tValue5] AS [Hours] FROM [dbo].[TransactionsLive] t LEFT JOIN [dbo].[Employees] e ON e.[csl_Company] = t.[csl_Company] AND e.[Number] = t.[tEmployee]")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Reports")
+
+            Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(
+                Sub(w) Drive(w,
+                Sub()
+                    Member(w, "ddlDataViews").Value = "zzzPR_0_AssignX"
+                    Member(w, "btnNext").PerformClick()
+                    For Each item As ListViewItem In CType(Member(w, "ulvAvailableColumns").Controls(0), ListView).Items
+                        If item.Text.Trim() = "Assignee" OrElse item.Text.Trim() = "Hours" Then item.Checked = True
+                    Next
+                    Member(w, "btnNext").PerformClick()
+                    Member(w, "btnNext").PerformClick()
+                    Member(w, "ddlSave").Text = "No"
+                    Member(w, "btnNext").PerformClick()
+                End Sub, _Failure)).Run(Sub() reports.ProcessToolbarClick("CreateReport", ""))
+            Assert.Null(_Failure)
+            Assert.Empty(messages)
+            Dim built As briteZo.talvilixUserControls.talvilixDataGrid = s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0)
+            Assert.Equal({"Bob Ray:7.5", "Ann Lee:4"}, built.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) CStr(r.Cells("Assignee").Value) & ":" & CDec(r.Cells("Hours").Value).ToString("0.##")).ToArray())
+        End Using
+    End Sub
+
     ''' <summary>The forecast from the Accounting group: a forecast period typed in, uploaded, and read back on reload.</summary>
     <Fact>
     Public Sub ForecastTypedIsUploadedAndReadBack()
