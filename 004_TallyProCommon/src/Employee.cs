@@ -1832,6 +1832,7 @@ namespace TallyProCommon
 					if (!thisTpCompany.GetData())
 					{
 						cslLogger.cslDatabase.LogError("Error in 'SaveAdhocPostings' - failed to create instance of TpCompany");
+						trans.RollBack();
 						return false;
 					}
 

@@ -245,7 +245,7 @@ namespace TallyProCommon
         /// <summary>
         /// Replaces this user's staged ad-hoc postings for the given source with the rows in
         /// postings, all inside one transaction. A null postings clears the staged rows only. Each
-        /// early return leaves the transaction uncommitted.
+        /// early return leaves the transaction undone.
         /// </summary>
         public bool SaveAdhocPostings(LiveTransaction.TransSourceEnum source, DataSet postings)
         {
@@ -297,7 +297,10 @@ namespace TallyProCommon
                         {
                             var companyOld = new TpCompany(dc) { Number = short.Parse(dc.CompanyNumber) };
                             if (!companyOld.GetData())
+                            {
+                                dcTrans.RollBack();
                                 return false;
+                            }
                             blnPostHoursToOtherCosts = companyOld.PostHoursToOtherCosts;
                         }
 
