@@ -128,12 +128,11 @@ namespace TallyProCommon
                         if (co.TotalColumn && i == 0)
                         {
                             string columnCalc = "";
-                            // Sums the last Number period columns. For example, with periodCount=6 and
-                            // Number=3 the formula is "[Prd4] + [Prd5] + [Prd6]". If the loop
-                            // above stopped early, these names can point at periods that were not
-                            // created.
-                            for (col = co.Number - 1; col >= 0; col--)
-                                columnCalc = columnCalc + Convert.ToString(col == co.Number - 1 ? "" : " + ") + "[Prd" + (periodCount - col) + "]";
+                            // Sums the period columns this block created: calc is their count when the
+                            // loop above stopped early, else Number. For example, with periodCount=6
+                            // and three created the formula is "[Prd4] + [Prd5] + [Prd6]".
+                            for (col = Math.Min(calc, co.Number) - 1; col >= 0; col--)
+                                columnCalc = columnCalc + Convert.ToString(col == Math.Min(calc, co.Number) - 1 ? "" : " + ") + "[Prd" + (periodCount - col) + "]";
 
                             cslDataViewColumn ess = new cslDataViewColumn
                             {

@@ -122,6 +122,28 @@ Public Class ReportsJobTests
         End Using
     End Sub
 
+    ''' <summary>A saved report run from the Reports view whose end date stops six monthly periods at three: each block's total adds only the period columns that block shows.</summary>
+    <Fact>
+    Public Sub ReportRunTotalsOnlyThePeriodsItsEndDateReaches()
+        Using s As New TpWinSession()
+            Dim ro As New TallyProCommon.ReportOptions With {.Version = TallyProCommon.Reports.Version, .Source = "R", .DataSource = "zzzPR_0_TimeL", .DataSelection = "L", .ValuesType = 1,
+                .Columns = {New TallyProCommon.ReportOptions.Column With {.FieldName = "Employee", .Header = "Employee"}}, .DataRows = {New TallyProCommon.ReportOptions.DataRow With {.Name = "Actual"}},
+                .StartDate = New Date(2026, 1, 1), .EndDate = New Date(2026, 3, 31),
+                .CalcOutputs = {New TallyProCommon.ReportOptions.CalcOutput With {.Type = 0, .Number = 6, .TotalColumn = True}, New TallyProCommon.ReportOptions.CalcOutput With {.Type = 1, .Number = 2, .TotalColumn = True}}}
+            s.Execute("INSERT INTO csl_Reports (csl_Company, ReportKey, ReportName, ReportType, ReportUser, ReportAccesslevel, ReportXML) VALUES (1, 9, 'First quarter', 'R', 1, 0, N'" & Tools.CslXml.SerialiseToXml(ro).Replace("'", "''") & "')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim reports = MainWindowTests.OpenFromNavigation(s.Main, "Reports", "Reports")
+            reports.grdData.ActiveRow = reports.grdData.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells("ReportName").Value) = "First quarter")
+            Dim messages = New Dialogs().Answer(Of TallyProWin.WinForms.ReportWizard2)(Sub(w) Drive(w, Sub() Member(w, "btnNext").PerformClick(), _Failure)).Run(Sub() reports.ProcessToolbarClick("RunReport", ""))
+            Assert.Null(_Failure)
+            Assert.Empty(messages)
+            Dim columns = CType(s.Main.ActiveMdiChild.Controls.Find("ctlDataGrid", True)(0), briteZo.talvilixUserControls.talvilixDataGrid).grdData.DisplayLayout.Bands(0).Columns
+            Assert.Equal("[Prd1] + [Prd2] + [Prd3]", columns("Total16").Formula)
+            Assert.Equal("[Prd4]", columns("Total22").Formula)
+        End Using
+    End Sub
+
     ''' <summary>The forecast from the Accounting group: a forecast period typed in, uploaded, and read back on reload.</summary>
     <Fact>
     Public Sub ForecastTypedIsUploadedAndReadBack()
