@@ -95,11 +95,11 @@ Public Class PostingAnalysis
     End Sub
 
     Private Sub SetCodes()
-        Dim ds As DataSet = TallyProCommon.Models.Accounting.GetNominalAccounts
+        Dim ds As DataSet = If(_analysisType = "C", TallyProCommon.Models.Accounting.GetCostAccounts, TallyProCommon.Models.Accounting.GetNominalAccounts)
 
         With gcbCodes
             .DataSource = ds
-            ' Column 0 of the nominal account list holds the code and column 1 holds the title.
+            ' Column 0 of the nominal or cost account list holds the code and column 1 holds the title.
             ' The lookups below depend on that order.
             .DisplayLayout.Bands(0).Columns(0).Width = 25
             .DisplayLayout.Bands(0).Columns(1).Width = 100
