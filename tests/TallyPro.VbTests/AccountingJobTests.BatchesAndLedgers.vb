@@ -132,7 +132,7 @@ Partial Public Class AccountingJobTests
     End Sub
 
     ''' <summary>
-    ''' Posting batches, toolbar "Validation": the full test names a posting to an unknown nominal code, ledger balances
+    ''' Posting batches, toolbar "Validation": the full test names a posting to an unknown nominal code and offers no "Force", ledger balances
     ''' name an account out of line with its postings until "Force" rebuilds it (the cash book too), period values one out of line with its period, control accounts compare ledger and control.
     ''' </summary>
     <Fact>
@@ -152,7 +152,7 @@ Partial Public Class AccountingJobTests
                 Sub(f)
                     Dim ops As Infragistics.Win.UltraWinEditors.UltraOptionSet = CType(f.Controls.Find("opsValidations", True)(0), Infragistics.Win.UltraWinEditors.UltraOptionSet)
                     CObj(f.Controls.Find("chkNominal", True)(0)).Checked = True
-                    For Each act In {"1 btnValidate", "2 btnValidate", "2 btnForce", "2 btnValidate", "3 btnValidate", "4 btnValidate"}
+                    For Each act In {"1 btnValidate", "1 btnForce", "2 btnValidate", "2 btnForce", "2 btnValidate", "3 btnValidate", "4 btnValidate"}
                         ops.CheckedIndex = CInt(act.Split(" "c)(0))
                         Click(f, act.Split(" "c)(1))
                         Dim flg As C1.Win.C1FlexGrid.C1FlexGrid = CType(f.Controls.Find("flgResults", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
@@ -164,11 +164,12 @@ Partial Public Class AccountingJobTests
                     Click(f, "btnClose")
                 End Sub).Run(Sub() grid.ProcessToolbarClick("Validation", ""))
             Assert.Contains("NomCode = 9999", results(0))
-            Assert.Contains("Code [4000], Title [Fees], Balance = 99", results(1))
-            Assert.Contains("Updates Ok", results(2))
-            Assert.Equal("Checking Nominal Ledger ...|Postings Ok", results(3).TrimEnd("|"c))
-            Assert.Contains("Code [7000], Year [1], Period [1], Period Balance = 5", results(4))
-            Assert.Contains("Type [Sales], Title [Sales Ledger], Nominal Balance = 0", results(5))
+            Assert.Equal(results(0), results(1))
+            Assert.Contains("Code [4000], Title [Fees], Balance = 99", results(2))
+            Assert.Contains("Updates Ok", results(3))
+            Assert.Equal("Checking Nominal Ledger ...|Postings Ok", results(4).TrimEnd("|"c))
+            Assert.Contains("Code [7000], Year [1], Period [1], Period Balance = 5", results(5))
+            Assert.Contains("Type [Sales], Title [Sales Ledger], Nominal Balance = 0", results(6))
             Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM NominalLedger WHERE Code = '4000'")))
             Assert.Equal(0D, CDec(s.Scalar("SELECT Balance FROM CashLedger WHERE Code = 'B1'")))
         End Using

@@ -183,7 +183,7 @@ Public Class Validation
     End Sub
 
     ''' <summary>
-    ''' The Force button is only visible for options 1 to 3 (see opsValidations_ValueChanged). It
+    ''' The Force button is only visible for options 2 and 3 (see opsValidations_ValueChanged). It
     ''' rebuilds the grid from scratch with the same row layout as btnValidate_Click.
     ''' </summary>
     Private Sub btnForce_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnForce.Click
@@ -384,7 +384,8 @@ Public Class Validation
                 chkCash.Visible = True
                 chkCost.Visible = True
                 chkCurrentYear.Visible = IIf(opsValidations.CheckedIndex = 2, False, True)
-                btnForce.Visible = True
+                ' The full postings test has nothing to force, so Force is offered for options 2 and 3 only.
+                btnForce.Visible = IIf(opsValidations.CheckedIndex = 1, False, True)
         End Select
 
     End Sub
