@@ -437,7 +437,8 @@ Public Class TimePostingAndExpenseJobTests
 
     ''' <summary>
     ''' The service desk timesheet import: a workbook made by the tester (sheet "TimesheetImport" behind a
-    ''' notes sheet, dates typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings.
+    ''' notes sheet, dates typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings,
+    ''' rows after one with a blank memo too.
     ''' </summary>
     <Fact>
     Public Sub ServiceDeskTimesheetImportsAnExcelFileAsPostings()
@@ -448,7 +449,9 @@ Public Class TimePostingAndExpenseJobTests
             Dim rows As Object()() = {
                 New Object() {"Employee Number", "Date", "Customer Code", "Project Code", "Memo", "Hours quantity", "Activity Code"},
                 New Object() {1, "2024-01-03", "C001", "SD01", "Password resets", 2.5, "ADV"},
-                New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"}}
+                New Object() {1, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"},
+                New Object() {1, "2024-01-04", "C001", "SD01", Nothing, 0.5, "ADV"},
+                New Object() {1, "2024-01-03", "C001", "SD01", "Mailbox", 0.75, "ADV"}}
             Dim file As String = TimeImportAndSchedulerJobTests.SaveWorkbook("servicedesk_", "TimesheetImport", rows)
             ' The headers are read from the import sheet, not from the first sheet of the workbook.
             Using book As New ClosedXML.Excel.XLWorkbook(file)
@@ -460,8 +463,8 @@ Public Class TimePostingAndExpenseJobTests
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
             Assert.Equal("Data imported successfully.", TimeImportAndSchedulerJobTests.Proceed(d, form, file))
             ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
-            Assert.Equal(2L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))
-            Assert.Equal(3.75D, CDec(s.Scalar("SELECT SUM(tValue) FROM TransactionsTemp")))
+            Assert.Equal(4L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))
+            Assert.Equal(5D, CDec(s.Scalar("SELECT SUM(tValue) FROM TransactionsTemp")))
             Assert.Equal(0L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsELVIFEN")))
         End Using
     End Sub

@@ -662,7 +662,7 @@ Public Class elvifen_ServiceDeskTimesheetImport
                 Dim skipRow As Boolean = True
                 If xlRow IsNot Nothing Then
                     For Each cell As WorksheetCell In xlRow.Cells
-                        If cell.Value.ToString() <> "" Then skipRow = False
+                        If cell.Value IsNot Nothing AndAlso cell.Value.ToString() <> "" Then skipRow = False
                     Next
                     If Not skipRow Then _totalRowCount += 1
                 End If
