@@ -438,7 +438,7 @@ Public Class TimePostingAndExpenseJobTests
     ''' <summary>
     ''' The service desk timesheet import: a workbook made by the tester (sheet "TimesheetImport" behind a
     ''' notes sheet, dates typed as yyyy-MM-dd) is validated and its rows become the employee's ad hoc time postings,
-    ''' rows after one with a blank memo too.
+    ''' rows after one with a blank memo too; an unknown employee on the last row is named by that row.
     ''' </summary>
     <Fact>
     Public Sub ServiceDeskTimesheetImportsAnExcelFileAsPostings()
@@ -461,6 +461,16 @@ Public Class TimePostingAndExpenseJobTests
             Dim d As New Dialogs()
             MainWindowTests.OpenLink(s.Main, "Time and expenses", "elvifen service desk import")
             Dim form As Form = s.Main.MdiChildren.Single(Function(f) TypeOf f Is TallyProWin.WinForms.elvifen_ServiceDeskTimesheetImport)
+            Dim unknown As String = TimeImportAndSchedulerJobTests.SaveWorkbook("servicedesk_", "TimesheetImport", rows(0), rows(1), New Object() {99, "2024-01-04", "C001", "SD01", "Printer", 1.25, "ADV"})
+            Assert.Contains("Invalid data on row(3), 'Employee Code' does not exist or is invalid.", TimeImportAndSchedulerJobTests.Proceed(d, form, unknown))
+            ' Proceed again once the first run has ended (Cancel greyed out).
+            Dim cancel As Control = form.Controls.Find("hplCancel", True)(0)
+            Dim until As Date = Now.AddSeconds(20)
+            Do While cancel.Enabled AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Application.DoEvents()
             Assert.Equal("Data imported successfully.", TimeImportAndSchedulerJobTests.Proceed(d, form, file))
             ' Each row an ad hoc time posting of the employee on the project's job, dated as typed.
             Assert.Equal(4L, CLng(s.Scalar("SELECT COUNT(*) FROM TransactionsTemp WHERE Source = 'TS' AND EmployeeOrUser = 1 AND MainCode = 'J001' AND WorkType = 'ADV' AND tDate IN ('2024-01-03 00:00:00', '2024-01-04 00:00:00')")))

@@ -510,8 +510,8 @@ Public Class elvifen_ServiceDeskTimesheetImport
                 For Each filerowstoDeleteIndex In filerowstoDeleteIndexes
 
                     If _rowsErrored.Contains(filerowstoDeleteIndex) = False Then
-                        _errors.Add("Invalid data on row(" & filerowstoDeleteIndex + 1 & "), 'Employee Code' does not exist or is invalid.")
-                        _errorIndexes.Add(_errors.Count - 1, filerowstoDeleteIndex)
+                        _errors.Add("Invalid data on row(" & filerowstoDeleteIndex & "), 'Employee Code' does not exist or is invalid.")
+                        _errorIndexes.Add(_errors.Count - 1, filerowstoDeleteIndex - 1)
                     End If
 
                 Next
