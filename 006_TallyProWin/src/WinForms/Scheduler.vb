@@ -175,10 +175,11 @@ Public Class Scheduler
         End If
     End Sub
     Private Sub SaveData()
-        ' Any save error is ignored so the form still closes.
+        ' A failed save is shown, and the form still closes.
         Try
-            _res.SaveData(Me.ultraCalendarInfo1)
+            If Not _res.SaveData(Me.ultraCalendarInfo1) Then briteZo.briteZoGeneral.ShowError("Error in saving the schedule")
         Catch
+            briteZo.briteZoGeneral.ShowError("Error in saving the schedule")
         End Try
     End Sub
     Private Sub SetOwner()
