@@ -510,8 +510,8 @@ Public Class elvifen_ServiceDeskTimesheetImport
                 For Each filerowstoDeleteIndex In filerowstoDeleteIndexes
 
                     If _rowsErrored.Contains(filerowstoDeleteIndex) = False Then
-                        _errors.Add("Invalid data on row(" & filerowstoDeleteIndex + 1 & "), 'Employee Code' does not exist or is invalid.")
-                        _errorIndexes.Add(_errors.Count - 1, filerowstoDeleteIndex)
+                        _errors.Add("Invalid data on row(" & filerowstoDeleteIndex & "), 'Employee Code' does not exist or is invalid.")
+                        _errorIndexes.Add(_errors.Count - 1, filerowstoDeleteIndex - 1)
                     End If
 
                 Next
@@ -662,7 +662,7 @@ Public Class elvifen_ServiceDeskTimesheetImport
                 Dim skipRow As Boolean = True
                 If xlRow IsNot Nothing Then
                     For Each cell As WorksheetCell In xlRow.Cells
-                        If cell.Value.ToString() <> "" Then skipRow = False
+                        If cell.Value IsNot Nothing AndAlso cell.Value.ToString() <> "" Then skipRow = False
                     Next
                     If Not skipRow Then _totalRowCount += 1
                 End If
