@@ -33,6 +33,29 @@ Public Class MasterDataEmployeeAndUserJobTests
         End Using
     End Sub
 
+    ''' <summary>Employees grid, toolbar "Email", then the editor's send and save: the e-mail and its action are filed under the employee.</summary>
+    <Fact>
+    Public Sub EmailFromTheEmployeesGridIsFiledUnderTheEmployee()
+        Using s As New TpWinSession()
+            s.Execute("INSERT INTO Employees (csl_Company, Number, FirstName, LastName, Status, EMail) VALUES (1, 5, 'Ann', 'Lee', 0, 'ann@example.com')")
+            s.Main.Show()
+            Application.DoEvents()
+            Dim grid As talvilixDataGrid = MainWindowTests.OpenFromNavigation(s.Main, "Setup", "Employees")
+            CrmJobTests.SelectRow(grid, "Number", 5)
+            Dim log As New Dialogs()
+            log.Run(Sub() grid.ProcessToolbarClick("Email", ""))
+            Assert.Empty(log.Messages)
+            Dim editor = CType(s.Main.ActiveMdiChild, TallyProWin.WinForms.EmailEditor)
+            Assert.Equal({"ann@example.com"}, editor.ToRecipients.Cast(Of String)())
+            editor.Subject = "Rota"
+            log.Answer(Of TallyProWin.WinForms.StandardEmailSaveOptions)(Sub(f) CType(f.Controls.Find("btnAccept", True)(0), Button).PerformClick())
+            log.Run(Sub() editor.ProcessToolbarClick("EmailSendPrint", ""))
+            Assert.Equal({"Email(s) Sent and Saved."}, log.Messages)
+            Assert.Equal("T", s.Scalar("SELECT Code FROM Documents WHERE ObjectCode = '5' AND Title = 'Email: Rota'"))
+            Assert.Equal("T", s.Scalar("SELECT AppObject FROM Actions WHERE ObjectCode = '5' AND Description = 'New Standard Email Sent and Saved: Rota'"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub NewUserSavedWithItsPasswordHashedAndTheServerAcceptsIt()
         Using s As New TpWinSession()
